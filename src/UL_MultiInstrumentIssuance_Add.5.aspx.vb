@@ -1,0 +1,363 @@
+Imports System.Web.UI
+
+
+Imports System.Web.UI.WebControls
+
+Partial Public Class UL_MultiInstrumentIssuance_Add
+    Inherits System.Web.UI.Page
+
+
+#Region " Global Toolbar settings"
+
+    Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
+        Dim strMnuId As String
+        Dim StrScrId As String
+        Dim strSrcTyp As String
+        Dim intAccRgt As String
+        Try
+
+
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strSrcTyp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            intAccRgt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Select Case ToolTxt.Value.Trim
+                Case "G"
+                    If blnFrmShowMsg = False Then
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+                    End If
+                    If FnRtnColValue("evOprtnTag") = "V" Then
+                        Session.Add(StrScrId & "CALLED", "G")
+                        FnChangeColValues("evOprtnTag", "G", False)
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                        If IsChildPage Then
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Else
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                        End If
+                    Else
+                        FnChangeColValues("evOprtnTag", "G", False)
+                        ProcGetDraftAction()
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                    End If
+                Case "H"
+                    If blnFrmShowMsg = False Then
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+                    End If
+                    If FnRtnColValue("evOprtnTag") = "V" Then
+                        Session.Add(StrScrId & "CALLED", "H")
+                        FnChangeColValues("evOprtnTag", "H", False)
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                        If IsChildPage Then
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Else
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                        End If
+                    Else
+                        FnChangeColValues("evOprtnTag", "H", False)
+                        ProcGetHistoryAction()
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                    End If
+
+                Case "U"
+                    If blnFrmShowMsg = False Then
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+                    End If
+                    If FnRtnColValue("evOprtnTag") = "V" Then
+                        Session.Add(StrScrId & "CALLED", "U")
+                        FnChangeColValues("evOprtnTag", "U", False)
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                        If IsChildPage Then
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Else
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                        End If
+                    Else
+                        FnChangeColValues("evOprtnTag", "U", False)
+                        ProcGetUnauthorised()
+                        AsgnEntColintoStorage()
+                        AsgnDsfldsintoSession()
+                    End If
+
+            End Select
+        Catch
+            Throw
+        End Try
+    End Function
+
+#End Region
+
+
+    Private Function FnGetIt()
+        Dim strGetIt As String
+        Dim ColGetIt As Collection
+        Dim strCurrentField As String
+        Try
+            strGetIt = Request.Form("txtGetIt").ToUpper
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(ColGetIt) = True Then
+                SetFocus("txtGetIt")
+                Exit Function
+            End If
+            Session("BtnTriggered") = "btnGetIt"
+
+            If (ColGetIt("HasValues") = True) Then
+                strCurrentField = HdnPageQryStrVal.Value
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
+                Session(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                Session(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
+                        Case "EV"
+                            Session("evScrType") = "EV"
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
+                        Case "N"
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
+                        Case Else
+                            Response.Redirect(ColGetIt("PageType"), False)
+                    End Select
+                Else
+                    Response.Redirect(ColGetIt("PageType"), False)
+                End If
+
+                HdnPageQryStrVal.Value = strCurrentField
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+#Region "   Collection Handling"
+
+    Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
+        Dim ctr As Integer
+        Dim StrInnerVal As Object
+        Try
+            For ctr = 0 To UBound(ColnEntVar)
+                If ColnEntVar(ctr)("NAME") = ItemName Then
+                    StrInnerVal = ColnEntVar(ctr)("INNERTEXT")
+                    ColnEntVar(ctr).Remove("INNERTEXT")
+                    If Append = True Then
+                        ColnEntVar(ctr).Add(StrInnerVal + ItemValue, "INNERTEXT")
+                    Else
+                        ColnEntVar(ctr).Add(ItemValue, "INNERTEXT")
+                    End If
+                End If
+            Next
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnRtnColValue(ByVal ItemName As String) As String
+        Dim ctr As Integer
+        Try
+            FnRtnColValue = ""
+            If IsNothing(ColnEntVar) = False Then
+                For ctr = 0 To UBound(ColnEntVar)
+                    If ColnEntVar(ctr)("NAME") = ItemName Then
+                        FnRtnColValue = ColnEntVar(ctr)("INNERTEXT")
+                        Exit For
+                    End If
+                Next
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+#End Region
+
+#Region "Show Err Msg In Message Box"
+
+    Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
+        Dim objXMlRead As Xml.XmlDocument
+        Dim objXmlNode As Xml.XmlNode
+        Dim cntNode As Integer
+        Try
+            objXMlRead = New Xml.XmlDocument
+            objXMlRead.LoadXml(StrXML)
+            objXmlNode = objXMlRead.SelectSingleNode("ERRMSG")
+            cntNode = objXmlNode.SelectNodes(MsgType).Count()
+            If cntNode > 0 Then
+                FnIsMsgTypeExist = True
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+        Dim XNode As Xml.XmlElement
+        Try
+            XNode = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")
+            StrBtnType = XNode.Item("BTNTYPE").InnerText
+            StrDefFocus = XNode.Item("DEFFOCUS").InnerText
+            StrDefEvent = XNode.Item("DEFEVENT").InnerText
+            XNode = Nothing
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
+        Dim objMsgBoxScript As String
+        Dim StrBtnType As String
+        Dim StrDefFocus As String
+        Dim StrDefEvent As String
+        Dim StrJustificationTxt As String
+        Dim blnShow As Boolean
+        Try
+            Dim objXMlRead As New Xml.XmlDocument
+            objXMlRead.LoadXml(StrRtnErrMsg)
+            Dim objXMlNode As Xml.XmlNode
+            objXMlNode = objXMlRead.SelectSingleNode("ERRMSG")
+            Dim cntNode As Integer
+            cntNode = objXMlNode.SelectNodes("MSGBOXSET").Count()
+            If cntNode > 0 Then
+                FnMsgBoxSettings(objXMlRead, StrDefEvent, StrDefFocus, StrBtnType)
+            Else
+                Select Case Action
+                    Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
+                        StrDefEvent = "ok"
+                        StrDefFocus = "ok"
+                        StrBtnType = "ok"
+
+                    Case "C", "A", "E"
+                        blnShow = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        If (blnShow = True) Then
+                            StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
+                            StrDefEvent = "yesno"
+                            StrDefFocus = "yes"
+                            StrBtnType = "no"
+                        Else
+                            StrDefEvent = "ok"
+                            StrDefFocus = "ok"
+                            StrBtnType = "ok"
+                        End If
+                    Case "CN"
+                        If blnHasChildPage = True Then
+                            StrJustificationTxt = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrDefEvent = "yesno"
+                            StrDefFocus = "yes"
+                            StrBtnType = "yes"
+                        Else
+                            StrDefEvent = "ok"
+                            StrDefFocus = "ok"
+                            StrBtnType = "ok"
+                        End If
+
+
+                End Select
+            End If
+            If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
+                FnRetriveFromDs()
+                Exit Function
+            End If
+            objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + StrRtnErrMsg + "','','','" + StrDefEvent + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrBtnType + "','" + StrJustificationTxt + "');"
+            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                Dim StrsrcTyp As String
+                If ViewState("ScrType") <> Nothing Then
+                    StrsrcTyp = ViewState("ScrType")
+                ElseIf blnHasChildPage = True Then
+                    StrsrcTyp = "Y"
+                Else
+                    StrsrcTyp = "N"
+                End If
+                HdnScrType.Value = Trim(StrsrcTyp)
+                objMsgBoxScript += "FnAfterTBaction('" + Trim(StrsrcTyp) + "');"
+            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ToolTxt.Value = ViewState("PreTBAction")
+                Dim StrsrcTyp As String
+                If ViewState("ScrType") <> Nothing Then
+                    StrsrcTyp = ViewState("ScrType")
+                ElseIf blnHasChildPage = True Then
+                    StrsrcTyp = "Y"
+                Else
+                    StrsrcTyp = "N"
+                End If
+                HdnScrType.Value = Trim(StrsrcTyp)
+                objMsgBoxScript += "objTB.Build('" + Trim(StrsrcTyp) + "');" + "objTB.fnChangeTBBtn('" + Trim(StrsrcTyp) + "');"
+            End If
+            objMsgBoxScript += "</SCRIPT>"
+            RegisterStartupScript("ErrorMsg", objMsgBoxScript)
+            ViewState("StrRtnErrMsg") = StrRtnErrMsg
+        Catch
+            Throw
+
+        End Try
+    End Function
+
+    Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
+        Try
+            Dim objXMlRead As New Xml.XmlDocument
+            objXMlRead.LoadXml(XMLStr)
+            Dim MYELEMENTlINK As Xml.XmlElement
+            Dim elementList As Xml.XmlNodeList
+            elementList = objXMlRead.GetElementsByTagName(TagName)
+            MYELEMENTlINK = elementList.Item(0)
+
+            MYELEMENTlINK.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
+            Return objXMlRead.InnerXml
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
+        Try
+            Dim objXML As New Xml.XmlDocument
+            objXML.LoadXml(Str)
+            Dim objNodeList As Xml.XmlNodeList
+            objNodeList = objXML.GetElementsByTagName(TagName)
+            If objNodeList.Count > 0 Then
+                Return objNodeList(0).InnerXml
+            Else
+                Return ""
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+#End Region
+
+    Private Function FnRetPageHdnVal(ByVal Value As String, ByVal ForMenuOrScreenOrPathOrRights As Integer) As String
+        Dim strValues(4) As String
+        Try
+            strValues = Split(Value, "|")
+            If strValues.Length() < ForMenuOrScreenOrPathOrRights Then
+                Return ""
+            Else
+                Return strValues(ForMenuOrScreenOrPathOrRights - 1)
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+        Dim StrAuthCodes(2) As String
+        Dim StrUserCode As String
+        Try
+            StrUserCode = CType(Session("UNQID"), String)
+            StrAuthCodes = objUIFunctions.FnGetUnAuthorizedId(StrUserCode, ScrId, KeyFields)
+            Return StrAuthCodes
+        Catch
+            Throw
+        End Try
+    End Function
+
+End Class
