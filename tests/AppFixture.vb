@@ -1,0 +1,160 @@
+''' <summary>
+''' Starts the program as README says (./start on a free loopback port) with a fresh database of its
+''' own, and stops it when the tests of the "app" collection are done.
+''' </summary>
+<CollectionDefinition("app")>
+Public Class AppCollection
+    Implements ICollectionFixture(Of AppFixture)
+End Class
+
+Public Class AppFixture
+    Implements IDisposable
+
+    Private ReadOnly objStart As Process
+    Private ReadOnly StrTempDir As String
+
+    Public ReadOnly Property BaseUrl As String
+    Public ReadOnly Property DbPath As String
+
+    Public Sub New()
+        Dim StrRoot As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(StrRoot, "start"))
+            StrRoot = Path.GetDirectoryName(StrRoot.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        StrTempDir = Path.Combine(Path.GetTempPath(), "welnono-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(StrTempDir)
+        DbPath = Path.Combine(StrTempDir, "test.db")
+
+        Dim objListener As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim IntPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
+        objListener.Stop()
+        BaseUrl = "http://127.0.0.1:" & IntPort
+
+        Dim objInfo As New ProcessStartInfo("bash", Path.Combine(StrRoot, "start") & " " & IntPort)
+        objInfo.UseShellExecute = False
+        objInfo.RedirectStandardOutput = True
+        objInfo.EnvironmentVariables("WELNONO_DB") = DbPath
+        objStart = Process.Start(objInfo)
+        Dim StrLine As String = objStart.StandardOutput.ReadLine()
+        If StrLine Is Nothing OrElse Not StrLine.Contains(BaseUrl) Then
+            Throw New InvalidOperationException("./start did not start the program")
+        End If
+    End Sub
+
+    Public Function NewSession() As WebSession
+        Return New WebSession(BaseUrl)
+    End Function
+
+    Public Function SignIn(usr As String, pwd As String) As WebSession
+        Dim objSession As WebSession = NewSession()
+        objSession.Get("/UI_login.aspx")
+        objSession.PostBack(New Dictionary(Of String, String) From {
+            {"txtUsrId", usr}, {"txtPwd", pwd}, {"btnLogin", "Sign in"}})
+        Return objSession
+    End Function
+
+    Public Function Query(sql As String, ParamArray args() As Object) As DataTable
+        Using objCon As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DbPath)
+            objCon.Open()
+            Using objCmd As New Mono.Data.Sqlite.SqliteCommand(sql, objCon)
+                For i As Integer = 0 To args.Length - 1
+                    objCmd.Parameters.AddWithValue("@p" & i, args(i))
+                Next
+                Dim dtResult As New DataTable
+                dtResult.Load(objCmd.ExecuteReader())
+                Return dtResult
+            End Using
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Process.Start("kill", "-TERM " & objStart.Id).WaitForExit()
+        objStart.WaitForExit(20000)
+        Directory.Delete(StrTempDir, True)
+    End Sub
+
+End Class
+
+''' <summary>
+''' One browser: keeps its cookies, follows redirects, and posts a page's form back as the page's
+''' script would.
+''' </summary>
+Public Class WebSession
+
+    Private ReadOnly StrBaseUrl As String
+    Private ReadOnly objCookies As New CookieContainer
+
+    Public ReadOnly Property Html As String
+    Public ReadOnly Property Url As String
+
+    Public Sub New(baseUrl As String)
+        StrBaseUrl = baseUrl
+    End Sub
+
+    Public Function [Get](pathAndQuery As String) As String
+        Return Send(New Uri(New Uri(StrBaseUrl), pathAndQuery), Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Posts the last page's form: every input (but buttons), select and textarea with its current
+    ''' value, then the changes over them.
+    ''' </summary>
+    Public Function PostBack(changes As Dictionary(Of String, String)) As String
+        Dim objFields As New Dictionary(Of String, String)
+        Dim objForm As Match = Regex.Match(Html, "<form[^>]*>(.*?)</form>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+        Dim StrForm As String = objForm.Groups(1).Value
+        For Each objInput As Match In Regex.Matches(StrForm, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+            Dim StrType As String = Attr(objInput.Value, "type").ToLower()
+            If StrType = "button" OrElse StrType = "submit" OrElse StrType = "image" Then Continue For
+            If (StrType = "checkbox" OrElse StrType = "radio") AndAlso Not objInput.Value.Contains("checked") Then Continue For
+            If Attr(objInput.Value, "name") <> "" Then objFields(Attr(objInput.Value, "name")) = Attr(objInput.Value, "value")
+        Next
+        For Each objSelect As Match In Regex.Matches(StrForm, "<select\b([^>]*)>(.*?)</select>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            Dim objSelected As Match = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*selected[^>]*>", RegexOptions.IgnoreCase)
+            If Not objSelected.Success Then objSelected = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*>", RegexOptions.IgnoreCase)
+            objFields(Attr(objSelect.Groups(1).Value, "name")) = If(objSelected.Success, Attr(objSelected.Value, "value"), "")
+        Next
+        For Each objArea As Match In Regex.Matches(StrForm, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            objFields(Attr(objArea.Groups(1).Value, "name")) = WebUtility.HtmlDecode(objArea.Groups(2).Value).TrimStart(ChrW(13), ChrW(10))
+        Next
+        For Each objChange In changes
+            objFields(objChange.Key) = objChange.Value
+        Next
+        Dim StrAction As String = WebUtility.HtmlDecode(Attr(objForm.Value.Substring(0, objForm.Value.IndexOf(">"c) + 1), "action"))
+        Dim StrBody As String = String.Join("&", objFields.Select(Function(f) Uri.EscapeDataString(f.Key) & "=" & Uri.EscapeDataString(If(f.Value, ""))))
+        Return Send(New Uri(New Uri(Url), StrAction), StrBody)
+    End Function
+
+    Private Function Send(objUri As Uri, StrBody As String) As String
+        Dim objRequest As HttpWebRequest = CType(WebRequest.Create(objUri), HttpWebRequest)
+        objRequest.CookieContainer = objCookies
+        If StrBody IsNot Nothing Then
+            objRequest.Method = "POST"
+            objRequest.ContentType = "application/x-www-form-urlencoded"
+            Dim BytBody() As Byte = Encoding.UTF8.GetBytes(StrBody)
+            Using objStream As Stream = objRequest.GetRequestStream()
+                objStream.Write(BytBody, 0, BytBody.Length)
+            End Using
+        End If
+        Dim objResponse As HttpWebResponse
+        Try
+            objResponse = CType(objRequest.GetResponse(), HttpWebResponse)
+        Catch ex As WebException When ex.Response IsNot Nothing
+            objResponse = CType(ex.Response, HttpWebResponse)
+        End Try
+        Using objResponse
+            Using objReader As New StreamReader(objResponse.GetResponseStream())
+                _Html = objReader.ReadToEnd()
+            End Using
+            _Url = objResponse.ResponseUri.ToString()
+        End Using
+        Return Html
+    End Function
+
+    Private Shared Function Attr(StrTag As String, StrName As String) As String
+        Dim objMatch As Match = Regex.Match(StrTag, "\b" & StrName & "\s*=\s*(""([^""]*)""|'([^']*)')", RegexOptions.IgnoreCase)
+        Return WebUtility.HtmlDecode(objMatch.Groups(2).Value & objMatch.Groups(3).Value)
+    End Function
+
+End Class
