@@ -1,1 +1,93 @@
--- schema: see issue 5
+-- WELNONO database: users, menu, audit trail, records with their maker/checker state, list items, uploads.
+
+CREATE TABLE USR_MST (UsrId TEXT PRIMARY KEY, Pwd TEXT NOT NULL, UsrName TEXT, JobRole TEXT, BrId TEXT,
+  BrName TEXT, BnkName TEXT, CmpName TEXT, BusnsDt TEXT, BrCyId TEXT, BrDefLangId TEXT, PrdDesc TEXT);
+CREATE TABLE MNU_MST (MId TEXT PRIMARY KEY, ParentMId TEXT, ScrId TEXT, Caption TEXT, Link TEXT,
+  MnuType TEXT, MenuPath TEXT, AccessRights TEXT, Seq INTEGER);
+CREATE TABLE AUDIT_TRAIL (AuditId INTEGER PRIMARY KEY AUTOINCREMENT, UnqId TEXT, Screen TEXT, UsrId TEXT,
+  MnuId TEXT, AuditDt TEXT, Action TEXT, LoggedAt TEXT);
+
+-- One row a version of a record. State: L live, U pending (PendOp N new, M modify, D delete), F draft,
+-- H history, R rejected. Family = OM class name, RecKey = key values joined with "|".
+CREATE TABLE OM_REC (RecId INTEGER PRIMARY KEY AUTOINCREMENT, Family TEXT, RecKey TEXT, State TEXT, PendOp TEXT,
+  DataXml TEXT, MnuId TEXT, ScrId TEXT, BrId TEXT, Maker TEXT, MakerTs TEXT, Checker TEXT, CheckerTs TEXT);
+CREATE INDEX OM_REC_KEY ON OM_REC (Family, RecKey, State);
+
+CREATE TABLE OM_LIST (Purpose TEXT COLLATE NOCASE, Seq INTEGER, Text TEXT, Value TEXT);
+CREATE INDEX OM_LIST_PURPOSE ON OM_LIST (Purpose);
+
+-- Rows of an uploaded sheet, one batch an upload.
+CREATE TABLE OM_UPLOAD (UploadId INTEGER PRIMARY KEY AUTOINCREMENT, BatchId TEXT, Family TEXT, FilePath TEXT,
+  FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT);
+
+INSERT INTO USR_MST VALUES ('MAKER', 'maker123', 'Maker', 'MKR', '001', 'Main Branch', 'WELNONO Bank', 'WELNONO',
+  '14/12/2026', 'INR', 'EN', 'Back office');
+INSERT INTO USR_MST VALUES ('CHECKER', 'checker123', 'Checker', 'CHK', '001', 'Main Branch', 'WELNONO Bank', 'WELNONO',
+  '14/12/2026', 'INR', 'EN', 'Back office');
+
+INSERT INTO MNU_MST VALUES ('M000', NULL, 'MENU', 'Main menu', '/UI_Menu.aspx', 'M', 'Main', '', 0);
+INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation', '/UL_ValuerCreation_Add.aspx', 'S',
+  'Loans/ValuerCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 1);
+INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
+  'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
+
+INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
+  ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
+  ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
+  ('DSAAddrPrf', 1, 'Aadhaar card', 'AA'), ('DSAAddrPrf', 2, 'Voter id', 'VI'), ('DSAAddrPrf', 3, 'Passport', 'PP'),
+  ('DSAGST', 1, 'Registered', 'R'), ('DSAGST', 2, 'Not registered', 'N'),
+  ('DSATDS', 1, 'TDS applicable', 'Y'), ('DSATDS', 2, 'TDS exempt', 'N'),
+  ('AcctEnq', 1, 'Balance enquiry', 'BAL'), ('AcctEnq', 2, 'Statement enquiry', 'STM'), ('AcctEnq', 3, 'Interest enquiry', 'INT'),
+  ('AInc', 1, 'Below 1 lakh', '1'), ('AInc', 2, '1 to 5 lakh', '2'), ('AInc', 3, 'Above 5 lakh', '3'),
+  ('ALT', 1, 'Asset', 'A'), ('ALT', 2, 'Liability', 'L'),
+  ('AstLiab', 1, 'Land and building', 'LB'), ('AstLiab', 2, 'Vehicle', 'VH'), ('AstLiab', 3, 'Loan from others', 'LO'),
+  ('ASSET', 1, 'Furniture', 'FUR'), ('ASSET', 2, 'Computer', 'CMP'), ('ASSET', 3, 'Vehicle', 'VEH'),
+  ('BAcct', 1, 'Savings', 'SB'), ('BAcct', 2, 'Current', 'CA'), ('BAcct', 3, 'Fixed deposit', 'FD'),
+  ('BRSBRIDFETCH', 1, 'Bank reconciliation', 'BRS'), ('BRSBRIDFETCH', 2, 'Branch statement', 'BST'),
+  ('BulkCersai', 1, 'Security registration', 'REG'), ('BulkCersai', 2, 'Security satisfaction', 'SAT'),
+  ('Collection', 1, 'Monthly collection', 'MON'), ('Collection', 2, 'Overdue collection', 'OVD'),
+  ('Cersai', 1, 'Registered', 'Y'), ('Cersai', 2, 'Not registered', 'N'),
+  ('IntVar', 1, 'Fixed', 'F'), ('IntVar', 2, 'Floating', 'V'),
+  ('option', 1, 'Yes', 'Y'), ('option', 2, 'No', 'N'),
+  ('Property', 1, 'Residential', 'RES'), ('Property', 2, 'Commercial', 'COM'), ('Property', 3, 'Agricultural', 'AGR'),
+  ('PSIR', 1, 'Priority sector', 'PS'), ('PSIR', 2, 'Non priority sector', 'NP'),
+  ('Com', 1, 'Post', 'P'), ('Com', 2, 'Email', 'E'), ('Com', 3, 'Mobile', 'M'),
+  ('CusCat', 1, 'General', 'GEN'), ('CusCat', 2, 'Staff', 'STF'), ('CusCat', 3, 'Senior citizen', 'SEN'),
+  ('CUSGRdLVL', 1, 'Level 1', '1'), ('CUSGRdLVL', 2, 'Level 2', '2'), ('CUSGRdLVL', 3, 'Level 3', '3'),
+  ('CUSTYPE', 1, 'Individual', 'I'), ('CUSTYPE', 2, 'Firm', 'F'), ('CUSTYPE', 3, 'Company', 'C'),
+  ('Edu', 1, 'Graduate', 'GR'), ('Edu', 2, 'Post graduate', 'PG'), ('Edu', 3, 'Other', 'OT'),
+  ('EmpIn', 1, 'Government', 'GOV'), ('EmpIn', 2, 'Private', 'PVT'), ('EmpIn', 3, 'Self employed', 'SLF'),
+  ('Gendr', 1, 'Male', 'M'), ('Gendr', 2, 'Female', 'F'), ('Gendr', 3, 'Other', 'O'),
+  ('Grade', 1, 'Grade A', 'A'), ('Grade', 2, 'Grade B', 'B'), ('Grade', 3, 'Grade C', 'C'),
+  ('ITREQ', 1, 'Required', 'Y'), ('ITREQ', 2, 'Not required', 'N'),
+  ('Marital', 1, 'Single', 'S'), ('Marital', 2, 'Married', 'M'), ('Marital', 3, 'Widowed', 'W'),
+  ('Occu', 1, 'Salaried', 'SAL'), ('Occu', 2, 'Business', 'BUS'), ('Occu', 3, 'Farmer', 'FAR'),
+  ('Prof', 1, 'Doctor', 'DOC'), ('Prof', 2, 'Engineer', 'ENG'), ('Prof', 3, 'Teacher', 'TCH'),
+  ('RelTy', 1, 'Father', 'FA'), ('RelTy', 2, 'Mother', 'MO'), ('RelTy', 3, 'Spouse', 'SP'),
+  ('SURTYPE', 1, 'Mr', 'MR'), ('SURTYPE', 2, 'Mrs', 'MRS'), ('SURTYPE', 3, 'Ms', 'MS'),
+  ('TSD', 1, 'TDS deducted', 'Y'), ('TSD', 2, 'TDS not deducted', 'N'),
+  ('CY', 1, 'Indian rupee', 'INR'), ('CY', 2, 'US dollar', 'USD'), ('CY', 3, 'Euro', 'EUR'),
+  ('ECSADV', 1, 'ECS debit', 'DR'), ('ECSADV', 2, 'ECS credit', 'CR'),
+  ('FUND1', 1, 'Equity fund', 'EQ'), ('FUND1', 2, 'Debt fund', 'DT'), ('FUND1', 3, 'Balanced fund', 'BL'),
+  ('Lock', 1, 'Locked', 'Y'), ('Lock', 2, 'Not locked', 'N'),
+  ('INVEST', 1, 'Government securities', 'GS'), ('INVEST', 2, 'Bonds', 'BD'), ('INVEST', 3, 'Mutual funds', 'MF'),
+  ('IntMode', 1, 'Monthly', 'M'), ('IntMode', 2, 'Quarterly', 'Q'), ('IntMode', 3, 'Yearly', 'Y'),
+  ('LCharge', 1, 'Ledger folio charge', 'LF'), ('LCharge', 2, 'Cheque book charge', 'CB'), ('LCharge', 3, 'SMS charge', 'SM'),
+  ('LevTyp', 1, 'Casual leave', 'CL'), ('LevTyp', 2, 'Earned leave', 'EL'), ('LevTyp', 3, 'Sick leave', 'SL'),
+  ('NaturPay', 1, 'Full pay', 'F'), ('NaturPay', 2, 'Half pay', 'H'), ('NaturPay', 3, 'Loss of pay', 'L'),
+  ('LFCBlk', 1, 'Block 2022 to 2025', '2022'), ('LFCBlk', 2, 'Block 2026 to 2029', '2026'),
+  ('LFCLvTyp', 1, 'Earned leave', 'EL'), ('LFCLvTyp', 2, 'Casual leave', 'CL'),
+  ('LFCTyp', 1, 'Home town', 'HT'), ('LFCTyp', 2, 'Any place in India', 'AI'),
+  ('WthFamily', 1, 'With family', 'Y'), ('WthFamily', 2, 'Without family', 'N'),
+  ('Month', 1, 'January', '1'), ('Month', 2, 'February', '2'), ('Month', 3, 'March', '3'), ('Month', 4, 'April', '4'),
+  ('Month', 5, 'May', '5'), ('Month', 6, 'June', '6'), ('Month', 7, 'July', '7'), ('Month', 8, 'August', '8'),
+  ('Month', 9, 'September', '9'), ('Month', 10, 'October', '10'), ('Month', 11, 'November', '11'), ('Month', 12, 'December', '12'),
+  ('SERVICE', 1, 'Legal services', 'LEG'), ('SERVICE', 2, 'Valuation services', 'VAL'), ('SERVICE', 3, 'Agency services', 'AGN'),
+  ('STELIGIBLE', 1, 'Eligible', 'Y'), ('STELIGIBLE', 2, 'Not eligible', 'N'),
+  ('STNATURE', 1, 'Individual', 'I'), ('STNATURE', 2, 'Company', 'C'),
+  ('TDSSECTION', 1, '194A', '194A'), ('TDSSECTION', 2, '194C', '194C'), ('TDSSECTION', 3, '194J', '194J'),
+  ('STActype', 1, 'Savings', 'SB'), ('STActype', 2, 'Current', 'CA'),
+  ('STStateMst', 1, 'Kerala', 'KL'), ('STStateMst', 2, 'Tamil Nadu', 'TN'), ('STStateMst', 3, 'Karnataka', 'KA'),
+  ('Typeofvec', 1, 'Two wheeler', '2W'), ('Typeofvec', 2, 'Car', 'CAR'), ('Typeofvec', 3, 'Goods vehicle', 'GDS'),
+  ('UMNR', 1, 'Mandate registration', 'REG'), ('UMNR', 2, 'Mandate cancellation', 'CAN'),
+  ('WheRep', 1, 'Reported', 'Y'), ('WheRep', 2, 'Not reported', 'N');

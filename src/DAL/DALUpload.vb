@@ -1,0 +1,63 @@
+Namespace OMCore
+
+    ''' <summary>
+    ''' Base of the upload DAL classes: stores the rows of a saved workbook (first sheet, header row gives the
+    ''' column names) in OM_UPLOAD as one batch. Answers {"-1", batch id, ""} or {"0", message, ""}.
+    ''' </summary>
+    Public MustInherit Class DALUpload
+
+        Public Function FnInsertData(ByVal StrXml As String, ByVal StrFilePath As String, ByVal StrFlag As String, ByVal StrFileName As String) As String()
+            Try
+                Dim ColnEntVar() As Collection = New Collection() {}
+                Dim dsFlds As New DataSet("DETAIL")
+                Dim StrErrMsg As String = ""
+                Dim StrUsrId As String = ""
+                Dim objXmlMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
+                objXmlMsg.FuncGetXMLString(StrXml, ColnEntVar, dsFlds, StrErrMsg, "")
+                For Each ColnItem As Collection In ColnEntVar
+                    If ColnItem IsNot Nothing AndAlso ColnItem.Item("NAME") = "evUsrId" Then StrUsrId = CStr(ColnItem.Item("INNERTEXT"))
+                Next
+                If Not System.IO.File.Exists(StrFilePath) Then Return New String() {"0", "File not found", ""}
+
+                Dim StrBatchId As String = Guid.NewGuid().ToString("N")
+                Using Stm As System.IO.Stream = System.IO.File.OpenRead(StrFilePath)
+                    Using Rdr As ExcelDataReader.IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(Stm)
+                        Using Con As Mono.Data.Sqlite.SqliteConnection = OMDatabase.Open()
+                            Using Trans As Mono.Data.Sqlite.SqliteTransaction = Con.BeginTransaction()
+                                Dim StrHeads As New List(Of String)
+                                Dim IntRowNo As Integer = 0
+                                While Rdr.Read()
+                                    If StrHeads.Count = 0 Then
+                                        For IntCol As Integer = 0 To Rdr.FieldCount - 1
+                                            StrHeads.Add(XmlConvert.EncodeName(Convert.ToString(Rdr.GetValue(IntCol)).Trim))
+                                        Next
+                                    Else
+                                        Dim XRow As New XElement("ROW")
+                                        For IntCol As Integer = 0 To Math.Min(StrHeads.Count, Rdr.FieldCount) - 1
+                                            If StrHeads(IntCol) <> "" Then XRow.Add(New XElement(StrHeads(IntCol), Convert.ToString(Rdr.GetValue(IntCol), Globalization.CultureInfo.InvariantCulture)))
+                                        Next
+                                        If XRow.Value.Trim <> "" Then
+                                            IntRowNo += 1
+                                            Using Cmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO OM_UPLOAD (BatchId, Family, FilePath, FileName, RowNo, RowXml, UsrId, LoadedAt) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)", Con, Trans)
+                                                For Each ObjArg As Object In New Object() {StrBatchId, Me.GetType().Name, StrFilePath, StrFileName, IntRowNo, XRow.ToString(), StrUsrId, Format(Now, "dd/MM/yyyy HH:mm:ss")}
+                                                    Cmd.Parameters.AddWithValue("@p" & Cmd.Parameters.Count, ObjArg)
+                                                Next
+                                                Cmd.ExecuteNonQuery()
+                                            End Using
+                                        End If
+                                    End If
+                                End While
+                                Trans.Commit()
+                            End Using
+                        End Using
+                    End Using
+                End Using
+                Return New String() {"-1", StrBatchId, ""}
+            Catch Ex As Exception
+                Return New String() {"0", Ex.Message, ""}
+            End Try
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,7 @@
+Namespace DAL_CustInfo
+
+    Public Class DAL_Collection
+        Inherits WELNONO.OMCore.DALUpload
+    End Class
+
+End Namespace

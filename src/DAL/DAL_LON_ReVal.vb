@@ -1,0 +1,6 @@
+Namespace DAL_CustInfo
+
+    Public Class DAL_LON_ReVal
+    End Class
+
+End Namespace

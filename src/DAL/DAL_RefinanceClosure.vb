@@ -1,0 +1,6 @@
+Namespace DAL_CustInfo
+
+    Public Class DAL_RefinanceClosure
+    End Class
+
+End Namespace

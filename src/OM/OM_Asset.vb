@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_Asset
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("BrID", "PrdID", "AccountID", "TBrID", "NewAccountID")
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_CUSInstLdgr
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
+        End Sub
+
+    End Class
+
+End Namespace

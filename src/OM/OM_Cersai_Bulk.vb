@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_Cersai_Bulk
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("FilePath", "Purpose")
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace OM_Loans
+
+    Public Class OM_DSAgentCreation
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("BrID", "AgentID", "Builder")
+        End Sub
+
+    End Class
+
+End Namespace

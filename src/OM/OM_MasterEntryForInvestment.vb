@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_MasterEntryForInvestment
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("AcctID")
+        End Sub
+
+    End Class
+
+End Namespace

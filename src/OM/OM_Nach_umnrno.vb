@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_Nach_umnrno
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("FilePath", "Purpose")
+        End Sub
+
+    End Class
+
+End Namespace

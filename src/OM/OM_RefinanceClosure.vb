@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_RefinanceClosure
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("RefiId", "RefiAc", "ClaimNo", "ClaimAmt", "TotAmt", "EligiId", "AsonDate")
+        End Sub
+
+    End Class
+
+End Namespace

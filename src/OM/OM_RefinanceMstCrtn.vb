@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_RefinanceMstCrtn
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("RefiID", "EId")
+        End Sub
+
+    End Class
+
+End Namespace

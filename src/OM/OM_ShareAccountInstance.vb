@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_ShareAccountInstance
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("BrID", "CusID")
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace OM_CustInfo
+
+    Public Class OM_Transfer
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("ForIDH", "OprID", "BusnDt", "InsGrpID")
+        End Sub
+
+    End Class
+
+End Namespace

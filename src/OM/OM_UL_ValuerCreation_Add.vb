@@ -1,0 +1,12 @@
+Namespace OM_Loans
+
+    Public Class OM_UL_ValuerCreation_Add
+        Inherits WELNONO.OMCore.OMScreen
+
+        Public Sub New()
+            MyBase.New("BrID", "AgentID")
+        End Sub
+
+    End Class
+
+End Namespace
