@@ -39,7 +39,7 @@ Namespace OMCore
                                         If XRow.Value.Trim <> "" Then
                                             IntRowNo += 1
                                             Using Cmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO OM_UPLOAD (BatchId, Family, FilePath, FileName, RowNo, RowXml, UsrId, LoadedAt) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)", Con, Trans)
-                                                For Each ObjArg As Object In New Object() {StrBatchId, Me.GetType().Name, StrFilePath, StrFileName, IntRowNo, XRow.ToString(), StrUsrId, Format(Now, "dd/MM/yyyy HH:mm:ss")}
+                                                For Each ObjArg As Object In New Object() {StrBatchId, Me.GetType().Name, StrFilePath, StrFileName, IntRowNo, XRow.ToString(SaveOptions.DisableFormatting), StrUsrId, Format(Now, "dd/MM/yyyy HH:mm:ss")}
                                                     Cmd.Parameters.AddWithValue("@p" & Cmd.Parameters.Count, ObjArg)
                                                 Next
                                                 Cmd.ExecuteNonQuery()
