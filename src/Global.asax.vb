@@ -1,5 +1,6 @@
 ''' <summary>
-''' The application class. DateFormat is the date pattern every page formats its dates with.
+''' The application class. DateFormat is the date pattern every page formats its dates with; the
+''' database is made at start when its file is missing.
 ''' </summary>
 Public Class Global_asax
     Inherits System.Web.HttpApplication
@@ -8,6 +9,7 @@ Public Class Global_asax
 
     Protected Sub Application_Start(ByVal sender As Object, ByVal e As EventArgs)
         DateFormat = ConfigurationManager.AppSettings("DateFormat")
+        OMCore.OMDatabase.Open().Dispose()
     End Sub
 
 End Class
