@@ -66,10 +66,7 @@ Namespace WELNONOFRW.FRW.TTXMLMessage
                 End If
 
                 Dim XErr As XmlElement = FnAsElement(XDoc, StrErrMsg)
-                If XErr Is Nothing OrElse XErr.Name <> "ERRMSG" Then
-                    XErr = XDoc.CreateElement("ERRMSG")
-                    XErr.IsEmpty = False
-                End If
+                If XErr Is Nothing OrElse XErr.Name <> "ERRMSG" Then XErr = XDoc.CreateElement("ERRMSG")
                 XMessage.AppendChild(XErr)
 
                 Dim Settings As New XmlWriterSettings
@@ -112,7 +109,7 @@ Namespace WELNONOFRW.FRW.TTXMLMessage
                                     If XVar.NodeType = XmlNodeType.Element Then ProcSetEntVar(ColnEntVar, XmlConvert.DecodeName(XVar.LocalName), XVar.InnerText)
                                 Next
                             Case "ERRMSG"
-                                StrRtnErrMsg = XNode.OuterXml
+                                If XNode.HasChildNodes Then StrRtnErrMsg = XNode.OuterXml
                             Case Else
                                 If XDetail Is Nothing Then XDetail = XNode
                         End Select
