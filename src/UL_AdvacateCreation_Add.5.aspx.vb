@@ -3,6 +3,7 @@ Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Collections.ObjectModel
+Imports Xml = System.Xml
 Imports WELNONOFRW.FRW
 Imports OM_CustInfo.OM.CustInfo
 

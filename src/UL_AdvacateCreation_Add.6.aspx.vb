@@ -3,6 +3,7 @@ Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
 Imports Microsoft.VisualBasic
 Imports System.Xml
+Imports Xml = System.Xml
 Imports System.Web
 Imports WELNONOFRW.FRW
 Imports System.Web.Services
