@@ -40,9 +40,7 @@ Partial Public Class UL_ValuerCreation_Add
             LTXTTDSRate.Text = FnAsgnCaptn(xmlDoc, "TDSRate", "TDSRate", objTdll.FNReadResource(strQryString & "_TDSRate", strlang, "CAPTION"))
             LTTDExpiryDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Expiry Date", "ExpiryDate", objTdll.FNReadResource(strQryString & "_ExpiryDate", strlang, "CAPTION"))
             LCHKPrimary.Text = FnAsgnCaptn(xmlDoc, "Is Primary Branch", "Primary", objTdll.FNReadResource(strQryString & "_Primary", strlang, "CAPTION"))
-            ' No caption label is declared for date of birth, so the caption goes to the date
-            ' control's own Text.
-            TTDDOB.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(strQryString & "_DOB", strlang, "CAPTION"))
+            LTXTDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(strQryString & "_DOB", strlang, "CAPTION"))
             LTXTPANNO.Text = FnAsgnCaptn(xmlDoc, "PAN Number", "PAN", objTdll.FNReadResource(strQryString & "_PAN", strlang, "CAPTION"))
             LTXTLimitBRID.Text = FnAsgnCaptn(xmlDoc, "Linked Branches", "LBRID", objTdll.FNReadResource(strQryString & "_LBRID", strlang, "CAPTION"))
             LTXTAddress1.Text = FnAsgnCaptn(xmlDoc, "Address 1", "Addr1", objTdll.FNReadResource(strQryString & "_Addr1", strlang, "CAPTION"))

@@ -35,9 +35,7 @@ Partial Public Class UL_AdvacateCreation_Add
             LTTDExpiryDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Expiry Date", "ExpiryDate", objTdll.FNReadResource(FuncID + "_ExpiryDate", strlang, "CAPTION"))
 
             LCHKPrimary.Text = FnAsgnCaptn(xmlDoc, "Is Primary Branch", "Primary", objTdll.FNReadResource(FuncID + "_Primary", strlang, "CAPTION"))
-            ' Unlike the other lines, this one writes the caption into the date control's own
-            ' Text, not into a separate label.
-            TTDDOB.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(FuncID + "_DOB", strlang, "CAPTION"))
+            LTXTDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(FuncID + "_DOB", strlang, "CAPTION"))
             LTXTPANNO.Text = FnAsgnCaptn(xmlDoc, "PAN Number", "PAN", objTdll.FNReadResource(FuncID + "_PAN", strlang, "CAPTION"))
             LTXTLimitBRID.Text = FnAsgnCaptn(xmlDoc, "Linked Branches", "LBRID", objTdll.FNReadResource(FuncID + "_LBRID", strlang, "CAPTION"))
 

@@ -142,6 +142,7 @@ Partial Public Class UL_AdvacateCreation_Add
             EROW("TDSLimit") = TXTTDSLimit.Text.ToString
             EROW("TDSRate") = TXTTDSRate.Text.ToString
             EROW("DOB") = TTDDOB.Text.ToString
+            EROW("PAN") = TXTPANNO.Text.ToString
             EROW("Addr1") = TXTAddress1.Text.ToString
             EROW("Addr2") = TXTAddress2.Text.ToString
             EROW("Addr3") = TXTAddress3.Text.ToString
