@@ -25,10 +25,23 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub MenuWithoutSignInLeadsToSignIn()
+    Public Sub MenuAndScreenWithoutSignInLeadToSignIn()
         Dim objSession As WebSession = app.NewSession()
         objSession.Get("/UI_Menu.aspx")
         Assert.EndsWith("/UI_login.aspx", objSession.Url)
+        objSession.Get("/UL_ValuerCreation_Add.aspx?ACR=ALW_NEW&MID=LN101&SCR=VLRCRT&MPT=Loans/ValuerCreation")
+        Assert.Contains("FnLinkUp('/UI_login.aspx')", objSession.Html)
+    End Sub
+
+    <Fact>
+    Public Sub GetItOpensAKnownScreenAndStaysOnAnUnknownCode()
+        Dim objSession As WebSession = app.SignIn("MAKER", "maker123")
+        objSession.Get(WebUtility.HtmlDecode(Regex.Match(objSession.Html, "href=""(/UL_ValuerCreation_Add\.aspx[^""]*)""").Groups(1).Value))
+        objSession.PostBack(New Dictionary(Of String, String) From {{"txtGetIt", "NOSUCH"}, {"__EVENTTARGET", "btnGetIt"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("/UL_ValuerCreation_Add.aspx", objSession.Url)
+        objSession.PostBack(New Dictionary(Of String, String) From {{"txtGetIt", "advcrt"}, {"__EVENTTARGET", "btnGetIt"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("/UL_AdvacateCreation_Add.aspx?", objSession.Url)
+        Assert.Contains("MID=LN102", objSession.Url)
     End Sub
 
 End Class
