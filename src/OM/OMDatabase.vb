@@ -35,6 +35,28 @@ Namespace OMCore
             Return Con
         End Function
 
+        ''' <summary>
+        ''' Runs a query whose values are the parameters @p0, @p1 ... and returns its rows.
+        ''' </summary>
+        Public Shared Function FnQuery(ByVal StrSql As String, ByVal ParamArray ArgValues() As Object) As DataTable
+            Try
+                Dim dtRows As New DataTable
+                Using Con As Mono.Data.Sqlite.SqliteConnection = Open()
+                    Using Cmd As New Mono.Data.Sqlite.SqliteCommand(StrSql, Con)
+                        For IntArg As Integer = 0 To ArgValues.Length - 1
+                            Cmd.Parameters.AddWithValue("@p" & IntArg, ArgValues(IntArg))
+                        Next
+                        Using Adp As New Mono.Data.Sqlite.SqliteDataAdapter(Cmd)
+                            Adp.Fill(dtRows)
+                        End Using
+                    End Using
+                End Using
+                Return dtRows
+            Catch ex As Exception
+                Throw
+            End Try
+        End Function
+
         Private Shared Function FnDbPath() As String
             Dim StrPath As String = Environment.GetEnvironmentVariable("WELNONO_DB")
             If String.IsNullOrEmpty(StrPath) Then StrPath = System.Configuration.ConfigurationManager.AppSettings("DatabasePath")

@@ -346,15 +346,7 @@ Namespace OMCore
         End Sub
 
         Private Function FnQuery(ByVal StrSql As String, ByVal ParamArray Args() As Object) As DataTable
-            Using Con As Mono.Data.Sqlite.SqliteConnection = OMDatabase.Open()
-                Using Cmd As Mono.Data.Sqlite.SqliteCommand = FnCommand(Con, StrSql, Args)
-                    Dim Tbl As New DataTable
-                    Using Rdr As Mono.Data.Sqlite.SqliteDataReader = Cmd.ExecuteReader()
-                        Tbl.Load(Rdr)
-                    End Using
-                    Return Tbl
-                End Using
-            End Using
+            Return OMDatabase.FnQuery(StrSql, Args)
         End Function
 
         Private Sub ProcExec(ByVal StrSql As String, ByVal ParamArray Args() As Object)

@@ -11,10 +11,10 @@ Namespace SAM
         Public Function FuncisMnuValid(ByVal StrUnqId As Object, ByVal StrUsrId As Object, ByVal StrMnuId As Object, ByVal StrDateTime As String, ByVal StrBrId As Object, ByVal StrJobRole As Object, ByVal StrErrMsg As String) As String()
             Try
                 Dim objXmlMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
-                If ShellData.FnQuery("SELECT UsrId FROM USR_MST WHERE UsrId = @p0", CStr(StrUsrId)).Rows.Count = 0 Then
+                If OMCore.OMDatabase.FnQuery("SELECT UsrId FROM USR_MST WHERE UsrId = @p0", CStr(StrUsrId)).Rows.Count = 0 Then
                     Return New String() {"S001", objXmlMsg.FuncAppendMessage(StrErrMsg, "S001", "Validation", "User " & StrUsrId & " is not known.", "")}
                 End If
-                If ShellData.FnQuery("SELECT MId FROM MNU_MST WHERE MId = @p0 AND MnuType = 'S'", CStr(StrMnuId)).Rows.Count = 0 Then
+                If OMCore.OMDatabase.FnQuery("SELECT MId FROM MNU_MST WHERE MId = @p0 AND MnuType = 'S'", CStr(StrMnuId)).Rows.Count = 0 Then
                     Return New String() {"S002", objXmlMsg.FuncAppendMessage(StrErrMsg, "S002", "Validation", "Menu id " & StrMnuId & " is not a screen of the menu.", "")}
                 End If
                 Return New String() {"-1"}

@@ -32,7 +32,7 @@ Public Class OM_MainPage
     'The screens under the menu id, each opened as a child page.
     Public Function FnGetChildMnuDetl(ByVal StrKey As String, ByVal StrToolTxt As String, ByVal UsrId As Object, ByVal StrMnuId As String, ByVal JobRole As Object) As DataSet
         Try
-            Dim dtChild As DataTable = ShellData.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE ParentMId = @p0 AND MnuType = 'S' ORDER BY Seq, MId", StrMnuId)
+            Dim dtChild As DataTable = OMCore.OMDatabase.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE ParentMId = @p0 AND MnuType = 'S' ORDER BY Seq, MId", StrMnuId)
             Dim dsMenu As New DataSet
             If dtChild.Rows.Count = 0 Then Return dsMenu
             Dim dtMenus As DataTable = dsMenu.Tables.Add("menus")
@@ -55,11 +55,11 @@ Public Class OM_MainPage
     End Function
 
     Private Function FnMenuRow(ByVal StrMnuId As String) As DataTable
-        Return ShellData.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE MId = @p0", StrMnuId)
+        Return OMCore.OMDatabase.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE MId = @p0", StrMnuId)
     End Function
 
     Private Function FnRootMenu() As DataTable
-        Return ShellData.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE ParentMId IS NULL OR ParentMId = '' ORDER BY Seq, MId LIMIT 1")
+        Return OMCore.OMDatabase.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE ParentMId IS NULL OR ParentMId = '' ORDER BY Seq, MId LIMIT 1")
     End Function
 
     'The pages read Tables(0).Rows(0) whenever there is a table, so a table goes out only with its row.

@@ -1,29 +1,7 @@
 ''' <summary>
-''' Reads of the users and menu tables for the sign-in, the menu and the navigation classes.
+''' The menu table as the sign-in, the menu and the navigation classes read it.
 ''' </summary>
 Public NotInheritable Class ShellData
-
-    ''' <summary>
-    ''' Runs a query whose values are the parameters @p0, @p1 ... and returns its rows.
-    ''' </summary>
-    Public Shared Function FnQuery(ByVal StrSql As String, ByVal ParamArray ArgValues() As Object) As DataTable
-        Try
-            Dim dtRows As New DataTable
-            Using Con As Mono.Data.Sqlite.SqliteConnection = OMCore.OMDatabase.Open()
-                Using Cmd As New Mono.Data.Sqlite.SqliteCommand(StrSql, Con)
-                    For IntArg As Integer = 0 To ArgValues.Length - 1
-                        Cmd.Parameters.AddWithValue("@p" & IntArg, ArgValues(IntArg))
-                    Next
-                    Using Adp As New Mono.Data.Sqlite.SqliteDataAdapter(Cmd)
-                        Adp.Fill(dtRows)
-                    End Using
-                End Using
-            End Using
-            Return dtRows
-        Catch ex As Exception
-            Throw
-        End Try
-    End Function
 
     ''' <summary>
     ''' The address of a screen row of MNU_MST as the pages expect it: Link?ACR=&amp;MID=&amp;SCR=&amp;MPT=.

@@ -14,7 +14,7 @@ Public Class UI_Menu
                 Exit Sub
             End If
             blMenu.Items.Clear()
-            For Each DrMnu As DataRow In ShellData.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE MnuType = 'S' ORDER BY Seq, MId").Rows
+            For Each DrMnu As DataRow In OMCore.OMDatabase.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE MnuType = 'S' ORDER BY Seq, MId").Rows
                 blMenu.Items.Add(New System.Web.UI.WebControls.ListItem(DrMnu("Caption"), ShellData.FnScreenUrl(DrMnu)))
             Next
         Catch ex As Exception

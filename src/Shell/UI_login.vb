@@ -14,7 +14,7 @@ Public Class UI_login
                 lblMsg.Text = "Enter the user id and the password."
                 Exit Sub
             End If
-            Dim dtUsr As DataTable = ShellData.FnQuery("SELECT * FROM USR_MST WHERE UsrId = @p0 AND Pwd = @p1", txtUsrId.Text.Trim, txtPwd.Text)
+            Dim dtUsr As DataTable = OMCore.OMDatabase.FnQuery("SELECT * FROM USR_MST WHERE UsrId = @p0 AND Pwd = @p1", txtUsrId.Text.Trim, txtPwd.Text)
             If dtUsr.Rows.Count = 0 Then
                 lblMsg.Text = "The user id or the password is wrong."
                 Exit Sub

@@ -14,7 +14,7 @@ Public Class clsUIFunctions
     ''' </summary>
     Public Function FnGetItCommon(ByVal StrGetIt As String, ByVal StrScrId As String, ByVal UsrId As Object, ByVal JobRole As Object) As Collection
         Try
-            Dim dtMnu As DataTable = ShellData.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE UPPER(ScrId) = @p0 AND MnuType = 'S'", UCase(Trim(StrGetIt)))
+            Dim dtMnu As DataTable = OMCore.OMDatabase.FnQuery("SELECT " & ShellData.MenuColumns & " FROM MNU_MST WHERE UPPER(ScrId) = @p0 AND MnuType = 'S'", UCase(Trim(StrGetIt)))
             If dtMnu.Rows.Count = 0 Then Return Nothing
             Dim DrMnu As DataRow = dtMnu.Rows(0)
             Dim ColGetIt As New Collection
@@ -41,7 +41,7 @@ Public Class clsUIFunctions
     ''' </summary>
     Public Function FnGetUnAuthorizedId(ByVal StrUnqId As String, ByVal StrMnuId As String, ByVal KeyFields As String) As String()
         Try
-            Dim dtRec As DataTable = ShellData.FnQuery("SELECT RecId FROM OM_REC WHERE State = 'U' AND MnuId = @p0 AND RecKey = @p1 ORDER BY RecId DESC LIMIT 1", StrMnuId, KeyFields)
+            Dim dtRec As DataTable = OMCore.OMDatabase.FnQuery("SELECT RecId FROM OM_REC WHERE State = 'U' AND MnuId = @p0 AND RecKey = @p1 ORDER BY RecId DESC LIMIT 1", StrMnuId, KeyFields)
             If dtRec.Rows.Count = 0 Then Return New String() {"0", ""}
             Return New String() {"-1", CStr(dtRec.Rows(0)("RecId"))}
         Catch ex As Exception
