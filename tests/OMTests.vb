@@ -38,7 +38,9 @@ Public Class OMTests
         Assert.Equal("Ravi Kumar", FnSend("MAKER", "V", "AG1").Fields("AgentName"))
         Assert.Equal("Ravi", FnSend("MAKER", "H", "AG1").Fields("AgentName"))
 
-        Assert.Equal("-1", FnSend("MAKER", "D", "AG1").Code)
+        Dim Deleted As Reply = FnSend("MAKER", "D", "AG1")
+        Assert.Equal("-1", Deleted.Code)
+        Assert.Equal("Ravi Kumar", Deleted.Fields("AgentName"))
         Assert.Equal("-1", FnSend("CHECKER", "A", "AG1").Code)
         Assert.Equal("0", FnSend("MAKER", "V", "AG1").Code)
         Assert.Equal("Ravi Kumar", FnSend("MAKER", "H", "AG1").Fields("AgentName"))
@@ -47,7 +49,7 @@ Public Class OMTests
     <Fact>
     Public Sub RefusalsComeBackAsValidations()
         Assert.Equal("-1", FnSend("MAKER", "NC", "AG2", "Asha").Code)
-        For Each Refused As Reply In {FnSend("MAKER", "N", "AG2"), FnSend("MAKER", "M", "AG9"), FnSend("MAKER", "A", "AG2")}
+        For Each Refused As Reply In {FnSend("MAKER", "N", "AG2"), FnSend("MAKER", "N", ""), FnSend("MAKER", "M", "AG9"), FnSend("MAKER", "A", "AG2")}
             Assert.Equal("0", Refused.Code)
             Assert.Contains("<Validations>", Refused.ErrMsg)
         Next

@@ -14,8 +14,10 @@ Namespace OMCore
         Private ReadOnly StrKeyFlds() As String
         Private objXmlMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
         Private ColnEntVar() As Collection
-        Private dsFlds As DataSet
+        Protected dsFlds As DataSet
         Private StrErrMsg As String
+        ''' <summary>The third element of the answer (a data set XML of the page-specific members), else "".</summary>
+        Protected StrExtra As String
         Private StrRecKey As String
         Private blnKeyFilled As Boolean
 
@@ -49,7 +51,7 @@ Namespace OMCore
         End Function
 
         Public Function FnCallFrmUIEvent(ByVal StrXml As String, ByVal CtlName As String, ByVal EventName As String, Optional ByVal Arg4 As Object = Nothing, Optional ByVal Arg5 As Object = Nothing) As String()
-            Return FnRun(StrXml, Function() "-1")
+            Return FnRun(StrXml, Function() FnUIEvent(CtlName, EventName, Arg4, Arg5))
         End Function
 
         ''' <summary>The list items of a purpose (any case) as DataSet XML: column 0 the text, column 1 the value.</summary>
@@ -65,11 +67,17 @@ Namespace OMCore
 
 #Region " Actions "
 
-        Private Function FnRun(ByVal StrXml As String, ByVal FnAction As Func(Of String)) As String()
+        ''' <summary>A field or button event of the page; the reply echoes the request unless the screen's class answers it.</summary>
+        Protected Overridable Function FnUIEvent(ByVal CtlName As String, ByVal EventName As String, ByVal Arg4 As Object, ByVal Arg5 As Object) As String
+            Return "-1"
+        End Function
+
+        Protected Function FnRun(ByVal StrXml As String, ByVal FnAction As Func(Of String)) As String()
             Dim StrCode As String
             ColnEntVar = New Collection() {}
             dsFlds = New DataSet("DETAIL")
             StrErrMsg = "<ERRMSG></ERRMSG>"
+            StrExtra = ""
             Try
                 objXmlMsg.FuncGetXMLString(StrXml, ColnEntVar, dsFlds, StrErrMsg, ScrXmlSchema)
                 ProcReadKey()
@@ -77,7 +85,7 @@ Namespace OMCore
             Catch Ex As Exception
                 StrCode = FnRefuse(Ex.Message)
             End Try
-            Return New String() {StrCode, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), ""}
+            Return New String() {StrCode, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), StrExtra}
         End Function
 
         ''' <summary>First load: an empty operating branch or business date takes the user's.</summary>
@@ -98,7 +106,8 @@ Namespace OMCore
             Dim RowRec As DataRow
             Select Case StrMode
                 Case "N"
-                    If blnKeyFilled AndAlso (FnFindRow("L") IsNot Nothing OrElse FnFindRow("U") IsNot Nothing) Then Return FnRefuse("Record already exists")
+                    If Not blnKeyFilled Then Return FnRefuse("Enter the key fields")
+                    If FnFindRow("L") IsNot Nothing OrElse FnFindRow("U") IsNot Nothing Then Return FnRefuse("Record already exists")
                     Return "-1"
                 Case "M", "V"
                     RowRec = FnFindRow("L")
@@ -191,6 +200,7 @@ Namespace OMCore
             If RowLive Is Nothing Then Return FnRefuse("Record not found")
             If FnFindRow("U") IsNot Nothing Then Return FnRefuse("Record has a change pending approval")
             ProcInsert("U", "D", CStr(RowLive("DataXml")))
+            ProcLoadData(RowLive)
             ProcSetStatus(FnFindRow("U"))
             Return FnDone("Delete sent for approval")
         End Function
@@ -199,11 +209,11 @@ Namespace OMCore
 
 #Region " Request and reply "
 
-        Private Function FnTag() As String
+        Protected Function FnTag() As String
             Return FnRtnColValue("evOprtnTag").Trim.ToUpper
         End Function
 
-        Private Function FnFamily() As String
+        Protected Function FnFamily() As String
             Return Me.GetType().Name
         End Function
 
@@ -228,7 +238,7 @@ Namespace OMCore
         End Sub
 
         ''' <summary>Value of a column in row 0 of the first data table that has it; Nothing when none has.</summary>
-        Private Function FnField(ByVal dsData As DataSet, ByVal StrCol As String) As String
+        Protected Function FnField(ByVal dsData As DataSet, ByVal StrCol As String) As String
             For Each Tbl As DataTable In dsData.Tables
                 If Tbl.TableName <> "TBLCONTROLDEF" AndAlso Tbl.TableName <> "TBLOMTASK" AndAlso Tbl.Columns.Contains(StrCol) AndAlso Tbl.Rows.Count > 0 Then
                     Return FnCell(Tbl, StrCol)
@@ -237,7 +247,7 @@ Namespace OMCore
             Return Nothing
         End Function
 
-        Private Function FnCell(ByVal Tbl As DataTable, ByVal StrCol As String) As String
+        Protected Function FnCell(ByVal Tbl As DataTable, ByVal StrCol As String) As String
             Dim ObjValue As Object = Tbl.Rows(0)(StrCol)
             If IsDBNull(ObjValue) Then Return ""
             Return CStr(ObjValue).Trim
@@ -255,7 +265,7 @@ Namespace OMCore
         End Function
 
         ''' <summary>Puts a stored version's values into row 0 of the request's tables of the same names.</summary>
-        Private Sub ProcLoadData(ByVal RowRec As DataRow)
+        Protected Sub ProcLoadData(ByVal RowRec As DataRow)
             Dim dsData As New DataSet
             dsData.ReadXml(New System.IO.StringReader(CStr(RowRec("DataXml"))), XmlReadMode.ReadSchema)
             For Each TblData As DataTable In dsData.Tables
@@ -286,14 +296,14 @@ Namespace OMCore
             End If
         End Sub
 
-        Private Function FnRtnColValue(ByVal ItemName As String) As String
+        Protected Function FnRtnColValue(ByVal ItemName As String) As String
             For Each ColnItem As Collection In ColnEntVar
                 If ColnItem IsNot Nothing AndAlso ColnItem.Item("NAME") = ItemName Then Return CStr(ColnItem.Item("INNERTEXT"))
             Next
             Return ""
         End Function
 
-        Private Sub FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String)
+        Protected Sub FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String)
             For Each ColnItem As Collection In ColnEntVar
                 If ColnItem IsNot Nothing AndAlso ColnItem.Item("NAME") = ItemName Then
                     ColnItem.Remove("INNERTEXT")
@@ -302,13 +312,13 @@ Namespace OMCore
             Next
         End Sub
 
-        Private Function FnDone(ByVal StrText As String) As String
+        Protected Function FnDone(ByVal StrText As String) As String
             StrErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P001", "Process", StrText, "")
             Return "-1"
         End Function
 
         ''' <summary>The texts go into client script inside single quotes: no apostrophes, one line.</summary>
-        Private Function FnRefuse(ByVal StrText As String) As String
+        Protected Function FnRefuse(ByVal StrText As String) As String
             StrText = StrText.Replace("'", "").Replace(vbCr, " ").Replace(vbLf, " ")
             StrErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "V001", "Validations", StrText, "")
             Return "0"
@@ -323,7 +333,7 @@ Namespace OMCore
         End Function
 
         ''' <summary>The newest version of this record (or of StrKey) in the given state.</summary>
-        Private Function FnFindRow(ByVal StrState As String, Optional ByVal StrKey As String = Nothing) As DataRow
+        Protected Function FnFindRow(ByVal StrState As String, Optional ByVal StrKey As String = Nothing) As DataRow
             Dim Tbl As DataTable = FnQuery("SELECT * FROM OM_REC WHERE Family = @p0 AND RecKey = @p1 AND State = @p2 ORDER BY RecId DESC LIMIT 1", FnFamily(), If(StrKey, StrRecKey), StrState)
             If Tbl.Rows.Count = 0 Then Return Nothing
             Return Tbl.Rows(0)
@@ -345,11 +355,11 @@ Namespace OMCore
                    FnFamily(), StrRecKey, StrState, StrPendOp, StrDataXml, FnRtnColValue("evMnuId"), FnRtnColValue("evScrId"), FnRtnColValue("evBrId"), FnRtnColValue("evUsrId"), FnNow())
         End Sub
 
-        Private Function FnQuery(ByVal StrSql As String, ByVal ParamArray Args() As Object) As DataTable
+        Protected Function FnQuery(ByVal StrSql As String, ByVal ParamArray Args() As Object) As DataTable
             Return OMDatabase.FnQuery(StrSql, Args)
         End Function
 
-        Private Sub ProcExec(ByVal StrSql As String, ByVal ParamArray Args() As Object)
+        Protected Sub ProcExec(ByVal StrSql As String, ByVal ParamArray Args() As Object)
             Using Con As Mono.Data.Sqlite.SqliteConnection = OMDatabase.Open()
                 Using Cmd As Mono.Data.Sqlite.SqliteCommand = FnCommand(Con, StrSql, Args)
                     Cmd.ExecuteNonQuery()
