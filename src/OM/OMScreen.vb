@@ -339,6 +339,15 @@ Namespace OMCore
             Return Tbl.Rows(0)
         End Function
 
+        ''' <summary>The live record of a screen family (OM class name) whose data holds StrValue in column StrCol
+        ''' (an account looked up by its id on a transaction screen); Nothing when none does.</summary>
+        Protected Function FnFindLive(ByVal StrFamily As String, ByVal StrCol As String, ByVal StrValue As String) As DataRow
+            Dim Tbl As DataTable = FnQuery("SELECT * FROM OM_REC WHERE Family = @p0 AND State = 'L' AND DataXml LIKE @p1 ORDER BY RecId DESC LIMIT 1",
+                                           StrFamily, "%<" & StrCol & ">" & System.Security.SecurityElement.Escape(StrValue) & "</" & StrCol & ">%")
+            If Tbl.Rows.Count = 0 Then Return Nothing
+            Return Tbl.Rows(0)
+        End Function
+
         ''' <summary>The pending version the page works on (TBLCONTROLDEF.HDU_PK_ID), else the one of the key.</summary>
         Private Function FnFindPending() As DataRow
             Dim LngId As Long
