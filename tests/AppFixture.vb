@@ -54,6 +54,14 @@ Public Class AppFixture
         Return objSession
     End Function
 
+    ''' <summary>Signs in and opens the screen from its menu link.</summary>
+    Public Function OpenScreen(usr As String, pwd As String, page As String) As WebSession
+        Dim objSession As WebSession = SignIn(usr, pwd)
+        Dim StrLink As String = Regex.Match(objSession.Html, "href=""(/" & page & "\.aspx[^""]*)""").Groups(1).Value
+        objSession.Get(WebUtility.HtmlDecode(StrLink))
+        Return objSession
+    End Function
+
     Public Function Query(sql As String, ParamArray args() As Object) As DataTable
         Using objCon As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DbPath)
             objCon.Open()
@@ -125,6 +133,15 @@ Public Class WebSession
         Dim StrBody As String = String.Join("&", objFields.Select(Function(f) Uri.EscapeDataString(f.Key) & "=" & Uri.EscapeDataString(If(f.Value, ""))))
         Return Send(New Uri(New Uri(Url), StrAction), StrBody)
     End Function
+
+    ''' <summary>A toolbar button: the letter in ToolTxt, the page's hidden button posts, with the fields typed (name, value, ...).</summary>
+    Public Sub Toolbar(letter As String, button As String, ParamArray fields() As String)
+        Dim objChanges As New Dictionary(Of String, String) From {{"ToolTxt", letter}, {"__EVENTTARGET", button}, {"__EVENTARGUMENT", ""}}
+        For IntI As Integer = 0 To fields.Length - 1 Step 2
+            objChanges(fields(IntI)) = fields(IntI + 1)
+        Next
+        PostBack(objChanges)
+    End Sub
 
     Private Function Send(objUri As Uri, StrBody As String) As String
         Dim objRequest As HttpWebRequest = CType(WebRequest.Create(objUri), HttpWebRequest)
