@@ -218,9 +218,9 @@ Partial Public Class UL_MutualFundOpening_Add
             Throw
         End Try
     End Function
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim Node As Xml.XmlElement
+            Dim Node As System.Xml.XmlElement
             ' MSGBOXSET must hold BTNTYPE, DEFFOCUS and DEFEVENT; a missing one makes its line
             ' throw.
             Node = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")

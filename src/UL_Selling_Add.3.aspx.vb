@@ -96,7 +96,7 @@ Partial Public Class UL_Selling_Add
                 ProcAsgnEntValues()
                 'XmlCaption file for Caption
                 StrXmlCaption = FnXMLforCaption()
-                Dim DocDet As New Xml.XmlDocument
+                Dim DocDet As New System.Xml.XmlDocument
                 DocDet.LoadXml(StrXmlCaption)
                 ProcAsgnValToCaptn(DocDet)
                 StrXmlCaption = DocDet.InnerXml()

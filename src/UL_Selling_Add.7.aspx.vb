@@ -248,8 +248,8 @@ Partial Public Class UL_Selling_Add
         Try
             Dim blnNodeAsgned As Boolean = False
             Dim strDocElemnt As String
-            Dim strTblNode As Xml.XmlNodeList
-            Dim strCapnNode As Xml.XmlNode
+            Dim strTblNode As System.Xml.XmlNodeList
+            Dim strCapnNode As System.Xml.XmlNode
             ' In VB an empty string compares equal to Nothing, so an empty ResValue also keeps the
             ' original caption.
             If Not ResValue = Nothing Then

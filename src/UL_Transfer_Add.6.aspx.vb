@@ -240,7 +240,7 @@ Partial Public Class UL_Transfer_Add
             ' fetched while parsing.
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrXML)
-            Dim XChildNode As Xml.XmlNode
+            Dim XChildNode As System.Xml.XmlNode
             Dim intChildNodeCount As Integer
             XChildNode = XMLDoc.SelectSingleNode("ERRMSG")
             ' A missing ERRMSG root leaves XChildNode as Nothing and throws. With no matching
@@ -276,7 +276,7 @@ Partial Public Class UL_Transfer_Add
             Dim XMLDoc As New XmlDocument
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrRtnErrMsg)
-            Dim Xelement As Xml.XmlNode
+            Dim Xelement As System.Xml.XmlNode
             Dim Xscript As String
             Dim StrBtnType As String
             Dim StrScrType As String
