@@ -1,7 +1,8 @@
 Namespace SAM
 
     ''' <summary>
-    ''' The right to open a screen: the menu id must be a screen of MNU_MST and the user must exist.
+    ''' The right to open a screen: the menu id (or the screen id, as the transaction screens pass it) must be
+    ''' a screen of MNU_MST and the user must exist.
     ''' </summary>
     Public Class ClsSecurity
 
@@ -14,7 +15,7 @@ Namespace SAM
                 If OMCore.OMDatabase.FnQuery("SELECT UsrId FROM USR_MST WHERE UsrId = @p0", CStr(StrUsrId)).Rows.Count = 0 Then
                     Return New String() {"S001", objXmlMsg.FuncAppendMessage(StrErrMsg, "S001", "Validation", "User " & StrUsrId & " is not known.", "")}
                 End If
-                If OMCore.OMDatabase.FnQuery("SELECT MId FROM MNU_MST WHERE MId = @p0 AND MnuType = 'S'", CStr(StrMnuId)).Rows.Count = 0 Then
+                If OMCore.OMDatabase.FnQuery("SELECT MId FROM MNU_MST WHERE (MId = @p0 OR ScrId = @p0) AND MnuType = 'S'", CStr(StrMnuId)).Rows.Count = 0 Then
                     Return New String() {"S002", objXmlMsg.FuncAppendMessage(StrErrMsg, "S002", "Validation", "Menu id " & StrMnuId & " is not a screen of the menu.", "")}
                 End If
                 Return New String() {"-1"}
