@@ -86,17 +86,18 @@ Namespace WELNONOFRW.FRW.TTXMLMessage
         End Function
 
         'Reads a message back: entity variables are updated in place by name (new ones appended),
-        'the data set is rebuilt from the DETAIL part and the message block is returned on one line.
-        Public Function FuncGetXMLString(ByVal StrXml As String, ByRef ColnEntVar() As Collection, ByRef dsFlds As DataSet, ByRef StrRtnErrMsg As String, ByVal StrDetXmlSchema As String) As String
+        'the data set is rebuilt from the DETAIL part and the message block goes to StrRtnErrMsg on one
+        'line. True when the message could be read.
+        Public Function FuncGetXMLString(ByVal StrXml As String, ByRef ColnEntVar() As Collection, ByRef dsFlds As DataSet, ByRef StrRtnErrMsg As String, ByVal StrDetXmlSchema As String) As Boolean
             Try
                 StrRtnErrMsg = EmptyErrMsg
                 Dim XDoc As New XmlDocument
                 XDoc.PreserveWhitespace = False
                 Try
-                    If Trim(StrXml) = "" Then Return StrRtnErrMsg
+                    If Trim(StrXml) = "" Then Return False
                     XDoc.LoadXml(StrXml)
                 Catch ex As XmlException
-                    Return StrRtnErrMsg
+                    Return False
                 End Try
 
                 Dim XDetail As XmlElement = Nothing
@@ -119,7 +120,7 @@ Namespace WELNONOFRW.FRW.TTXMLMessage
                 End If
 
                 If XDetail IsNot Nothing Then dsFlds = FnReadDetail(XDetail, dsFlds, StrDetXmlSchema)
-                Return StrRtnErrMsg
+                Return True
             Catch ex As Exception
                 Throw
             End Try
