@@ -30,6 +30,14 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
   'Loans/ValuerCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 1);
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
+INSERT INTO MNU_MST VALUES ('IV101', 'M000', 'INVOPN', 'Investment opening', '/UL_MutualFundOpening_Add.aspx', 'S',
+  'Investments/InvestmentOpening', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 400);
+INSERT INTO MNU_MST VALUES ('IV102', 'M000', 'INVSAL', 'Investment sales', '/UL_Sales_Add.aspx', 'S',
+  'Investments/InvestmentSales', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 401);
+INSERT INTO MNU_MST VALUES ('IV103', 'M000', 'INVSEL', 'Investment selling', '/UL_Selling_Add.aspx', 'S',
+  'Investments/InvestmentSelling', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 402);
+INSERT INTO MNU_MST VALUES ('IV104', 'M000', 'INVTRF', 'Internal transfer transaction', '/UL_Transfer_Add.aspx', 'S',
+  'Investments/InternalTransfer', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 403);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
