@@ -1,7 +1,7 @@
 Namespace OM_CustInfo
 
     Public Class OM_Sales
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMInvestmentTxn
 
         Public Sub New()
             MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")

@@ -1,7 +1,7 @@
 Namespace CustInfo.OM
 
     Public Class OM_Selling
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMInvestmentTxn
 
         Public Sub New()
             MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
