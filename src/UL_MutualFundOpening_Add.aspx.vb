@@ -145,7 +145,7 @@ Partial Public Class UL_MutualFundOpening_Add
     Private objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Private blnHasChildPage As Boolean = False
     Private StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Private StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Private StrAddPageName As String = "UL_MutualFundOpening_Add.aspx"
 
     ''' <summary>
     ''' ASP.NET needs a public parameterless constructor to create the page. Any work added here

@@ -172,7 +172,7 @@ Partial Public Class UL_Sales_Add
     ''' this page sits.
     ''' </summary>
     Dim StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Dim StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Dim StrAddPageName As String = "UL_Sales_Add.aspx"
 
     ''' <summary>
     ''' ASP.NET creates the page through this public parameterless constructor. All the field

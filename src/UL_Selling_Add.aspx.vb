@@ -147,7 +147,7 @@ Partial Class UL_Selling_Add
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Dim blnHasChildPage As Boolean = False
     Dim StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Dim StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Dim StrAddPageName As String = "UL_Selling_Add.aspx"
 #End Region
 
 End Class

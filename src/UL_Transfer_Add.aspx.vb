@@ -169,7 +169,7 @@ Partial Class UL_Transfer_Add
     ''' </summary>
     Dim blnHasChildPage As Boolean = False
     Dim StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Dim StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Dim StrAddPageName As String = "UL_Transfer_Add.aspx"
 
     ''' <summary>
     ''' The constructor body is empty. Every field initializer in this class still runs here, top to
