@@ -203,6 +203,7 @@ Partial Public Class UL_Transfer_Add
                 .Item("DAcctID") = DTXTAcctID.Text.ToString
                 .Item("AcctID") = TXTAcctID.Text.ToString
                 .Item("PrdID") = HDNPrdID.Value.ToString
+                .Item("DepreAmt") = TXTDepreAmt.Text.ToString
             End With
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
                 DtrowDefault = dsFlds.Tables("TBLCONTROLDEF").NewRow
@@ -291,6 +292,7 @@ Partial Public Class UL_Transfer_Add
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")
                 TXTAcctID.Text = FnChkDBNull(.Item("AcctID"), "String")
                 HDNPrdID.Value = FnChkDBNull(.Item("PrdID"), "String")
+                TXTDepreAmt.Text = FnChkDBNull(.Item("DepreAmt"), "String")
 
             End With
 
@@ -336,6 +338,7 @@ Partial Public Class UL_Transfer_Add
         Try
             DTXTAcctID.Text = ""
             TXTAcctID.Text = ""
+            TXTDepreAmt.Text = ""
             ' When ToolTxt holds "N" the grid keeps its rows; any other value, including empty,
             ' clears it. Branch, currency and operator fields are left as they are.
             If ToolTxt.Value.Trim() <> "N" Then
