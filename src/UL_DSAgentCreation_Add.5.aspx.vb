@@ -3,6 +3,7 @@ Imports OM_CustInfo
 Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
+Imports Xml = System.Xml
 Imports WELNONOFRW
 Imports WELNONOFRW.FRW
 

@@ -6,6 +6,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System
 Imports System.Xml
+Imports Xml = System.Xml
 Imports Microsoft.VisualBasic
 
 Partial Public Class UL_DSAgentCreation_Add

@@ -4,7 +4,7 @@ Namespace OM_Loans
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("BrID", "Acct")
+            MyBase.New("BrID", "AcctID", "Uniqueid")
         End Sub
 
     End Class
