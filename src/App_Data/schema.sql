@@ -30,6 +30,18 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
   'Loans/ValuerCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 1);
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
+INSERT INTO MNU_MST VALUES ('LN201', 'M000', 'NACHMN', 'NACH mandate', '/UL_Nach_mst_Add.aspx', 'S',
+  'Loans/NachMandate', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 200);
+INSERT INTO MNU_MST VALUES ('LN202', 'M000', 'F15GH', 'Form 15G/H master', '/UL_15GH_mst_Add.aspx', 'S',
+  'Loans/Form15GH', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 201);
+INSERT INTO MNU_MST VALUES ('LN203', 'M000', 'DSACRT', 'Outsource agent creation', '/UL_DSAgentCreation_Add.aspx', 'S',
+  'Loans/OutsourceAgent', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 202);
+INSERT INTO MNU_MST VALUES ('LN204', 'M000', 'GSTMST', 'GST master', '/UL_Servtax_mst_Add.aspx', 'S',
+  'Loans/GSTMaster', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 203);
+INSERT INTO MNU_MST VALUES ('LN205', 'M000', 'BRDETL', 'Branch details', '/UL_BranchDetl_Add.aspx', 'S',
+  'Loans/BranchDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 204);
+INSERT INTO MNU_MST VALUES ('LN206', 'M000', 'LONRVL', 'Loan re-validation', '/UL_LON_ReVal.aspx', 'S',
+  'Loans/ReValidation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 205);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
