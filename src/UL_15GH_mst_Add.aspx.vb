@@ -101,8 +101,8 @@ Partial Public Class UL_15GH_mst_Add
     Private objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Private blnHasChildPage As Boolean = False
 
-    Private StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
-    Private StrAddPageName As String = "UL_Nach_mst_Add.aspx"
+    Private StrOpenPageName As String = "UL_15GH_mst_Add.aspx"
+    Private StrAddPageName As String = "UL_15GH_mst_Add.aspx"
 
 #End Region
 

@@ -160,7 +160,7 @@ Partial Public Class UL_AdvacateCreation_Add
     ''' This defaults to False, so the page is treated as having no child pages unless it is set.
     ''' </summary>
     Private blnHasChildPage As Boolean = False            'flag to check whether Page has Child Pages.
-    Private StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"           ' Used for ACCRUNC/ADEPOREV Add Screen.
+    Private StrOpenPageName As String = "UL_AdvacateCreation_Add.aspx"           ' Used for ACCRUNC/ADEPOREV Add Screen.
     ''' <summary>
     ''' This matches this page's own file name, so renaming the .aspx file means changing this value
     ''' as well.

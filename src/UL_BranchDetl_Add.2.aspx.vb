@@ -49,7 +49,7 @@ Partial Public Class UL_BranchDetl_Add
     ''' </summary>
     Dim blnHasChildPage As Boolean = False
     Dim StrOpenPageName As String = "UL_Purchase_View.aspx"
-    Dim StrAddPageName As String = "UL_Purchase_Add.aspx"
+    Dim StrAddPageName As String = "UL_BranchDetl_Add.aspx"
 
     ''' <summary>
     ''' ASP.NET builds a new page instance for each request, and the field initializers above

@@ -124,7 +124,7 @@ Partial Public Class UL_Nach_mst_Add
     ''' postbacks.
     ''' </summary>
     Protected blnHasChildPage As Boolean = False
-    Protected StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
+    Protected StrOpenPageName As String = "UL_Nach_mst_Add.aspx"
     ''' <summary>
     ''' This must match this page's own file name; renaming UL_Nach_mst_Add.aspx needs this value
     ''' changed too.

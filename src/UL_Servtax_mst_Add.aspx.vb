@@ -89,7 +89,7 @@ Partial Public Class UL_Servtax_mst_Add
     ''' This is a page file name held as a plain string. The compiler cannot check it, so renaming
     ''' that .aspx will not cause a build error here.
     ''' </summary>
-    Private StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
+    Private StrOpenPageName As String = "UL_Servtax_mst_Add.aspx"
     ''' <summary>
     ''' This holds this file's own page name, so it has to be changed along with any rename of
     ''' UL_Servtax_mst_Add.aspx.

@@ -100,7 +100,7 @@ Partial Public Class UL_ValuerCreation_Add
     ''' Starts False on every request, for the same reason as the other initialised fields.
     ''' </summary>
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
+    Dim StrOpenPageName As String = "UL_ValuerCreation_Add.aspx"
     ''' <summary>
     ''' This matches this page's own file name.
     ''' </summary>
