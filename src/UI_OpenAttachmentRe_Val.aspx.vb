@@ -29,7 +29,7 @@ Partial Class UI_OpenAttachmentRe_Val
             Dim path As String = ""
             Dim buffer As Byte()
             Dim ofile As WebClient = New WebClient()
-            Dim filePath As String = "D:\IBSDMS\dms\System\Securtiyvaluedocument\"
+            Dim filePath As String = IO.Path.GetFullPath(Server.MapPath(ConfigurationManager.AppSettings("SecurityValueDocPath"))).TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
             path = IO.Path.GetFullPath(filePath + filename)
             ' GetFullPath resolves ".." segments, so a name that climbs out of the folder fails
             ' this prefix test and the page returns nothing.
