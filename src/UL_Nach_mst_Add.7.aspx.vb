@@ -127,7 +127,7 @@ Partial Public Class UL_Nach_mst_Add
                         ' An empty unique id stops Modify before ProcEditAction and also skips the
                         ' storage calls at the end, although evOprtnTag has already been set to M.
                         If CType(TXTunique, TextBox).Text = "" Then
-                            MsgBox("Select the Unique id for modification")
+                            Response.Write("<script>alert('Select the Unique id for modification')</script>")
                             Exit Function
                         Else
                             ProcEditAction()
