@@ -3,7 +3,6 @@ Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Collections.ObjectModel
-Imports Xml = System.Xml
 Imports WELNONOFRW.FRW
 Imports OM_CustInfo.OM.CustInfo
 
@@ -181,8 +180,8 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
 
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim objXmlDOC As New Xml.XmlDocument
-            Dim objErrNode As Xml.XmlNode
+            Dim objXmlDOC As New System.Xml.XmlDocument
+            Dim objErrNode As System.Xml.XmlNode
             Dim MatchingNode As Integer
 
             objXmlDOC.LoadXml(StrXML)
@@ -197,9 +196,9 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
     End Function
 
     'MsgBox Settings
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim objErrNode As Xml.XmlElement
+            Dim objErrNode As System.Xml.XmlElement
             objErrNode = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = objErrNode("BTNTYPE").InnerText
             StrDefFocus = objErrNode("DEFFOCUS").InnerText
@@ -212,8 +211,8 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim objXmlDOC As New Xml.XmlDocument
-            Dim objErrNode As Xml.XmlNode
+            Dim objXmlDOC As New System.Xml.XmlDocument
+            Dim objErrNode As System.Xml.XmlNode
             Dim StrScript As String
             Dim StrBtnType, StrDefFocus, StrDefEvent, StrCnfText As String
             objXmlDOC.LoadXml(StrRtnErrMsg)
@@ -293,8 +292,8 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
     End Function
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
-        Dim objXmlDOC As New Xml.XmlDocument
-        Dim innerXmlNode As Xml.XmlElement
+        Dim objXmlDOC As New System.Xml.XmlDocument
+        Dim innerXmlNode As System.Xml.XmlElement
         Try
             objXmlDOC.LoadXml(XMLStr)
             innerXmlNode = objXmlDOC.GetElementsByTagName(TagName).Item(0)
@@ -306,8 +305,8 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
     End Function
 
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
-        Dim objXmlDOC As New Xml.XmlDocument
-        Dim objXLn As Xml.XmlNodeList
+        Dim objXmlDOC As New System.Xml.XmlDocument
+        Dim objXLn As System.Xml.XmlNodeList
         Try
             objXmlDOC.LoadXml(Str)
             objXLn = objXmlDOC.GetElementsByTagName(TagName)

@@ -3,7 +3,6 @@ Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
 Imports Microsoft.VisualBasic
 Imports System.Xml
-Imports Xml = System.Xml
 Imports System.Web
 Imports WELNONOFRW.FRW
 Imports System.Web.Services
@@ -262,7 +261,7 @@ Partial Public Class UL_AdvacateCreation_Add
                             ByVal ResValue As String) As String
         Dim blnStat As Boolean
         Dim strPath As String
-        Dim objNodeList As Xml.XmlNodeList
+        Dim objNodeList As System.Xml.XmlNodeList
         Dim objnode As XmlNode
         Try
 

@@ -3,7 +3,6 @@ Imports OM_CustInfo
 Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
-Imports Xml = System.Xml
 Imports WELNONOFRW
 Imports WELNONOFRW.FRW
 
@@ -206,8 +205,8 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim XmlDoc As New Xml.XmlDocument
-            Dim XmlNod As Xml.XmlNode
+            Dim XmlDoc As New System.Xml.XmlDocument
+            Dim XmlNod As System.Xml.XmlNode
             Dim Msg As Integer
             ' With no resolver, external DTDs and entities are not fetched while parsing.
             XmlDoc.XmlResolver = Nothing
@@ -227,9 +226,9 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' The values are assigned by position. The caller passes (shwCan, shwNo, shwOk), so BTNTYPE,
     ''' DEFFOCUS and DEFEVENT land in those variables in that order.
     ''' </summary>
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim XNode As Xml.XmlElement
+            Dim XNode As System.Xml.XmlElement
             XNode = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")
             StrBtnType = XNode.Item("BTNTYPE").InnerText
             StrDefFocus = XNode.Item("DEFFOCUS").InnerText
@@ -250,8 +249,8 @@ Partial Public Class UL_DSAgentCreation_Add
 
             Dim msg As String
             Dim shwCan, shwOk, shwNo As String
-            Dim XDoc As New Xml.XmlDocument
-            Dim XEle As Xml.XmlNode
+            Dim XDoc As New System.Xml.XmlDocument
+            Dim XEle As System.Xml.XmlNode
             ' This local hides the class field of the same name, so the field is not changed here.
             Dim StrScrType As String
             XDoc.XmlResolver = Nothing
@@ -343,8 +342,8 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim XmlDoc As New Xml.XmlDocument
-            Dim XmlEle As Xml.XmlElement
+            Dim XmlDoc As New System.Xml.XmlDocument
+            Dim XmlEle As System.Xml.XmlElement
             XmlDoc.XmlResolver = Nothing
             XmlDoc.LoadXml(XMLStr)
             XmlEle = XmlDoc.GetElementsByTagName(TagName).Item(0)
@@ -360,10 +359,10 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
-            Dim XmlDoc As New Xml.XmlDocument
+            Dim XmlDoc As New System.Xml.XmlDocument
             XmlDoc.XmlResolver = Nothing
             XmlDoc.LoadXml(Str)
-            Dim Xnlst As Xml.XmlNodeList
+            Dim Xnlst As System.Xml.XmlNodeList
             Xnlst = XmlDoc.GetElementsByTagName(TagName)
             If Xnlst.Count > 0 Then
                 Return Xnlst.Item(0).InnerXml

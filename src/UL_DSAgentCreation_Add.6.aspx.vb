@@ -6,7 +6,6 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System
 Imports System.Xml
-Imports Xml = System.Xml
 Imports Microsoft.VisualBasic
 
 Partial Public Class UL_DSAgentCreation_Add
@@ -213,10 +212,10 @@ Partial Public Class UL_DSAgentCreation_Add
         End Try
     End Function
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim rSpn As Xml.XmlNodeList
-            Dim rNde As Xml.XmlNode
+            Dim rSpn As System.Xml.XmlNodeList
+            Dim rNde As System.Xml.XmlNode
             'PURPOSE : This Function Is Used To Assign The Resource Values To The Label
             'ARGUMENTS : xmlDoc - XML Document, Control - Control Collection, StrName - Label Name, ResValue)
             'RETURN : Label Value
