@@ -215,7 +215,7 @@ Partial Public Class UL_EmpLeave_Add
 
 Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean      'Check if a particular MsgType exists
         Try
-            Dim xdoc As New Xml.XmlDocument
+            Dim xdoc As New System.Xml.XmlDocument
             Dim xRoot As XmlNode
             xdoc.LoadXml(StrXML)
             xRoot = xdoc.SelectSingleNode("ERRMSG")
@@ -248,7 +248,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
         Dim strMsgTableOfTitle As String
         Dim strPgScrType As String
         Try
-            Dim xdoc As New Xml.XmlDocument
+            Dim xdoc As New System.Xml.XmlDocument
             Dim xRoot As XmlNode
             xdoc.LoadXml(StrRtnErrMsg)
             xRoot = xdoc.SelectSingleNode("ERRMSG")

@@ -405,7 +405,7 @@ Partial Public Class UL_EmpLeave_Add
 
     End Sub
 
-    Private Sub TTDBalDt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTDBalDt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTDBalDt.TextChanged
         Dim dsLvCheck As DataSet
         Dim dsRateAnnlLv As DataSet = New DataSet
         Dim EmpNo As String

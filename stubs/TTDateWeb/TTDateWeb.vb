@@ -6,6 +6,9 @@ Namespace TTDateWeb.TTControl
 
         Private txtDate As System.Web.UI.WebControls.TextBox
 
+        'Raised on a postback that brings another date than the box held.
+        Public Event TextChanged As EventHandler
+
         'The date as the page writes it (Global_asax.DateFormat).
         Public Property Text As String
             Get
@@ -33,6 +36,7 @@ Namespace TTDateWeb.TTControl
             Controls.Clear()
             txtDate = New System.Web.UI.WebControls.TextBox
             txtDate.ID = "TEXT"
+            AddHandler txtDate.TextChanged, Sub(sender As Object, e As EventArgs) RaiseEvent TextChanged(Me, e)
             Controls.Add(txtDate)
         End Sub
     End Class
