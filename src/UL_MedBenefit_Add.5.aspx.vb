@@ -251,7 +251,7 @@ Partial Public Class UL_MedBenefit_Add
         Dim Xchk As Integer
 
         Try
-            Xdoc = New Xml.XmlDocument
+            Xdoc = New System.Xml.XmlDocument
             Xdoc.LoadXml(StrXML)
             Xnode = Xdoc.SelectSingleNode("ERRMSG")
             Xchk = Xnode.SelectNodes(MsgType).Count
@@ -288,7 +288,7 @@ Partial Public Class UL_MedBenefit_Add
         Dim StrLocalScrType As String
         Dim blnMsgValue As Boolean
         Try
-            Xdocdtls = New Xml.XmlDocument
+            Xdocdtls = New System.Xml.XmlDocument
             Xdocdtls.LoadXml(StrRtnErrMsg)
             Xnode = Xdocdtls.SelectSingleNode("ERRMSG")
 
@@ -402,7 +402,7 @@ Partial Public Class UL_MedBenefit_Add
         Dim Xnode As XmlNodeList
         Try
 
-            XDoc1 = New Xml.XmlDocument
+            XDoc1 = New System.Xml.XmlDocument
             XDoc1.LoadXml(XMLStr)
             Xele = XDoc1.GetElementsByTagName(TagName).Item(0)
             Xele.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
@@ -423,7 +423,7 @@ Partial Public Class UL_MedBenefit_Add
 
         Try
 
-            XDoc1 = New Xml.XmlDocument
+            XDoc1 = New System.Xml.XmlDocument
             XDoc1.LoadXml(Str)
             Xnode = XDoc1.GetElementsByTagName(TagName)
 

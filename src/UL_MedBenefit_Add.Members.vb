@@ -1,0 +1,1121 @@
+' Page events, the data set and the middle-tier calls of the medical benefit screen.
+Partial Public Class UL_MedBenefit_Add
+    Inherits System.Web.UI.Page
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
+        Try
+            InitializeComponent()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            Dim StrScript As String
+            Dim arrRetVal() As String
+            Dim dcmXd As System.Xml.XmlDocument
+            Dim StrClckdButton As String
+            Dim objVal As Object
+
+            StrScript = "<script language=javascript> window.setTimeout('FnSessionEnded()'," & ((Session.Timeout * 60) * 1000) & ")</script>"
+            RegisterStartupScript("SessionExp", StrScript)
+
+            If Session("evUsrId") = "" Then
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                RegisterStartupScript("Login", StrScript)
+                Exit Sub
+            End If
+
+            If Not IsPostBack Then
+                FnVerifyChildPage()
+                FnInitScrSessions()
+            Else
+                IsChildPage = ViewState("IsChildPage")
+            End If
+
+            Session("UNQID") = Session.SessionID
+            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            If arrRetVal(0) <> "-1" Then
+                If ViewState("IsFromPostBack") = "True" Then
+                    ProcBtnUp()
+                Else
+                    ViewState("IsFromPostBack") = "True"
+                    StrRtnErrMsg = arrRetVal(1)
+                    FnShowMsgPage("PB", False)
+                End If
+                Exit Sub
+            End If
+
+            If Session("evScrType") <> Nothing And Trim(Session("evScrType")) <> "" Then
+                ViewState("ScrType") = Trim(Session("evScrType"))
+                Session("evScrType") = ""
+                HdnScrType.Value = Trim(ViewState("ScrType"))
+            End If
+            GetEntColFrmStorage()
+            ProcRefreshSessions()
+
+            If Not IsPostBack Then
+                If IsChildPage = False Then
+                    BtnParent.Visible = False
+                End If
+                BtnClose.Visible = False
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
+                    FnInitDataset()
+                    procInitEntVar()
+                Else
+                    GetDsfldsFrmSession()
+                End If
+
+                ProcAsgnEntValues()
+                StrXmlCaption = FnXMLforCaption()
+                dcmXd = New System.Xml.XmlDocument
+                dcmXd.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(dcmXd)
+                StrXmlCaption = dcmXd.InnerXml
+                objOMan.ScrXmlCaption = StrXmlCaption
+                ViewState("StrXmlCaption") = StrXmlCaption
+                StrDetXmlSchema = dsFlds.GetXmlSchema
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                ViewState("StrDetXmlSchema") = StrDetXmlSchema
+
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    ProcViewPgOpenAction()
+                End If
+
+                If Not Session("BtnTriggered") Is Nothing Then
+                    If Session("BtnTriggered") = "btnGetIt" Then
+                        Session.Remove("BtnTriggered")
+                        FnGetItAction()
+                    ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
+                        Session.Remove("BtnTriggered")
+                        Session.Remove("PrntIDs")
+                        StrClckdButton = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrClckdButton = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrClckdButton, False)
+                        GetEntColFrmStorage()
+                        GetDsfldsFrmSession()
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
+                        FnExecuteTask(False)
+                        FnRetriveFromDs()
+
+                        ToolTxt.Value = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        FnToolbarActions(ToolTxt.Value, True)
+
+                        dsFlds = Session("Dsflds")
+                        Session.Remove("Dsflds")
+                        FnRetriveFromDs()
+                    End If
+                End If
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
+                    If IsChildPage Then
+                        BtnParent.Visible = True
+                        FnInitDataset()
+                        FnRetSessionVar()
+                    Else
+                        BtnClose.Visible = True
+                        If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then
+                            ProcCancelAction()
+                        End If
+                    End If
+
+                    objVal = FnPageInitFuncs()
+                    If objVal <> "-1" Then
+                        ViewState("IsFromPostBack") = "True"
+                        FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
+                        Exit Sub
+                    Else
+                        FnRetriveFromDs()
+                        HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
+                        ViewState("DefaultOMTask") = ViewState("OMTaskGroup")
+                    End If
+                End If
+            Else
+                StrDetXmlSchema = ViewState("StrDetXmlSchema")
+                StrXmlCaption = ViewState("StrXmlCaption")
+                objOMan.ScrXmlCaption = StrXmlCaption
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                GetEntColFrmStorage()
+                GetDsfldsFrmSession()
+            End If
+
+            AsgnEntColintoStorage()
+            AsgnDsfldsintoSession()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Dim StrScript As String
+        Dim StrPrntPage As String
+        Try
+            StrPrntPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not IsPostBack Then
+                If Not Session(StrPrntPage & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(StrPrntPage & "PrntTlBarAXN")
+                End If
+                If Not Session(StrPrntPage & "CALLED") Is Nothing Then
+                    Session.Remove(StrPrntPage & "CALLED")
+                End If
+            End If
+
+            If Not IsStartupScriptRegistered("ExecuteTask") Then
+                FnExecuteTask(True)
+            End If
+
+            If ViewState("OMTaskGroup") <> Nothing Then
+                ProcRegStartOMTask(ViewState("OMTaskGroup"), False)
+            End If
+
+            StrScript = "<script language=JavaScript>"
+            StrScript = StrScript & "fnOnProcessEnd();<"
+            StrScript = StrScript & "/script>"
+            RegisterStartupScript("OnProcessEnd", StrScript)
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnToolHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
+        Try
+            FnToolbarActions(ToolTxt.Value.Trim, False)
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGHUHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
+        Try
+            If HdnErrMsgvalue.Value = "1" Then
+                ToolTxt.Value = "Z"
+                PrevToolTxt.Value = "Z"
+                FnChangeToPreTBAction()
+            Else
+                FnGHUToolBarAction(ToolTxt.Value.Trim, False)
+            End If
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
+        Try
+            ProcBtnUp()
+            Session("BtnTriggered") = "BtnParent"
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
+        Try
+            ProcBtnClose()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
+        Dim blnResetTool As Boolean
+        Dim StrErrMsgVal As String
+        Dim strSupFuns() As String
+        Dim StrPrntPage As String
+        Try
+            blnResetTool = False
+            StrErrMsgVal = HdnErrMsgvalue.Value
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+                blnAllowOverride = True
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                FnToolbarActions(ToolTxt.Value.Trim, True)
+                HdnErrMsgvalue.Value = ""
+                Exit Sub
+            End If
+
+            If ViewState("IsFromPostBack") = "True" Then
+                ProcBtnUp()
+                If IsChildPage Then
+                    Session("BtnTriggered") = "BtnUp"
+                End If
+                ViewState("IsFromPostBack") = "False"
+                StrPrntPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(StrPrntPage & "EntColl") = Nothing
+                Session(StrPrntPage & "Dsflds") = Nothing
+                Exit Sub
+            End If
+
+            If Not IsNothing(ViewState("IsFromEvent")) Then
+                strSupFuns = ViewState("IsFromEvent").Split("#")
+                Select Case strSupFuns.Length
+                    Case 0
+                        ViewState("IsFromEvent") = "False"
+                    Case 1
+                        ViewState("IsFromEvent") = strSupFuns(0)
+                    Case 2
+                        ViewState("IsFromEvent") = strSupFuns(0)
+                        SetFocus(strSupFuns(1))
+                End Select
+            End If
+
+            If ViewState("IsFromEvent") <> "True" Then
+                If ToolTxt.Value = "C" Then
+                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If StrErrMsgVal = "N" Then
+                            blnResetTool = True
+                        ElseIf blnHasChildPage Then
+                            ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
+                            ViewState("PreTBAction") = "M"
+                        End If
+                    End If
+                End If
+
+                FnRetriveFromDs()
+
+                If blnResetTool Then
+                    ViewState("PreTBAction") = "Z"
+                    ProcCancelAction()
+                ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then
+                    ViewState("PreTBAction") = "Z"
+                    FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                    FnToolbarActions(ViewState("PreTBAction"), True)
+                End If
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                ToolTxt.Value = ViewState("PreTBAction")
+                FnRecModifyStatus(True)
+                FnChangeToPreTBAction()
+            Else
+                ViewState("IsFromEvent") = "False"
+            End If
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
+        Try
+            ActionTag = Nothing
+            objErr = Nothing
+            objTdll = Nothing
+            objUIFunctions = Nothing
+            StrSeperator = Nothing
+            strlang = Nothing
+            dsXML = Nothing
+            StrErrMsg = Nothing
+            blnAllowOverride = Nothing
+            StrRtnErrMsg = Nothing
+            StrXmlCaption = Nothing
+            StrDetXmlSchema = Nothing
+            dsFlds = Nothing
+            objAudTrl = Nothing
+            objSecurity = Nothing
+            ObjWELNONO = Nothing
+            objXmlMsg = Nothing
+            ObjOmMgr = Nothing
+            ColnEntVar = Nothing
+            objOMan = Nothing
+            IsChildPage = Nothing
+            blnHasChildPage = Nothing
+            StrOpenPageName = Nothing
+            StrAddPageName = Nothing
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Function FnInitScrSessions()
+        Try
+            Dim StrTmp As String
+            StrTmp = HdnPageQryStrVal.Value
+
+            If Request.QueryString("MID") <> "" Then
+                HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
+            Else
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrTmp, 1) & "|"
+            End If
+
+            If Request.QueryString("SCR") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("SCR") & "|"
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 2) & "|"
+            End If
+
+            If Request.QueryString("MPT") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("MPT") & "|"
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 3) & "|"
+            End If
+
+            If Request.QueryString("ACR") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("ACR")
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 4)
+            End If
+
+            If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnVerifyChildPage()
+        Try
+            If Request.QueryString("CHILD") Is Nothing Then
+                IsChildPage = False
+            Else
+                If Request.QueryString("CHILD") = "YES" Then
+                    IsChildPage = True
+                ElseIf Request.QueryString("CHILD") = "NO" Then
+                    IsChildPage = False
+                End If
+            End If
+            ViewState("IsChildPage") = IsChildPage
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetItAction()
+        Try
+            Dim StrTmp As String
+            StrTmp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(StrTmp + "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(StrTmp + "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(StrTmp + "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrTmp + "CALLED"))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnChkDBNull(ByVal strValue, ByVal StrType)
+        Try
+            Select Case UCase(Trim(StrType))
+                Case UCase("String")
+                    If IsDBNull(strValue) Then strValue = ""
+                Case UCase("Int16"), UCase("Int32"), UCase("Int64"), UCase("Double")
+                    If IsDBNull(strValue) Then strValue = 0
+            End Select
+            strValue = Replace(strValue, Chr(13) & Chr(10), "")
+            strValue = Replace(strValue, Chr(13), "")
+            strValue = Replace(strValue, Chr(10), "")
+            Return Trim(strValue)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
+        Try
+            Dim StrRtnOMScript As String = ""
+            Dim Count As Integer
+            For Count = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
+                Dim dRow As DataRow = dsFlds.Tables("TBLOMTASK").Rows(Count)
+                Dim StrCtrlId As String = Trim(FnChkDBNull(dRow("CTLID"), "String"))
+                Dim StrEnable As String = LCase(Trim(FnChkDBNull(dRow("ENABLE"), "String")))
+                Dim StrVisible As String = LCase(Trim(FnChkDBNull(dRow("VISIBLE"), "String")))
+                Dim StrReadOnly As String = LCase(Trim(FnChkDBNull(dRow("READONLY"), "String")))
+                Dim StrRowHide As String = LCase(Trim(FnChkDBNull(dRow("ROWHIDE"), "String")))
+                Dim StrClearCtrls As String = LCase(Trim(FnChkDBNull(dRow("CLEARCTL"), "String")))
+                Dim StrFocusToCtrl As String = Trim(FnChkDBNull(dRow("FOCUSTOCTRL"), "String"))
+                If StrCtrlId <> "" Then
+                    StrRtnOMScript = StrRtnOMScript & "FnTaskGroupsProp('" & StrCtrlId & "','" & StrEnable & "','" & StrVisible & "','" & StrReadOnly & "','" & StrRowHide & "','" & StrClearCtrls & "')" & vbCrLf
+                    If StrFocusToCtrl <> "" Then
+                        ViewState("FocusToCtrl") = StrFocusToCtrl
+                    End If
+                End If
+            Next
+            Return StrRtnOMScript
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
+        Try
+            Dim StrOMScript As String
+            StrOMScript = FnOMTaskGroupsProp(dsFlds)
+            If StrOMScript <> "" Then
+                ViewState("OMTaskGroup") = StrOMScript
+                ProcRegStartOMTask(StrOMScript, IsStartupScriptRegistered("OMTask"))
+                If ViewState("FocusToCtrl") <> vbNullString Then
+                    SetFocus(CStr(ViewState("FocusToCtrl")))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+        Dim xmlNdList As System.Xml.XmlNodeList
+        Dim xmlNd As System.Xml.XmlNode
+        Try
+            If ResValue <> vbNullString Then
+                xmlNd = xmlDoc.SelectSingleNode("DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName")
+                If Not IsNothing(xmlNd) Then
+                    xmlNdList = xmlNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlNdList.Count > 0 Then
+                        xmlNdList.Item(0).InnerText = ResValue
+                        Return ResValue
+                    End If
+                End If
+            End If
+            Return strCaptn
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnRecModifyStatus(Optional ByVal IsFrmErrMsg As Boolean = False)
+        Try
+            If IsFrmErrMsg = False Then
+                Dim StrArr() As String
+                If HdnDynTlBrChange.Value <> "" Then
+                    StrArr = Split(HdnDynTlBrChange.Value, "#")
+                    If StrArr(0) <> ToolTxt.Value Then
+                        ViewState("DynTlBar") = HdnDynTlBrChange.Value
+                        HdnDynTlBrChange.Value = ""
+                    End If
+                End If
+            Else
+                If Not ViewState("DynTlBar") = "" Then
+                    Dim StrDynToolBar() As String
+                    StrDynToolBar = Split(ViewState("DynTlBar"), "#")
+                    If StrDynToolBar(0) = ToolTxt.Value Then
+                        HdnDynTlBrChange.Value = ViewState("DynTlBar")
+                        ViewState("DynTlBar") = ""
+                    End If
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
+        Try
+            Dim strKeyWords() As String
+            strKeyWords = Split(KeyWords, StrSeperator)
+            Dim n, y As Integer
+            n = strKeyWords.Length - 1
+            For y = 3 To n Step 1
+                Select Case y
+                    Case 3
+                        TXTBranchID.Text = strKeyWords(3).ToString
+                    Case 4
+                        TXTEmpNo.Text = strKeyWords(4).ToString
+                    Case 5
+                        CBOEmpTyp.Text = strKeyWords(5).ToString
+                End Select
+            Next
+
+            If (strKeyWords.Length() > 1) Then
+                Select Case strKeyWords(2)
+                    Case "C"
+                        ToolTxt.Value = strKeyWords(2)
+                        FnToolbarActions("M", True)
+                    Case ""
+                        ToolTxt.Value = "Z"
+                        FnToolbarActions("Z", True)
+                    Case Else
+                        ToolTxt.Value = strKeyWords(2)
+                        FnToolbarActions(ToolTxt.Value, True)
+                End Select
+            Else
+                ToolTxt.Value = "Z"
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnRetSessionVar()
+        Try
+            If StrScrType = "V" Then
+                ToolTxt.Value = "V"
+            Else
+                ToolTxt.Value = Session("ParentPgAction")
+            End If
+            FnChangeColValues("evOprtnTag", ToolTxt.Value, False)
+            FnAssignToDataset()
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnSaveValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnRetValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnRetValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetUnauthorised() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetUnauthorised = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetHistoryValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetHistoryValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetDraftValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetDraftValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnDeleteValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnInitDataset()
+        Try
+            dsFlds = New DataSet
+            dsFlds.DataSetName = "DETAIL"
+
+            dsFlds.Tables.Add("SAM_tMedBenefit")
+            Dim TDR As DataRow
+            Dim TDT As DataColumnCollection
+            TDR = dsFlds.Tables("SAM_tMedBenefit").NewRow
+            dsFlds.Tables("SAM_tMedBenefit").Rows.Add(TDR)
+            TDT = dsFlds.Tables("SAM_tMedBenefit").Columns
+            With TDT
+                .Add("DBranchID", System.Type.GetType("System.String"))
+                .Add("BranchID", System.Type.GetType("System.String"))
+                .Add("DEmpNo", System.Type.GetType("System.String"))
+                .Add("EmpNo", System.Type.GetType("System.String"))
+                .Add("EmpTyp", System.Type.GetType("System.String"))
+                .Add("BalAmt", System.Type.GetType("System.Double"))
+                .Add("SacFrYr", System.Type.GetType("System.Double"))
+                .Add("TotElg", System.Type.GetType("System.Double"))
+                .Add("AmtDisb", System.Type.GetType("System.Double"))
+                .Add("DisbDt", System.Type.GetType("System.String"))
+                .Add("EmpRel", System.Type.GetType("System.String"))
+                .Add("FrmDt", System.Type.GetType("System.String"))
+                .Add("ToDt", System.Type.GetType("System.String"))
+                .Add("HosNme", System.Type.GetType("System.String"))
+                .Add("HosAdd", System.Type.GetType("System.String"))
+                .Add("AmtClm", System.Type.GetType("System.Double"))
+                .Add("AmtSanc", System.Type.GetType("System.Double"))
+                .Add("SancRefNo", System.Type.GetType("System.String"))
+                .Add("SancDt", System.Type.GetType("System.String"))
+                .Add("MedSancDt", System.Type.GetType("System.String"))
+                .Add("PatType", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLCONTROLDEF")
+            Dim TDDR As DataRow
+            Dim TDDT As DataColumnCollection
+            TDDR = dsFlds.Tables("TBLCONTROLDEF").NewRow
+            dsFlds.Tables("TBLCONTROLDEF").Rows.Add(TDDR)
+            TDDT = dsFlds.Tables("TBLCONTROLDEF").Columns
+            With TDDT
+                .Add("HDU_PK_ID", System.Type.GetType("System.String"))
+                .Add("URL", System.Type.GetType("System.String"))
+                .Add("DynTlBrChange", System.Type.GetType("System.String"))
+                .Add("DisableAll", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLOMTASK")
+            Dim TDOMR As DataRow
+            Dim TDOMT As DataColumnCollection
+            TDOMR = dsFlds.Tables("TBLOMTASK").NewRow
+            dsFlds.Tables("TBLOMTASK").Rows.Add(TDOMR)
+            TDOMT = dsFlds.Tables("TBLOMTASK").Columns
+            With TDOMT
+                .Add("CTLID", System.Type.GetType("System.String"))
+                .Add("ENABLE", System.Type.GetType("System.String"))
+                .Add("VISIBLE", System.Type.GetType("System.String"))
+                .Add("READONLY", System.Type.GetType("System.String"))
+                .Add("ROWHIDE", System.Type.GetType("System.String"))
+                .Add("CLEARCTL", System.Type.GetType("System.String"))
+                .Add("FOCUSTOCTRL", System.Type.GetType("System.String"))
+            End With
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnAssignToDataset()
+        Try
+            If dsFlds.Tables("SAM_tMedBenefit").Rows.Count <= 0 Then
+                dsFlds.Tables("SAM_tMedBenefit").Rows.Add(dsFlds.Tables("SAM_tMedBenefit").NewRow)
+            End If
+            With dsFlds.Tables("SAM_tMedBenefit").Rows(0)
+                .Item("DBranchID") = DTXTBranchID.Text.ToString
+                .Item("BranchID") = TXTBranchID.Text.ToString
+                .Item("DEmpNo") = DTXTEmpNo.Text.ToString
+                .Item("EmpNo") = TXTEmpNo.Text.ToString
+                .Item("EmpTyp") = CBOEmpTyp.SelectedItem.Value.ToString
+                .Item("BalAmt") = TTCBalAmt.NumericValue
+                .Item("SacFrYr") = TTCSacFrYr.NumericValue
+                .Item("TotElg") = TTCTotElg.NumericValue
+                .Item("AmtDisb") = TTCAmtDisb.NumericValue
+                .Item("DisbDt") = TTDDisbDt.Text.ToString
+                .Item("EmpRel") = CBOEmpRel.SelectedItem.Value.ToString
+                .Item("FrmDt") = TTDFrmDt.Text.ToString
+                .Item("ToDt") = TTDToDt.Text.ToString
+                .Item("HosNme") = TXTHosNme.Text.ToString
+                .Item("HosAdd") = TXTHosAdd.Text.ToString
+                .Item("AmtClm") = TTCAmtClm.NumericValue
+                .Item("AmtSanc") = TTCAmtSanc.NumericValue
+                .Item("SancRefNo") = TXTSancRefNo.Text.ToString
+                .Item("SancDt") = TTDSancDt.Text.ToString
+                .Item("MedSancDt") = TTDMedSancDt.Text.ToString
+                .Item("PatType") = CBOPatType.SelectedItem.Value.ToString
+            End With
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                .Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString
+                .Item("URL") = HDN_URL.Value.ToString
+                .Item("DynTlBrChange") = HdnDynTlBrChange.Value.ToString
+                .Item("DisableAll") = HDNDisableAll.Value.ToString
+            End With
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnRetriveFromDs()
+        Try
+            sbRecStatus.InnerText = FnRtnColValue("evRecStatus")
+            sbRecModifiedStatus.InnerText = FnRtnColValue("evRecModifiedStatus")
+            sbModifiedBy.InnerText = FnRtnColValue("evModifiedBy")
+            sbModifiedDate.InnerText = FnRtnColValue("evModifiedDate")
+
+            If dsFlds.Tables("SAM_tMedBenefit").Rows.Count <= 0 Then
+                dsFlds.Tables("SAM_tMedBenefit").Rows.Add(dsFlds.Tables("SAM_tMedBenefit").NewRow)
+            End If
+            With dsFlds.Tables("SAM_tMedBenefit").Rows(0)
+                DTXTBranchID.Text = FnChkDBNull(.Item("DBranchID"), "String")
+                TXTBranchID.Text = FnChkDBNull(.Item("BranchID"), "String")
+                DTXTEmpNo.Text = FnChkDBNull(.Item("DEmpNo"), "String")
+                TXTEmpNo.Text = FnChkDBNull(.Item("EmpNo"), "String")
+                CBOEmpTyp.ClearSelection()
+                CBOEmpTyp.Items.FindByValue(FnChkDBNull(.Item("EmpTyp"), "String")).Selected = True
+                TTCBalAmt.Text = FnChkDBNull(.Item("BalAmt"), "Double")
+                TTCSacFrYr.Text = FnChkDBNull(.Item("SacFrYr"), "Double")
+                TTCTotElg.Text = FnChkDBNull(.Item("TotElg"), "Double")
+                TTCAmtDisb.Text = FnChkDBNull(.Item("AmtDisb"), "Double")
+                TTDDisbDt.Text = FnChkDBNull(.Item("DisbDt"), "String")
+                CBOEmpRel.ClearSelection()
+                CBOEmpRel.Items.FindByValue(FnChkDBNull(.Item("EmpRel"), "String")).Selected = True
+                TTDFrmDt.Text = FnChkDBNull(.Item("FrmDt"), "String")
+                TTDToDt.Text = FnChkDBNull(.Item("ToDt"), "String")
+                TXTHosNme.Text = FnChkDBNull(.Item("HosNme"), "String")
+                TXTHosAdd.Text = FnChkDBNull(.Item("HosAdd"), "String")
+                TTCAmtClm.Text = FnChkDBNull(.Item("AmtClm"), "Double")
+                TTCAmtSanc.Text = FnChkDBNull(.Item("AmtSanc"), "Double")
+                TXTSancRefNo.Text = FnChkDBNull(.Item("SancRefNo"), "String")
+                TTDSancDt.Text = FnChkDBNull(.Item("SancDt"), "String")
+                TTDMedSancDt.Text = FnChkDBNull(.Item("MedSancDt"), "String")
+                CBOPatType.ClearSelection()
+                CBOPatType.Items.FindByValue(FnChkDBNull(.Item("PatType"), "String")).Selected = True
+            End With
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                HDN_HDU_PK_ID.Value = FnChkDBNull(.Item("HDU_PK_ID"), "String")
+                HDN_URL.Value = FnChkDBNull(.Item("URL"), "String")
+                HdnDynTlBrChange.Value = FnChkDBNull(.Item("DynTlBrChange"), "String")
+                HDNDisableAll.Value = FnChkDBNull(.Item("DisableAll"), "String")
+            End With
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            FnGetOMTaskGroup(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearParentFrmCtls()
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearCtls()
+        Try
+            TTCBalAmt.Text = ""
+            TTCSacFrYr.Text = ""
+            TTCTotElg.Text = ""
+            TTCAmtDisb.Text = ""
+            TTDDisbDt.Text = ""
+            CBOEmpRel.ClearSelection()
+            TTDFrmDt.Text = ""
+            TTDToDt.Text = ""
+            TXTHosNme.Text = ""
+            TXTHosAdd.Text = ""
+            TTCAmtClm.Text = ""
+            TTCAmtSanc.Text = ""
+            TXTSancRefNo.Text = ""
+            TTDSancDt.Text = ""
+            TTDMedSancDt.Text = ""
+            CBOPatType.ClearSelection()
+            HDN_HDU_PK_ID.Value = ""
+            HDN_URL.Value = ""
+            HdnDynTlBrChange.Value = ""
+            HDNDisableAll.Value = ""
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearParentFrmKeyCtls()
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearKeyCtls()
+        Try
+            TXTBranchID.Text = ""
+            TXTEmpNo.Text = ""
+            CBOEmpTyp.ClearSelection()
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnFocusToFirstCtl()
+        Try
+            If IsChildPage Then
+                If TTCBalAmt.Enabled = True Then SetFocus("TTCBalAmt")
+            Else
+                If TTCBalAmt.Enabled = True Then SetFocus("TTCBalAmt")
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableCtls(ByVal Enabled As Boolean)
+        Try
+            TTCBalAmt.Enabled = Enabled
+            TTCSacFrYr.Enabled = Enabled
+            TTCTotElg.Enabled = Enabled
+            TTCAmtDisb.Enabled = Enabled
+            TTDDisbDt.Enabled = Enabled
+            CBOEmpRel.Enabled = Enabled
+            TTDFrmDt.Enabled = Enabled
+            TTDToDt.Enabled = Enabled
+            TXTHosNme.Enabled = Enabled
+            TXTHosAdd.Enabled = Enabled
+            TTCAmtClm.Enabled = Enabled
+            TTCAmtSanc.Enabled = Enabled
+            TXTSancRefNo.Enabled = Enabled
+            TTDSancDt.Enabled = Enabled
+            TTDMedSancDt.Enabled = Enabled
+            CBOPatType.Enabled = Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableBtnCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmKeyCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableKeyCtls(ByVal Enabled As Boolean)
+        Try
+            TXTBranchID.Enabled = Enabled
+            TXTEmpNo.Enabled = Enabled
+            CBOEmpTyp.Enabled = Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmSubKeyCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableSubKeyCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmSubCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableSubCtls(ByVal Enabled As Boolean)
+        Try
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearDataset()
+        Try
+            If dsFlds.Tables("SAM_tMedBenefit").Rows.Count <= 0 Then
+                dsFlds.Tables("SAM_tMedBenefit").Rows.Add(dsFlds.Tables("SAM_tMedBenefit").NewRow)
+            End If
+            With dsFlds.Tables("SAM_tMedBenefit").Rows(0)
+                .Item("DBranchID") = ""
+                .Item("BranchID") = ""
+                .Item("DEmpNo") = ""
+                .Item("EmpNo") = ""
+                .Item("EmpTyp") = ""
+                .Item("BalAmt") = 0
+                .Item("SacFrYr") = 0
+                .Item("TotElg") = 0
+                .Item("AmtDisb") = 0
+                .Item("DisbDt") = ""
+                .Item("EmpRel") = ""
+                .Item("FrmDt") = ""
+                .Item("ToDt") = ""
+                .Item("HosNme") = ""
+                .Item("HosAdd") = ""
+                .Item("AmtClm") = 0
+                .Item("AmtSanc") = 0
+                .Item("SancRefNo") = ""
+                .Item("SancDt") = ""
+                .Item("MedSancDt") = ""
+                .Item("PatType") = ""
+            End With
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                .Item("HDU_PK_ID") = ""
+                .Item("URL") = ""
+                .Item("DynTlBrChange") = ""
+                .Item("DisableAll") = ""
+            End With
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnShowNonKeyFlds(ByVal ShwNonKeyflds As Boolean, Optional ByVal IsSetFocus As Boolean = True)
+        Try
+            If IsChildPage = True Then
+                FnEnableParentFrmCtls(False)
+                FnEnableParentFrmSubCtls(False)
+                FnEnableParentFrmKeyCtls(False)
+                FnEnableParentFrmSubKeyCtls(False)
+            Else
+                FnEnableParentFrmCtls(ShwNonKeyflds)
+                FnEnableParentFrmSubCtls(ShwNonKeyflds)
+                FnEnableParentFrmKeyCtls(Not (ShwNonKeyflds))
+                FnEnableParentFrmSubKeyCtls(Not (ShwNonKeyflds))
+            End If
+            FnEnableCtls(ShwNonKeyflds)
+            FnEnableSubCtls(ShwNonKeyflds)
+            FnEnableKeyCtls(Not (ShwNonKeyflds))
+            FnEnableSubKeyCtls(Not (ShwNonKeyflds))
+            If IsSetFocus = True Then
+                If ShwNonKeyflds = True Then
+                    FnFocusToFirstCtl()
+                Else
+                    FnFocusToFirstKCtl()
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnFocusToFirstKCtl()
+        Try
+            If IsChildPage Then
+                If TXTBranchID.Enabled = True Then SetFocus("TXTBranchID")
+            Else
+                If TXTBranchID.Enabled = True Then SetFocus("TXTBranchID")
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnExecuteValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnExecuteValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnPrintValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPrintValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnPageInitFuncs() As String
+        Try
+            Dim FnRetArr() As String
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnRetArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(FnRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPageInitFuncs = FnRetArr(0)
+            FnExecuteTask()
+        Catch
+            Throw
+        End Try
+    End Function
+
+End Class
