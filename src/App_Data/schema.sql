@@ -31,6 +31,20 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
 
+-- Staff screens
+INSERT INTO MNU_MST VALUES ('ST101', 'M000', 'EMPMST', 'Employee master', '/UL_EmpMst_Add.aspx', 'S',
+  'Staff/EmployeeMaster', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 700);
+INSERT INTO MNU_MST VALUES ('ST102', 'M000', 'EMPLEV', 'Employee leave', '/UL_EmpLeave_Add.aspx', 'S',
+  'Staff/EmployeeLeave', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 701);
+INSERT INTO MNU_MST VALUES ('ST103', 'M000', 'EMPLFC', 'Leave fare concession', '/UL_LFC_Add.aspx', 'S',
+  'Staff/LeaveFareConcession', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 702);
+INSERT INTO MNU_MST VALUES ('ST104', 'M000', 'MEDBEN', 'Medical benefit', '/UL_MedBenefit_Add.aspx', 'S',
+  'Staff/MedicalBenefit', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 703);
+INSERT INTO MNU_MST VALUES ('ST105', 'M000', 'MONBEN', 'Monetary benefit', '/UL_MonBenefit_Add.aspx', 'S',
+  'Staff/MonetaryBenefit', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 704);
+INSERT INTO MNU_MST VALUES ('ST106', 'M000', 'PERBEN', 'Performance benefit', '/UL_PerBenefit_Add.aspx', 'S',
+  'Staff/PerformanceBenefit', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 705);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
