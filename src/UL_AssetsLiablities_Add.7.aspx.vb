@@ -61,7 +61,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Try
             ' DBNull becomes "" for String and 0 for the numeric types. The return value is always
             ' a trimmed string, so a null Int32 comes back as "0".
-            Select Case UCase(Trim(StrType))
+            Select Case UCase(Strings.Trim(StrType))
                 Case UCase("String")
                     If IsDBNull(strValue) Then
                         strValue = ""
@@ -77,7 +77,7 @@ Partial Public Class UL_AssetsLiablities_Add
             strValue = Strings.Replace(strValue, vbCrLf, " ")
             strValue = Strings.Replace(strValue, vbCr, " ")
             strValue = Strings.Replace(strValue, vbLf, " ")
-            Return Trim(strValue)
+            Return Strings.Trim(strValue)
         Catch
             Throw
         End Try
@@ -145,13 +145,13 @@ Partial Public Class UL_AssetsLiablities_Add
                 With dsFlds.Tables("TBLOMTASK").Rows(RCnt)
                     Dim sCtlID As String = ""
 
-                    sCtlID = Trim(FnChkDBNull(.Item("CTLID"), "String"))
-                    Dim sEnable As String = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
-                    Dim sVisible As String = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
-                    Dim sReadOnly As String = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
-                    Dim sRowHide As String = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
-                    Dim sClearCtl As String = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
-                    Dim sFocusToCtrl As String = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
+                    sCtlID = Strings.Trim(FnChkDBNull(.Item("CTLID"), "String"))
+                    Dim sEnable As String = LCase(Strings.Trim(FnChkDBNull(.Item("ENABLE"), "String")))
+                    Dim sVisible As String = LCase(Strings.Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
+                    Dim sReadOnly As String = LCase(Strings.Trim(FnChkDBNull(.Item("READONLY"), "String")))
+                    Dim sRowHide As String = LCase(Strings.Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
+                    Dim sClearCtl As String = LCase(Strings.Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
+                    Dim sFocusToCtrl As String = Strings.Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
 
 
                     ' Rows with an empty CTLID are skipped. The enable, visible, read-only,

@@ -448,10 +448,10 @@ Partial Public Class UL_CDSCRecon
     Public Function FnRetriveFromDs()
         Try
             ' The status labels are filled through FnRtnColValue before any table row is ensured.
-            CType(sbRecStatus, HtmlGenericControl).InnerText = FnRtnColValue("evRecStatus")
-            CType(sbRecModifiedStatus, HtmlGenericControl).InnerText = FnRtnColValue("evRecModifiedStatus")
-            CType(sbModifiedBy, HtmlGenericControl).InnerText = FnRtnColValue("evModifiedBy")
-            CType(sbModifiedDate, HtmlGenericControl).InnerText = FnRtnColValue("evModifiedDate")
+            CType(sbRecStatus, HtmlTableCell).InnerText = FnRtnColValue("evRecStatus")
+            CType(sbRecModifiedStatus, HtmlTableCell).InnerText = FnRtnColValue("evRecModifiedStatus")
+            CType(sbModifiedBy, HtmlTableCell).InnerText = FnRtnColValue("evModifiedBy")
+            CType(sbModifiedDate, HtmlTableCell).InnerText = FnRtnColValue("evModifiedDate")
             ' A reply may carry no row for a table. An empty row is added so Rows(0) works, and
             ' its DBNull fields go through FnChkDBNull like any other value.
             If dsFlds.Tables("CUS_tCusMst").Rows.Count <= 0 Then

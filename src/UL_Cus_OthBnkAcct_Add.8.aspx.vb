@@ -168,10 +168,10 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         End Try
     End Function
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim TrpdXL As Xml.XmlNodeList
-            Dim Trpdlocto As Xml.XmlNode
+            Dim TrpdXL As System.Xml.XmlNodeList
+            Dim Trpdlocto As System.Xml.XmlNode
             Dim StrImpFldSrc As String
             Dim blnFound As Boolean = False
 

@@ -196,10 +196,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     ''' PageCtlName equals StrName. It returns ResValue only when that write happened, otherwise
     ''' strCaptn.
     ''' </summary>
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim objXmlNode As Xml.XmlNode
-            Dim objXmlNodeList As Xml.XmlNodeList
+            Dim objXmlNode As System.Xml.XmlNode
+            Dim objXmlNodeList As System.Xml.XmlNodeList
             Dim blnUpdated As Boolean
             Dim StrNod As String
 

@@ -282,7 +282,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             Throw
         End Try
     End Function
-    Function FnEnableBtnCtls(ByVal Enabled As Boolean)
+    Function FnEnableBtnCtls(Optional ByVal Enabled As Boolean = True)
         Try
         Catch
             Throw
@@ -439,7 +439,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     ''' and locks the keys; False does the reverse. On a child page, the parent-frame controls are
     ''' all disabled, whatever the flag.
     ''' </summary>
-    Function FnShowNonKeyFlds(ByVal ShwNonKeyflds As Boolean, Optional ByVal IsSetFocus As Boolean = True)
+    Function FnShowNonKeyFlds(Optional ByVal ShwNonKeyflds As Boolean = True, Optional ByVal IsSetFocus As Boolean = True)
         Try
             '//Changed on 20090213 For making mutiple update screens
             If IsChildPage Then

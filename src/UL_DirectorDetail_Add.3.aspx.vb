@@ -86,8 +86,8 @@ Partial Public Class UL_DirectorDetail_Add
                 ' The caption XML is loaded into a document so ProcAsgnValToCaptn can edit it. It
                 ' is kept in ViewState so postbacks restore it without a rebuild.
                 StrXmlCaption = FnXMLforCaption()
-                Dim xmlCaption As Xml.XmlDocument
-                xmlCaption = New Xml.XmlDocument
+                Dim xmlCaption As System.Xml.XmlDocument
+                xmlCaption = New System.Xml.XmlDocument
                 xmlCaption.LoadXml(StrXmlCaption)
                 ProcAsgnValToCaptn(xmlCaption)
                 StrXmlCaption = xmlCaption.InnerXml

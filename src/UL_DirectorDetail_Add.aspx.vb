@@ -153,6 +153,7 @@ Partial Public Class UL_DirectorDetail_Add
     ''' Unlike dsXML, this is declared without New, so it stays Nothing until something assigns it.
     ''' </summary>
     Dim dsFlds As DataSet
+    Dim dsRow As DataRow
     Dim objAudTrl As New WELNONOFRW.FRW.TTAuditTrail.DAL_AuditTrial
     Dim objSecurity As New WELNONO.SAM.ClsSecurity
     Dim ObjWELNONO As New WELNONO.DAL_WELNONO.clsWELNONO
