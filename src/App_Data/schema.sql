@@ -30,6 +30,26 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
   'Loans/ValuerCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 1);
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
+INSERT INTO MNU_MST VALUES ('CU101', 'M000', 'CUSMST', 'Customer entity details', '/UL_CustomerMaster_Add.aspx', 'S',
+  'Customers/CustomerMaster', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 100);
+INSERT INTO MNU_MST VALUES ('CU102', 'M000', 'CUSVEW', 'Customer entity details (view)', '/UL_CustomerMaster_View.aspx', 'S',
+  'Customers/CustomerMasterView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 101);
+INSERT INTO MNU_MST VALUES ('CU103', 'M000', 'CUSMOB', 'Customer mobile number update', '/UL_CustomerMob_Upt.aspx', 'S',
+  'Customers/MobileNumberUpdate', 'ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 102);
+INSERT INTO MNU_MST VALUES ('CU104', 'M000', 'CUSREC', 'Customer reconciliation', '/UL_CDSCRecon.aspx', 'S',
+  'Customers/Reconciliation', 'ALW_SRH,ALW_HIS', 103);
+INSERT INTO MNU_MST VALUES ('CU105', 'CU101', 'CUSOBA', 'Customer other bank account', '/UL_Cus_OthBnkAcct_Add.aspx', 'S',
+  'Customers/CustomerMaster/OtherBankAccount', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 104);
+INSERT INTO MNU_MST VALUES ('CU106', 'CU101', 'CUSOBV', 'Customer other bank account (view)', '/UL_Cus_OthBnkAcct_View.aspx', 'S',
+  'Customers/CustomerMaster/OtherBankAccountView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 105);
+INSERT INTO MNU_MST VALUES ('CU107', 'CU101', 'CUSDIR', 'Director detail', '/UL_DirectorDetail_Add.aspx', 'S',
+  'Customers/CustomerMaster/Director', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 106);
+INSERT INTO MNU_MST VALUES ('CU108', 'CU101', 'CUSDRV', 'Director detail (view)', '/UL_DirectorDetail_View.aspx', 'S',
+  'Customers/CustomerMaster/DirectorView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 107);
+INSERT INTO MNU_MST VALUES ('CU109', 'CU101', 'CUSAST', 'Customer assets and liabilities', '/UL_AssetsLiablities_Add.aspx', 'S',
+  'Customers/CustomerMaster/AssetsLiabilities', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 108);
+INSERT INTO MNU_MST VALUES ('CU110', 'CU101', 'CUSASV', 'Customer assets and liabilities (view)', '/UL_AssetsLiablities_View.aspx', 'S',
+  'Customers/CustomerMaster/AssetsLiabilitiesView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 109);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
