@@ -487,7 +487,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' FnExecuteTask runs. Element 0 is returned to the caller.
             objXmlMsg.FuncGetXMLString(strArrOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
-            FnExecuteTask("S")
+            FnExecuteTask(False)
             Return strArrOutput(0)
         Catch
             Throw
@@ -503,7 +503,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrInputs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnExecuteTask("F")
+            FnExecuteTask(False)
             Return StrArrInputs(0)
         Catch
             Throw
@@ -521,7 +521,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' the collection and dataset, such as the operation tag.
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrInputs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnExecuteTask("F")
+            FnExecuteTask(False)
             Return StrArrInputs(0)
         Catch
             Throw
@@ -537,7 +537,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrInputs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnExecuteTask("F")
+            FnExecuteTask(False)
             Return StrArrInputs(0)
         Catch
             Throw
@@ -553,7 +553,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrInputs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnExecuteTask("F")
+            FnExecuteTask(False)
             Return StrArrInputs(0)
         Catch
             Throw
@@ -569,7 +569,7 @@ Partial Public Class UL_AssetsLiablities_Add
             strArrOutput = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
-            FnExecuteTask("D")
+            FnExecuteTask(False)
             Return strArrOutput(0)
         Catch
             Throw
