@@ -150,7 +150,7 @@ Namespace OMCore
         End Function
 
         ''' <summary>The maker's change waits as the pending version until a checker approves it.</summary>
-        Private Function FnConfirm(ByVal StrMode As String) As String
+        Protected Function FnConfirm(ByVal StrMode As String) As String
             If Not blnKeyFilled Then Return FnRefuse("Enter the key fields")
             Dim RowLive As DataRow = FnFindRow("L")
             Dim RowPend As DataRow = FnFindRow("U")
