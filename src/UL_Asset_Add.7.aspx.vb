@@ -223,14 +223,14 @@ Partial Public Class UL_Asset_Add
         End Try
     End Function
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
             Dim blnFound As Boolean
             blnFound = False
             ' An empty ResValue counts as Nothing here, so the caption is not changed.
             If ResValue <> Nothing Then
-                Dim xmlNdList As Xml.XmlNodeList
-                Dim xmlNd As Xml.XmlNode
+                Dim xmlNdList As System.Xml.XmlNodeList
+                Dim xmlNd As System.Xml.XmlNode
                 Dim StrNodeToFind As String
                 StrNodeToFind = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
                 xmlNd = xmlDoc.SelectSingleNode(StrNodeToFind)

@@ -209,7 +209,7 @@ Partial Class UL_InsuranceDet_Add
     Private Sub ProcCancelAction()
         Try
             ' Parent-frame fields are cleared only when this page is not open as a child.
-            If Not IsChildPage() Then
+            If Not IsChildPage Then
                 FnClearParentFrmCtls()
                 FnClearParentFrmKeyCtls()
             End If
@@ -249,14 +249,14 @@ Partial Class UL_InsuranceDet_Add
             ' fields. Draft, Approve, Reject, Confirm and Cancel clear them.
             If ViewState("ClrKeyFlds") = True Then
                 FnClearKeyCtls()
-                If Not IsChildPage() Then FnClearParentFrmKeyCtls()
+                If Not IsChildPage Then FnClearParentFrmKeyCtls()
                 ' SetFocus registers under the key "focus". When a focus script is already
                 ' registered in this request, the first-control focus is not added.
                 If Not IsStartupScriptRegistered("focus") Then FnFocusToFirstKCtl()
             End If
             If ViewState("ClrNonKeyFlds") = True Then
                 FnClearCtls()
-                If Not IsChildPage() Then FnClearParentFrmCtls()
+                If Not IsChildPage Then FnClearParentFrmCtls()
                 If Not IsStartupScriptRegistered("focus") Then FnFocusToFirstCtl()
             End If
             FnClearDataset()
@@ -297,7 +297,7 @@ Partial Class UL_InsuranceDet_Add
             If Not objRetVal = "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
-                If Not IsChildPage() Then FnClearParentFrmCtls()
+                If Not IsChildPage Then FnClearParentFrmCtls()
 
                 FnClearCtls()
                 FnRetriveFromDs()
@@ -330,7 +330,7 @@ Partial Class UL_InsuranceDet_Add
                 AsgnEntColintoStorage()
                 AsgnDsfldsintoSession()
                 ViewState("DoLdCMenu") = "Y"
-                If IsChildPage() Then
+                If IsChildPage Then
                     ' Passing False to Redirect lets the request finish instead of ending the
                     ' thread, so no ThreadAbortException reaches the Catch below. Child pages also
                     ' get CHILD=YES.

@@ -18,13 +18,13 @@ Imports WELNONOFRW
 Partial Public Class UL_Purchase_View
     Inherits System.Web.UI.Page
     'Class level declarations
-    Dim objOMan As WELNONO.OM_CustInfo.OM_Purchase
-    Dim StrErrMsg As String
+    Dim objOMan As New WELNONO.OM_CustInfo.OM_Purchase
+    Dim StrErrMsg As String = "<ERRMSG></ERRMSG>"
     Dim blnAllowOverride As Boolean
     Dim StrRtnErrMsg As String
     Dim StrDetXmlSchema As String
     Dim dsFlds As DataSet
-    Dim objXmlMsg As WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
+    Dim objXmlMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
     Dim ColnEntVar() As Collection
 
 #Region "Server side functions"

@@ -236,7 +236,7 @@ Partial Public Class UL_Purchase_Add
 
 #Region " Web Page Caption Tasks "
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
             Dim Isres As Boolean = False
 
@@ -245,7 +245,7 @@ Partial Public Class UL_Purchase_Add
             ' place.
             If ResValue <> Nothing Then
                 Dim strXNodePath As String = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                Dim xNode As Xml.XmlNode = xmlDoc.SelectSingleNode(strXNodePath)
+                Dim xNode As System.Xml.XmlNode = xmlDoc.SelectSingleNode(strXNodePath)
                 If Not (IsNothing(xNode)) Then
                     Dim xNodeCapTag As XmlNodeList = xNode.ParentNode.SelectNodes("PageCtlCaption")
                     If xNodeCapTag.Count > 0 Then

@@ -18,16 +18,16 @@ Partial Class UL_Purchase_View
 #Region "Variable Declarations"
 
     '''<remarks>To get the  Error/Warrning/Msgs from properties file,Create a Object</remarks>
-    Private objTdll As StrManip
-    Private objUIFunctions As clsUIFunctions
-    Private StrSeperator As String
+    Private objTdll As New StrManip
+    Private objUIFunctions As New clsUIFunctions
+    Private StrSeperator As String = objUIFunctions.FnGetDelimiter("GetIt")
     Private strlang As String
     '''<remarks>Audit Trail</remarks>
-    Private objAudTrl As DAL_AuditTrial
+    Private objAudTrl As New DAL_AuditTrial
     Dim StrScrType As String
     Dim IsChildPage As Boolean
     Dim blnHasChildPage As Boolean
-    Dim StrAddPageName As String
+    Dim StrAddPageName As String = "UL_Purchase_Add.aspx"
 
 #End Region
 
