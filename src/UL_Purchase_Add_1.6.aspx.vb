@@ -377,9 +377,9 @@ Partial Public Class UL_Purchase_Add_1
 
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            ' The reply here is not loaded back into dsFlds, so FnExecuteTask reads evTaskName
-            ' from the dataset exactly as it was sent.
             strSerMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strSerMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnUIEventRtnFuncs = strSerMsg(0)
             FnExecuteTask()
 
         Catch
