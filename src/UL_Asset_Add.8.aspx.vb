@@ -143,6 +143,7 @@ Partial Public Class UL_Asset_Add
             orowRO("PrdID") = TXTPrdID.Text.ToString
             orowRO("DAccountID") = DTXTAccountID.Text.ToString
             orowRO("AccountID") = TXTAccountID.Text.ToString
+            orowRO("NewAccountID") = TXTNewAccountID.Text.ToString
             orowRO("AssetDesc") = TXTAssetDesc.Text.ToString
             ' Column lookup by name falls back to a case-insensitive match, so "DAssetSubcategory"
             ' finds the "DAssetSubCategory" column. A second column whose name differs only in

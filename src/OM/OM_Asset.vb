@@ -4,7 +4,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("BrID", "PrdID", "AccountID", "TBrID", "NewAccountID")
+            MyBase.New("BrID", "PrdID", "AccountID", "TransferBrID", "NewAccountID")
         End Sub
 
     End Class
