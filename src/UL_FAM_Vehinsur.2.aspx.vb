@@ -94,12 +94,12 @@ Partial Public Class UL_FAM_Vehinsur
     ''' A relative file name with no folder part. If it is used as a navigation target, it resolves
     ''' against the folder of the current request.
     ''' </summary>
-    Dim StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
+    Dim StrOpenPageName As String = "UL_FAM_Vehinsur.aspx"
     ''' <summary>
     ''' Set once at construction, the same as the open page name. Changing it here changes the value
     ''' for every request.
     ''' </summary>
-    Dim StrAddPageName As String = "UL_DSAgentCreation_Add.aspx"
+    Dim StrAddPageName As String = "UL_FAM_Vehinsur.aspx"
 
 #End Region
 

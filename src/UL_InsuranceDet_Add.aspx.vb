@@ -96,10 +96,10 @@ Partial Class UL_InsuranceDet_Add
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip()
     Dim blnHasChildPage As Boolean = False
     ''' <summary>
-    ''' This string literal names another page. Nothing checks it at build time, so renaming that
+    ''' This string literal names the page V opens. Nothing checks it at build time, so renaming that
     ''' page only fails at run time.
     ''' </summary>
-    Dim StrOpenPageName As String = "UL_DSAgentCreation_View.aspx"
+    Dim StrOpenPageName As String = "UL_InsuranceDet_Add.aspx"
     ''' <summary>
     ''' This must match this page's own file name. As a string literal it is not checked when the
     ''' file is renamed.
