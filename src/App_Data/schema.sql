@@ -31,6 +31,19 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
 
+INSERT INTO MNU_MST VALUES ('FA101', 'M000', 'FAASTTRF', 'Asset account transfer', '/UL_Asset_Add.aspx', 'S',
+  'FixedAssets/AssetTransfer', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 600);
+INSERT INTO MNU_MST VALUES ('FA102', 'M000', 'FAPURCH', 'Fixed asset purchase', '/UL_Purchase_Add.aspx', 'S',
+  'FixedAssets/Purchase', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 601);
+INSERT INTO MNU_MST VALUES ('FA103', 'M000', 'FADEPR', 'Fixed asset depreciation', '/UL_Purchase_Add_1.aspx', 'S',
+  'FixedAssets/Depreciation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 602);
+INSERT INTO MNU_MST VALUES ('FA104', 'M000', 'FAPURVW', 'Fixed asset purchase view', '/UL_Purchase_View.aspx', 'S',
+  'FixedAssets/PurchaseView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 603);
+INSERT INTO MNU_MST VALUES ('FA105', 'M000', 'FAVEHINS', 'Vehicle insurance', '/UL_FAM_Vehinsur.aspx', 'S',
+  'FixedAssets/VehicleInsurance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 604);
+INSERT INTO MNU_MST VALUES ('FA106', 'M000', 'FAINSDET', 'Insurance details', '/UL_InsuranceDet_Add.aspx', 'S',
+  'FixedAssets/InsuranceDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 605);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
