@@ -121,7 +121,8 @@ Public Class WebSession
         For Each objSelect As Match In Regex.Matches(StrForm, "<select\b([^>]*)>(.*?)</select>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             Dim objSelected As Match = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*selected[^>]*>", RegexOptions.IgnoreCase)
             If Not objSelected.Success Then objSelected = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*>", RegexOptions.IgnoreCase)
-            objFields(Attr(objSelect.Groups(1).Value, "name")) = If(objSelected.Success, Attr(objSelected.Value, "value"), "")
+            ' A list without items posts nothing, as in a browser.
+            If objSelected.Success Then objFields(Attr(objSelect.Groups(1).Value, "name")) = Attr(objSelected.Value, "value")
         Next
         For Each objArea As Match In Regex.Matches(StrForm, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             objFields(Attr(objArea.Groups(1).Value, "name")) = WebUtility.HtmlDecode(objArea.Groups(2).Value).TrimStart(ChrW(13), ChrW(10))
