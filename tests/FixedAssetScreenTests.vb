@@ -110,7 +110,8 @@ Public Class FixedAssetScreenTests
         Assert.Contains("value=""Asha Patil""", objMaker.Html)
     End Sub
 
-    ''' <summary>A laptop bought on account FA/key by the maker, with its provision, approved by the checker.</summary>
+    ''' <summary>A laptop bought by the maker on branch 001, product FA and the account given, with its provision for
+    ''' depreciation, approved by the checker.</summary>
     Private Sub Purchase(StrAccount As String, StrProvision As String)
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Purchase_Add")
         objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", StrAccount)
