@@ -121,6 +121,7 @@ Public Class WebSession
         For Each objSelect As Match In Regex.Matches(StrForm, "<select\b([^>]*)>(.*?)</select>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             Dim objSelected As Match = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*selected[^>]*>", RegexOptions.IgnoreCase)
             If Not objSelected.Success Then objSelected = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*>", RegexOptions.IgnoreCase)
+            ' A list without items posts nothing, as in a browser.
             If objSelected.Success Then objFields(Attr(objSelect.Groups(1).Value, "name")) = Attr(objSelected.Value, "value")
         Next
         For Each objArea As Match In Regex.Matches(StrForm, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
