@@ -282,7 +282,7 @@ Partial Public Class UL_DividendEntry_Add
     End Function
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim docXml As New Xml.XmlDocument
+            Dim docXml As New System.Xml.XmlDocument
             Dim xelm As XmlElement
             Dim xnl As XmlNodeList
             docXml.LoadXml(XMLStr)
@@ -296,7 +296,7 @@ Partial Public Class UL_DividendEntry_Add
     End Function
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
-            Dim docXml As New Xml.XmlDocument
+            Dim docXml As New System.Xml.XmlDocument
             Dim xnl As XmlNodeList
             docXml.LoadXml(Str)
             xnl = docXml.GetElementsByTagName(TagName)

@@ -70,7 +70,7 @@ Partial Public Class UL_ShareAccountInstance_Add
     Private objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Private objEncoder As New WELNONOFRW.FRW.TTDeveloper.Encoder
     Private blnHasChildPage As Boolean = False
-    Private StrOpenPageName As String = "UL_ShareAccountInstance_View.aspx"
+    Private StrOpenPageName As String = "UL_ShareAccountInstance_Add.aspx"
     Private StrAddPageName As String = "UL_ShareAccountInstance_Add.aspx"
 
 #End Region

@@ -215,10 +215,10 @@ Partial Public Class UL_ShareClosure_Add
     End Function
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim xnode As Xml.XmlNode
-            Dim Xdoc As Xml.XmlDocument
+            Dim xnode As System.Xml.XmlNode
+            Dim Xdoc As System.Xml.XmlDocument
             Dim MsgNdsCnt As Integer
-            Xdoc = New Xml.XmlDocument
+            Xdoc = New System.Xml.XmlDocument
             ' No resolver is set, so external entities and DTDs in the message are not fetched.
             Xdoc.XmlResolver = Nothing
             Xdoc.LoadXml(StrXML)
@@ -232,9 +232,9 @@ Partial Public Class UL_ShareClosure_Add
             Throw
         End Try
     End Function
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim xnode As Xml.XmlElement
+            Dim xnode As System.Xml.XmlElement
             ' MSGBOXSET must contain BTNTYPE, DEFFOCUS and DEFEVENT.
             xnode = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = xnode("BTNTYPE").InnerText
@@ -247,8 +247,8 @@ Partial Public Class UL_ShareClosure_Add
     End Function
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim xnode As Xml.XmlNode
-            Dim Xdoc As Xml.XmlDocument
+            Dim xnode As System.Xml.XmlNode
+            Dim Xdoc As System.Xml.XmlDocument
             Dim StrErrScipt As String
             Dim StrBtnType As String
             Dim StrDefFocus As String
@@ -257,7 +257,7 @@ Partial Public Class UL_ShareClosure_Add
             Dim blnIsMsgTypeExist As Boolean
             Dim MsgParm As String
 
-            Xdoc = New Xml.XmlDocument
+            Xdoc = New System.Xml.XmlDocument
             Xdoc.XmlResolver = Nothing
             Xdoc.LoadXml(StrRtnErrMsg)
             xnode = Xdoc.SelectSingleNode("ERRMSG")
@@ -351,9 +351,9 @@ Partial Public Class UL_ShareClosure_Add
     'For setting Tag value
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim DomDoc As Xml.XmlDocument
-            Dim NodeElmt As Xml.XmlElement
-            DomDoc = New Xml.XmlDocument
+            Dim DomDoc As System.Xml.XmlDocument
+            Dim NodeElmt As System.Xml.XmlElement
+            DomDoc = New System.Xml.XmlDocument
             DomDoc.XmlResolver = Nothing
             DomDoc.LoadXml(XMLStr)
             NodeElmt = DomDoc.GetElementsByTagName(TagName).Item(0)

@@ -30,6 +30,12 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
   'Loans/ValuerCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 1);
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
+INSERT INTO MNU_MST VALUES ('SH101', 'M000', 'SHROPN', 'Share opening', '/UL_ShareOpening_Add.aspx', 'S',
+  'Shares/ShareOpening', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 300);
+INSERT INTO MNU_MST VALUES ('SH102', 'SH101', 'SHRACI', 'Share account instance', '/UL_ShareAccountInstance_Add.aspx', 'S',
+  'Shares/ShareOpening/AccountInstance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 301);
+INSERT INTO MNU_MST VALUES ('SH103', 'M000', 'SHRPUR', 'Share purchase', '/UL_SharePurchase_Add.aspx', 'S',
+  'Shares/SharePurchase', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 302);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
