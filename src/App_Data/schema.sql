@@ -36,6 +36,8 @@ INSERT INTO MNU_MST VALUES ('SH102', 'SH101', 'SHRACI', 'Share account instance'
   'Shares/ShareOpening/AccountInstance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 301);
 INSERT INTO MNU_MST VALUES ('SH103', 'M000', 'SHRPUR', 'Share purchase', '/UL_SharePurchase_Add.aspx', 'S',
   'Shares/SharePurchase', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 302);
+INSERT INTO MNU_MST VALUES ('SH104', 'M000', 'SHRSAL', 'Share sales', '/UL_ShareSales_Add.aspx', 'S',
+  'Shares/ShareSales', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 303);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
