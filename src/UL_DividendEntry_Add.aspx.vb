@@ -173,7 +173,7 @@ Partial Public Class UL_DividendEntry_Add
     ''' </summary>
     Dim blnHasChildPage As Boolean = False
     Dim StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Dim StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Dim StrAddPageName As String = "UL_DividendEntry_Add.aspx"
 
 #End Region
 

@@ -29,22 +29,15 @@ Namespace OM_CustInfo
         Private Function FnAcctLookUp() As String
             Dim StrAcctID As String = FnField(dsFlds, "AcctID")
             If String.IsNullOrEmpty(StrAcctID) Then Return "-1"
-            Dim dsAcct As New DataSet
             If FnField(dsFlds, "ShrSusTxnID") IsNot Nothing Then
                 Dim RowInst As DataRow = FnFindLive("OM_ShareAccountInstance", "AcctID", StrAcctID)
                 If RowInst Is Nothing Then Return FnRefuse("Share account " & StrAcctID & " not found")
-                dsAcct.ReadXml(New System.IO.StringReader(CStr(RowInst("DataXml"))), XmlReadMode.ReadSchema)
-                ProcSetField("CyID", FnField(dsAcct, "AcctCyID"))
+                ProcCopyAcct(dsFlds, RowInst, "BrID", "DBrID", "DAcctID", "CusID", "PrdID", "CyID=AcctCyID")
             Else
                 Dim RowOpen As DataRow = FnFindLive(FnFamily(), "AcctID", StrAcctID)
                 If RowOpen Is Nothing Then Return FnRefuse("Share account " & StrAcctID & " is not opened")
-                dsAcct.ReadXml(New System.IO.StringReader(CStr(RowOpen("DataXml"))), XmlReadMode.ReadSchema)
-                ProcSetField("CyID", FnField(dsAcct, "CyID"))
-                ProcSetField("ShrAmt", FnField(dsAcct, "ShrAmt"))
+                ProcCopyAcct(dsFlds, RowOpen, "BrID", "DBrID", "DAcctID", "CusID", "PrdID", "CyID", "ShrAmt")
             End If
-            For Each StrCol As String In New String() {"BrID", "DBrID", "DAcctID", "CusID", "PrdID"}
-                ProcSetField(StrCol, FnField(dsAcct, StrCol))
-            Next
             Return "-1"
         End Function
 
@@ -53,18 +46,23 @@ Namespace OM_CustInfo
             Dim DblShares, DblPerShare As Double
             Double.TryParse(FnField(dsFlds, "NoOfShr"), DblShares)
             Double.TryParse(FnField(dsFlds, "ShrAmt"), DblPerShare)
-            ProcSetField("ShareAmount", CStr(DblShares * DblPerShare))
+            dsFlds.Tables("TBLCONTROL").Rows(0)("ShareAmount") = CStr(DblShares * DblPerShare)
             Return "-1"
         End Function
 
-        ''' <summary>Sets a column of the request's first data table that has it (a value the account has not got is left alone).</summary>
-        Private Sub ProcSetField(ByVal StrCol As String, ByVal StrValue As String)
-            If StrValue Is Nothing Then Exit Sub
-            For Each Tbl As DataTable In dsFlds.Tables
-                If Tbl.TableName <> "TBLCONTROLDEF" AndAlso Tbl.TableName <> "TBLOMTASK" AndAlso Tbl.Columns.Contains(StrCol) AndAlso Tbl.Rows.Count > 0 Then
-                    Tbl.Rows(0)(StrCol) = StrValue
-                    Exit Sub
-                End If
+        ''' <summary>
+        ''' Copies fields of a stored account record into row 0 of the request's data tables: each "Col" or
+        ''' "Col=StoredCol" names the request column and the stored one; one the account has not got is left alone.
+        ''' </summary>
+        Friend Shared Sub ProcCopyAcct(ByVal dsTo As DataSet, ByVal RowAcct As DataRow, ByVal ParamArray StrCols() As String)
+            Dim dsAcct As New DataSet
+            dsAcct.ReadXml(New System.IO.StringReader(CStr(RowAcct("DataXml"))), XmlReadMode.ReadSchema)
+            For Each StrCol As String In StrCols
+                Dim StrTo As String = Split(StrCol, "=")(0)
+                Dim StrFrom As String = Split(StrCol, "=").Last
+                Dim TblFrom As DataTable = dsAcct.Tables.Cast(Of DataTable).FirstOrDefault(Function(T) T.Columns.Contains(StrFrom) AndAlso T.Rows.Count > 0)
+                Dim TblTo As DataTable = dsTo.Tables.Cast(Of DataTable).FirstOrDefault(Function(T) T.TableName <> "TBLCONTROLDEF" AndAlso T.Columns.Contains(StrTo) AndAlso T.Rows.Count > 0)
+                If TblFrom IsNot Nothing AndAlso TblTo IsNot Nothing Then TblTo.Rows(0)(StrTo) = If(IsDBNull(TblFrom.Rows(0)(StrFrom)), "", CStr(TblFrom.Rows(0)(StrFrom)))
             Next
         End Sub
 
