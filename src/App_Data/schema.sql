@@ -42,6 +42,8 @@ INSERT INTO MNU_MST VALUES ('SH105', 'M000', 'SHRCLS', 'Share closure', '/UL_Sha
   'Shares/ShareClosure', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 304);
 INSERT INTO MNU_MST VALUES ('SH106', 'M000', 'DIVENT', 'Dividend entry', '/UL_DividendEntry_Add.aspx', 'S',
   'Shares/DividendEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 305);
+INSERT INTO MNU_MST VALUES ('SH107', 'M000', 'DIVPAY', 'Dividend payment', '/UL_DivPayment_Add.aspx', 'S',
+  'Shares/DividendPayment', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 306);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),

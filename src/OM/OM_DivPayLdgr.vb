@@ -1,10 +1,11 @@
 Namespace OM_CustInfo
 
+    ''' <summary>Dividend payments: a transaction keyed as the page keys it (operating branch, operation, business date, transaction id).</summary>
     Public Class OM_DivPayLdgr
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("ForIDH", "BusnDt")
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
         End Sub
 
     End Class

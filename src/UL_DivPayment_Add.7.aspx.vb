@@ -1,0 +1,1229 @@
+Partial Public Class UL_DivPayment_Add
+    Inherits System.Web.UI.Page
+
+#Region "Page Events"
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
+        Try
+            InitializeComponent()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            If Session("evUsrId") = "" Then
+                RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                Exit Sub
+            End If
+
+            If Not IsPostBack Then
+                FnVerifyChildPage()
+                FnInitScrSessions()
+            Else
+                IsChildPage = ViewState("IsChildPage")
+            End If
+            Session("UNQID") = Session.SessionID
+
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            If StrChkMenuErr(0) <> "-1" Then
+                If ViewState("IsFromPostBack") = "True" Then
+                    ProcBtnUp()
+                    Exit Sub
+                End If
+                ViewState("IsFromPostBack") = "True"
+                StrRtnErrMsg = StrChkMenuErr(1)
+                FnShowMsgPage("PB", False)
+                Exit Sub
+            End If
+
+            If Session("evScrType") <> Nothing And Not Trim(Session("evScrType")) = "" Then
+                ViewState("ScrType") = Trim(Session("evScrType"))
+                Session("evScrType") = ""
+                HdnScrType.Value = Trim(ViewState("ScrType"))
+            End If
+
+            GetEntColFrmStorage()
+            ProcRefreshSessions()
+
+            If Not IsPostBack Then
+                If Not IsChildPage Then BtnParent.Visible = False
+                BtnClose.Visible = False
+                If Not Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    FnInitDataset()
+                    procInitEntVar()
+                Else
+                    GetDsfldsFrmSession()
+                End If
+                ProcAsgnEntValues()
+                StrXmlCaption = FnXMLforCaption()
+                Dim docCaption As New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml
+                objOMan.ScrXmlCaption = StrXmlCaption
+                ViewState("StrXmlCaption") = StrXmlCaption
+                StrDetXmlSchema = dsFlds.GetXmlSchema
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                ViewState("StrDetXmlSchema") = StrDetXmlSchema
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
+
+                FnFillcombo(CBOCyID, "CY")
+                TTBShrSales.Language = Session("evUsrBrwLang")
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then ProcViewPgOpenAction()
+                If Session("BtnTriggered") IsNot Nothing Then
+                    If Session("BtnTriggered") = "btnGetIt" Then
+                        Session.Remove("BtnTriggered")
+                        FnGetItAction()
+                    ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
+                        Session.Remove("BtnTriggered")
+                        Session.Remove("PrntIDs")
+                        Dim StrPrntAction As String = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrPrntAction = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrPrntAction, False)
+                        GetEntColFrmStorage()
+                        GetDsfldsFrmSession()
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
+                        FnExecuteTask(False)
+                        FnRetriveFromDs()
+                        ToolTxt.Value = StrPrntAction
+                        FnToolbarActions(ToolTxt.Value, True)
+                        dsFlds = CType(Session("Dsflds"), DataSet)
+                        Session.Remove("Dsflds")
+                        FnRetriveFromDs()
+                    End If
+                End If
+                If Not Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    If IsChildPage Then
+                        BtnParent.Visible = True
+                    Else
+                        BtnClose.Visible = True
+                        If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then
+                            ProcCancelAction()
+                        End If
+                    End If
+                    If FnPageInitFuncs() <> "-1" Then
+                        ViewState("IsFromPostBack") = "True"
+                        FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
+                        Exit Sub
+                    End If
+                    FnRetriveFromDs()
+                    HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
+                    ViewState("DefaultOMTask") = ViewState("OMTaskGroup")
+                End If
+            Else
+                FnLoadBsnsOptns()
+                StrDetXmlSchema = ViewState("StrDetXmlSchema")
+                StrXmlCaption = ViewState("StrXmlCaption")
+                objOMan.ScrXmlCaption = StrXmlCaption
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                GetEntColFrmStorage()
+                GetDsfldsFrmSession()
+            End If
+            AsgnEntColintoStorage()
+            AsgnDsfldsintoSession()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Try
+            Dim StrPgIndx As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not IsPostBack Then
+                If Session(StrPgIndx & "PrntTlBarAXN") IsNot Nothing Then Session.Remove(StrPgIndx & "PrntTlBarAXN")
+                If Session(StrPgIndx & "CALLED") IsNot Nothing Then Session.Remove(StrPgIndx & "CALLED")
+            End If
+            If Not IsStartupScriptRegistered("ExecuteTask") Then
+                FnExecuteTask(True)
+            End If
+            If ViewState("OMTaskGroup") <> Nothing Then
+                ProcRegStartOMTask(ViewState("OMTaskGroup"), False)
+            End If
+            RegisterStartupScript("OnProcessEnd", "<script language=JavaScript>fnOnProcessEnd();</script>")
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
+        Try
+            ActionTag = Nothing
+            objErr = Nothing
+            objTdll = Nothing
+            objUIFunctions = Nothing
+            StrSeperator = Nothing
+            strlang = Nothing
+            dsXML = Nothing
+            StrErrMsg = Nothing
+            blnAllowOverride = Nothing
+            StrRtnErrMsg = Nothing
+            StrXmlCaption = Nothing
+            StrDetXmlSchema = Nothing
+            dsFlds = Nothing
+            objAudTrl = Nothing
+            objSecurity = Nothing
+            ObjWELNONO = Nothing
+            objXmlMsg = Nothing
+            ObjOmMgr = Nothing
+            ColnEntVar = Nothing
+            objOMan = Nothing
+            IsChildPage = Nothing
+            blnHasChildPage = Nothing
+            StrOpenPageName = Nothing
+            StrAddPageName = Nothing
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnToolHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
+        Try
+            FnToolbarActions(ToolTxt.Value.Trim, False)
+            FnCallAppropriation()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGHUHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
+        Try
+            If HdnErrMsgvalue.Value = "1" Then
+                ToolTxt.Value = "Z"
+                PrevToolTxt.Value = "Z"
+                FnChangeToPreTBAction()
+            Else
+                FnGHUToolBarAction(ToolTxt.Value.Trim, False)
+                FnCallAppropriation()
+            End If
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
+        Try
+            ProcBtnUp()
+            Session("BtnTriggered") = "BtnParent"
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
+        Try
+            ProcBtnClose()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+    Private Sub IMGImage_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles IMGImage.ServerClick
+        Try
+            Session("Img_Purpose") = "A"
+            Session("Img_BrID") = TXTBrID.Text
+            Session("Img_PrdID") = HDNPrdID.Value
+            Session("Img_AcctID") = TXTAcctID.Text
+            Session("Img_CusID") = HDNCusID.Value
+            RegisterStartupScript("Image", "<script language='javascript'>var objAdd=new Object();objAdd=window.open(""/Includes/UL_ImageDetl_Add.aspx"",'Image','height=450,fullscreen=no,width=550,status=yes,toolbar=no,menubar=no,left=50,top=25,resizable=no,location=no');</script>")
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Template members"
+
+    Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
+        Try
+            Dim blnProcess As Boolean = False
+            Dim pstrBtnAction As String = HdnErrMsgvalue.Value
+            Dim blnIsOverride As Boolean = pstrBtnAction = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions"))
+            If blnIsOverride = True Then
+                blnAllowOverride = True
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                FnToolbarActions(ToolTxt.Value.Trim(), True)
+                HdnErrMsgvalue.Value = ""
+                Exit Sub
+            End If
+
+            If ViewState("IsFromPostBack") = "True" Then
+                ProcBtnUp()
+                If IsChildPage = True Then Session("BtnTriggered") = "BtnUp"
+                ViewState("IsFromPostBack") = "False"
+                Dim StrCurrPageState As String
+                StrCurrPageState = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(StrCurrPageState + "EntColl") = Nothing
+                Session(StrCurrPageState + "Dsflds") = Nothing
+                Exit Sub
+            End If
+
+            If Not IsNothing(ViewState("IsFromEvent")) Then
+                Dim strValue() As String = ViewState("IsFromEvent").Split("#")
+                Select Case strValue.Length
+                    Case 0
+                        ViewState("IsFromEvent") = "False"
+                    Case 1
+                        ViewState("IsFromEvent") = strValue(0)
+                    Case 2
+                        ViewState("IsFromEvent") = strValue(0)
+                        SetFocus(strValue(1))
+                End Select
+            End If
+
+            If ViewState("IsFromEvent") <> "True" Then
+                If ToolTxt.Value = "C" Then
+                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If pstrBtnAction = "N" Then
+                            blnProcess = True
+                        ElseIf blnHasChildPage Then
+                            ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
+                            ViewState("PreTBAction") = "M"
+                        End If
+                    End If
+                End If
+                FnRetriveFromDs()
+                If blnProcess Then
+                    ViewState("PreTBAction") = "Z"
+                    ProcCancelAction()
+                ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then
+                    ViewState("PreTBAction") = "Z"
+                    FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                    FnToolbarActions(ViewState("PreTBAction"), True)
+                End If
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                ToolTxt.Value = ViewState("PreTBAction")
+                FnRecModifyStatus(True)
+                FnChangeToPreTBAction()
+            Else
+                ViewState("IsFromEvent") = "False"
+            End If
+
+        Catch exp As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(exp)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, exp)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub procInitEntVar()
+        Try
+            ReDim ColnEntVar(23)
+
+            ColnEntVar(0) = New Collection
+            ColnEntVar(0).Add(Session("evUsrId"), "INNERTEXT")
+            ColnEntVar(0).Add("evUsrId", "NAME")
+
+            ColnEntVar(1) = New Collection
+            ColnEntVar(1).Add(Session("evJobRole"), "INNERTEXT")
+            ColnEntVar(1).Add("evJobRole", "NAME")
+
+            ColnEntVar(2) = New Collection
+            ColnEntVar(2).Add(Session("evLogDt"), "INNERTEXT")
+            ColnEntVar(2).Add("evLogDt", "NAME")
+
+            ColnEntVar(3) = New Collection
+            ColnEntVar(3).Add(Session("evLogTime"), "INNERTEXT")
+            ColnEntVar(3).Add("evLogTime", "NAME")
+
+            ColnEntVar(4) = New Collection
+            ColnEntVar(4).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "INNERTEXT")
+            ColnEntVar(4).Add("evMnuId", "NAME")
+
+            ColnEntVar(5) = New Collection
+            ColnEntVar(5).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), "INNERTEXT")
+            ColnEntVar(5).Add("evScrId", "NAME")
+
+            ColnEntVar(6) = New Collection
+            ColnEntVar(6).Add("Z", "INNERTEXT")
+            ColnEntVar(6).Add("evOprtnTag", "NAME")
+
+            ColnEntVar(7) = New Collection
+            ColnEntVar(7).Add("", "INNERTEXT")
+            ColnEntVar(7).Add("evRecStatus", "NAME")
+
+            ColnEntVar(8) = New Collection
+            ColnEntVar(8).Add("", "INNERTEXT")
+            ColnEntVar(8).Add("evTaskName", "NAME")
+
+            ColnEntVar(9) = New Collection
+            ColnEntVar(9).Add(Session("evBrId"), "INNERTEXT")
+            ColnEntVar(9).Add("evBrId", "NAME")
+
+            ColnEntVar(10) = New Collection
+            ColnEntVar(10).Add(Session("evBrName"), "INNERTEXT")
+            ColnEntVar(10).Add("evBrName", "NAME")
+
+            ColnEntVar(11) = New Collection
+            ColnEntVar(11).Add(Session("evBusnsDt"), "INNERTEXT")
+            ColnEntVar(11).Add("evBusnsDt", "NAME")
+
+            ColnEntVar(12) = New Collection
+            ColnEntVar(12).Add(Session("evBrCyId"), "INNERTEXT")
+            ColnEntVar(12).Add("evBrCyId", "NAME")
+
+            ColnEntVar(13) = New Collection
+            ColnEntVar(13).Add(Session("evBrDefLangId"), "INNERTEXT")
+            ColnEntVar(13).Add("evBrDefLangId", "NAME")
+
+            ColnEntVar(14) = New Collection
+            ColnEntVar(14).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 4), "INNERTEXT")
+            ColnEntVar(14).Add("evAccessRights", "NAME")
+
+            ColnEntVar(15) = New Collection
+            ColnEntVar(15).Add(Session("evDateTime"), "INNERTEXT")
+            ColnEntVar(15).Add("evDateTime", "NAME")
+
+            ColnEntVar(16) = New Collection
+            ColnEntVar(16).Add(Session("evUsrBrwLang"), "INNERTEXT")
+            ColnEntVar(16).Add("evUsrBrwLang", "NAME")
+            ColnEntVar(17) = New Collection
+            ColnEntVar(17).Add(Session.SessionID, "INNERTEXT")
+            ColnEntVar(17).Add("evGenUniqueID", "NAME")
+
+            ColnEntVar(18) = New Collection
+            ColnEntVar(18).Add("", "INNERTEXT")
+            ColnEntVar(18).Add("evOMSplValue", "NAME")
+
+            ColnEntVar(19) = New Collection
+            ColnEntVar(19).Add("", "INNERTEXT")
+            ColnEntVar(19).Add("evOMSessionValue", "NAME")
+
+            ColnEntVar(20) = New Collection
+            ColnEntVar(20).Add(Session("evCmpName"), "INNERTEXT")
+            ColnEntVar(20).Add("evCmpName", "NAME")
+
+            ColnEntVar(21) = New Collection
+            ColnEntVar(21).Add("", "INNERTEXT")
+            ColnEntVar(21).Add("evRecModifiedStatus", "NAME")
+
+            ColnEntVar(22) = New Collection
+            ColnEntVar(22).Add("", "INNERTEXT")
+            ColnEntVar(22).Add("evModifiedBy", "NAME")
+
+            ColnEntVar(23) = New Collection
+            ColnEntVar(23).Add("", "INNERTEXT")
+            ColnEntVar(23).Add("evModifiedDate", "NAME")
+
+        Catch ex As Exception
+            Throw
+        End Try
+    End Sub
+
+    Private Function FnInitScrSessions()
+        Try
+            Dim StrHdn As String = HdnPageQryStrVal.Value
+            If Request.QueryString.Item("MID") <> "" Then
+                HdnPageQryStrVal.Value = Request.QueryString.Item("MID") + "|"
+            Else
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrHdn, 1) + "|"
+            End If
+            If Request.QueryString.Item("SCR") <> "" Then
+                HdnPageQryStrVal.Value += Request.QueryString.Item("SCR") + "|"
+            Else
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrHdn, 2) + "|"
+            End If
+            If Request.QueryString.Item("MPT") <> "" Then
+                HdnPageQryStrVal.Value += Request.QueryString.Item("MPT") + "|"
+            Else
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrHdn, 3) + "|"
+            End If
+            If Request.QueryString.Item("ACR") <> "" Then
+                HdnPageQryStrVal.Value += Request.QueryString.Item("ACR")
+            Else
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrHdn, 4)
+            End If
+            If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnRtnBlnValue(ByVal Ctrl) As String
+        Try
+            If Ctrl.Checked = True Then
+                Return "Y"
+            Else
+                Return "N"
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnSetBlnValue(ByRef Ctrl As Object, ByVal CtrlValue As String)
+        Try
+            If CtrlValue = "Y" Then
+                Ctrl.Checked = True
+            Else
+                Ctrl.Checked = False
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnChkDBNull(ByVal strValue, ByVal StrType)
+        Try
+            Select Case UCase(Trim(StrType))
+                Case UCase("String")
+                    If IsDBNull(strValue) Then
+                        strValue = ""
+                    End If
+                Case UCase("Int16"), UCase("Int32"), UCase("Int64"), UCase("Double")
+                    If IsDBNull(strValue) Then
+                        strValue = 0
+                    End If
+            End Select
+            strValue = Replace(strValue, vbCrLf, "")
+            strValue = Replace(strValue, vbCr, "")
+            strValue = Replace(strValue, vbLf, "")
+            Return Trim(strValue)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnVerifyChildPage()
+        Try
+            If Request.QueryString.Item("CHILD") Is Nothing Then
+                IsChildPage = False
+            ElseIf Request.QueryString.Item("CHILD") = "YES" Then
+                IsChildPage = True
+            ElseIf Request.QueryString.Item("CHILD") = "NO" Then
+                IsChildPage = False
+            End If
+            ViewState.Add("IsChildPage", IsChildPage)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetItAction()
+        Try
+            Dim StrKey As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrKey & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(StrKey & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrKey & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrKey & "CALLED"))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
+        Try
+            Dim StrApnd As String
+            For Count As Integer = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
+                Dim dr As DataRow = dsFlds.Tables("TBLOMTASK").Rows(Count)
+                Dim StrFocusToCtrl As String
+                Dim StrCtlID As String = ""
+                StrCtlID = Trim(FnChkDBNull(dr.Item("CTLID"), "String"))
+                Dim strEnbl As String = LCase(Trim(FnChkDBNull(dr.Item("ENABLE"), "String")))
+                Dim strVi As String = LCase(Trim(FnChkDBNull(dr.Item("VISIBLE"), "String")))
+                Dim strReadO As String = LCase(Trim(FnChkDBNull(dr.Item("READONLY"), "String")))
+                Dim strRowHide As String = LCase(Trim(FnChkDBNull(dr.Item("ROWHIDE"), "String")))
+                Dim strClearCtl As String = LCase(Trim(FnChkDBNull(dr.Item("CLEARCTL"), "String")))
+                StrFocusToCtrl = Trim(FnChkDBNull(dr.Item("FOCUSTOCTRL"), "String"))
+                If StrCtlID <> "" Then
+                    StrApnd = StrApnd & "FnTaskGroupsProp('" & StrCtlID & "','" & strEnbl & "','" & strVi & "','" & strReadO & "','" & strRowHide & "','" & strClearCtl & "')" & vbCrLf
+                    If StrFocusToCtrl <> "" Then
+                        ViewState.Add("FocusToCtrl", StrFocusToCtrl)
+                    End If
+                End If
+            Next
+            Return StrApnd
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
+        Try
+
+            Dim StrReturn As String = FnOMTaskGroupsProp(dsFlds)
+            If StrReturn <> "" Then
+                If IsStartupScriptRegistered("OMTask") = False Then
+                    ViewState.Add("OMTaskGroup", StrReturn)
+                    Call ProcRegStartOMTask(StrReturn, False)
+                Else
+                    ViewState.Add("OMTaskGroup", StrReturn)
+                    Call ProcRegStartOMTask(StrReturn, True)
+                End If
+                If ViewState("FocusToCtrl") <> Nothing Then
+                    SetFocus(CStr(ViewState("FocusToCtrl")))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+        Try
+            Dim Iscap As Boolean = False
+            If ResValue <> Nothing Then
+                Dim strPath As String = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
+                Dim NDLst As XmlNode = xmlDoc.SelectSingleNode(strPath)
+                If Not IsNothing(NDLst) Then
+                    Dim NDCapLst As XmlNodeList = NDLst.ParentNode.SelectNodes("PageCtlCaption")
+                    If NDCapLst.Count > 0 Then
+                        NDCapLst.Item(0).InnerText = ResValue
+                        Iscap = True
+                    End If
+                End If
+            End If
+            If Iscap = True Then
+                Return ResValue
+            Else
+                Return strCaptn
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnAssgnSessValFrmOM()
+        Try
+            Dim StrOMSESSIONVAL As String
+            Dim StrOMSESSIONVAR(), StrOneSESSIONVAR() As String
+            If FnRtnColValue("evOMSessionValue") <> "" Then
+                StrOMSESSIONVAL = FnRtnColValue("evOMSessionValue")
+                StrOMSESSIONVAR = FnSplit(StrOMSESSIONVAL, ",")
+                For Cnt As Integer = 0 To StrOMSESSIONVAR.Length - 1
+                    If StrOMSESSIONVAR(Cnt) <> "" Then
+                        ReDim StrOneSESSIONVAR(2)
+                        StrOneSESSIONVAR = FnSplit(StrOMSESSIONVAR(Cnt), "|")
+                        If StrOneSESSIONVAR(0) <> "" Then
+                            Session(StrOneSESSIONVAR(0)) = StrOneSESSIONVAR(1)
+                        End If
+                    End If
+                Next
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
+        Try
+            Return Split(Value, Splitter)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnRecModifyStatus(Optional ByVal IsFrmErrMsg As Boolean = False)
+        Try
+            If IsFrmErrMsg = False Then
+                If HdnDynTlBrChange.Value <> "" Then
+                    Dim Strval() As String = Split(HdnDynTlBrChange.Value, "#")
+                    If Strval(0) <> ToolTxt.Value Then
+                        ViewState.Add("DynTlBar", HdnDynTlBrChange.Value)
+                        HdnDynTlBrChange.Value = ""
+                    End If
+                End If
+            Else
+                If ViewState("DynTlBar") <> "" Then
+                    Dim Strval() As String = Split(ViewState("DynTlBar"), "#")
+                    If Strval(0) = ToolTxt.Value Then
+                        HdnDynTlBrChange.Value = ViewState("DynTlBar")
+                        ViewState("DynTlBar") = ""
+                    End If
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
+        Try
+            Dim strSelCy As String = "<Select>"
+            Dim StrSelCyID As String = ""
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
+            If Not IsNothing(ctrlName.SelectedItem) Then
+                strSelCy = ctrlName.SelectedItem.Text
+                StrSelCyID = ctrlName.SelectedItem.Value
+            End If
+            ctrlName.Items.Clear()
+            ctrlName.Items.Add(New ListItem("<Select>", ""))
+            If dsCombo.Tables.Count > 0 Then
+                Dim DTbl As DataTable = dsCombo.Tables(0)
+                If DTbl.Rows.Count > 0 Then
+                    For Count As Integer = 0 To DTbl.Rows.Count - 1
+                        If DTbl.Columns.Count > 1 Then
+                            ctrlName.Items.Add(New ListItem(DTbl.Rows(Count).Item(0), DTbl.Rows(Count).Item(1)))
+                        Else
+                            ctrlName.Items.Add(New ListItem(DTbl.Rows(Count).Item(0), DTbl.Rows(Count).Item(0)))
+                        End If
+                    Next
+                End If
+                DTbl = Nothing
+            End If
+            ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+        Try
+            Dim dsRtn As New DataSet
+            Dim dsXML As New DataSet
+            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.YES And Not IsNothing(strDenom) Then
+
+                If strBOCtrl.GetXML <> "" Then
+                    Dim DS1 As DataSet = New DataSet
+                    DS1.Tables.Add("Table")
+                    Dim dtColl As DataColumnCollection = DS1.Tables(0).Columns
+                    DS1.Tables(0).TableName = "ITEMDET"
+                    Dim DSValue As Double
+                    Dim Bln As Boolean
+                    Dim Indx As Integer = 0
+                    DS1.DataSetName = "DenomDet"
+                    With (dtColl)
+                        .Add("CyID", Type.GetType("System.String"))
+                        .Add("Amount", Type.GetType("System.String"))
+                        .Add("DenAmt", Type.GetType("System.String"))
+                        .Add("TxnType", Type.GetType("System.String"))
+                    End With
+                    Dim DS As DataSet
+                    DS = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    Dim I As Integer
+                    Dim J As Integer
+                    For I = 0 To DS.Tables(0).Rows.Count - 1
+                        If DS1.Tables(0).Rows.Count > 0 Then
+                            Bln = False
+                            For J = 0 To DS1.Tables(0).Rows.Count - 1
+                                If DS.Tables(0).Rows(I).Item("CyID") = DS1.Tables(0).Rows(J).Item("CyID") Then
+                                    DSValue = CDbl(DS.Tables(0).Rows(I).Item("TxnAmount")) + DSValue
+                                    Bln = True
+                                    Exit For
+                                Else
+                                    DSValue = (DS.Tables(0).Rows(I).Item("TxnAmount"))
+                                End If
+                            Next
+                        Else
+                            DSValue = (DS.Tables(0).Rows(I).Item("TxnAmount"))
+                        End If
+                        If Bln = False Then
+                            Dim DNRW As DataRow = DS1.Tables(0).NewRow
+                            DS1.Tables(0).Rows.Add(DNRW)
+                            Dim DSRW As DataRow = DS1.Tables(0).Rows(Indx)
+                            DSRW.Item("CyID") = DS.Tables(0).Rows(I).Item("CyID")
+                            DSRW.Item("Amount") = DSValue
+                            DSRW.Item("DenAmt") = "0"
+                            DSRW.Item("TxnType") = DS.Tables(0).Rows(I).Item("Option")
+                            Indx += 1
+                        Else
+                            For J = 0 To DS1.Tables(0).Rows.Count - 1
+                                If DS.Tables(0).Rows(I).Item("CyID") = DS1.Tables(0).Rows(J).Item("CyID") Then
+                                    DS1.Tables(0).Rows(J).Item("Amount") = CDbl(DS1.Tables(0).Rows(J).Item("Amount")) + CDbl(DS.Tables(0).Rows(I).Item("TxnAmount"))
+                                    DS1.Tables(0).Rows(J).Item("DenAmt") = "0"
+                                End If
+                            Next
+                        End If
+                    Next
+                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DS1)
+                End If
+            End If
+
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
+        Try
+            Dim arrValues() As String = Split(KeyWords, StrSeperator)
+            For i As Integer = 3 To arrValues.Length - 1
+                Select Case i
+                    Case 3 : HDNOprBrID.Value = arrValues(3).ToString
+                    Case 4 : FnSetBlnValue(CHKCHKForIDH, arrValues(4).ToString)
+                    Case 5 : TXTOprID.Text = arrValues(5).ToString
+                    Case 6 : LBLBusnDt.Text = arrValues(6).ToString
+                    Case 7 : TTNInsGrpID.Text = arrValues(7).ToString
+                End Select
+            Next
+            If arrValues.Length > 1 Then
+                Select Case arrValues(2)
+                    Case "C"
+                        ToolTxt.Value = "M"
+                    Case ""
+                        ToolTxt.Value = "Z"
+                    Case Else
+                        ToolTxt.Value = arrValues(2)
+                End Select
+                If Session("PRIMARYKEY") IsNot Nothing Then
+                    HDN_HDU_PK_ID.Value = Session("PRIMARYKEY")
+                    BtnParent.Visible = True
+                    HDNQryVUAcronym.Value = Session("ACRONYM")
+                    FnLoadBsnsOptns()
+                    FnFormDenomXML(TTBShrSales, Nothing)
+                    FnToolbarActions(ToolTxt.Value, True)
+                    TTBShrSales.ShowPending = "Y"
+                End If
+                Session("PRIMARYKEY") = Nothing
+            Else
+                ToolTxt.Value = "Z"
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnSaveValues()
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Dim StrArrRtn() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrArrRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = StrArrRtn(0)
+            Call FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnRetValues() As String
+        Try
+
+            FnAssignToDataset()
+
+            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+
+            Dim objXmlStr, objOutDs() As String
+            objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            objOutDs = objOMan.FnFetchFrmDB(objXmlStr, blnAllowOverride)
+
+            objXmlMsg.FuncGetXMLString(objOutDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+
+            FnRetValues = objOutDs(0)
+
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnGetUnauthorised() As String
+        Try
+
+            FnAssignToDataset()
+
+            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+
+            Dim objXmlStr, objOutDs() As String
+            objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            objOutDs = objOMan.FnFetchFrmDB(objXmlStr, blnAllowOverride)
+
+            objXmlMsg.FuncGetXMLString(objOutDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+
+            FnGetUnauthorised = objOutDs(0)
+
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnGetHistoryValues() As String
+        Try
+
+            FnAssignToDataset()
+
+            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+
+            Dim objXmlStr, objOutDs() As String
+            objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            objOutDs = objOMan.FnFetchFrmDB(objXmlStr, blnAllowOverride)
+
+            objXmlMsg.FuncGetXMLString(objOutDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+
+            FnGetHistoryValues = objOutDs(0)
+
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnGetDraftValues() As String
+        Try
+
+            FnAssignToDataset()
+
+            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+
+            Dim objXmlStr, objOutDs() As String
+            objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            objOutDs = objOMan.FnFetchFrmDB(objXmlStr, blnAllowOverride)
+
+            objXmlMsg.FuncGetXMLString(objOutDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+
+            FnGetDraftValues = objOutDs(0)
+
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnDeleteValues() As String
+        Try
+
+            FnAssignToDataset()
+
+            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+
+            Dim objXmlStr, objOutDs() As String
+            objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            objOutDs = objOMan.FnDeleteFrmDB(objXmlStr, blnAllowOverride)
+
+            objXmlMsg.FuncGetXMLString(objOutDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+
+            FnDeleteValues = objOutDs(0)
+
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+#End Region
+
+#Region "Data set"
+
+    Function FnInitDataset()
+        Try
+
+            Dim objCol As DataColumnCollection
+            Dim objRow As DataRow
+
+            dsFlds = New DataSet
+            dsFlds.DataSetName = "DETAIL"
+
+            dsFlds.Tables.Add("TBLCONTROL")
+            objRow = dsFlds.Tables("TBLCONTROL").NewRow
+            dsFlds.Tables("TBLCONTROL").Rows.Add(objRow)
+            objCol = dsFlds.Tables("TBLCONTROL").Columns
+            With objCol
+                .Add("CHKForIDH", System.Type.GetType("System.String"))
+                .Add("Image", System.Type.GetType("System.String"))
+                .Add("ShareAmount", System.Type.GetType("System.String"))
+                .Add("BOXML", System.Type.GetType("System.String"))
+                .Add("HdrCnt", System.Type.GetType("System.Int32"))
+                .Add("TotalXML", System.Type.GetType("System.String"))
+                .Add("DeletedRec", System.Type.GetType("System.String"))
+                .Add("AppropReq", System.Type.GetType("System.String"))
+                .Add("PendingApp", System.Type.GetType("System.String"))
+                .Add("ActualApp", System.Type.GetType("System.String"))
+                .Add("BusnColumns", System.Type.GetType("System.String"))
+                .Add("BusnHdnColumns", System.Type.GetType("System.String"))
+                .Add("GetGridRowsCnt", System.Type.GetType("System.Int32"))
+                .Add("OprBrID", System.Type.GetType("System.String"))
+                .Add("OprtnMode", System.Type.GetType("System.String"))
+                .Add("TxnSrc", System.Type.GetType("System.String"))
+                .Add("ImageHdn", System.Type.GetType("System.String"))
+                .Add("CusID", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("INT_tInstLdgrHdr")
+            objRow = dsFlds.Tables("INT_tInstLdgrHdr").NewRow
+            dsFlds.Tables("INT_tInstLdgrHdr").Rows.Add(objRow)
+            objCol = dsFlds.Tables("INT_tInstLdgrHdr").Columns
+            With objCol
+                .Add("DOprID", System.Type.GetType("System.String"))
+                .Add("OprID", System.Type.GetType("System.String"))
+                .Add("BusnDt", System.Type.GetType("System.String"))
+                .Add("CyID", System.Type.GetType("System.String"))
+                .Add("InsGrpID", System.Type.GetType("System.Double"))
+                .Add("DBrID", System.Type.GetType("System.String"))
+                .Add("BrID", System.Type.GetType("System.String"))
+                .Add("PrdID", System.Type.GetType("System.String"))
+                .Add("AcctID", System.Type.GetType("System.String"))
+                .Add("NoOfShr", System.Type.GetType("System.Double"))
+                .Add("ShrAmt", System.Type.GetType("System.String"))
+                .Add("CertNo", System.Type.GetType("System.String"))
+                .Add("DistFrom", System.Type.GetType("System.String"))
+                .Add("DistTo", System.Type.GetType("System.String"))
+                .Add("FromYr", System.Type.GetType("System.String"))
+                .Add("ToYr", System.Type.GetType("System.String"))
+                .Add("DivRate", System.Type.GetType("System.String"))
+                .Add("DinAmt", System.Type.GetType("System.String"))
+                .Add("DBRSPrdId", System.Type.GetType("System.String"))
+                .Add("BRSPrdId", System.Type.GetType("System.String"))
+                .Add("ProdID", System.Type.GetType("System.String"))
+                .Add("BRSAcctID", System.Type.GetType("System.String"))
+                .Add("DBRSAcctID", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLCONTROLDEF")
+            objRow = dsFlds.Tables("TBLCONTROLDEF").NewRow
+            dsFlds.Tables("TBLCONTROLDEF").Rows.Add(objRow)
+            objCol = dsFlds.Tables("TBLCONTROLDEF").Columns
+            With objCol
+                .Add("HDU_PK_ID", System.Type.GetType("System.String"))
+                .Add("URL", System.Type.GetType("System.String"))
+                .Add("DynTlBrChange", System.Type.GetType("System.String"))
+                .Add("DisableAll", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLOMTASK")
+            objRow = dsFlds.Tables("TBLOMTASK").NewRow
+            dsFlds.Tables("TBLOMTASK").Rows.Add(objRow)
+            objCol = dsFlds.Tables("TBLOMTASK").Columns
+            With objCol
+                .Add("CTLID", System.Type.GetType("System.String"))
+                .Add("ENABLE", System.Type.GetType("System.String"))
+                .Add("VISIBLE", System.Type.GetType("System.String"))
+                .Add("READONLY", System.Type.GetType("System.String"))
+                .Add("ROWHIDE", System.Type.GetType("System.String"))
+                .Add("CLEARCTL", System.Type.GetType("System.String"))
+                .Add("FOCUSTOCTRL", System.Type.GetType("System.String"))
+
+            End With
+
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnAssignToDataset()
+        Try
+
+            Dim objRow As DataRow
+
+            If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLCONTROL").NewRow
+                dsFlds.Tables("TBLCONTROL").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("TBLCONTROL").Rows(0)
+
+            objRow("CHKForIDH") = FnRtnBlnValue(CHKCHKForIDH)
+            objRow("Image") = HDNImageHdn.Value.ToString
+            objRow("ShareAmount") = LBLShareAmount.Text.ToString
+            objRow("BOXML") = TTBShrSales.GetXML
+            objRow("HdrCnt") = TTBShrSales.GetHdrCnt
+            objRow("TotalXML") = TTBShrSales.GetTotalXML
+            objRow("DeletedRec") = TTBShrSales.GetDeletedRec
+            objRow("AppropReq") = TTBShrSales.ShowPending
+            objRow("PendingApp") = TTBShrSales.GetPendingApp
+            objRow("ActualApp") = TTBShrSales.GetActualApp
+            objRow("BusnColumns") = TTBShrSales.BusnColumns
+            objRow("BusnHdnColumns") = TTBShrSales.BusnHdnColumns
+            objRow("GetGridRowsCnt") = TTBShrSales.GetGridRowsCnt
+            objRow("OprBrID") = HDNOprBrID.Value.ToString
+            objRow("OprtnMode") = HDNOprtnMode.Value.ToString
+            objRow("TxnSrc") = HDNTxnSrc.Value.ToString
+            objRow("ImageHdn") = HDNImageHdn.Value.ToString
+            objRow("CusID") = HDNCusID.Value.ToString
+
+            objRow = Nothing
+
+            If dsFlds.Tables("INT_tInstLdgrHdr").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("INT_tInstLdgrHdr").NewRow
+                dsFlds.Tables("INT_tInstLdgrHdr").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("INT_tInstLdgrHdr").Rows(0)
+
+            objRow("DOprID") = DTXTOprID.Text.ToString
+            objRow("OprID") = CType(TXTOprID, TextBox).Text.ToString
+            objRow("BusnDt") = LBLBusnDt.Text.ToString
+            objRow("CyID") = CBOCyID.SelectedItem.Value.ToString
+            objRow("InsGrpID") = TTNInsGrpID.NumericValue
+            objRow("DBrID") = DTXTBrID.Text.ToString
+            objRow("BrID") = CType(TXTBrID, TextBox).Text.ToString
+            objRow("PrdID") = HDNPrdID.Value.ToString
+            objRow("AcctID") = CType(TXTAcctID, TextBox).Text.ToString
+            objRow("NoOfShr") = TTNNoOfShr.NumericValue
+            objRow("ShrAmt") = LBLShrAmt.Text.ToString
+            objRow("CertNo") = CType(TXTCertNo, TextBox).Text.ToString
+            objRow("DistFrom") = CType(TXTDistFrom, TextBox).Text.ToString
+            objRow("DistTo") = CType(TXTDistTo, TextBox).Text.ToString
+            objRow("FromYr") = TXTFromYr.Text.ToString
+            objRow("ToYr") = TXTToYr.Text.ToString
+            objRow("DivRate") = TXTDivRate.Text.ToString
+            objRow("DinAmt") = TXTDinAmt.Text.ToString
+            objRow("DBRSPrdId") = DTXTBRSPrdId.Text.ToString
+            objRow("BRSPrdId") = TXTBRSPrdId.Text.ToString
+            objRow("ProdID") = TXTProdID.Text.ToString
+            objRow("BRSAcctID") = TXTBRSAcctID.Text.ToString
+            objRow("DBRSAcctID") = DTXTBRSAcctID.Text.ToString
+
+            objRow = Nothing
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLCONTROLDEF").NewRow
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+
+            objRow("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString
+            objRow("URL") = HDN_URL.Value.ToString
+            objRow("DynTlBrChange") = HdnDynTlBrChange.Value.ToString
+            objRow("DisableAll") = HDNDisableAll.Value.ToString
+
+            objRow = Nothing
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLOMTASK").NewRow
+                dsFlds.Tables("TBLOMTASK").Rows.Add(objRow)
+            End If
+
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnRetriveFromDs()
+        Try
+
+            sbRecStatus.InnerText = FnRtnColValue("evRecStatus")
+            sbRecModifiedStatus.InnerText = FnRtnColValue("evRecModifiedStatus")
+            sbModifiedBy.InnerText = FnRtnColValue("evModifiedBy")
+            sbModifiedDate.InnerText = FnRtnColValue("evModifiedDate")
+
+            Dim objRow As DataRow
+
+            If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLCONTROL").NewRow
+                dsFlds.Tables("TBLCONTROL").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("TBLCONTROL").Rows(0)
+
+            FnSetBlnValue(CHKCHKForIDH, CType(FnChkDBNull(objRow("CHKForIDH"), "String"), String))
+            HDNImageHdn.Value = CType(FnChkDBNull(objRow("Image"), "String"), String)
+            LBLShareAmount.Text = CType(FnChkDBNull(objRow("ShareAmount"), "String"), String)
+            TTBShrSales.GetXML = CType(FnChkDBNull(objRow("BOXML"), "String"), String)
+            TTBShrSales.GetHdrCnt = CType(FnChkDBNull(objRow("HdrCnt"), "Int32"), Int32)
+            TTBShrSales.GetTotalXML = CType(FnChkDBNull(objRow("TotalXML"), "String"), String)
+            TTBShrSales.GetDeletedRec = CType(FnChkDBNull(objRow("DeletedRec"), "String"), String)
+            TTBShrSales.ShowPending = CType(FnChkDBNull(objRow("AppropReq"), "String"), String)
+            TTBShrSales.GetPendingApp = CType(FnChkDBNull(objRow("PendingApp"), "String"), String)
+            TTBShrSales.GetActualApp = CType(FnChkDBNull(objRow("ActualApp"), "String"), String)
+            TTBShrSales.BusnColumns = CType(FnChkDBNull(objRow("BusnColumns"), "String"), String)
+            TTBShrSales.BusnHdnColumns = CType(FnChkDBNull(objRow("BusnHdnColumns"), "String"), String)
+            TTBShrSales.GetGridRowsCnt = CType(FnChkDBNull(objRow("GetGridRowsCnt"), "Int32"), Int32)
+            HDNOprBrID.Value = CType(FnChkDBNull(objRow("OprBrID"), "String"), String)
+            HDNOprtnMode.Value = CType(FnChkDBNull(objRow("OprtnMode"), "String"), String)
+            HDNTxnSrc.Value = CType(FnChkDBNull(objRow("TxnSrc"), "String"), String)
+            HDNImageHdn.Value = CType(FnChkDBNull(objRow("ImageHdn"), "String"), String)
+            HDNCusID.Value = CType(FnChkDBNull(objRow("CusID"), "String"), String)
+
+            objRow = Nothing
+
+            If dsFlds.Tables("INT_tInstLdgrHdr").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("INT_tInstLdgrHdr").NewRow
+                dsFlds.Tables("INT_tInstLdgrHdr").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("INT_tInstLdgrHdr").Rows(0)
+
+            DTXTOprID.Text = CType(FnChkDBNull(objRow("DOprID"), "String"), String)
+            CType(TXTOprID, TextBox).Text = CType(FnChkDBNull(objRow("OprID"), "String"), String)
+            LBLBusnDt.Text = CType(FnChkDBNull(objRow("BusnDt"), "String"), String)
+            CBOCyID.ClearSelection()
+            CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String)).Selected = True
+            CType(TTNInsGrpID, TextBox).Text = CType(FnChkDBNull(objRow("InsGrpID"), "Double"), String)
+            DTXTBrID.Text = CType(FnChkDBNull(objRow("DBrID"), "String"), String)
+            CType(TXTBrID, TextBox).Text = CType(FnChkDBNull(objRow("BrID"), "String"), String)
+            HDNPrdID.Value = CType(FnChkDBNull(objRow("PrdID"), "String"), String)
+            CType(TXTAcctID, TextBox).Text = CType(FnChkDBNull(objRow("AcctID"), "String"), String)
+            CType(TTNNoOfShr, TextBox).Text = CType(FnChkDBNull(objRow("NoOfShr"), "Double"), String)
+            LBLShrAmt.Text = CType(FnChkDBNull(objRow("ShrAmt"), "String"), String)
+            CType(TXTCertNo, TextBox).Text = CType(FnChkDBNull(objRow("CertNo"), "String"), String)
+            CType(TXTDistFrom, TextBox).Text = CType(FnChkDBNull(objRow("DistFrom"), "String"), String)
+            CType(TXTDistTo, TextBox).Text = CType(FnChkDBNull(objRow("DistTo"), "String"), String)
+            TXTFromYr.Text = CType(FnChkDBNull(objRow("FromYr"), "String"), String)
+            TXTToYr.Text = CType(FnChkDBNull(objRow("ToYr"), "String"), String)
+            TXTDivRate.Text = CType(FnChkDBNull(objRow("DivRate"), "String"), String)
+            TXTDinAmt.Text = CType(FnChkDBNull(objRow("DinAmt"), "String"), String)
+            DTXTBRSPrdId.Text = CType(FnChkDBNull(objRow("DBRSPrdId"), "String"), String)
+            TXTBRSPrdId.Text = CType(FnChkDBNull(objRow("BRSPrdId"), "String"), String)
+            TXTProdID.Text = CType(FnChkDBNull(objRow("ProdID"), "String"), String)
+            TXTBRSAcctID.Text = CType(FnChkDBNull(objRow("BRSAcctID"), "String"), String)
+            DTXTBRSAcctID.Text = CType(FnChkDBNull(objRow("DBRSAcctID"), "String"), String)
+
+            objRow = Nothing
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLCONTROLDEF").NewRow
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(objRow)
+            End If
+            objRow = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+
+            HDN_HDU_PK_ID.Value = CType(FnChkDBNull(objRow("HDU_PK_ID"), "String"), String)
+            HDN_URL.Value = CType(FnChkDBNull(objRow("URL"), "String"), String)
+            HdnDynTlBrChange.Value = CType(FnChkDBNull(objRow("DynTlBrChange"), "String"), String)
+            HDNDisableAll.Value = CType(FnChkDBNull(objRow("DisableAll"), "String"), String)
+
+            objRow = Nothing
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                objRow = dsFlds.Tables("TBLOMTASK").NewRow
+                dsFlds.Tables("TBLOMTASK").Rows.Add(objRow)
+            End If
+
+            FnGetOMTaskGroup(dsFlds)
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+    Function FnClearParentFrmCtls()
+        Try
+
+        Catch
+            Throw
+        End Try
+
+    End Function
+
+#End Region
+
+End Class
