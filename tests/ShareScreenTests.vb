@@ -13,7 +13,7 @@ Public Class ShareScreenTests
     End Sub
 
     <Fact>
-    Public Sub AccountInstanceIsAddedAndApproved()
+    Public Sub AccountInstanceIsAddedApprovedAndViewed()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_ShareAccountInstance_Add")
         objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTCusID", "S2C10")
         objMaker.Toolbar("C", "btnToolHidden", "TXTAcctID", "S2A10", "TXTPrdID", "S2SHR", "CBOAcctCyID", "USD")
@@ -24,6 +24,10 @@ Public Class ShareScreenTests
         Dim RowRec As DataRow = Stored("OM_ShareAccountInstance", "001|S2C10")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<AcctCyID>USD</AcctCyID>", CStr(RowRec("DataXml")))
+
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_ShareAccountInstance_Add")
+        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTCusID", "S2C10")
+        Assert.Contains("value=""S2A10""", objMaker.Html)
     End Sub
 
     <Fact>
