@@ -97,6 +97,20 @@ INSERT INTO MNU_MST VALUES ('FA105', 'M000', 'FAVEHINS', 'Vehicle insurance', '/
   'FixedAssets/VehicleInsurance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 604);
 INSERT INTO MNU_MST VALUES ('FA106', 'M000', 'FAINSDET', 'Insurance details', '/UL_InsuranceDet_Add.aspx', 'S',
   'FixedAssets/InsuranceDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 605);
+INSERT INTO MNU_MST VALUES ('SH101', 'M000', 'SHROPN', 'Share opening', '/UL_ShareOpening_Add.aspx', 'S',
+  'Shares/ShareOpening', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 300);
+INSERT INTO MNU_MST VALUES ('SH102', 'SH101', 'SHRACI', 'Share account instance', '/UL_ShareAccountInstance_Add.aspx', 'S',
+  'Shares/ShareOpening/AccountInstance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 301);
+INSERT INTO MNU_MST VALUES ('SH103', 'M000', 'SHRPUR', 'Share purchase', '/UL_SharePurchase_Add.aspx', 'S',
+  'Shares/SharePurchase', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 302);
+INSERT INTO MNU_MST VALUES ('SH104', 'M000', 'SHRSAL', 'Share sales', '/UL_ShareSales_Add.aspx', 'S',
+  'Shares/ShareSales', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 303);
+INSERT INTO MNU_MST VALUES ('SH105', 'M000', 'SHRCLS', 'Share closure', '/UL_ShareClosure_Add.aspx', 'S',
+  'Shares/ShareClosure', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 304);
+INSERT INTO MNU_MST VALUES ('SH106', 'M000', 'DIVENT', 'Dividend entry', '/UL_DividendEntry_Add.aspx', 'S',
+  'Shares/DividendEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 305);
+INSERT INTO MNU_MST VALUES ('SH107', 'M000', 'DIVPAY', 'Dividend payment', '/UL_DivPayment_Add.aspx', 'S',
+  'Shares/DividendPayment', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 306);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
