@@ -35,7 +35,7 @@ Partial Public Class UL_BuyingEntry_View
         Dim StrEventHndlr As String
         Dim StrResult() As String
         Dim SCRIPT_LOGIN As String
-        Dim xmlDoc As Xml.XmlDocument
+        Dim xmlDoc As System.Xml.XmlDocument
         Try
             ' Session.Timeout is in minutes and setTimeout takes milliseconds, so 20 minutes gives
             ' 20 * 60 * 1000 = 1,200,000. FnSessionEnded runs on the client once that much time
@@ -115,7 +115,7 @@ Partial Public Class UL_BuyingEntry_View
                 ' The caption XML is filled with values and written back, so the caption saved for
                 ' postbacks carries them.
                 StrXmlCaption = FnXMLforCaption()
-                xmlDoc = New Xml.XmlDocument
+                xmlDoc = New System.Xml.XmlDocument
                 xmlDoc.LoadXml(StrXmlCaption)
                 ProcAsgnValToCaptn(xmlDoc)
                 StrXmlCaption = xmlDoc.InnerXml

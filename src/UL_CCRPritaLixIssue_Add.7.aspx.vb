@@ -201,15 +201,15 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
     ''' StrName and returns it; when ResValue is empty or no such row or caption exists, strCaptn is
     ''' returned and the document is unchanged.
     ''' </summary>
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Dim flgCaptnAsgn As Boolean = False
         Try
             If Not ResValue = Nothing Then
-                Dim CtlNmNode As Xml.XmlNode
+                Dim CtlNmNode As System.Xml.XmlNode
                 Dim xpath As String = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
                 CtlNmNode = xmlDoc.SelectSingleNode(xpath)
                 If Not IsNothing(CtlNmNode) Then
-                    Dim xpathCaption As Xml.XmlNodeList = CtlNmNode.ParentNode.SelectNodes("PageCtlCaption")
+                    Dim xpathCaption As System.Xml.XmlNodeList = CtlNmNode.ParentNode.SelectNodes("PageCtlCaption")
                     If xpathCaption.Count > 0 Then
                         xpathCaption.Item(0).InnerText = ResValue
                         flgCaptnAsgn = True

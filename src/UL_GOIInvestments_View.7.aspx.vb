@@ -253,11 +253,11 @@ Partial Public Class UL_GOIInvestments_View
     End Function
 
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
             Dim blnFlag As Boolean
-            Dim XmlLstTags As Xml.XmlNodeList
-            Dim xmlnode As Xml.XmlNode
+            Dim XmlLstTags As System.Xml.XmlNodeList
+            Dim xmlnode As System.Xml.XmlNode
             blnFlag = False
 
             ' An empty ResValue equals Nothing for a String in VB, so an empty resource keeps the

@@ -420,15 +420,15 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
 
             ''**FIND->FINDBUTTON CHANGE THE REF AND INSERT ON TO THE FUNCTION ACC TO THE 2ND LEVEL KEY NAME****************
-            CType(TTFTXTAcctID, HtmlInputText).Disabled = Not (Enabled)
+            CType(TTFTXTAcctID, HtmlInputButton).Disabled = Not (Enabled)
             ' The class is removed before it is added again, so the control ends with exactly one
             ' of "find" or "finddisabled".
-            CType(TTFTXTAcctID, HtmlInputText).Attributes.Remove("Class")
+            CType(TTFTXTAcctID, HtmlInputButton).Attributes.Remove("Class")
 
             If (Enabled = True) Then
-                CType(TTFTXTAcctID, HtmlInputText).Attributes.Add("Class", "find")
+                CType(TTFTXTAcctID, HtmlInputButton).Attributes.Add("Class", "find")
             Else
-                CType(TTFTXTAcctID, HtmlInputText).Attributes.Add("Class", "finddisabled")
+                CType(TTFTXTAcctID, HtmlInputButton).Attributes.Add("Class", "finddisabled")
             End If
 
         Catch ex As Exception
@@ -449,15 +449,15 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
 
             ''**FIND->FINDBUTTON CHANGE THE REF AND INSERT ON TO THE FUNCTION ACC TO THE 2ND LEVEL KEY NAME****************
-            CType(TTFTXTNameOfSecurity, HtmlInputText).Disabled = Not (Enabled)
+            CType(TTFTXTNameOfSecurity, HtmlInputButton).Disabled = Not (Enabled)
             ' Same remove-then-add as the key find button, so only one class value remains.
-            CType(TTFTXTNameOfSecurity, HtmlInputText).Attributes.Remove("Class")
+            CType(TTFTXTNameOfSecurity, HtmlInputButton).Attributes.Remove("Class")
 
             If (Enabled = True) Then
-                CType(TTFTXTNameOfSecurity, HtmlInputText).Attributes.Add("Class", "find")
+                CType(TTFTXTNameOfSecurity, HtmlInputButton).Attributes.Add("Class", "find")
 
             Else
-                CType(TTFTXTNameOfSecurity, HtmlInputText).Attributes.Add("Class", "finddisabled")
+                CType(TTFTXTNameOfSecurity, HtmlInputButton).Attributes.Add("Class", "finddisabled")
             End If
 
         Catch ex As Exception

@@ -88,8 +88,8 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 'Specify the Current Module and Screen Name(Whole Schema will be generated for this screen)
 
                 StrXmlCaption = FnXMLforCaption()
-                Dim XmlDoc As Xml.XmlDocument
-                XmlDoc = New Xml.XmlDocument
+                Dim XmlDoc As System.Xml.XmlDocument
+                XmlDoc = New System.Xml.XmlDocument
 
                 XmlDoc.LoadXml(StrXmlCaption)
 

@@ -7,7 +7,6 @@ Imports WELNONOFRW.FRW
 Imports WELNONOFRW.FRW.TTDeveloper
 Imports System.Data
 Imports System.Data.SqlClient
-Imports System.Data.SqlDbType
 Imports System.Data.OleDb
 Imports TTDateWeb
 Imports System.Web.UI.HtmlControls
@@ -252,11 +251,11 @@ Partial Public Class UL_MasterEntryForInvestment_View
 #End Region
 
 #Region " Function To Assign Form Captions "
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
             Dim blnCapFound As Boolean = False
-            Dim NodLst As Xml.XmlNodeList = Nothing
-            Dim NODE As Xml.XmlNode = Nothing
+            Dim NodLst As System.Xml.XmlNodeList = Nothing
+            Dim NODE As System.Xml.XmlNode = Nothing
             Dim STRingPath As String
             ' VB treats "" = Nothing as True, so an empty resource value keeps the existing
             ' caption.
