@@ -31,6 +31,28 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
 
+-- Investment and internal transaction screens.
+INSERT INTO MNU_MST VALUES ('IN201', 'M000', 'BUYENT', 'Buying entry', '/UL_BuyingEntry_Add.aspx', 'S',
+  'Investments/BuyingEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 500);
+INSERT INTO MNU_MST VALUES ('IN202', 'M000', 'BUYENTV', 'Buying entry (view)', '/UL_BuyingEntry_View.aspx', 'S',
+  'Investments/BuyingEntryView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 501);
+INSERT INTO MNU_MST VALUES ('IN203', 'M000', 'GOIINV', 'Government investments', '/UL_GOIInvestments_Add.aspx', 'S',
+  'Investments/GOIInvestments', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 502);
+INSERT INTO MNU_MST VALUES ('IN204', 'M000', 'GOIINVV', 'Government investments (view)', '/UL_GOIInvestments_View.aspx', 'S',
+  'Investments/GOIInvestmentsView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 503);
+INSERT INTO MNU_MST VALUES ('IN205', 'M000', 'MEINV', 'Master entry for investment', '/UL_MasterEntryForInvestment_Add.aspx', 'S',
+  'Investments/MasterEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 504);
+INSERT INTO MNU_MST VALUES ('IN206', 'M000', 'MEINVV', 'Master entry for investment (view)', '/UL_MasterEntryForInvestment_View.aspx', 'S',
+  'Investments/MasterEntryView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 505);
+INSERT INTO MNU_MST VALUES ('IN207', 'M000', 'MULINS', 'Multi instrument issuance', '/UL_MultiInstrumentIssuance_Add.aspx', 'S',
+  'Investments/MultiInstrumentIssuance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 506);
+INSERT INTO MNU_MST VALUES ('IN208', 'M000', 'PLXISS', 'Internal account transaction (issue)', '/UL_PritaLixIssue_Add.aspx', 'S',
+  'Investments/InternalTransactionIssue', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 507);
+INSERT INTO MNU_MST VALUES ('IN209', 'M000', 'CCRPLX', 'Internal account transaction (CCR issue)', '/UL_CCRPritaLixIssue_Add.aspx', 'S',
+  'Investments/InternalTransactionCCR', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 508);
+INSERT INTO MNU_MST VALUES ('IN210', 'M000', 'DEPTRF', 'Depreciation transfer', '/UL_DepreciationTransfer_Add.aspx', 'S',
+  'Investments/DepreciationTransfer', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 509);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
