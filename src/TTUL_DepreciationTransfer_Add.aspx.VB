@@ -439,7 +439,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strRtn() As String
 
             FnAssignToDataset()
-            ColnEntVar = FnChangeColValues("evDateTime", Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
+            FnChangeColValues("evDateTime", Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
             strRtn = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strRtn(0)
@@ -455,7 +455,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strReturn() As String
 
             FnAssignToDataset()
-            ColnEntVar = FnChangeColValues("evDateTime", "" + Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
+            FnChangeColValues("evDateTime", "" + Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
             strReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strReturn(0)

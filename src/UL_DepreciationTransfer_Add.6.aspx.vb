@@ -202,9 +202,9 @@ Partial Public Class UL_DepreciationTransfer_Add
             Throw
         End Try
     End Function
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim XEle As Xml.XmlElement
+            Dim XEle As System.Xml.XmlElement
             XEle = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = XEle("BTNTYPE").InnerText
             StrDefFocus = XEle("DEFFOCUS").InnerText
@@ -217,7 +217,7 @@ Partial Public Class UL_DepreciationTransfer_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
             Dim StrScript As String
-            Dim XNode As Xml.XmlNode
+            Dim XNode As System.Xml.XmlNode
             Dim XDoc As XmlDocument = New XmlDocument
             Dim StrMsgBtnType As String
             Dim StrMsgDefFocus As String

@@ -4,6 +4,9 @@
 ''' </summary>
 Public Module ShellGlobals
 
+    ''' <summary>Whether a page appends to evDateTime instead of replacing it when it stamps a request (it does not).</summary>
+    Public blnOmWriteXML As Boolean
+
     Public ReadOnly Property DateFormat As String
         Get
             Return Global_asax.DateFormat
