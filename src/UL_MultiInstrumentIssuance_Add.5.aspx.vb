@@ -183,11 +183,11 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 #Region "Show Err Msg In Message Box"
 
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim objXMlRead As Xml.XmlDocument
-        Dim objXmlNode As Xml.XmlNode
+        Dim objXMlRead As System.Xml.XmlDocument
+        Dim objXmlNode As System.Xml.XmlNode
         Dim cntNode As Integer
         Try
-            objXMlRead = New Xml.XmlDocument
+            objXMlRead = New System.Xml.XmlDocument
             objXMlRead.LoadXml(StrXML)
             objXmlNode = objXMlRead.SelectSingleNode("ERRMSG")
             cntNode = objXmlNode.SelectNodes(MsgType).Count()
@@ -199,8 +199,8 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         End Try
     End Function
 
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
-        Dim XNode As Xml.XmlElement
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+        Dim XNode As System.Xml.XmlElement
         Try
             XNode = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")
             StrBtnType = XNode.Item("BTNTYPE").InnerText
@@ -220,9 +220,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Dim StrJustificationTxt As String
         Dim blnShow As Boolean
         Try
-            Dim objXMlRead As New Xml.XmlDocument
+            Dim objXMlRead As New System.Xml.XmlDocument
             objXMlRead.LoadXml(StrRtnErrMsg)
-            Dim objXMlNode As Xml.XmlNode
+            Dim objXMlNode As System.Xml.XmlNode
             objXMlNode = objXMlRead.SelectSingleNode("ERRMSG")
             Dim cntNode As Integer
             cntNode = objXMlNode.SelectNodes("MSGBOXSET").Count()
@@ -302,10 +302,10 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim objXMlRead As New Xml.XmlDocument
+            Dim objXMlRead As New System.Xml.XmlDocument
             objXMlRead.LoadXml(XMLStr)
-            Dim MYELEMENTlINK As Xml.XmlElement
-            Dim elementList As Xml.XmlNodeList
+            Dim MYELEMENTlINK As System.Xml.XmlElement
+            Dim elementList As System.Xml.XmlNodeList
             elementList = objXMlRead.GetElementsByTagName(TagName)
             MYELEMENTlINK = elementList.Item(0)
 
@@ -318,9 +318,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
-            Dim objXML As New Xml.XmlDocument
+            Dim objXML As New System.Xml.XmlDocument
             objXML.LoadXml(Str)
-            Dim objNodeList As Xml.XmlNodeList
+            Dim objNodeList As System.Xml.XmlNodeList
             objNodeList = objXML.GetElementsByTagName(TagName)
             If objNodeList.Count > 0 Then
                 Return objNodeList(0).InnerXml
