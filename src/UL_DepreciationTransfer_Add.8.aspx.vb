@@ -3,40 +3,13 @@ Partial Public Class UL_DepreciationTransfer_Add
 
 #Region "Fetch and delete through the middle tier"
     Function FnGetUnauthorised() As String
-        Try
-            FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
-            Dim StrOMReply() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(StrOMReply(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetUnauthorised = StrOMReply(0)
-            FnExecuteTask(False)
-        Catch
-            Throw
-        End Try
+        Return FnRetValues()
     End Function
     Function FnGetHistoryValues() As String
-        Try
-            FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
-            Dim StrOMReply() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(StrOMReply(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetHistoryValues = StrOMReply(0)
-            FnExecuteTask(False)
-        Catch
-            Throw
-        End Try
+        Return FnRetValues()
     End Function
     Function FnGetDraftValues() As String
-        Try
-            FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
-            Dim StrOMReply() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(StrOMReply(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetDraftValues = StrOMReply(0)
-            FnExecuteTask(False)
-        Catch
-            Throw
-        End Try
+        Return FnRetValues()
     End Function
     Function FnDeleteValues() As String
         Try
