@@ -49,7 +49,9 @@ Partial Public Class UL_GOIInvestments_Add
                 .Item("NoUnits") = CType(TXTNoUnits, TextBox).Text.ToString
                 .Item("FaceValue") = CType(TXTFaceValue, TextBox).Text.ToString
                 .Item("CostPrice") = CType(TXTCostPrice, TextBox).Text.ToString
+                .Item("PurchasePrice") = CType(TXTPurchasePrice, TextBox).Text.ToString
                 .Item("AmountInvestment") = CType(TXTAmountInvestment, TextBox).Text.ToString
+                .Item("Investcat") = CType(TXTInvestcat, TextBox).Text.ToString
                 .Item("PremiumAMT") = CType(TXTPremiumAMT, TextBox).Text.ToString
                 .Item("BookValue") = CType(TXTBookValue, TextBox).Text.ToString
                 .Item("AccruedINT") = CType(TXTAccruedINT, TextBox).Text.ToString
@@ -118,7 +120,9 @@ Partial Public Class UL_GOIInvestments_Add
                 CType(TXTNoUnits, TextBox).Text = FnChkDBNull(.Item("NoUnits"), "String")
                 CType(TXTFaceValue, TextBox).Text = FnChkDBNull(.Item("FaceValue"), "String")
                 CType(TXTCostPrice, TextBox).Text = FnChkDBNull(.Item("CostPrice"), "String")
+                CType(TXTPurchasePrice, TextBox).Text = FnChkDBNull(.Item("PurchasePrice"), "String")
                 CType(TXTAmountInvestment, TextBox).Text = FnChkDBNull(.Item("AmountInvestment"), "String")
+                CType(TXTInvestcat, TextBox).Text = FnChkDBNull(.Item("Investcat"), "String")
                 CType(TXTPremiumAMT, TextBox).Text = FnChkDBNull(.Item("PremiumAMT"), "String")
                 CType(TXTBookValue, TextBox).Text = FnChkDBNull(.Item("BookValue"), "String")
                 CType(TXTAccruedINT, TextBox).Text = FnChkDBNull(.Item("AccruedINT"), "String")
@@ -374,8 +378,6 @@ Partial Public Class UL_GOIInvestments_Add
                 .Item("NoUnits") = ""
                 .Item("FaceValue") = ""
                 .Item("CostPrice") = ""
-                ' PurchasePrice and Investcat have no control on this form and are not written by
-                ' FnAssignToDataset. Only this clear and the back-end response change them.
                 .Item("PurchasePrice") = ""
                 .Item("AmountInvestment") = ""
                 .Item("Investcat") = ""
