@@ -33,7 +33,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             Dim AryRetValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the reply is XML that overwrites dsFlds; the service must return at
             ' least two elements, or an IndexOutOfRangeException is rethrown.
-            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, "", StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = AryRetValue(0)
             ' Runs only after dsFlds holds the reply, so it sees the reloaded values rather than
             ' the ones sent.
@@ -55,7 +55,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
             Dim AryRetValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, "", StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = AryRetValue(0)
             FnExecuteTask(False)
 
@@ -73,7 +73,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
             Dim AryRetValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, "", StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = AryRetValue(0)
             FnExecuteTask(False)
 
@@ -91,7 +91,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
             Dim AryRetValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, "", StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = AryRetValue(0)
             FnExecuteTask(False)
 
@@ -110,7 +110,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
             Dim AryRetValue() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, "", StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString((AryRetValue(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = AryRetValue(0)
             FnExecuteTask(False)
         Catch
