@@ -1,7 +1,7 @@
 Namespace OM_CustInfo
 
     Public Class OM_PritaLix
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMAccountTxn
 
         Public Sub New()
             MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
