@@ -146,8 +146,8 @@ Partial Class UL_DepreciationTransfer_Add
 
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Dim StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Dim StrOpenPageName As String = "UL_DepreciationTransfer_Add.aspx"
+    Dim StrAddPageName As String = "UL_DepreciationTransfer_Add.aspx"
 
     ''' <summary>
     ''' ASP.NET creates a new page instance for every request, and the field initializers above run

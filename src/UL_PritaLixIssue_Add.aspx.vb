@@ -97,8 +97,8 @@ Partial Class UL_PritaLixIssue_Add
     ''' These are bare file names. Renaming either target page means changing the matching string
     ''' here as well.
     ''' </summary>
-    Private StrOpenPageName As String = "UL_AcctTransaction_View.aspx"
-    Private StrAddPageName As String = "UL_AcctTransaction_Add.aspx"
+    Private StrOpenPageName As String = "UL_PritaLixIssue_Add.aspx"
+    Private StrAddPageName As String = "UL_PritaLixIssue_Add.aspx"
 
 #End Region
 
