@@ -4,7 +4,7 @@
 ''' </summary>
 Public Module ShellGlobals
 
-    ''' <summary>Whether a page appends to evDateTime instead of replacing it when it stamps a request (it does not).</summary>
+    ''' <summary>The Append argument a page gives FnChangeColValues when it stamps evDateTime on a request: False, the stamp replaces the last one.</summary>
     Public blnOmWriteXML As Boolean
 
     Public ReadOnly Property DateFormat As String
