@@ -65,6 +65,12 @@ Public Class CustomerScreenTests
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<MobNo>9876543210</MobNo>", CStr(RowRec("DataXml")))
         Assert.Contains("<MemLName>Kiran Das</MemLName>", CStr(RowRec("DataXml")))
+
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")
+        objMaker.Toolbar("M", "btnToolHidden", "TXTBrId", "C1B", "TXTCusID", "C1U1")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTMemLName", "Kiran Dass")
+        Approve("UL_CustomerMaster_Add", "TXTBrId", "TXTCusID", "C1U1")
+        Assert.Contains("<MobNo>9876543210</MobNo>", CStr(Stored("OM_CustomerMaster", "C1B|C1U1")("DataXml")))
     End Sub
 
     <Fact>

@@ -168,7 +168,7 @@ Namespace OMCore
                 ElseIf RowLive Is Nothing Then
                     Return FnRefuse("Record not found")
                 End If
-                ProcInsert("U", StrPendOp, FnDataXml())
+                ProcInsert("U", StrPendOp, FnDataXml(RowLive))
             End If
             ProcExec("DELETE FROM OM_REC WHERE Family = @p0 AND RecKey = @p1 AND State = 'F'", FnFamily(), StrRecKey)
             ProcSetStatus(FnFindRow("U"))
@@ -254,10 +254,26 @@ Namespace OMCore
         End Function
 
         ''' <summary>The page's tables except the control tables, with their schema.</summary>
-        Private Function FnDataXml() As String
+        ''' <remarks>A change of a live record keeps the columns of the live version that this page doesn't carry
+        ''' (another screen of the same record keeps them, as the mobile number update does the customer's).</remarks>
+        Private Function FnDataXml(Optional ByVal RowLive As DataRow = Nothing) As String
             Dim dsData As DataSet = dsFlds.Copy()
             If dsData.Tables.Contains("TBLCONTROLDEF") Then dsData.Tables.Remove("TBLCONTROLDEF")
             If dsData.Tables.Contains("TBLOMTASK") Then dsData.Tables.Remove("TBLOMTASK")
+            If RowLive IsNot Nothing Then
+                Dim dsLive As New DataSet
+                dsLive.ReadXml(New System.IO.StringReader(CStr(RowLive("DataXml"))), XmlReadMode.ReadSchema)
+                For Each TblLive As DataTable In dsLive.Tables
+                    If dsData.Tables.Contains(TblLive.TableName) AndAlso TblLive.Rows.Count > 0 AndAlso dsData.Tables(TblLive.TableName).Rows.Count > 0 Then
+                        For Each Col As DataColumn In TblLive.Columns
+                            If Not dsData.Tables(TblLive.TableName).Columns.Contains(Col.ColumnName) Then
+                                dsData.Tables(TblLive.TableName).Columns.Add(Col.ColumnName, Col.DataType)
+                                dsData.Tables(TblLive.TableName).Rows(0)(Col.ColumnName) = TblLive.Rows(0)(Col)
+                            End If
+                        Next
+                    End If
+                Next
+            End If
             Using Wrt As New System.IO.StringWriter
                 dsData.WriteXml(Wrt, XmlWriteMode.WriteSchema)
                 Return Wrt.ToString
