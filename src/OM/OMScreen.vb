@@ -213,7 +213,7 @@ Namespace OMCore
             Return FnRtnColValue("evOprtnTag").Trim.ToUpper
         End Function
 
-        Protected Function FnFamily() As String
+        Protected Overridable Function FnFamily() As String
             Return Me.GetType().Name
         End Function
 

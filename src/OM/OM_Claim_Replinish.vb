@@ -1,10 +1,10 @@
 Namespace OM_CustInfo
 
     Public Class OM_Claim_Replinish
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMClaimScreen
 
         Public Sub New()
-            MyBase.New("RefiId", "RefiAc", "ClaimNo", "ClaimAmt", "TotAmt", "EligiId", "AsonDate")
+            MyBase.New("RefiId", "ClaimNo")
         End Sub
 
     End Class

@@ -4,7 +4,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("RefiID", "RefiInsti", "EId")
+            MyBase.New("RefiID", "EId")
         End Sub
 
     End Class

@@ -1,11 +1,15 @@
 Namespace OM_CustInfo
 
+    ''' <summary>
+    ''' The creation screen of the refinance master: its records are those of the master screen, which its
+    ''' view (V) opens.
+    ''' </summary>
     Public Class OM_RefinanceMstCrtn
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits OM_RefinanceMst
 
-        Public Sub New()
-            MyBase.New("RefiID", "EId")
-        End Sub
+        Protected Overrides Function FnFamily() As String
+            Return "OM_RefinanceMst"
+        End Function
 
     End Class
 
