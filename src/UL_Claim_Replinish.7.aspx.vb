@@ -261,7 +261,7 @@ Partial Public Class UL_Claim_Replinish
         Dim MsgBoxSetNode As XmlElement
 
         Try
-            MsgBoxSetNode = CType(XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET"), Xml.XmlElement)  'Get the MSGBOXSET node
+            MsgBoxSetNode = CType(XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET"), System.Xml.XmlElement)  'Get the MSGBOXSET node
             StrBtnType = MsgBoxSetNode.Item("BTNTYPE").InnerText
             StrDefFocus = MsgBoxSetNode.Item("DEFFOCUS").InnerText
             StrDefEvent = MsgBoxSetNode.Item("DEFEVENT").InnerText
@@ -353,7 +353,7 @@ Partial Public Class UL_Claim_Replinish
             Dim ErrNode As System.Xml.XmlElement
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(XMLStr)
-            ErrNode = CType(XDoc.GetElementsByTagName(TagName).Item(0), Xml.XmlElement)
+            ErrNode = CType(XDoc.GetElementsByTagName(TagName).Item(0), System.Xml.XmlElement)
             ErrNode.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
             Return XDoc.InnerXml
         Catch

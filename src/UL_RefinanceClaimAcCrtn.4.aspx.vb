@@ -8,6 +8,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     Inherits System.Web.UI.Page
 
 #Region "Global Variables"
+#If False Then 'declared with their values in UL_RefinanceClaimAcCrtn.aspx.vb
     Private objUIFunctions As clsUIFunctions        'Object For clsUIFunctions.vb file
     Private StrSeperator As String                  'Seperator used in the screen >> Identical in UI & DLL
     Private StrRtnErrMsg As String                  'String contains Error Message Return From DLL 
@@ -16,11 +17,14 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     Private IsChildPage As Boolean                  'Flag to check whether its a Child Screen or Not
     Private blnHasChildPage As Boolean              'Status whether child page is present or not
     Private StrAddPageName As String                'Add/Sub Screen URL
+#End If
 #End Region
 
+#If False Then 'declared with their values in UL_RefinanceClaimAcCrtn.aspx.vb
     Protected WithEvents btnGetIt As Global.System.Web.UI.HtmlControls.HtmlInputButton
     Protected WithEvents HdnPageQryStrVal As Global.System.Web.UI.HtmlControls.HtmlInputHidden
     Protected WithEvents HdnScrType As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+#End If
 
 #Region "Form Functions"
     'Function to set All Toolbar(GHU) Actions

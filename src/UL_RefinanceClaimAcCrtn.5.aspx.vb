@@ -25,6 +25,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 #Region "Class Level Object Declaration"
 
 
+#If False Then 'declared with their values in UL_RefinanceClaimAcCrtn.aspx.vb
     Private objTdll As StrManip
     Private StrErrMsg As String
     Private blnAllowOverride As Boolean
@@ -32,16 +33,19 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     Private dsFlds As DataSet
     Private objXmlMsg As WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
     Private objOMan As OM_CustInfo.OM_RefinanceAcCrtn
+#End If
 
 #End Region
 
 #Region " Page Controls "
 
+#If False Then 'declared with their values in UL_RefinanceClaimAcCrtn.aspx.vb
     Protected WithEvents CBOIntFreq As Global.System.Web.UI.WebControls.DropDownList
     Protected WithEvents CBOIntPay As Global.System.Web.UI.WebControls.DropDownList
     Protected WithEvents CBOIntCalc As Global.System.Web.UI.WebControls.DropDownList
     Protected WithEvents CBOIntmode As Global.System.Web.UI.WebControls.DropDownList
     Protected WithEvents CBOPrinrepay As Global.System.Web.UI.WebControls.DropDownList
+#End If
 
 #End Region
 

@@ -163,10 +163,10 @@ Partial Public Class UL_RefinanceClosure
     ''' is returned only when a caption was actually written. An empty ResValue, a missing row or a
     ''' row without a caption returns strCaptn unchanged.
     ''' </summary>
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim XmlNode As Xml.XmlNode
-            Dim xmlNodeList As Xml.XmlNodeList
+            Dim XmlNode As System.Xml.XmlNode
+            Dim xmlNodeList As System.Xml.XmlNodeList
             Dim strXpath As String
             Dim bool As Boolean = False
             If ResValue <> vbNullString Then

@@ -15,7 +15,6 @@ Imports System.Security.Cryptography
 Imports System.Security.Cryptography.CryptoStream
 Imports System.Security.Cryptography.SymmetricAlgorithm
 Imports System.Security.Cryptography.FromBase64Transform
-Imports System.Security.Cryptography.ICryptoTransform
 Imports System.reflection
 #End Region
 
