@@ -31,6 +31,26 @@ INSERT INTO MNU_MST VALUES ('LN101', 'M000', 'VLRCRT', 'Valuer account creation'
 INSERT INTO MNU_MST VALUES ('LN102', 'M000', 'ADVCRT', 'Advocate account creation', '/UL_AdvacateCreation_Add.aspx', 'S',
   'Loans/AdvocateCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 2);
 
+-- Refinance and claim screens
+INSERT INTO MNU_MST VALUES ('RF101', 'M000', 'REFMC', 'Refinance master creation', '/UL_RefinanceMstCrtn.aspx', 'S',
+  'Refinance/MasterCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 800);
+INSERT INTO MNU_MST VALUES ('RF102', 'M000', 'REFMST', 'Refinance master', '/UL_RefinanceMst.aspx', 'S',
+  'Refinance/Master', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 801);
+INSERT INTO MNU_MST VALUES ('RF103', 'M000', 'REFAC', 'Refinance account creation for claim', '/UL_RefinanceAcCrtn.aspx', 'S',
+  'Refinance/AccountCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 802);
+INSERT INTO MNU_MST VALUES ('RF104', 'M000', 'REFCAC', 'Refinance claim account creation', '/UL_RefinanceClaimAcCrtn.aspx', 'S',
+  'Refinance/ClaimAccountCreation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 803);
+INSERT INTO MNU_MST VALUES ('RF105', 'M000', 'REFCLM', 'Refinance claim', '/UL_Claim.aspx', 'S',
+  'Refinance/Claim', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 804);
+INSERT INTO MNU_MST VALUES ('RF106', 'M000', 'CLMEXC', 'Refinance claim, excess', '/UL_Claim_Excess.aspx', 'S',
+  'Refinance/ClaimExcess', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 805);
+INSERT INTO MNU_MST VALUES ('RF107', 'M000', 'CLMREJ', 'Refinance claim, reject', '/UL_Claim_Reject.aspx', 'S',
+  'Refinance/ClaimReject', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 806);
+INSERT INTO MNU_MST VALUES ('RF108', 'M000', 'CLMREP', 'Refinance claim, replenish', '/UL_Claim_Replinish.aspx', 'S',
+  'Refinance/ClaimReplenish', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 807);
+INSERT INTO MNU_MST VALUES ('RF109', 'M000', 'REFCLS', 'Refinance closure', '/UL_RefinanceClosure.aspx', 'S',
+  'Refinance/Closure', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 808);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
