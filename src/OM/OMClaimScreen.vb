@@ -32,7 +32,7 @@ Namespace OMCore
                 If ColnItem("NAME") = "evOprtnTag" Then StrTag = Trim(ColnItem("INNERTEXT"))
             Next
             For Each StrGridCol As String In New String() {"datagrid_claim", "gridclaimdet"}
-                If Right(StrTag, 1) = "C" AndAlso FnField(dsReq, StrGridCol) = "" AndAlso dsReq.Tables("TBLCONTROL").Columns.Contains(StrGridCol) Then
+                If Right(StrTag, 1) = "C" AndAlso dsReq.Tables.Contains("TBLCONTROL") AndAlso dsReq.Tables("TBLCONTROL").Columns.Contains(StrGridCol) AndAlso FnField(dsReq, StrGridCol) = "" Then
                     Dim StrKey As String = String.Join("|", StrClaimKeyFlds.Select(Function(StrFld) FnField(dsReq, StrFld)))
                     For Each StrState As String In New String() {"F", "U", "L"}
                         Dim RowRec As DataRow = FnFindRow(StrState, StrKey)
@@ -47,6 +47,8 @@ Namespace OMCore
             Return MyBase.FnSetToDB(StrXml, blnOverride)
         End Function
 
+        ''' <summary>BTNClaimProcess_new answers the GRID data set as the second element (the pages read it as a
+        ''' data set, not as a reply); the other events go the common way.</summary>
         Public Shadows Function FnCallFrmUIEvent(ByVal StrXml As String, ByVal CtlName As String, ByVal EventName As String, Optional ByVal Arg4 As Object = Nothing, Optional ByVal Arg5 As Object = Nothing) As String()
             If CtlName <> "BTNClaimProcess_new" Then Return MyBase.FnCallFrmUIEvent(StrXml, CtlName, EventName, Arg4, Arg5)
             Dim StrRtn() As String = FnRun(StrXml, AddressOf FnClaimOfScreen)
