@@ -16,9 +16,9 @@ CREATE INDEX OM_REC_KEY ON OM_REC (Family, RecKey, State);
 CREATE TABLE OM_LIST (Purpose TEXT COLLATE NOCASE, Seq INTEGER, Text TEXT, Value TEXT);
 CREATE INDEX OM_LIST_PURPOSE ON OM_LIST (Purpose);
 
--- Rows of an uploaded sheet, one batch an upload.
+-- Rows of an uploaded sheet, one batch an upload. Status: Loaded, then Processed once the batch is applied.
 CREATE TABLE OM_UPLOAD (UploadId INTEGER PRIMARY KEY AUTOINCREMENT, BatchId TEXT, Family TEXT, FilePath TEXT,
-  FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT);
+  FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT, Status TEXT);
 
 INSERT INTO USR_MST VALUES ('MAKER', 'maker123', 'Maker', 'MKR', '001', 'Main Branch', 'WELNONO Bank', 'WELNONO',
   '14/12/2026', 'INR', 'EN', 'Back office');

@@ -1,10 +1,10 @@
 Namespace OM_CustInfo
 
     Public Class OM_ECSAdv
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMUpload
 
         Public Sub New()
-            MyBase.New("FilePath", "Purpose")
+            MyBase.New(GetType(DAL_CustInfo.DAL_ECSAvd), "FilePath", "Purpose")
         End Sub
 
     End Class

@@ -1,10 +1,10 @@
 Namespace OM_CustInfo
 
     Public Class OM_Enquire
-        Inherits WELNONO.OMCore.OMScreen
+        Inherits WELNONO.OMCore.OMUpload
 
         Public Sub New()
-            MyBase.New("FilePath", "Purpose")
+            MyBase.New(GetType(DAL_CustInfo.DAL_Enquire), "FilePath", "Purpose")
         End Sub
 
     End Class
