@@ -228,12 +228,12 @@ Partial Public Class UL_AcctEnq_Add
     ''' exception.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim XDoc As Xml.XmlDocument
-        Dim XNode As Xml.XmlNode
+        Dim XDoc As System.Xml.XmlDocument
+        Dim XNode As System.Xml.XmlNode
         Dim MsgCount As Integer
 
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
             MsgCount = XNode.SelectNodes(MsgType).Count
@@ -271,7 +271,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim blnErrMsg As Boolean
             Dim Linj As String
 
-            xDoc = New Xml.XmlDocument
+            xDoc = New System.Xml.XmlDocument
             xDoc.LoadXml(StrRtnErrMsg)
             xNode = xDoc.SelectSingleNode("ERRMSG")
             ' Settings sent with the message take precedence over the defaults chosen by action
@@ -376,7 +376,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim NewElement As System.Xml.XmlElement
 
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(XMLStr)
             NewElement = XDoc.GetElementsByTagName(TagName).Item(0)
             ' Whatever TagName is, the new text is the current MSGVALUE content with value
@@ -395,7 +395,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim XNodeList As System.Xml.XmlNodeList
 
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(Str)
             ' Only the first element with this name is read. "" is returned when there is none.
             XNodeList = XDoc.GetElementsByTagName(TagName)

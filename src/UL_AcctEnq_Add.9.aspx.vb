@@ -10,7 +10,9 @@ Imports WELNONO.DAL_CustInfo
 Partial Public Class UL_AcctEnq_Add
     Inherits System.Web.UI.Page
 
+#If False Then
     Private Property strXmlmsg As String()
+#End If
 
     Private Sub BTNBtnGen_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnGen.ServerClick
         Dim strAlert As String

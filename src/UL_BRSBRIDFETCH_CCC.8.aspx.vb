@@ -5,7 +5,9 @@ Imports System.Web.UI.WebControls
 Partial Public Class UL_BRSBRIDFETCH_CCC
     Inherits System.Web.UI.Page
 #Region "Global Declaration"
+#If False Then
     Dim strXmlmsg() As String
+#End If
 #End Region
 
 #Region "Generate Event"

@@ -200,7 +200,7 @@ Partial Public Class UL_Cersai_Bulk
                 If FnChkDBNull(.Item("Grid_ECS"), "String") <> "" Then
                     btnHidden.Value = FnChkDBNull(.Item("Grid_ECS"), "String")
                     If ViewState("FLAG") <> "1" Then
-                        btnHidden.Value = Replace(btnHidden.Value, "T00:00:00+05:30", "")
+                        btnHidden.Value = Strings.Replace(btnHidden.Value, "T00:00:00+05:30", "")
                         tempDS = objTdll.FnXMLToDS(btnHidden.Value, "")
                         If ToolTxt.Value <> "A" And ToolTxt.Value <> "R" Then
                         End If

@@ -9,7 +9,9 @@ Imports System.Data.OleDb
 Partial Public Class UL_Collection_Add
     Inherits System.Web.UI.Page
 
+#If False Then
     Private Property strXmlmsg As String()
+#End If
 
 #Region ""
     'CREATE THE TABLE(S) IN THE DATASET TO WHICH THE DATA FROM THE SCREEN FIELDS IS TO BE POPULATED

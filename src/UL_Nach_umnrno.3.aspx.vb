@@ -207,8 +207,8 @@ Partial Public Class UL_Nach_umnrno
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
 
         Try
-            Dim xDoc As New Xml.XmlDocument
-            Dim RtNode, eleMsgXML As Xml.XmlNode, nodelist, NodeListRW As Xml.XmlNodeList, lenRW As Integer
+            Dim xDoc As New System.Xml.XmlDocument
+            Dim RtNode, eleMsgXML As System.Xml.XmlNode, nodelist, NodeListRW As System.Xml.XmlNodeList, lenRW As Integer
             xDoc.LoadXml(StrXML)
             RtNode = xDoc.SelectSingleNode("ERRMSG")
             nodelist = RtNode.SelectNodes(MsgType)
@@ -226,8 +226,8 @@ Partial Public Class UL_Nach_umnrno
     ''' MSGBOXSET must contain BTNTYPE, DEFFOCUS and DEFEVENT. A missing one makes Item return
     ''' Nothing and InnerText throws. The results come back through the ByRef arguments.
     ''' </summary>
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
-        Dim RtNode As Xml.XmlElement
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+        Dim RtNode As System.Xml.XmlElement
         Try
             RtNode = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")
             StrBtnType = RtNode.Item("BTNTYPE").InnerText
@@ -244,8 +244,8 @@ Partial Public Class UL_Nach_umnrno
         ' only the script built below, never the redirects in FnGHUToolBarAction.
         Dim StrScript As String, StrScrType As String, StrBtnType As String, StrDefFocus As String, StrDefEvent As String, StrAddPageName As String
         Try
-            Dim xDoc As New Xml.XmlDocument
-            Dim xRtNode As Xml.XmlNode
+            Dim xDoc As New System.Xml.XmlDocument
+            Dim xRtNode As System.Xml.XmlNode
             xDoc.LoadXml(StrRtnErrMsg)
             xRtNode = xDoc.SelectSingleNode("ERRMSG")
 
@@ -342,9 +342,9 @@ Partial Public Class UL_Nach_umnrno
     End Function
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim XDoc As New Xml.XmlDocument
+            Dim XDoc As New System.Xml.XmlDocument
             XDoc.LoadXml(XMLStr)
-            Dim eleMsgXML As Xml.XmlElement
+            Dim eleMsgXML As System.Xml.XmlElement
             eleMsgXML = XDoc.GetElementsByTagName(TagName).Item(0)
             ' The new content is the current MSGVALUE text followed by value, whatever TagName is.
             ' InnerXml parses markup in value rather than escaping it. If no element has TagName,
@@ -362,9 +362,9 @@ Partial Public Class UL_Nach_umnrno
     ''' </summary>
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
-            Dim XDoc As New Xml.XmlDocument
+            Dim XDoc As New System.Xml.XmlDocument
             XDoc.LoadXml(Str)
-            Dim RtnXMlNode As Xml.XmlNodeList
+            Dim RtnXMlNode As System.Xml.XmlNodeList
             RtnXMlNode = XDoc.GetElementsByTagName(TagName)
             If RtnXMlNode.Count > 0 Then
                 Return RtnXMlNode.Item(0).InnerXml
