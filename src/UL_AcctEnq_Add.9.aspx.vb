@@ -86,6 +86,33 @@ Partial Public Class UL_AcctEnq_Add
         End If
     End Sub
 
+    ''' <summary>
+    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (DCBOPurpose), name and kind (flag "1"
+    ''' for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
+    ''' </summary>
+    Private Sub BTNBtnSubmit_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnSubmit.ServerClick
+        Try
+            If CBOPurpose.Text = "" Then
+                RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Enter Valid purpose');</SCRIPT>")
+            ElseIf Fil_ECS1.HasFile Then
+                Dim filename As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
+                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                If extension <> ".xls" AndAlso extension <> ".xlsx" Then
+                    RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
+                    Exit Sub
+                End If
+                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & filename)
+                Fil_ECS1.SaveAs(fileLocation)
+                Session("flag") = IIf(extension = ".xls", "1", "-1")
+                Session("filename") = filename
+                Session("filelocation") = fileLocation
+                DCBOPurpose.Text = fileLocation
+            End If
+        Catch ex As Exception
+            RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>")
+        End Try
+    End Sub
+
     Private Shared Function FnExcelConnectionString(ByVal provider As String, ByVal dataSource As String, ByVal extendedProperties As String) As String
         Dim builder As New OleDbConnectionStringBuilder()
         builder.Provider = provider
