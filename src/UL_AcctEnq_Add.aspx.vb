@@ -89,7 +89,7 @@ Partial Public Class UL_AcctEnq_Add
     Dim objErr As New WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_Collcetion_Add_View.aspx"
+    Dim StrOpenPageName As String = "UL_AcctEnq_Add.aspx"
     Dim StrAddPageName As String = "UL_AcctEnq_Add.aspx"
     Dim objDal As New DAL_CustInfo.DAL_AcctEnq
     Dim strUserID As String

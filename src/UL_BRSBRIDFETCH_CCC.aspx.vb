@@ -51,7 +51,7 @@ Partial Class UL_BRSBRIDFETCH_CCC
 
 
     Private blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_BRSBRIDFETCH_CCC_View.aspx"
+    Dim StrOpenPageName As String = "UL_BRSBRIDFETCH_CCC.aspx"
     Dim StrAddPageName As String = "UL_BRSBRIDFETCH_CCC.aspx"
     Dim objDal As New WELNONO.DAL_CustInfo.DAL_BRSBRIDFETCH_CCC
     Dim strUserID As String

@@ -88,8 +88,8 @@ Partial Public Class UL_Cersai_Bulk
     Dim objErr As New WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Dim blnHasChildPage As Boolean = False       'Checks whether the Page has got Child Screen
-    Dim StrOpenPageName As String = "UL_Collcetion_Add_View.aspx" 'Stores the View/Edit screen name
-    Dim StrAddPageName As String = "UL_Collection_Add.aspx" 'Stores the Add screen name
+    Dim StrOpenPageName As String = "UL_Cersai_Bulk.aspx" 'Stores the View/Edit screen name
+    Dim StrAddPageName As String = "UL_Cersai_Bulk.aspx" 'Stores the Add screen name
     Private objDal As New WELNONO.DAL_CustInfo.DAL_Cersai_Bulk
     Dim strUserID As String 'Stores the logged in user detail
     Dim strMnuID As String 'Stores the menu id  detail

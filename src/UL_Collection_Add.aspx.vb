@@ -53,7 +53,7 @@ Partial Public Class UL_Collection_Add
     Dim objErr As New WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_Collcetion_Add_View.aspx"
+    Dim StrOpenPageName As String = "UL_Collection_Add.aspx"
     Dim StrAddPageName As String = "UL_Collection_Add.aspx"
     Dim objDal As New WELNONO.DAL_CustInfo.DAL_Collection
     Dim strUserID As String

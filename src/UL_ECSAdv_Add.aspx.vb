@@ -78,7 +78,7 @@ Partial Public Class UL_ECSAdv_Add
     Private objErr As New WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
     Private objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     Private blnHasChildPage As Boolean = False
-    Private StrOpenPageName As String = "UL_ECSAdv_Add_View.aspx"
+    Private StrOpenPageName As String = "UL_ECSAdv_Add.aspx"
     Private StrAddPageName As String = "UL_ECSAdv_Add.aspx"
     Private objDal As New DAL_CustInfo.DAL_ECSAvd
 

@@ -188,7 +188,7 @@ Partial Public Class UL_Enquire
     Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip()
 
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_Collcetion_Add_View.aspx"
+    Dim StrOpenPageName As String = "UL_Enquire.aspx"
     ''' <summary>
     ''' This is the page's own file name, so navigation using it returns to this same page.
     ''' </summary>
