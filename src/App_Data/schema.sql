@@ -38,6 +38,20 @@ INSERT INTO MNU_MST VALUES ('IV103', 'M000', 'INVSEL', 'Investment selling', '/U
   'Investments/InvestmentSelling', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 402);
 INSERT INTO MNU_MST VALUES ('IV104', 'M000', 'INVTRF', 'Internal transfer transaction', '/UL_Transfer_Add.aspx', 'S',
   'Investments/InternalTransfer', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 403);
+INSERT INTO MNU_MST VALUES ('UP101', 'M000', 'ACTENQ', 'Account enquiry upload', '/UL_AcctEnq_Add.aspx', 'S',
+  'Uploads/AccountEnquiryUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 900);
+INSERT INTO MNU_MST VALUES ('UP102', 'M000', 'ENQUIR', 'Account enquiry', '/UL_Enquire.aspx', 'S',
+  'Uploads/AccountEnquiry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 901);
+INSERT INTO MNU_MST VALUES ('UP103', 'M000', 'BRSFET', 'Bank statement fetch', '/UL_BRSBRIDFETCH_CCC.aspx', 'S',
+  'Uploads/BankStatementFetch', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 902);
+INSERT INTO MNU_MST VALUES ('UP104', 'M000', 'CERBLK', 'Bulk registration upload', '/UL_Cersai_Bulk.aspx', 'S',
+  'Uploads/BulkRegistration', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 903);
+INSERT INTO MNU_MST VALUES ('UP105', 'M000', 'COLUPL', 'Collection upload', '/UL_Collection_Add.aspx', 'S',
+  'Uploads/CollectionUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 904);
+INSERT INTO MNU_MST VALUES ('UP106', 'M000', 'ECSADV', 'ECS advance upload', '/UL_ECSAdv_Add.aspx', 'S',
+  'Uploads/ECSAdvanceUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 905);
+INSERT INTO MNU_MST VALUES ('UP107', 'M000', 'UMRNDF', 'UMRN difference upload', '/UL_Nach_umnrno.aspx', 'S',
+  'Uploads/UMRNDifference', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 906);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
