@@ -130,8 +130,9 @@ Public Class WebSession
             objFields(objChange.Key) = objChange.Value
         Next
         Dim StrAction As String = WebUtility.HtmlDecode(Attr(objForm.Value.Substring(0, objForm.Value.IndexOf(">"c) + 1), "action"))
+        If Attach IsNot Nothing Then Return Send(New Uri(New Uri(Url), StrAction), FnMultipart(objFields), "multipart/form-data; boundary=" & StrBoundary)
         Dim StrBody As String = String.Join("&", objFields.Select(Function(f) Uri.EscapeDataString(f.Key) & "=" & Uri.EscapeDataString(If(f.Value, ""))))
-        Return Send(New Uri(New Uri(Url), StrAction), StrBody)
+        Return Send(New Uri(New Uri(Url), StrAction), Encoding.UTF8.GetBytes(StrBody))
     End Function
 
     ''' <summary>A toolbar button: the letter in ToolTxt, the page's hidden button posts, with the fields typed (name, value, ...).</summary>
@@ -143,13 +144,34 @@ Public Class WebSession
         PostBack(objChanges)
     End Sub
 
-    Private Function Send(objUri As Uri, StrBody As String) As String
+    ''' <summary>
+    ''' The file every post carries in a file input (input name, file name, content), as a browser sends the
+    ''' file chosen on a form; the form then goes as multipart/form-data. Nothing: no file.
+    ''' </summary>
+    Public Property Attach As Tuple(Of String, String, Byte())
+
+    Private Const StrBoundary As String = "----WelnonoTestBoundary"
+
+    Private Function FnMultipart(objFields As Dictionary(Of String, String)) As Byte()
+        Using objBody As New MemoryStream
+            Dim FnWrite As Action(Of String) = Sub(StrText) objBody.Write(Encoding.UTF8.GetBytes(StrText), 0, Encoding.UTF8.GetByteCount(StrText))
+            For Each objField In objFields
+                FnWrite("--" & StrBoundary & vbCrLf & "Content-Disposition: form-data; name=""" & objField.Key & """" & vbCrLf & vbCrLf & objField.Value & vbCrLf)
+            Next
+            FnWrite("--" & StrBoundary & vbCrLf & "Content-Disposition: form-data; name=""" & Attach.Item1 & """; filename=""" & Attach.Item2 & """" & vbCrLf &
+                    "Content-Type: application/octet-stream" & vbCrLf & vbCrLf)
+            objBody.Write(Attach.Item3, 0, Attach.Item3.Length)
+            FnWrite(vbCrLf & "--" & StrBoundary & "--" & vbCrLf)
+            Return objBody.ToArray()
+        End Using
+    End Function
+
+    Private Function Send(objUri As Uri, BytBody() As Byte, Optional StrContentType As String = "application/x-www-form-urlencoded") As String
         Dim objRequest As HttpWebRequest = CType(WebRequest.Create(objUri), HttpWebRequest)
         objRequest.CookieContainer = objCookies
-        If StrBody IsNot Nothing Then
+        If BytBody IsNot Nothing Then
             objRequest.Method = "POST"
-            objRequest.ContentType = "application/x-www-form-urlencoded"
-            Dim BytBody() As Byte = Encoding.UTF8.GetBytes(StrBody)
+            objRequest.ContentType = StrContentType
             Using objStream As Stream = objRequest.GetRequestStream()
                 objStream.Write(BytBody, 0, BytBody.Length)
             End Using
