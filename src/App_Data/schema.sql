@@ -16,9 +16,9 @@ CREATE INDEX OM_REC_KEY ON OM_REC (Family, RecKey, State);
 CREATE TABLE OM_LIST (Purpose TEXT COLLATE NOCASE, Seq INTEGER, Text TEXT, Value TEXT);
 CREATE INDEX OM_LIST_PURPOSE ON OM_LIST (Purpose);
 
--- Rows of an uploaded sheet, one batch an upload.
+-- Rows of an uploaded sheet, one batch an upload. Status: Loaded, then Processed once the batch is applied.
 CREATE TABLE OM_UPLOAD (UploadId INTEGER PRIMARY KEY AUTOINCREMENT, BatchId TEXT, Family TEXT, FilePath TEXT,
-  FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT);
+  FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT, Status TEXT);
 
 INSERT INTO USR_MST VALUES ('MAKER', 'maker123', 'Maker', 'MKR', '001', 'Main Branch', 'WELNONO Bank', 'WELNONO',
   '14/12/2026', 'INR', 'EN', 'Back office');
@@ -153,6 +153,20 @@ INSERT INTO MNU_MST VALUES ('RF108', 'M000', 'CLMREP', 'Refinance claim, repleni
   'Refinance/ClaimReplenish', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 807);
 INSERT INTO MNU_MST VALUES ('RF109', 'M000', 'REFCLS', 'Refinance closure', '/UL_RefinanceClosure.aspx', 'S',
   'Refinance/Closure', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 808);
+INSERT INTO MNU_MST VALUES ('UP101', 'M000', 'ACTENQ', 'Account enquiry upload', '/UL_AcctEnq_Add.aspx', 'S',
+  'Uploads/AccountEnquiryUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 900);
+INSERT INTO MNU_MST VALUES ('UP102', 'M000', 'ENQUIR', 'Account enquiry', '/UL_Enquire.aspx', 'S',
+  'Uploads/AccountEnquiry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 901);
+INSERT INTO MNU_MST VALUES ('UP103', 'M000', 'BRSFET', 'Bank statement fetch', '/UL_BRSBRIDFETCH_CCC.aspx', 'S',
+  'Uploads/BankStatementFetch', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 902);
+INSERT INTO MNU_MST VALUES ('UP104', 'M000', 'CERBLK', 'Bulk registration upload', '/UL_Cersai_Bulk.aspx', 'S',
+  'Uploads/BulkRegistration', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 903);
+INSERT INTO MNU_MST VALUES ('UP105', 'M000', 'COLUPL', 'Collection upload', '/UL_Collection_Add.aspx', 'S',
+  'Uploads/CollectionUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 904);
+INSERT INTO MNU_MST VALUES ('UP106', 'M000', 'ECSADV', 'ECS advance upload', '/UL_ECSAdv_Add.aspx', 'S',
+  'Uploads/ECSAdvanceUpload', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 905);
+INSERT INTO MNU_MST VALUES ('UP107', 'M000', 'UMRNDF', 'UMRN difference upload', '/UL_Nach_umnrno.aspx', 'S',
+  'Uploads/UMRNDifference', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 906);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
