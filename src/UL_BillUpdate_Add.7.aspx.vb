@@ -182,11 +182,11 @@ Partial Public Class UL_BillUpdate_Add
     End Function
 
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim oNode As Xml.XmlNode
-        Dim objDOMDocument As Xml.XmlDocument
+        Dim oNode As System.Xml.XmlNode
+        Dim objDOMDocument As System.Xml.XmlDocument
         Dim NodeCount As Integer
         Try
-            objDOMDocument = New Xml.XmlDocument
+            objDOMDocument = New System.Xml.XmlDocument
             objDOMDocument.XmlResolver = Nothing
             objDOMDocument.LoadXml(StrXML)
             oNode = objDOMDocument.SelectSingleNode("ERRMSG")
@@ -200,8 +200,8 @@ Partial Public Class UL_BillUpdate_Add
 
     End Function
 
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
-        Dim oElement As Xml.XmlElement
+    Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+        Dim oElement As System.Xml.XmlElement
         Try
             oElement = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = oElement("BTNTYPE").InnerText
@@ -216,11 +216,11 @@ Partial Public Class UL_BillUpdate_Add
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Dim StrScript, BtnType, DefFocus, DefEvent, ScrType, Custommsg As String
-        Dim oNode As Xml.XmlNode
-        Dim objDOMDocument As Xml.XmlDocument
+        Dim oNode As System.Xml.XmlNode
+        Dim objDOMDocument As System.Xml.XmlDocument
         Dim blnIsValidations As Boolean
         Try
-            objDOMDocument = New Xml.XmlDocument
+            objDOMDocument = New System.Xml.XmlDocument
             objDOMDocument.XmlResolver = Nothing
             objDOMDocument.LoadXml(StrRtnErrMsg)
             oNode = objDOMDocument.SelectSingleNode("ERRMSG")
@@ -303,13 +303,13 @@ Partial Public Class UL_BillUpdate_Add
     End Function
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
-        Dim objDOMDocument As Xml.XmlDocument
-        Dim oElement As Xml.XmlElement
+        Dim objDOMDocument As System.Xml.XmlDocument
+        Dim oElement As System.Xml.XmlElement
         Try
-            objDOMDocument = New Xml.XmlDocument
+            objDOMDocument = New System.Xml.XmlDocument
             objDOMDocument.XmlResolver = Nothing
             objDOMDocument.LoadXml(XMLStr)
-            oElement = CType(objDOMDocument.GetElementsByTagName(TagName).Item(0), Xml.XmlElement)
+            oElement = CType(objDOMDocument.GetElementsByTagName(TagName).Item(0), System.Xml.XmlElement)
             oElement.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
             Return objDOMDocument.InnerXml
         Catch
@@ -318,10 +318,10 @@ Partial Public Class UL_BillUpdate_Add
     End Function
 
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
-        Dim objDOMDocument As Xml.XmlDocument
-        Dim oNodeList As Xml.XmlNodeList
+        Dim objDOMDocument As System.Xml.XmlDocument
+        Dim oNodeList As System.Xml.XmlNodeList
         Try
-            objDOMDocument = New Xml.XmlDocument
+            objDOMDocument = New System.Xml.XmlDocument
             objDOMDocument.XmlResolver = Nothing
             objDOMDocument.LoadXml(Str)
             oNodeList = objDOMDocument.GetElementsByTagName(TagName)

@@ -65,6 +65,10 @@ INSERT INTO MNU_MST VALUES ('ST105', 'M000', 'MONBEN', 'Monetary benefit', '/UL_
 INSERT INTO MNU_MST VALUES ('ST106', 'M000', 'PERBEN', 'Performance benefit', '/UL_PerBenefit_Add.aspx', 'S',
   'Staff/PerformanceBenefit', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 705);
 
+-- Pay and career screens
+INSERT INTO MNU_MST VALUES ('ST202', 'M000', 'BILUPD', 'Bill update', '/UL_BillUpdate_Add.aspx', 'S',
+  'Staff/BillUpdate', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 751);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
