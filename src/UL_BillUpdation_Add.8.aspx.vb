@@ -183,10 +183,10 @@ Partial Public Class UL_BillUpdation_Add
         End Try
     End Function
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim CaptionNode As Xml.XmlNodeList
-            Dim CntrlNode As Xml.XmlNode
+            Dim CaptionNode As System.Xml.XmlNodeList
+            Dim CntrlNode As System.Xml.XmlNode
             Dim CtrlCapFound As Boolean = False
             ' An empty ResValue equals Nothing in VB, so the caption is left as it is.
             If ResValue <> Nothing Then

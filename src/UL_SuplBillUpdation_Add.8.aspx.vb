@@ -369,7 +369,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     ''' Key fields and non-key fields are always toggled to opposite states, so only one group is
     ''' editable at a time.
     ''' </summary>
-    Public Function FnShowNonKeyFlds(ByVal ShwNonKeyflds As Boolean, Optional ByVal IsSetFocus As Boolean = True)
+    Public Function FnShowNonKeyFlds(Optional ByVal ShwNonKeyflds As Boolean = True, Optional ByVal IsSetFocus As Boolean = True)
         Try
             ' On a child page the parent form's controls stay locked whichever group is shown.
             If IsChildPage Then

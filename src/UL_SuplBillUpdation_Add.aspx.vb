@@ -52,7 +52,7 @@ Partial Public Class UL_SuplBillUpdation_Add
 
     'Row Highlighting
     Dim StrOpenPageName As String = "UL_BillUpdation_View.aspx"
-    Dim StrAddPageName As String = "UL_BillUpdation_Add.aspx"
+    Dim StrAddPageName As String = "UL_SuplBillUpdation_Add.aspx"
 
     ''' <summary>
     ''' Web Forms builds a new page instance for every request, so the field objects above are

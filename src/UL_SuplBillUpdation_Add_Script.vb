@@ -272,7 +272,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             FnClearCtls()
             FnClearDataset()
             FnClearKeyCtls()
-            FnShowNonKeyFlds()
+            FnShowNonKeyFlds(False)
         Catch
             Throw
         End Try

@@ -68,6 +68,10 @@ INSERT INTO MNU_MST VALUES ('ST106', 'M000', 'PERBEN', 'Performance benefit', '/
 -- Pay and career screens
 INSERT INTO MNU_MST VALUES ('ST202', 'M000', 'BILUPD', 'Bill update', '/UL_BillUpdate_Add.aspx', 'S',
   'Staff/BillUpdate', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 751);
+INSERT INTO MNU_MST VALUES ('ST203', 'M000', 'BILUPN', 'Bill updation', '/UL_BillUpdation_Add.aspx', 'S',
+  'Staff/BillUpdation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 752);
+INSERT INTO MNU_MST VALUES ('ST204', 'M000', 'SUPBIL', 'Supplementary bill updation', '/UL_SuplBillUpdation_Add.aspx', 'S',
+  'Staff/SupplementaryBill', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 753);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),

@@ -1,12 +1,8 @@
 Namespace OM_CustInfo
 
+    ''' <summary>A supplementary bill: kept apart from the bills, with their keys and first load.</summary>
     Public Class OM_SuplBillupdation
-        Inherits WELNONO.OMCore.OMScreen
-
-        Public Sub New()
-            MyBase.New("BranchID", "EmpNo", "Year", "Desig", "Month")
-        End Sub
-
+        Inherits OM_Billupdation
     End Class
 
 End Namespace
