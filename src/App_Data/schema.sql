@@ -72,6 +72,8 @@ INSERT INTO MNU_MST VALUES ('ST203', 'M000', 'BILUPN', 'Bill updation', '/UL_Bil
   'Staff/BillUpdation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 752);
 INSERT INTO MNU_MST VALUES ('ST204', 'M000', 'SUPBIL', 'Supplementary bill updation', '/UL_SuplBillUpdation_Add.aspx', 'S',
   'Staff/SupplementaryBill', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 753);
+INSERT INTO MNU_MST VALUES ('ST205', 'M000', 'TRFDTL', 'Staff transfer details', '/UL_TransferDetl_Add.aspx', 'S',
+  'Staff/TransferDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 754);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
