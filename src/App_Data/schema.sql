@@ -74,6 +74,8 @@ INSERT INTO MNU_MST VALUES ('ST204', 'M000', 'SUPBIL', 'Supplementary bill updat
   'Staff/SupplementaryBill', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 753);
 INSERT INTO MNU_MST VALUES ('ST205', 'M000', 'TRFDTL', 'Staff transfer details', '/UL_TransferDetl_Add.aspx', 'S',
   'Staff/TransferDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 754);
+INSERT INTO MNU_MST VALUES ('ST206', 'M000', 'CRDETL', 'Career details', '/UL_CrDetail_Add.aspx', 'S',
+  'Staff/CareerDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 755);
 
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
