@@ -37,8 +37,8 @@ Partial Class UL_PayMaster_Add
     ''' object for each one. A value set here is lost on the next postback unless it is also
     ''' kept in view state, session or a posted field.
     ''' </summary>
-    Dim objUIFunctions As WELNONO.clsUIFunctions
-    Dim StrSeperator As String
+    Dim objUIFunctions As New WELNONO.clsUIFunctions
+    Dim StrSeperator As String = objUIFunctions.FnGetDelimiter("GetIt")
 
     Dim strlang As String
     ''' <summary>
@@ -47,7 +47,7 @@ Partial Class UL_PayMaster_Add
     ''' </summary>
     Dim dsXML As DataSet
     'translation
-    Dim StrErrMsg As String
+    Dim StrErrMsg As String = "<ERRMSG></ERRMSG>"
     ''' <summary>
     ''' This flag starts as False on each request.
     ''' </summary>
@@ -58,12 +58,12 @@ Partial Class UL_PayMaster_Add
     Dim dsFlds As DataSet
 
 
-    Dim objAudTrl As WELNONOFRW.FRW.TTAuditTrail.DAL_AuditTrial
-    Dim objSecurity As WELNONO.SAM.ClsSecurity
+    Dim objAudTrl As New WELNONOFRW.FRW.TTAuditTrail.DAL_AuditTrial
+    Dim objSecurity As New WELNONO.SAM.ClsSecurity
 
     Dim ObjWELNONO As DAL_WELNONO.clsWELNONO
-    Dim objXmlMsg As TTXMLMessage.clsXMLMessage
-    Dim ObjOmMgr As OM_MainPage
+    Dim objXmlMsg As New TTXMLMessage.clsXMLMessage
+    Dim ObjOmMgr As New OM_MainPage
     ''' <summary>
     ''' This array is declared with no size, so it is Nothing until ReDim sizes it, and indexing
     ''' it before then throws.
@@ -71,21 +71,21 @@ Partial Class UL_PayMaster_Add
     Dim ColnEntVar() As Collection
     Dim StrScrType As String 'Add,modify,query
 
-    Dim objOMan As OM_CustInfo.OM_PayMst
+    Dim objOMan As New OM_CustInfo.OM_PayMst
 
     ''' <summary>
     ''' This starts as False on each request and becomes True only where code sets it.
     ''' </summary>
     Dim IsChildPage As Boolean
     Dim ActionTag As String
-    Dim objErr As WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
-    Dim objTdll As WELNONOFRW.FRW.TTDeveloper.StrManip
+    Dim objErr As New WELNONOFRW.FRW.TTErrorHandler.ErrorHandler
+    Dim objTdll As New WELNONOFRW.FRW.TTDeveloper.StrManip
     ''' <summary>
     ''' This starts as False on each request and becomes True only where code sets it.
     ''' </summary>
     Dim blnHasChildPage As Boolean
     Dim StrOpenPageName As String
-    Dim StrAddPageName As String
+    Dim StrAddPageName As String = "UL_PayMaster_Add.aspx"
 
 #Region " Web Form Designer Generated Code "
 

@@ -66,6 +66,8 @@ INSERT INTO MNU_MST VALUES ('ST106', 'M000', 'PERBEN', 'Performance benefit', '/
   'Staff/PerformanceBenefit', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 705);
 
 -- Pay and career screens
+INSERT INTO MNU_MST VALUES ('ST201', 'M000', 'PAYMST', 'Pay master', '/UL_PayMaster_Add.aspx', 'S',
+  'Staff/PayMaster', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 750);
 INSERT INTO MNU_MST VALUES ('ST202', 'M000', 'BILUPD', 'Bill update', '/UL_BillUpdate_Add.aspx', 'S',
   'Staff/BillUpdate', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 751);
 INSERT INTO MNU_MST VALUES ('ST203', 'M000', 'BILUPN', 'Bill updation', '/UL_BillUpdation_Add.aspx', 'S',

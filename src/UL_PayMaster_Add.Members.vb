@@ -1,0 +1,1157 @@
+' Page events, the data set, the control groups and the middle-tier calls of the pay master screen.
+Partial Public Class UL_PayMaster_Add
+    Inherits System.Web.UI.Page
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
+        Try
+            InitializeComponent()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            Dim StrScript As String
+            Dim arrRetVal() As String
+            Dim dcmXd As System.Xml.XmlDocument
+            Dim StrClckdButton As String
+            Dim objVal As Object
+
+            StrScript = "<script language=javascript> window.setTimeout('FnSessionEnded()'," & ((Session.Timeout * 60) * 1000) & ")</script>"
+            RegisterStartupScript("SessionExp", StrScript)
+
+            If Session("evUsrId") = "" Then
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                RegisterStartupScript("Login", StrScript)
+                Exit Sub
+            End If
+
+            If Not IsPostBack Then
+                FnVerifyChildPage()
+                FnInitScrSessions()
+            Else
+                IsChildPage = ViewState("IsChildPage")
+            End If
+
+            Session("UNQID") = Session.SessionID
+            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            If arrRetVal(0) <> "-1" Then
+                If ViewState("IsFromPostBack") = "True" Then
+                    ProcBtnUp()
+                Else
+                    ViewState("IsFromPostBack") = "True"
+                    StrRtnErrMsg = arrRetVal(1)
+                    FnShowMsgPage("PB", False)
+                End If
+                Exit Sub
+            End If
+
+            If Session("evScrType") <> Nothing And Trim(Session("evScrType")) <> "" Then
+                ViewState("ScrType") = Trim(Session("evScrType"))
+                Session("evScrType") = ""
+                HdnScrType.Value = Trim(ViewState("ScrType"))
+            End If
+            GetEntColFrmStorage()
+            ProcRefreshSessions()
+
+            If Not IsPostBack Then
+                If IsChildPage = False Then
+                    BtnParent.Visible = False
+                End If
+                BtnClose.Visible = False
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
+                    FnInitDataset()
+                    procInitEntVar()
+                Else
+                    GetDsfldsFrmSession()
+                End If
+
+                ProcAsgnEntValues()
+                StrXmlCaption = FnXMLforCaption()
+                dcmXd = New System.Xml.XmlDocument
+                dcmXd.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(dcmXd)
+                StrXmlCaption = dcmXd.InnerXml
+                objOMan.ScrXmlCaption = StrXmlCaption
+                ViewState("StrXmlCaption") = StrXmlCaption
+                StrDetXmlSchema = dsFlds.GetXmlSchema
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                ViewState("StrDetXmlSchema") = StrDetXmlSchema
+
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    ProcViewPgOpenAction()
+                End If
+
+                If Not Session("BtnTriggered") Is Nothing Then
+                    If Session("BtnTriggered") = "btnGetIt" Then
+                        Session.Remove("BtnTriggered")
+                        FnGetItAction()
+                    ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
+                        Session.Remove("BtnTriggered")
+                        Session.Remove("PrntIDs")
+                        StrClckdButton = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrClckdButton = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrClckdButton, False)
+                        GetEntColFrmStorage()
+                        GetDsfldsFrmSession()
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
+                        FnExecuteTask(False)
+                        FnRetriveFromDs()
+
+                        ToolTxt.Value = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        FnToolbarActions(ToolTxt.Value, True)
+
+                        dsFlds = Session("Dsflds")
+                        Session.Remove("Dsflds")
+                        FnRetriveFromDs()
+                    End If
+                End If
+
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
+                    If IsChildPage Then
+                        BtnParent.Visible = True
+                        FnInitDataset()
+                        FnRetSessionVar()
+                    Else
+                        BtnClose.Visible = True
+                        If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then
+                            ProcCancelAction()
+                        End If
+                    End If
+
+                    objVal = FnPageInitFuncs()
+                    If objVal <> "-1" Then
+                        ViewState("IsFromPostBack") = "True"
+                        FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
+                        Exit Sub
+                    Else
+                        FnRetriveFromDs()
+                        HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
+                        ViewState("DefaultOMTask") = ViewState("OMTaskGroup")
+                    End If
+                End If
+            Else
+                StrDetXmlSchema = ViewState("StrDetXmlSchema")
+                StrXmlCaption = ViewState("StrXmlCaption")
+                objOMan.ScrXmlCaption = StrXmlCaption
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                GetEntColFrmStorage()
+                GetDsfldsFrmSession()
+            End If
+
+            AsgnEntColintoStorage()
+            AsgnDsfldsintoSession()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Dim StrScript As String
+        Dim StrPrntPage As String
+        Try
+            StrPrntPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not IsPostBack Then
+                If Not Session(StrPrntPage & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(StrPrntPage & "PrntTlBarAXN")
+                End If
+                If Not Session(StrPrntPage & "CALLED") Is Nothing Then
+                    Session.Remove(StrPrntPage & "CALLED")
+                End If
+            End If
+
+            If Not IsStartupScriptRegistered("ExecuteTask") Then
+                FnExecuteTask(True)
+            End If
+
+            If ViewState("OMTaskGroup") <> Nothing Then
+                ProcRegStartOMTask(ViewState("OMTaskGroup"), False)
+            End If
+
+            StrScript = "<script language=JavaScript>"
+            StrScript = StrScript & "fnOnProcessEnd();<"
+            StrScript = StrScript & "/script>"
+            RegisterStartupScript("OnProcessEnd", StrScript)
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnToolHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
+        Try
+            FnToolbarActions(ToolTxt.Value.Trim, False)
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGHUHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
+        Try
+            If HdnErrMsgvalue.Value = "1" Then
+                ToolTxt.Value = "Z"
+                PrevToolTxt.Value = "Z"
+                FnChangeToPreTBAction()
+            Else
+                FnGHUToolBarAction(ToolTxt.Value.Trim, False)
+            End If
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
+        Try
+            ProcBtnUp()
+            Session("BtnTriggered") = "BtnParent"
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
+        Try
+            ProcBtnClose()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub TTCBsic_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTCBsic.TextChanged
+        Dim objVal As Object
+        Try
+            TTCBsic.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            objVal = FnUIEventRtnFuncs("TTCBsic", "TextChanged")
+            If objVal <> "-1" Then
+                ViewState("IsFromEvent") = "True" & "#" & "TTCBsic"
+                FnShowMsgPage(ToolTxt.Value.Trim, False)
+                FnGetOMTaskGroup(dsFlds)
+            Else
+                FnRetriveFromDs()
+                FnAssgnSessValFrmOM()
+                If FnRtnColValue("evOMSplValue") <> "" Then RegisterStartupScript("TTCBsic", FnRtnColValue("evOMSplValue"))
+            End If
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Function FnInitScrSessions()
+        Try
+            Dim StrTmp As String
+            StrTmp = HdnPageQryStrVal.Value
+
+            If Request.QueryString("MID") <> "" Then
+                HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
+            Else
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrTmp, 1) & "|"
+            End If
+
+            If Request.QueryString("SCR") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("SCR") & "|"
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 2) & "|"
+            End If
+
+            If Request.QueryString("MPT") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("MPT") & "|"
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 3) & "|"
+            End If
+
+            If Request.QueryString("ACR") <> "" Then
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("ACR")
+            Else
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(StrTmp, 4)
+            End If
+
+            If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnVerifyChildPage()
+        Try
+            If Request.QueryString("CHILD") Is Nothing Then
+                IsChildPage = False
+            Else
+                If Request.QueryString("CHILD") = "YES" Then
+                    IsChildPage = True
+                ElseIf Request.QueryString("CHILD") = "NO" Then
+                    IsChildPage = False
+                End If
+            End If
+            ViewState("IsChildPage") = IsChildPage
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetItAction()
+        Try
+            Dim StrTmp As String
+            StrTmp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(StrTmp + "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(StrTmp + "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(StrTmp + "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrTmp + "CALLED"))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnChkDBNull(ByVal strValue, ByVal StrType)
+        Try
+            Select Case UCase(Trim(StrType))
+                Case UCase("String")
+                    If IsDBNull(strValue) Then strValue = ""
+                Case UCase("Int16"), UCase("Int32"), UCase("Int64"), UCase("Double")
+                    If IsDBNull(strValue) Then strValue = 0
+            End Select
+            strValue = Replace(strValue, Chr(13) & Chr(10), "")
+            strValue = Replace(strValue, Chr(13), "")
+            strValue = Replace(strValue, Chr(10), "")
+            Return Trim(strValue)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
+        Try
+            Dim StrRtnOMScript As String = ""
+            Dim Count As Integer
+            For Count = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
+                Dim dRow As DataRow = dsFlds.Tables("TBLOMTASK").Rows(Count)
+                Dim StrCtrlId As String = Trim(FnChkDBNull(dRow("CTLID"), "String"))
+                Dim StrEnable As String = LCase(Trim(FnChkDBNull(dRow("ENABLE"), "String")))
+                Dim StrVisible As String = LCase(Trim(FnChkDBNull(dRow("VISIBLE"), "String")))
+                Dim StrReadOnly As String = LCase(Trim(FnChkDBNull(dRow("READONLY"), "String")))
+                Dim StrRowHide As String = LCase(Trim(FnChkDBNull(dRow("ROWHIDE"), "String")))
+                Dim StrClearCtrls As String = LCase(Trim(FnChkDBNull(dRow("CLEARCTL"), "String")))
+                Dim StrFocusToCtrl As String = Trim(FnChkDBNull(dRow("FOCUSTOCTRL"), "String"))
+                If StrCtrlId <> "" Then
+                    StrRtnOMScript = StrRtnOMScript & "FnTaskGroupsProp('" & StrCtrlId & "','" & StrEnable & "','" & StrVisible & "','" & StrReadOnly & "','" & StrRowHide & "','" & StrClearCtrls & "')" & vbCrLf
+                    If StrFocusToCtrl <> "" Then
+                        ViewState("FocusToCtrl") = StrFocusToCtrl
+                    End If
+                End If
+            Next
+            Return StrRtnOMScript
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
+        Try
+            Dim StrOMScript As String
+            StrOMScript = FnOMTaskGroupsProp(dsFlds)
+            If StrOMScript <> "" Then
+                ViewState("OMTaskGroup") = StrOMScript
+                ProcRegStartOMTask(StrOMScript, IsStartupScriptRegistered("OMTask"))
+                If ViewState("FocusToCtrl") <> vbNullString Then
+                    SetFocus(CStr(ViewState("FocusToCtrl")))
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+        Dim xmlNdList As System.Xml.XmlNodeList
+        Dim xmlNd As System.Xml.XmlNode
+        Try
+            If ResValue <> vbNullString Then
+                xmlNd = xmlDoc.SelectSingleNode("DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName")
+                If Not IsNothing(xmlNd) Then
+                    xmlNdList = xmlNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlNdList.Count > 0 Then
+                        xmlNdList.Item(0).InnerText = ResValue
+                        Return ResValue
+                    End If
+                End If
+            End If
+            Return strCaptn
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnRecModifyStatus(Optional ByVal IsFrmErrMsg As Boolean = False)
+        Try
+            If IsFrmErrMsg = False Then
+                Dim StrArr() As String
+                If HdnDynTlBrChange.Value <> "" Then
+                    StrArr = Split(HdnDynTlBrChange.Value, "#")
+                    If StrArr(0) <> ToolTxt.Value Then
+                        ViewState("DynTlBar") = HdnDynTlBrChange.Value
+                        HdnDynTlBrChange.Value = ""
+                    End If
+                End If
+            Else
+                If Not ViewState("DynTlBar") = "" Then
+                    Dim StrDynToolBar() As String
+                    StrDynToolBar = Split(ViewState("DynTlBar"), "#")
+                    If StrDynToolBar(0) = ToolTxt.Value Then
+                        HdnDynTlBrChange.Value = ViewState("DynTlBar")
+                        ViewState("DynTlBar") = ""
+                    End If
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
+        Try
+            Dim strKeyWords() As String
+            strKeyWords = Split(KeyWords, StrSeperator)
+            Dim n, y As Integer
+            n = strKeyWords.Length - 1
+            For y = 3 To n Step 1
+                Select Case y
+                    Case 3
+                        TXTBranchID.Text = strKeyWords(3).ToString
+                    Case 4
+                        TXTEmpNo.Text = strKeyWords(4).ToString
+                End Select
+            Next
+
+            If (strKeyWords.Length() > 1) Then
+                Select Case strKeyWords(2)
+                    Case "C"
+                        ToolTxt.Value = strKeyWords(2)
+                        FnToolbarActions("M", True)
+                    Case ""
+                        ToolTxt.Value = "Z"
+                        FnToolbarActions("Z", True)
+                    Case Else
+                        ToolTxt.Value = strKeyWords(2)
+                        FnToolbarActions(ToolTxt.Value, True)
+                End Select
+            Else
+                ToolTxt.Value = "Z"
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnRetSessionVar()
+        Try
+            If StrScrType = "V" Then
+                ToolTxt.Value = "V"
+            Else
+                ToolTxt.Value = Session("ParentPgAction")
+            End If
+            FnChangeColValues("evOprtnTag", ToolTxt.Value, False)
+            FnAssignToDataset()
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnSaveValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnRetValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnRetValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetUnauthorised() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetUnauthorised = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetHistoryValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetHistoryValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnGetDraftValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetDraftValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnDeleteValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnInitDataset()
+        Try
+            dsFlds = New DataSet
+            dsFlds.DataSetName = "DETAIL"
+
+            dsFlds.Tables.Add("TBLCONTROL")
+            dsFlds.Tables("TBLCONTROL").Rows.Add(dsFlds.Tables("TBLCONTROL").NewRow)
+            With dsFlds.Tables("TBLCONTROL").Columns
+                .Add("DBranchID", System.Type.GetType("System.String"))
+                .Add("BranchID", System.Type.GetType("System.String"))
+                .Add("DEmpNo", System.Type.GetType("System.String"))
+                .Add("EmpNo", System.Type.GetType("System.String"))
+                .Add("ScaleID", System.Type.GetType("System.String"))
+                .Add("DScaleID", System.Type.GetType("System.String"))
+                .Add("Bsic", System.Type.GetType("System.Double"))
+                .Add("DBsic", System.Type.GetType("System.String"))
+                .Add("Basic", System.Type.GetType("System.String"))
+                .Add("ValueDt", System.Type.GetType("System.String"))
+                .Add("SplPay", System.Type.GetType("System.Double"))
+                .Add("DSplPay", System.Type.GetType("System.String"))
+                .Add("CshAllow", System.Type.GetType("System.Double"))
+                .Add("StrDt", System.Type.GetType("System.String"))
+                .Add("EndDt", System.Type.GetType("System.String"))
+                .Add("Qtrs", System.Type.GetType("System.String"))
+                .Add("Qrstype", System.Type.GetType("System.String"))
+                .Add("QrtAllow", System.Type.GetType("System.Double"))
+                .Add("Hra", System.Type.GetType("System.String"))
+                .Add("GradPay", System.Type.GetType("System.Double"))
+                .Add("NewsAllow", System.Type.GetType("System.Double"))
+                .Add("SplAlow", System.Type.GetType("System.Double"))
+                .Add("ConveyAlow", System.Type.GetType("System.Double"))
+                .Add("Washalow", System.Type.GetType("System.Double"))
+                .Add("Gis", System.Type.GetType("System.Double"))
+                .Add("GISValueDt", System.Type.GetType("System.String"))
+                .Add("Vpf", System.Type.GetType("System.Double"))
+                .Add("VPFValueDt", System.Type.GetType("System.String"))
+                .Add("Rd", System.Type.GetType("System.Double"))
+                .Add("RDvalueDt", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLCONTROLDEF")
+            dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            With dsFlds.Tables("TBLCONTROLDEF").Columns
+                .Add("HDU_PK_ID", System.Type.GetType("System.String"))
+                .Add("URL", System.Type.GetType("System.String"))
+                .Add("DynTlBrChange", System.Type.GetType("System.String"))
+                .Add("DisableAll", System.Type.GetType("System.String"))
+            End With
+
+            dsFlds.Tables.Add("TBLOMTASK")
+            dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            With dsFlds.Tables("TBLOMTASK").Columns
+                .Add("CTLID", System.Type.GetType("System.String"))
+                .Add("ENABLE", System.Type.GetType("System.String"))
+                .Add("VISIBLE", System.Type.GetType("System.String"))
+                .Add("READONLY", System.Type.GetType("System.String"))
+                .Add("ROWHIDE", System.Type.GetType("System.String"))
+                .Add("CLEARCTL", System.Type.GetType("System.String"))
+                .Add("FOCUSTOCTRL", System.Type.GetType("System.String"))
+            End With
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnAssignToDataset()
+        Try
+            If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROL").Rows.Add(dsFlds.Tables("TBLCONTROL").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROL").Rows(0)
+                .Item("DBranchID") = DTXTBranchID.Text.ToString
+                .Item("BranchID") = TXTBranchID.Text.ToString
+                .Item("DEmpNo") = DTXTEmpNo.Text.ToString
+                .Item("EmpNo") = TXTEmpNo.Text.ToString
+                .Item("ScaleID") = TXTScaleID.Text.ToString
+                .Item("DScaleID") = DTXTScaleID.Text.ToString
+                .Item("Bsic") = TTCBsic.NumericValue
+                .Item("DBsic") = DTTCBsic.Text.ToString
+                .Item("Basic") = CBOBasic.SelectedItem.Value.ToString
+                .Item("ValueDt") = TTDValueDt.Text.ToString
+                .Item("SplPay") = TTCSplPay.NumericValue
+                .Item("DSplPay") = DTTCSplPay.Text.ToString
+                .Item("CshAllow") = TTCCshAllow.NumericValue
+                .Item("StrDt") = TTDStrDt.Text.ToString
+                .Item("EndDt") = TTDEndDt.Text.ToString
+                .Item("Qtrs") = CBOQtrs.SelectedItem.Value.ToString
+                .Item("Qrstype") = CBOQrstype.SelectedItem.Value.ToString
+                .Item("QrtAllow") = TTCQrtAllow.NumericValue
+                .Item("Hra") = CBOHra.SelectedItem.Value.ToString
+                .Item("GradPay") = TTCGradPay.NumericValue
+                .Item("NewsAllow") = TTCNewsAllow.NumericValue
+                .Item("SplAlow") = TTCSplAlow.NumericValue
+                .Item("ConveyAlow") = TTCConveyAlow.NumericValue
+                .Item("Washalow") = TTCWashalow.NumericValue
+                .Item("Gis") = TTCGis.NumericValue
+                .Item("GISValueDt") = TTDGISValueDt.Text.ToString
+                .Item("Vpf") = TTCVpf.NumericValue
+                .Item("VPFValueDt") = TTDVPFValueDt.Text.ToString
+                .Item("Rd") = TTCRd.NumericValue
+                .Item("RDvalueDt") = TTDRDvalueDt.Text.ToString
+            End With
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                .Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString
+                .Item("URL") = HDN_URL.Value.ToString
+                .Item("DynTlBrChange") = HdnDynTlBrChange.Value.ToString
+                .Item("DisableAll") = HDNDisableAll.Value.ToString
+            End With
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnRetriveFromDs()
+        Try
+            sbRecStatus.InnerText = FnRtnColValue("evRecStatus")
+            sbRecModifiedStatus.InnerText = FnRtnColValue("evRecModifiedStatus")
+            sbModifiedBy.InnerText = FnRtnColValue("evModifiedBy")
+            sbModifiedDate.InnerText = FnRtnColValue("evModifiedDate")
+
+            If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROL").Rows.Add(dsFlds.Tables("TBLCONTROL").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROL").Rows(0)
+                DTXTBranchID.Text = FnChkDBNull(.Item("DBranchID"), "String")
+                TXTBranchID.Text = FnChkDBNull(.Item("BranchID"), "String")
+                DTXTEmpNo.Text = FnChkDBNull(.Item("DEmpNo"), "String")
+                TXTEmpNo.Text = FnChkDBNull(.Item("EmpNo"), "String")
+                TXTScaleID.Text = FnChkDBNull(.Item("ScaleID"), "String")
+                DTXTScaleID.Text = FnChkDBNull(.Item("DScaleID"), "String")
+                TTCBsic.Text = FnChkDBNull(.Item("Bsic"), "Double")
+                DTTCBsic.Text = FnChkDBNull(.Item("DBsic"), "String")
+                CBOBasic.ClearSelection()
+                CBOBasic.Items.FindByValue(FnChkDBNull(.Item("Basic"), "String")).Selected = True
+                TTDValueDt.Text = FnChkDBNull(.Item("ValueDt"), "String")
+                TTCSplPay.Text = FnChkDBNull(.Item("SplPay"), "Double")
+                DTTCSplPay.Text = FnChkDBNull(.Item("DSplPay"), "String")
+                TTCCshAllow.Text = FnChkDBNull(.Item("CshAllow"), "Double")
+                TTDStrDt.Text = FnChkDBNull(.Item("StrDt"), "String")
+                TTDEndDt.Text = FnChkDBNull(.Item("EndDt"), "String")
+                CBOQtrs.ClearSelection()
+                CBOQtrs.Items.FindByValue(FnChkDBNull(.Item("Qtrs"), "String")).Selected = True
+                CBOQrstype.ClearSelection()
+                CBOQrstype.Items.FindByValue(FnChkDBNull(.Item("Qrstype"), "String")).Selected = True
+                TTCQrtAllow.Text = FnChkDBNull(.Item("QrtAllow"), "Double")
+                CBOHra.ClearSelection()
+                CBOHra.Items.FindByValue(FnChkDBNull(.Item("Hra"), "String")).Selected = True
+                TTCGradPay.Text = FnChkDBNull(.Item("GradPay"), "Double")
+                TTCNewsAllow.Text = FnChkDBNull(.Item("NewsAllow"), "Double")
+                TTCSplAlow.Text = FnChkDBNull(.Item("SplAlow"), "Double")
+                TTCConveyAlow.Text = FnChkDBNull(.Item("ConveyAlow"), "Double")
+                TTCWashalow.Text = FnChkDBNull(.Item("Washalow"), "Double")
+                TTCGis.Text = FnChkDBNull(.Item("Gis"), "Double")
+                TTDGISValueDt.Text = FnChkDBNull(.Item("GISValueDt"), "String")
+                TTCVpf.Text = FnChkDBNull(.Item("Vpf"), "Double")
+                TTDVPFValueDt.Text = FnChkDBNull(.Item("VPFValueDt"), "String")
+                TTCRd.Text = FnChkDBNull(.Item("Rd"), "Double")
+                TTDRDvalueDt.Text = FnChkDBNull(.Item("RDvalueDt"), "String")
+            End With
+
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                HDN_HDU_PK_ID.Value = FnChkDBNull(.Item("HDU_PK_ID"), "String")
+                HDN_URL.Value = FnChkDBNull(.Item("URL"), "String")
+                HdnDynTlBrChange.Value = FnChkDBNull(.Item("DynTlBrChange"), "String")
+                HDNDisableAll.Value = FnChkDBNull(.Item("DisableAll"), "String")
+            End With
+
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            FnGetOMTaskGroup(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearParentFrmCtls()
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearCtls()
+        Try
+            TXTScaleID.Text = ""
+            TTCBsic.Text = ""
+            CBOBasic.ClearSelection()
+            TTDValueDt.Text = ""
+            TTCSplPay.Text = ""
+            TTCCshAllow.Text = ""
+            TTDStrDt.Text = ""
+            TTDEndDt.Text = ""
+            CBOQtrs.ClearSelection()
+            CBOQrstype.ClearSelection()
+            TTCQrtAllow.Text = ""
+            CBOHra.ClearSelection()
+            TTCGradPay.Text = ""
+            TTCNewsAllow.Text = ""
+            TTCSplAlow.Text = ""
+            TTCConveyAlow.Text = ""
+            TTCWashalow.Text = ""
+            TTCGis.Text = ""
+            TTDGISValueDt.Text = ""
+            TTCVpf.Text = ""
+            TTDVPFValueDt.Text = ""
+            TTCRd.Text = ""
+            TTDRDvalueDt.Text = ""
+            DTXTScaleID.Text = ""
+            DTTCBsic.Text = ""
+            DTTCSplPay.Text = ""
+            HDN_HDU_PK_ID.Value = ""
+            HDN_URL.Value = ""
+            HdnDynTlBrChange.Value = ""
+            HDNDisableAll.Value = ""
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearParentFrmKeyCtls()
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearKeyCtls()
+        Try
+            TXTBranchID.Text = ""
+            TXTEmpNo.Text = ""
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnFocusToFirstCtl()
+        Try
+            If IsChildPage Then
+                If TXTScaleID.Enabled = True Then SetFocus("TXTScaleID")
+            Else
+                If TXTScaleID.Enabled = True Then SetFocus("TXTScaleID")
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmCtls(ByVal Enabled As Boolean)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableCtls(ByVal Enabled As Boolean)
+        Try
+            TXTScaleID.Enabled = Enabled
+            TTCBsic.Enabled = Enabled
+            CBOBasic.Enabled = Enabled
+            TTDValueDt.Enabled = Enabled
+            TTCSplPay.Enabled = Enabled
+            TTCCshAllow.Enabled = Enabled
+            TTDStrDt.Enabled = Enabled
+            TTDEndDt.Enabled = Enabled
+            CBOQtrs.Enabled = Enabled
+            CBOQrstype.Enabled = Enabled
+            TTCQrtAllow.Enabled = Enabled
+            CBOHra.Enabled = Enabled
+            TTCGradPay.Enabled = Enabled
+            TTCNewsAllow.Enabled = Enabled
+            TTCSplAlow.Enabled = Enabled
+            TTCConveyAlow.Enabled = Enabled
+            TTCWashalow.Enabled = Enabled
+            TTCGis.Enabled = Enabled
+            TTDGISValueDt.Enabled = Enabled
+            TTCVpf.Enabled = Enabled
+            TTDVPFValueDt.Enabled = Enabled
+            TTCRd.Enabled = Enabled
+            TTDRDvalueDt.Enabled = Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableBtnCtls(ByVal Enabled As Boolean)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmKeyCtls(ByVal Enabled As Boolean)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableKeyCtls(ByVal Enabled As Boolean)
+        Try
+            TXTBranchID.Enabled = Enabled
+            TXTEmpNo.Enabled = Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmSubKeyCtls(ByVal Enabled As Boolean)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableSubKeyCtls(ByVal Enabled As Boolean)
+        Try
+            TTFTXTEmpNo.Disabled = Not Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableParentFrmSubCtls(ByVal Enabled As Boolean)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnEnableSubCtls(ByVal Enabled As Boolean)
+        Try
+            TTFTXTScaleID.Disabled = Not Enabled
+            TTFTTCBsic.Disabled = Not Enabled
+            TTFTTCSplPay.Disabled = Not Enabled
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnClearDataset()
+        Try
+            If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROL").Rows.Add(dsFlds.Tables("TBLCONTROL").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROL").Rows(0)
+                .Item("DBranchID") = ""
+                .Item("BranchID") = ""
+                .Item("DEmpNo") = ""
+                .Item("EmpNo") = ""
+                .Item("ScaleID") = ""
+                .Item("DScaleID") = ""
+                .Item("Bsic") = 0
+                .Item("DBsic") = ""
+                .Item("Basic") = ""
+                .Item("ValueDt") = ""
+                .Item("SplPay") = 0
+                .Item("DSplPay") = ""
+                .Item("CshAllow") = 0
+                .Item("StrDt") = ""
+                .Item("EndDt") = ""
+                .Item("Qtrs") = ""
+                .Item("Qrstype") = ""
+                .Item("QrtAllow") = 0
+                .Item("Hra") = ""
+                .Item("GradPay") = 0
+                .Item("NewsAllow") = 0
+                .Item("SplAlow") = 0
+                .Item("ConveyAlow") = 0
+                .Item("Washalow") = 0
+                .Item("Gis") = 0
+                .Item("GISValueDt") = ""
+                .Item("Vpf") = 0
+                .Item("VPFValueDt") = ""
+                .Item("Rd") = 0
+                .Item("RDvalueDt") = ""
+            End With
+            If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(dsFlds.Tables("TBLCONTROLDEF").NewRow)
+            End If
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                .Item("HDU_PK_ID") = ""
+                .Item("URL") = ""
+                .Item("DynTlBrChange") = ""
+                .Item("DisableAll") = ""
+            End With
+            If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
+                dsFlds.Tables("TBLOMTASK").Rows.Add(dsFlds.Tables("TBLOMTASK").NewRow)
+            End If
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnShowNonKeyFlds(ByVal ShwNonKeyflds As Boolean, Optional ByVal IsSetFocus As Boolean = True)
+        Try
+            If IsChildPage = True Then
+                FnEnableParentFrmCtls(False)
+                FnEnableParentFrmSubCtls(False)
+                FnEnableParentFrmKeyCtls(False)
+                FnEnableParentFrmSubKeyCtls(False)
+            Else
+                FnEnableParentFrmCtls(ShwNonKeyflds)
+                FnEnableParentFrmSubCtls(ShwNonKeyflds)
+                FnEnableParentFrmKeyCtls(Not (ShwNonKeyflds))
+                FnEnableParentFrmSubKeyCtls(Not (ShwNonKeyflds))
+            End If
+            FnEnableCtls(ShwNonKeyflds)
+            FnEnableSubCtls(ShwNonKeyflds)
+            FnEnableKeyCtls(Not (ShwNonKeyflds))
+            FnEnableSubKeyCtls(Not (ShwNonKeyflds))
+            If IsSetFocus = True Then
+                If ShwNonKeyflds = True Then
+                    FnFocusToFirstCtl()
+                Else
+                    FnFocusToFirstKCtl()
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnFocusToFirstKCtl()
+        Try
+            If IsChildPage Then
+                If TXTBranchID.Enabled = True Then SetFocus("TXTBranchID")
+            Else
+                If TXTBranchID.Enabled = True Then SetFocus("TXTBranchID")
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnExecuteValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnExecuteValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnPrintValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPrintValues = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnPageInitFuncs() As String
+        Try
+            Dim FnRetArr() As String
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnRetArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(FnRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPageInitFuncs = FnRetArr(0)
+            FnExecuteTask()
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnAssgnSessValFrmOM()
+        Try
+            If FnRtnColValue("evOMSessionValue") <> "" Then
+                Dim y As Integer
+                Dim StrRows() As String
+                Dim StrCols() As String
+                StrRows = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
+                For y = 0 To StrRows.Length - 1
+                    If StrRows(y) <> "" Then
+                        StrCols = FnSplit(StrRows(y), "|")
+                        If StrCols(0) <> "" Then
+                            Session(StrCols(0)) = StrCols(1)
+                        End If
+                    End If
+                Next
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
+        Try
+            Return (Split(Value, Splitter))
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim StrDBVales() As String
+            StrDBVales = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrDBVales(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnUIEventRtnFuncs = StrDBVales(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
+        Try
+            Dim StrTasks() As String = Split(Value, "|")
+            Dim StrCalls As String = ""
+            For Each StrTask As String In StrTasks
+                If FnName <> "" Then
+                    StrCalls = StrCalls & FnName & "('" & StrTask & "');"
+                Else
+                    FnExeCuteServerTasks(StrTask)
+                End If
+            Next
+            Return StrCalls
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
+        Try
+            ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
+            If ViewState("ScrTaskName") <> "" Then
+                Dim StrScript As String = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                If IsFromPB = False Then
+                    RegisterStartupScript("ExecuteTask", StrScript)
+                Else
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
+                End If
+                FnSplitTaskGrp(ViewState("ScrTaskName"), "")
+                AsgnEntColintoStorage()
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Private Function FnExeCuteServerTasks(ByVal TaskName As String)
+        Try
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Public Function FnXMLforCaption() As String
+        Try
+            Return "<DETAIL>  <Table>    <PageCtlName>AllowanceDetails</PageCtlName>    <PageCtlCaption>AllowanceDetails</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Basic</PageCtlName>    <PageCtlCaption>New Basic</PageCtlCaption>  </Table>  <Table>    <PageCtlName>BranchID</PageCtlName>    <PageCtlCaption>Branch ID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Bsic</PageCtlName>    <PageCtlCaption>Basic</PageCtlCaption>  </Table>  <Table>    <PageCtlName>ConveyAlow</PageCtlName>    <PageCtlCaption>Conveyance Allowance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>CshAllow</PageCtlName>    <PageCtlCaption>Cashier Allowance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>EmpNo</PageCtlName>    <PageCtlCaption>Employee No</PageCtlCaption>  </Table>  <Table>    <PageCtlName>EndDt</PageCtlName>    <PageCtlCaption>CashAllowance EndDate</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Gis</PageCtlName>    <PageCtlCaption>Group Insurance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>GradPay</PageCtlName>    <PageCtlCaption>GradePay</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Hra</PageCtlName>    <PageCtlCaption>HRA-150%</PageCtlCaption>  </Table>  <Table>    <PageCtlName>NewsAllow</PageCtlName>    <PageCtlCaption>NewsPaper Allowance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>PGCaption</PageCtlName>    <PageCtlCaption>Pay Master</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Qrstype</PageCtlName>    <PageCtlCaption>Quarters Type</PageCtlCaption>  </Table>  <Table>    <PageCtlName>QrtAllow</PageCtlName>    <PageCtlCaption>Quarters Allowance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Qtrs</PageCtlName>    <PageCtlCaption>Quarters</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Rd</PageCtlName>    <PageCtlCaption>R.D</PageCtlCaption>  </Table>  <Table>    <PageCtlName>ScaleID</PageCtlName>    <PageCtlCaption>Scale Type</PageCtlCaption>  </Table>  <Table>    <PageCtlName>SplAlow</PageCtlName>    <PageCtlCaption>Special Allowance</PageCtlCaption>  </Table>  <Table>    <PageCtlName>SplPay</PageCtlName>    <PageCtlCaption>Special Pay</PageCtlCaption>  </Table>  <Table>    <PageCtlName>StrDt</PageCtlName>    <PageCtlCaption>CashAllowance StartDate</PageCtlCaption>  </Table>  <Table>    <PageCtlName>ValueDt</PageCtlName>    <PageCtlCaption>Value Date</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Vpf</PageCtlName>    <PageCtlCaption>Vol.Provident Fund</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Washalow</PageCtlName>    <PageCtlCaption>Washing Allowance</PageCtlCaption>  </Table></DETAIL>"
+        Catch
+            Throw
+        End Try
+    End Function
+
+End Class
