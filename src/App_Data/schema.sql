@@ -168,6 +168,20 @@ INSERT INTO MNU_MST VALUES ('UP106', 'M000', 'ECSADV', 'ECS advance upload', '/U
 INSERT INTO MNU_MST VALUES ('UP107', 'M000', 'UMRNDF', 'UMRN difference upload', '/UL_Nach_umnrno.aspx', 'S',
   'Uploads/UMRNDifference', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS', 906);
 
+-- Pay and career screens
+INSERT INTO MNU_MST VALUES ('ST201', 'M000', 'PAYMST', 'Pay master', '/UL_PayMaster_Add.aspx', 'S',
+  'Staff/PayMaster', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 750);
+INSERT INTO MNU_MST VALUES ('ST202', 'M000', 'BILUPD', 'Bill update', '/UL_BillUpdate_Add.aspx', 'S',
+  'Staff/BillUpdate', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 751);
+INSERT INTO MNU_MST VALUES ('ST203', 'M000', 'BILUPN', 'Bill updation', '/UL_BillUpdation_Add.aspx', 'S',
+  'Staff/BillUpdation', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 752);
+INSERT INTO MNU_MST VALUES ('ST204', 'M000', 'SUPBIL', 'Supplementary bill updation', '/UL_SuplBillUpdation_Add.aspx', 'S',
+  'Staff/SupplementaryBill', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 753);
+INSERT INTO MNU_MST VALUES ('ST205', 'M000', 'TRFDTL', 'Staff transfer details', '/UL_TransferDetl_Add.aspx', 'S',
+  'Staff/TransferDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 754);
+INSERT INTO MNU_MST VALUES ('ST206', 'M000', 'CRDETL', 'Career details', '/UL_CrDetail_Add.aspx', 'S',
+  'Staff/CareerDetails', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 755);
+
 INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('DSAStatus', 1, 'Active', 'A'), ('DSAStatus', 2, 'Inactive', 'I'), ('DSAStatus', 3, 'Blacklisted', 'B'),
   ('DSAResiPrf', 1, 'Ration card', 'RC'), ('DSAResiPrf', 2, 'Electricity bill', 'EB'), ('DSAResiPrf', 3, 'Passport', 'PP'),
