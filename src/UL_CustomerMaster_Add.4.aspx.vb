@@ -192,7 +192,7 @@ Partial Public Class UL_CustomerMaster_Add
     Private Sub IMGImage_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles IMGImage.ServerClick
         Try
             Session("Purpose") = "CUS"
-            Session("ID") = IMGImage
+            Session("ID") = TXTBrId.Text & "|" & TXTCusID.Text
             Dim scriptstr As String
             scriptstr = "<script language='javascript'>var objAdd=new Object();objAdd=window.open(""/Includes/UL_Image.aspx"",'Image','height=300,fullscreen=no,width=500,status=yes,toolbar=no,menubar=no,left=150,top=150,resizable=no,location=no');</script>"
             RegisterStartupScript("Image", scriptstr)

@@ -1,4 +1,4 @@
--- WELNONO database: users, menu, audit trail, records with their maker/checker state, list items, uploads.
+-- WELNONO database: users, menu, audit trail, records with their maker/checker state, list items, uploads, images.
 
 CREATE TABLE USR_MST (UsrId TEXT PRIMARY KEY, Pwd TEXT NOT NULL, UsrName TEXT, JobRole TEXT, BrId TEXT,
   BrName TEXT, BnkName TEXT, CmpName TEXT, BusnsDt TEXT, BrCyId TEXT, BrDefLangId TEXT, PrdDesc TEXT);
@@ -19,6 +19,11 @@ CREATE INDEX OM_LIST_PURPOSE ON OM_LIST (Purpose);
 -- Rows of an uploaded sheet, one batch an upload. Status: Loaded, then Processed once the batch is applied.
 CREATE TABLE OM_UPLOAD (UploadId INTEGER PRIMARY KEY AUTOINCREMENT, BatchId TEXT, Family TEXT, FilePath TEXT,
   FileName TEXT, RowNo INTEGER, RowXml TEXT, UsrId TEXT, LoadedAt TEXT, Status TEXT);
+
+-- Images of the image windows: Purpose A (an account: branch, product, account, customer) or CUS (a customer:
+-- branch and customer id).
+CREATE TABLE IMG_DETL (ImgId INTEGER PRIMARY KEY AUTOINCREMENT, Purpose TEXT, BrID TEXT, PrdID TEXT, AcctID TEXT,
+  CusID TEXT, FileName TEXT, ContentType TEXT, ImgData BLOB, UsrId TEXT, LoadedAt TEXT);
 
 INSERT INTO USR_MST VALUES ('MAKER', 'maker123', 'Maker', 'MKR', '001', 'Main Branch', 'WELNONO Bank', 'WELNONO',
   '14/12/2026', 'INR', 'EN', 'Back office');
