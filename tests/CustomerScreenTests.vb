@@ -197,6 +197,25 @@ Public Class CustomerScreenTests
         Assert.Contains("<CusID>C1R2</CusID>" & vbLf & "    <MemLName>Gopal Nair</MemLName>" & vbLf & "    <CDSC>Y</CDSC>", CStr(Stored("OM_CDSCRecon", "C1B")("DataXml")).Replace(vbCr, ""))
     End Sub
 
+    <Fact>
+    Public Sub ImageWindowShowsTheCustomersOwnImages()
+        Dim objWindow As WebSession = CustomerImages("C1I1")
+        objWindow.Attach = Tuple.Create("FILImage", "face.png", Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8BQDwAEhQGAhKmMIQAAAABJRU5ErkJggg=="))
+        objWindow.PostBack(New Dictionary(Of String, String) From {{"btnUpload", "Upload"}})
+        Assert.Contains("<img alt=""face.png""", CustomerImages("C1I1").Html)
+        Assert.DoesNotContain("face.png", CustomerImages("C1I2").Html)
+    End Sub
+
+    ''' <summary>The image window the customer master's Image button opens for the customer typed.</summary>
+    Private Function CustomerImages(StrCusID As String) As WebSession
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrId", "C1B", "TXTCusID", StrCusID)
+        Field(objMaker, "IMGImage", "Image")
+        Assert.Contains("window.open(""/Includes/UL_Image.aspx""", objMaker.Html)
+        objMaker.Get("/Includes/UL_Image.aspx")
+        Return objMaker
+    End Function
+
     ''' <summary>A customer of branch C1B added by the maker and approved by the checker.</summary>
     Private Sub Customer(StrCusID As String, StrName As String)
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")

@@ -154,6 +154,34 @@ Public Class ShareScreenTests
         Assert.Contains("<DinAmt>45</DinAmt>", CStr(Stored("OM_DivPayLdgr", "001|S2PAY|14/12/2026|17")("DataXml")))
     End Sub
 
+    <Fact>
+    Public Sub ImageWindowKeepsAnImageForItsAccountAndRefusesText()
+        AddInstance("S2C20", "S2A20")
+        AddInstance("S2C21", "S2A21")
+        Dim objWindow As WebSession = ImageWindow("S2A20")
+        objWindow.Attach = Tuple.Create("FILImage", "notes.txt", Encoding.UTF8.GetBytes("not an image"))
+        objWindow.PostBack(New Dictionary(Of String, String) From {{"btnUpload", "Upload"}})
+        Assert.Contains("The file is not an image", objWindow.Html)
+        objWindow.Attach = Tuple.Create("FILImage", "seal.png", Convert.FromBase64String(StrPng))
+        objWindow.PostBack(New Dictionary(Of String, String) From {{"btnUpload", "Upload"}})
+        Assert.Contains("<img alt=""seal.png"" src=""data:image/png;base64," & StrPng & """", objWindow.Html)
+        Assert.Equal("A|001|S2SHR|S2A20|S2C20", CStr(objApp.Query("SELECT Purpose || '|' || BrID || '|' || PrdID || '|' || AcctID || '|' || CusID FROM IMG_DETL WHERE FileName = 'seal.png'").Rows(0)(0)))
+        Assert.DoesNotContain("seal.png", ImageWindow("S2A21").Html)
+    End Sub
+
+    Private Const StrPng As String = "iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8BQDwAEhQGAhKmMIQAAAABJRU5ErkJggg=="
+
+    ''' <summary>The image window the opening screen's Image button opens for the account.</summary>
+    Private Function ImageWindow(StrAcctId As String) As WebSession
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_ShareOpening_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2OPEN", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "20")
+        Change(objMaker, "TXTAcctID", StrAcctId)
+        Change(objMaker, "IMGImage", "Image")
+        Assert.Contains("window.open(""/Includes/UL_ImageDetl_Add.aspx""", objMaker.Html)
+        objMaker.Get("/Includes/UL_ImageDetl_Add.aspx")
+        Return objMaker
+    End Function
+
     ''' <summary>A field typed into a box that posts back when it changes.</summary>
     Private Sub Change(objSession As WebSession, ParamArray fields() As String)
         Dim objChanges As New Dictionary(Of String, String) From {{"__EVENTTARGET", fields(0)}, {"__EVENTARGUMENT", ""}}

@@ -145,6 +145,17 @@ Public Class StaffScreenTests
         Assert.Equal("E5E6", Field(objMaker, "TXTEmpNo"))
     End Sub
 
+    <Fact>
+    Public Sub AddressButtonOpensTheAddressDialogWithItsFields()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_EmpMst_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "CBOEmpType", "P", "TXTEmpNo", "E5E9")
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "ADDEmpResadd"}, {"__EVENTARGUMENT", ""}})
+        objMaker.Get(Regex.Match(objMaker.Html, "showModalDialog\('([^']*)'").Groups(1).Value)
+        For Each StrField As String In {"TXTAddr1", "TXTAddr2", "TXTAddr3", "TXTCity", "TXTState", "TXTPincode"}
+            Assert.Contains("id=""" & StrField & """", objMaker.Html)
+        Next
+    End Sub
+
     Private Sub AddEmployee(StrEmpNo As String, StrName As String, StrJoined As String)
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_EmpMst_Add")
         objMaker.Toolbar("N", "btnToolHidden", "CBOEmpType", "P", "TXTEmpNo", StrEmpNo)
