@@ -111,6 +111,22 @@ Public Class InvestmentEntryScreenTests
     End Sub
 
     <Fact>
+    Public Sub DepreciationTransferAmountRowsTypedInItsEntryComeBackToTheChecker()
+        Dim StrKey() As String = {"TXTOprID", "I3DT2", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "1"}
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_DepreciationTransfer_Add")
+        objMaker.Toolbar("N", "btnToolHidden", StrKey)
+        Assert.Contains("id=""TTBIntAcctTxn_TxnAmount""", objMaker.Html)
+        Assert.Matches("<option value=""TRF"">\s*Transfer\s*</option>", objMaker.Html)
+        ' The two rows as the entry's Add leaves them in the control's hidden input.
+        objMaker.Toolbar("C", "btnToolHidden", "CBOCyID", "INR", "TTBIntAcctTxn", "<BusnOptions><Table><CyID>INR</CyID><TxnAmount>1500.50</TxnAmount>" &
+            "<Option>CSH</Option></Table><Table><CyID>USD</CyID><TxnAmount>250</TxnAmount><Option>TRF</Option></Table></BusnOptions>")
+        Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_DepreciationTransfer_Add")
+        objChecker.Toolbar("U", "btnGHUHidden", StrKey)
+        Assert.Matches("<td>\s*INR\s*</td>\s*<td>\s*1500.50\s*</td>\s*<td>\s*CSH\s*</td>", objChecker.Html)
+        Assert.Matches("<td>\s*USD\s*</td>\s*<td>\s*250\s*</td>\s*<td>\s*TRF\s*</td>", objChecker.Html)
+    End Sub
+
+    <Fact>
     Public Sub SttCompletesTotalValueAndNetRateOnceAQuantityIsGiven()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_BuyingEntry_Add")
         objMaker.Toolbar("N", "btnToolHidden", "TXTAcctID", "I3BE3")

@@ -218,6 +218,7 @@ INSERT INTO OM_LIST (Purpose, Seq, Text, Value) VALUES
   ('SURTYPE', 1, 'Mr', 'MR'), ('SURTYPE', 2, 'Mrs', 'MRS'), ('SURTYPE', 3, 'Ms', 'MS'),
   ('TSD', 1, 'TDS deducted', 'Y'), ('TSD', 2, 'TDS not deducted', 'N'),
   ('CY', 1, 'Indian rupee', 'INR'), ('CY', 2, 'US dollar', 'USD'), ('CY', 3, 'Euro', 'EUR'),
+  ('BusnOpt', 1, 'Cash', 'CSH'), ('BusnOpt', 2, 'Transfer', 'TRF'), ('BusnOpt', 3, 'Clearing', 'CLG'),
   ('ECSADV', 1, 'ECS debit', 'DR'), ('ECSADV', 2, 'ECS credit', 'CR'),
   ('FUND1', 1, 'Equity fund', 'EQ'), ('FUND1', 2, 'Debt fund', 'DT'), ('FUND1', 3, 'Balanced fund', 'BL'),
   ('Lock', 1, 'Locked', 'Y'), ('Lock', 2, 'Not locked', 'N'),

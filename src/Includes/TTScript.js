@@ -130,6 +130,19 @@ function FnAppropriate(a, id) {
 function FnShowPendingDet(id) {
     if (FnEl(id + '_Pending')) FnEl(id + '_Pending').style.display = '';
 }
+// Its Add: the entry's currency, amount and option become one more row of its XML (posted) and its grid.
+function FnBusnOptAdd(id) {
+    var hdn = FnEl(id + '_XML'), amt = FnEl(id + '_TxnAmount'), cols = ['CyID', 'TxnAmount', 'Option'];
+    if (amt.value.trim() == '' || isNaN(amt.value)) { amt.focus(); return; }
+    var doc = new DOMParser().parseFromString(hdn.value || '<BusnOptions/>', 'text/xml');
+    var row = doc.documentElement.appendChild(doc.createElement('Table'));
+    var tr = FnEl(id + '_Grid').insertRow(FnEl(id + '_Entry').rowIndex);
+    cols.forEach(function (c) {
+        row.appendChild(doc.createElement(c)).textContent = tr.insertCell(-1).textContent = FnEl(id + '_' + c).value.trim();
+    });
+    hdn.value = new XMLSerializer().serializeToString(doc);
+    amt.value = '';
+}
 
 // The toolbar is there from the first load of a screen.
 window.addEventListener('load', function () {

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The business options of an account transaction: the option rows (GetXML, rows with CyID, TxnAmount,
 ''' Option) travel to the browser in a hidden input named after the control and come back with the post;
-''' the rest of its state is kept in ViewState and round-trips through the page's TBLCONTROL.
+''' the rest of its state is kept in ViewState and round-trips through the page's TBLCONTROL. Its entry
+''' (currency, amount, option and Add, FnBusnOptAdd in TTScript.js) adds one row at a time in the browser.
 ''' </summary>
 Public Class TTBusnOptions
     Inherits System.Web.UI.WebControls.WebControl
@@ -135,15 +136,24 @@ Public Class TTBusnOptions
         End Set
     End Property
 
+    'The columns of an option row, in the order of the grid and its entry.
+    Private Shared ReadOnly StrOptCols() As String = {"CyID", "TxnAmount", "Option"}
+    Private Shared ReadOnly StrOptCaptions() As String = {"Currency", "Amount", "Option"}
+    'The entry's lists (text, value), from the list table; Nothing until FnCreateCtrls.
+    Private dtCyItems As DataTable
+    Private dtOptItems As DataTable
+
     Public Sub New()
         MyBase.New(System.Web.UI.HtmlTextWriterTag.Div)
     End Sub
 
-    'The heading: the account, operation, branch and currency the options are for.
+    'The heading: the account, operation, branch and currency the options are for; the entry's lists.
     Public Sub FnCreateCtrls()
         Controls.Clear()
         Controls.Add(New System.Web.UI.LiteralControl("<div>" & System.Web.HttpUtility.HtmlEncode(
             "Account " & GetAcctID & " / Operation " & Operation & " / Branch " & BrID & " / " & Currency) & "</div>"))
+        dtCyItems = FnListItems("CY")
+        dtOptItems = FnListItems("BusnOpt")
     End Sub
 
     'The columns and the row count of the option rows.
@@ -176,22 +186,32 @@ Public Class TTBusnOptions
         MyBase.RenderContents(writer)
         writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Type, "hidden")
         writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Name, UniqueID)
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_XML")
         writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Value, GetXML)
         writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Input)
         writer.RenderEndTag()
         Dim dtOpt As DataTable = FnOptionRows()
-        If dtOpt IsNot Nothing Then
+        If dtOpt IsNot Nothing OrElse dtOptItems IsNot Nothing Then
             If Not EnableGrid Then writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Disabled, "disabled")
+            writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_Grid")
             writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Table)
-            For Each DrOpt As DataRow In dtOpt.Rows
+            writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
+            For Each StrCaption As String In StrOptCaptions
+                writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Th)
+                writer.WriteEncodedText(StrCaption)
+                writer.RenderEndTag()
+            Next
+            writer.RenderEndTag()
+            For Each DrOpt As DataRow In If(dtOpt Is Nothing, New DataTable, dtOpt).Rows
                 writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
-                For Each ObjCell As Object In DrOpt.ItemArray
+                For Each StrCol As String In StrOptCols
                     writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Td)
-                    writer.WriteEncodedText(CStr(If(IsDBNull(ObjCell), "", ObjCell)))
+                    If dtOpt.Columns.Contains(StrCol) Then writer.WriteEncodedText(CStr(If(IsDBNull(DrOpt(StrCol)), "", DrOpt(StrCol))))
                     writer.RenderEndTag()
                 Next
                 writer.RenderEndTag()
             Next
+            If dtOptItems IsNot Nothing Then ProcRenderEntry(writer)
             writer.RenderEndTag()
         End If
         'Shown by FnShowPendingDet('<id>').
@@ -201,6 +221,46 @@ Public Class TTBusnOptions
         writer.WriteEncodedText(GetPendingApp)
         writer.RenderEndTag()
     End Sub
+
+    'The entry row: currency (the page's by default), amount, option and the Add button; disabled with the control.
+    Private Sub ProcRenderEntry(ByVal writer As System.Web.UI.HtmlTextWriter)
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_Entry")
+        writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
+        For Each StrCol As String In StrOptCols
+            writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Td)
+            If Not IsEnabled Then writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Disabled, "disabled")
+            writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_" & StrCol)
+            If StrCol = "TxnAmount" Then
+                writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Type, "text")
+                writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Input)
+            Else
+                writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Select)
+                For Each DrItem As DataRow In If(StrCol = "CyID", dtCyItems, dtOptItems).Rows
+                    writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Value, CStr(DrItem("Value")))
+                    If StrCol = "CyID" AndAlso CStr(DrItem("Value")) = Currency Then writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Selected, "selected")
+                    writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Option)
+                    writer.WriteEncodedText(CStr(DrItem("Text")))
+                    writer.RenderEndTag()
+                Next
+            End If
+            writer.RenderEndTag()
+            writer.RenderEndTag()
+        Next
+        writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Td)
+        If Not IsEnabled Then writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Disabled, "disabled")
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_Add")
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Type, "button")
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Value, "Add")
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Onclick, "FnBusnOptAdd('" & ClientID & "')")
+        writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Input)
+        writer.RenderEndTag()
+        writer.RenderEndTag()
+        writer.RenderEndTag()
+    End Sub
+
+    Private Shared Function FnListItems(ByVal StrPurpose As String) As DataTable
+        Return OMCore.OMDatabase.FnQuery("SELECT Text, Value FROM OM_LIST WHERE Purpose = @p0 ORDER BY Seq", StrPurpose)
+    End Function
 
     Private Function FnState(ByVal StrKey As String) As String
         Return CStr(ViewState(StrKey))
