@@ -38,7 +38,7 @@
 <div><asp:Label ID="LTXTAssetManfact" runat="server" /> <tt:TTtext ID="TXTAssetManfact" runat="server" /></div>
 <div><asp:Label ID="LTXTAssetModel" runat="server" /> <tt:TTtext ID="TXTAssetModel" runat="server" /></div>
 <div><asp:Label ID="LTXTAssetSubType" runat="server" /> <tt:TTtext ID="TXTAssetSubType" runat="server" /> <asp:Label ID="VTXTAssetSubType" runat="server" /></div>
-<div>AsstLiab <wel:Grid ID="GRDAsstLiab" runat="server" /> <asp:Label ID="VGRDAsstLiab" runat="server" /> <input type="button" id="btnAddToGRDAsstLiab" runat="server" value="Add to grid" /></div>
+<div>AsstLiab <wel:Grid ID="GRDAsstLiab" runat="server" ColumnControls="CBOTypes,CBOAssetType,TXTAssetSubType,TXTAssetID,TXTAssetManfact,TXTAssetModel,TTNPresentVal,TTNAssetVal,TTDvaluedDt,TTNNoofItems,TTDAcquiredOn,TTDValidFrom,TTDValidTo" /> <asp:Label ID="VGRDAsstLiab" runat="server" /> <input type="button" id="btnAddToGRDAsstLiab" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LCBOAssetType" runat="server" /> <asp:DropDownList ID="CBOAssetType" runat="server" /> <asp:Label ID="VCBOAssetType" runat="server" /></div>
 <div><asp:Label ID="LCBOTypes" runat="server" /> <asp:DropDownList ID="CBOTypes" runat="server" /> <asp:Label ID="VCBOTypes" runat="server" /></div>
 <div><asp:Label ID="LMULRemarks" runat="server" /> <asp:TextBox ID="MULRemarks" runat="server" /></div>

@@ -30,7 +30,7 @@
 <div><asp:Label ID="LTXTCusID" runat="server" /> <tt:TTtext ID="TXTCusID" runat="server" /> <input type="button" id="TTFTXTCusID" runat="server" value="Find" /> <asp:TextBox ID="DTXTCusID" runat="server" /></div>
 </div>
 <div id="divDet" runat="server">
-<div>AsstLiab <wel:Grid ID="GRDAsstLiab" runat="server" /> <asp:Label ID="VGRDAsstLiab" runat="server" /> <input type="button" id="btnAddToGRDAsstLiab" runat="server" value="Add to grid" /></div>
+<div>AsstLiab <wel:Grid ID="GRDAsstLiab" runat="server" ColumnControls="VLBTypes,VLBAssetType,VLBAssetSubType,VLBAssetID,VLBAssetManfact,VLBAssetModel,VLBPresentVal,VLBAssetVal,VLBvaluedDt,VLBNoofItems,VLBAcquiredOn,VLBValidFrom,VLBValidTo" /> <asp:Label ID="VGRDAsstLiab" runat="server" /> <input type="button" id="btnAddToGRDAsstLiab" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LVLBAcquiredOn" runat="server" /> <asp:TextBox ID="VLBAcquiredOn" runat="server" /></div>
 <div><asp:Label ID="LVLBAssetID" runat="server" /> <asp:TextBox ID="VLBAssetID" runat="server" /></div>
 <div><asp:Label ID="LVLBAssetManfact" runat="server" /> <asp:TextBox ID="VLBAssetManfact" runat="server" /></div>

@@ -37,7 +37,7 @@
 <div><asp:Label ID="LTTDSrStrDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDSrStrDt" runat="server" /> <asp:Label ID="VTTDSrStrDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTTDSrEndDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDSrEndDt" runat="server" /> <asp:Label ID="VTTDSrEndDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTXTReason" runat="server" /> <tt:TTtext ID="TXTReason" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdservice" runat="server" /> <asp:Label ID="VGRDGrdservice" runat="server" /> <input type="button" id="btnAddToGRDGrdservice" runat="server" value="Add to grid" /></div>
+<div><wel:Grid ID="GRDGrdservice" runat="server" ColumnControls="TXTOrgNme,TXTPstHld,TXTplace,TTDSrStrDt,TTDSrEndDt,TXTReason" /> <asp:Label ID="VGRDGrdservice" runat="server" /> <input type="button" id="btnAddToGRDGrdservice" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTXTGN_TransferDetails" runat="server" /></div>
 <div><asp:Label ID="LCBOOptype" runat="server" /> <asp:DropDownList ID="CBOOptype" runat="server"><asp:ListItem Value="" Text="&lt;Select&gt;" /><asp:ListItem Value="TR">Transfer</asp:ListItem><asp:ListItem Value="PR">Promotion</asp:ListItem><asp:ListItem Value="RD">Redesignation</asp:ListItem></asp:DropDownList></div>
 <div><asp:Label ID="LTTDfrmDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDfrmDt" runat="server" /> <asp:Label ID="VTTDfrmDt_TEXT" runat="server" /></div>
@@ -46,7 +46,7 @@
 <div><asp:Label ID="LCBODesig" runat="server" /> <asp:DropDownList ID="CBODesig" runat="server"><asp:ListItem Value="" Text="&lt;Select&gt;" /><asp:ListItem Value="CLK">Clerk</asp:ListItem><asp:ListItem Value="OFF">Officer</asp:ListItem><asp:ListItem Value="MGR">Manager</asp:ListItem></asp:DropDownList></div>
 <div><asp:Label ID="LCBOProb" runat="server" /> <asp:DropDownList ID="CBOProb" runat="server"><asp:ListItem Value="" Text="&lt;Select&gt;" /><asp:ListItem Value="Y">Yes</asp:ListItem><asp:ListItem Value="N">No</asp:ListItem></asp:DropDownList></div>
 <div><asp:Label ID="LTTCBasic" runat="server" /> <tt:TTtext ID="TTCBasic" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdtrans" runat="server" /> <asp:Label ID="VGRDGrdtrans" runat="server" /> <input type="button" id="btnAddToGRDGrdtrans" runat="server" value="Add to grid" /></div>
+<div><wel:Grid ID="GRDGrdtrans" runat="server" ColumnControls="CBOOptype,TTDfrmDt,TTDToDt,TXTBranch,CBODesig,CBOProb,TTCBasic" /> <asp:Label ID="VGRDGrdtrans" runat="server" /> <input type="button" id="btnAddToGRDGrdtrans" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTXTGN_DeputationDetails" runat="server" /></div>
 <div><asp:Label ID="LCBODepTo" runat="server" /> <asp:DropDownList ID="CBODepTo" runat="server"><asp:ListItem Value="" Text="&lt;Select&gt;" /><asp:ListItem Value="HO">Head office</asp:ListItem><asp:ListItem Value="OB">Other bank</asp:ListItem><asp:ListItem Value="GV">Government</asp:ListItem></asp:DropDownList></div>
 <div><asp:Label ID="LTTDDepFrmDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDDepFrmDt" runat="server" /> <asp:Label ID="VTTDDepFrmDt_TEXT" runat="server" /></div>

@@ -34,7 +34,7 @@
 <div><asp:Label ID="LTXTAcctNo" runat="server" /> <tt:TTtext ID="TXTAcctNo" runat="server" /> <asp:Label ID="VTXTAcctNo" runat="server" /></div>
 <div><asp:Label ID="LTXTBnkBranch" runat="server" /> <tt:TTtext ID="TXTBnkBranch" runat="server" /> <asp:Label ID="VTXTBnkBranch" runat="server" /></div>
 <div><asp:Label ID="LTXTBnkName" runat="server" /> <tt:TTtext ID="TXTBnkName" runat="server" /> <asp:Label ID="VTXTBnkName" runat="server" /></div>
-<div>Address <wel:Grid ID="GRDAddress" runat="server" /> <asp:Label ID="VGRDAddress" runat="server" /> <input type="button" id="btnAddToGRDAddress" runat="server" value="Add to grid" /></div>
+<div>Address <wel:Grid ID="GRDAddress" runat="server" ColumnControls="TXTAcctNo,TXTBnkName,TXTBnkBranch,CBOAcctType,TTDStDate,CHKPrimaryAcct" /> <asp:Label ID="VGRDAddress" runat="server" /> <input type="button" id="btnAddToGRDAddress" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LCHKPrimaryAcct" runat="server" /> <asp:CheckBox ID="CHKPrimaryAcct" runat="server" /></div>
 <div><asp:Label ID="LCBOAcctType" runat="server" /> <asp:DropDownList ID="CBOAcctType" runat="server" /> <asp:Label ID="VCBOAcctType" runat="server" /></div>
 <div><asp:Label ID="LTTDStDate_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDStDate" runat="server" /> <asp:Label ID="VTTDStDate_TEXT" runat="server" /></div>

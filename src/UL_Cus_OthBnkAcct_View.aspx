@@ -30,7 +30,7 @@
 <div><asp:Label ID="LTXTCusId" runat="server" /> <tt:TTtext ID="TXTCusId" runat="server" /> <input type="button" id="TTFTXTCusId" runat="server" value="Find" /> <asp:TextBox ID="DTXTCusId" runat="server" /> <asp:Label ID="VTXTCusId" runat="server" /></div>
 </div>
 <div id="divDet" runat="server">
-<div>Address <ca:Grid ID="GRDAddress" runat="server" /> <asp:Label ID="VGRDAddress" runat="server" /> <input type="button" id="btnAddToGRDAddress" runat="server" value="Add to grid" /></div>
+<div>Address <ca:Grid ID="GRDAddress" runat="server" ColumnControls="VLBAcctNo,VLBBnkName,VLBBnkBranch,VLBAcctType,VLBStDate,VLBPrimaryAcct" /> <asp:Label ID="VGRDAddress" runat="server" /> <input type="button" id="btnAddToGRDAddress" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LVLBAcctNo" runat="server" /> <asp:TextBox ID="VLBAcctNo" runat="server" /> <asp:Label ID="VVLBAcctNo" runat="server" /></div>
 <div><asp:Label ID="LVLBAcctType" runat="server" /> <asp:TextBox ID="VLBAcctType" runat="server" /> <asp:Label ID="VVLBAcctType" runat="server" /></div>
 <div><asp:Label ID="LVLBBnkBranch" runat="server" /> <asp:TextBox ID="VLBBnkBranch" runat="server" /></div>

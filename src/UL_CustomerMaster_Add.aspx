@@ -38,8 +38,8 @@
 <div><asp:Label ID="LCBOWhetherRepatriate" runat="server" /> <asp:DropDownList ID="CBOWhetherRepatriate" runat="server" /> <asp:Label ID="VCBOWhetherRepatriate" runat="server" /></div>
 <div><asp:Label ID="LCBOWhetherStaff" runat="server" /> <asp:DropDownList ID="CBOWhetherStaff" runat="server" /></div>
 <div><asp:Label ID="LCKLChargeId" runat="server" /> <asp:CheckBoxList ID="CKLChargeId" runat="server" /></div>
-<div>Description <wel:Grid ID="GRDDescription" runat="server" /> <asp:Label ID="VGRDDescription" runat="server" /> <input type="button" id="btnAddToGRDDescription" runat="server" value="Add to grid" /></div>
-<div>Detail <wel:Grid ID="GRDDetail" runat="server" /> <asp:Label ID="VGRDDetail" runat="server" /> <input type="button" id="btnAddToGRDDetail" runat="server" value="Add to grid" /></div>
+<div>Description <wel:Grid ID="GRDDescription" runat="server" ColumnControls="TXTIdShrtDescr,TXTIdNo" /> <asp:Label ID="VGRDDescription" runat="server" /> <input type="button" id="btnAddToGRDDescription" runat="server" value="Add to grid" /></div>
+<div>Detail <wel:Grid ID="GRDDetail" runat="server" ColumnControls="CBOTitle,TXTInitial_CUS_tDependentDetl,TXTDepndLName,CBODepndReln,TTDDepndDOB" /> <asp:Label ID="VGRDDetail" runat="server" /> <input type="button" id="btnAddToGRDDetail" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LLBLAcctID" runat="server" /> <asp:TextBox ID="LBLAcctID" runat="server" /></div>
 <div><asp:Label ID="LMULRemarks" runat="server" /> <asp:TextBox ID="MULRemarks" runat="server" /></div>
 <div><asp:Label ID="LTTDDepndDOB_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDDepndDOB" runat="server" /> <asp:Label ID="VTTDDepndDOB_TEXT" runat="server" /></div>

@@ -75,8 +75,8 @@
 <div><asp:Label ID="LVLBDepndLName" runat="server" /> <asp:TextBox ID="VLBDepndLName" runat="server" /> <asp:Label ID="VVLBDepndLName" runat="server" /></div>
 <div><asp:Label ID="LVLBDepndReln" runat="server" /> <asp:TextBox ID="VLBDepndReln" runat="server" /> <asp:Label ID="VVLBDepndReln" runat="server" /></div>
 <div><asp:Label ID="LCKLChargeId" runat="server" /> <asp:CheckBoxList ID="CKLChargeId" runat="server" /></div>
-<div>Description <wel:Grid ID="GRDDescription" runat="server" /> <asp:Label ID="VGRDDescription" runat="server" /> <input type="button" id="btnAddToGRDDescription" runat="server" value="Add to grid" /></div>
-<div>Detail <wel:Grid ID="GRDDetail" runat="server" /> <asp:Label ID="VGRDDetail" runat="server" /> <input type="button" id="btnAddToGRDDetail" runat="server" value="Add to grid" /></div>
+<div>Description <wel:Grid ID="GRDDescription" runat="server" ColumnControls="VLBIdShrtDescr,VLBIdNo" /> <asp:Label ID="VGRDDescription" runat="server" /> <input type="button" id="btnAddToGRDDescription" runat="server" value="Add to grid" /></div>
+<div>Detail <wel:Grid ID="GRDDetail" runat="server" ColumnControls="VLBTitle,VLBInitial_CUS_tDependentDetl,VLBDepndLName,VLBDepndReln,VLBDepndDOB" /> <asp:Label ID="VGRDDetail" runat="server" /> <input type="button" id="btnAddToGRDDetail" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTXTGN_MemberDetails" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_PersonalDetails" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_IntroducerDetails" runat="server" /></div>

@@ -42,7 +42,7 @@
 <div><asp:Label ID="LTXTFY4" runat="server" /> <tt:TTtext ID="TXTFY4" runat="server" /></div>
 <div><asp:Label ID="LTXTFY5" runat="server" /> <tt:TTtext ID="TXTFY5" runat="server" /></div>
 <div><asp:Label ID="LTXTFY6" runat="server" /> <tt:TTtext ID="TXTFY6" runat="server" /></div>
-<div><wel:Grid ID="GRDDSADet" runat="server" /> <input type="button" id="btnAddToGRDDSADet" runat="server" value="btnAddToGRDDSADet" /></div>
+<div><wel:Grid ID="GRDDSADet" runat="server" ColumnControls="TXTTxnBrID,TXTTxnID,TTDTxnDate" /> <input type="button" id="btnAddToGRDDSADet" runat="server" value="btnAddToGRDDSADet" /></div>
 <div><asp:Label ID="LTXTConstCode" runat="server" /> <tt:TTtext ID="TXTConstCode" runat="server" /> <asp:Label ID="VTXTConstCode" runat="server" /></div>
 <div><asp:Label ID="LTXTProof" runat="server" /> <tt:TTtext ID="TXTProof" runat="server" /></div>
 <div><asp:Label ID="LTXTFatherName" runat="server" /> <tt:TTtext ID="TXTFatherName" runat="server" /></div>

@@ -37,7 +37,7 @@
 <div><asp:Label ID="LTXTDirLName" runat="server" /> <tt:TTtext ID="TXTDirLName" runat="server" /> <asp:Label ID="VTXTDirLName" runat="server" /></div>
 <div><asp:Label ID="LCHKExist" runat="server" /> <asp:CheckBox ID="CHKExist" runat="server" /></div>
 <div><asp:Label ID="LTTNCurrentWorth" runat="server" /> <tt:TTtext ID="TTNCurrentWorth" runat="server" /> <asp:Label ID="VTTNCurrentWorth" runat="server" /></div>
-<div>GrdDirDetl <wel:Grid ID="GRDGrdDirDetl" runat="server" /> <asp:Label ID="VGRDGrdDirDetl" runat="server" /> <input type="button" id="btnAddToGRDGrdDirDetl" runat="server" value="Add to grid" /></div>
+<div>GrdDirDetl <wel:Grid ID="GRDGrdDirDetl" runat="server" ColumnControls="TXTDirectorID,TXTDirCustID,TXTDirReln,TXTDirLName,CHKExist,TTNCurrentWorth,TTDDateofvalue" /> <asp:Label ID="VGRDGrdDirDetl" runat="server" /> <input type="button" id="btnAddToGRDGrdDirDetl" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTTDDateofvalue_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDDateofvalue" runat="server" /> <asp:Label ID="VTTDDateofvalue_TEXT" runat="server" /></div>
 <div><input type="button" id="ADDADDRESS" runat="server" value="ADDRESS" /></div>
 <div><asp:Label ID="VADDADDRESS" runat="server" /></div>

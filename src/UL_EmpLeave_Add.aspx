@@ -54,7 +54,7 @@
 <div><asp:Label ID="LTTDSLCrdtEndDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDSLCrdtEndDt" runat="server" /> <asp:Label ID="VTTDSLCrdtEndDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LCBOPayTyp" runat="server" /> <asp:DropDownList ID="CBOPayTyp" runat="server" /></div>
 <div><asp:Label ID="LTXTRemarks" runat="server" /> <tt:TTtext ID="TXTRemarks" runat="server" /></div>
-<div><wel:Grid ID="GRDLevGrd" runat="server" /> <input type="button" id="btnAddToGRDLevGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDLevGrd" runat="server" /></div>
+<div><wel:Grid ID="GRDLevGrd" runat="server" ColumnControls="TTDFrmDt,TTDToDt,TXTNoDays,TTDAppliDt,TTDSancDt,TxtSancBy,TXTRemarks" /> <input type="button" id="btnAddToGRDLevGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDLevGrd" runat="server" /></div>
 <div><asp:Label ID="LCBOPrefix" runat="server" /> <asp:DropDownList ID="CBOPrefix" runat="server" /></div>
 <div><asp:Label ID="LCBOSufix" runat="server" /> <asp:DropDownList ID="CBOSufix" runat="server" /></div>
 <div><asp:Label ID="LTXTInterday" runat="server" /> <tt:TTtext ID="TXTInterday" runat="server" /></div>

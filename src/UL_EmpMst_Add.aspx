@@ -84,9 +84,9 @@
 <div><asp:Label ID="LTXTPFNo" runat="server" /> <tt:TTtext ID="TXTPFNo" runat="server" /></div>
 <div><asp:Label ID="LTXTPANNo" runat="server" /> <tt:TTtext ID="TXTPANNo" runat="server" /></div>
 <div><asp:Label ID="LTXTSBNO" runat="server" /> <tt:TTtext ID="TXTSBNO" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdFamily" runat="server" /> <input type="button" id="btnAddToGRDGrdFamily" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdFamily" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdLang" runat="server" /> <input type="button" id="btnAddToGRDGrdLang" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdLang" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdQulification" runat="server" /> <input type="button" id="btnAddToGRDGrdQulification" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdQulification" runat="server" /></div>
+<div><wel:Grid ID="GRDGrdFamily" runat="server" ColumnControls="TXTFamNam,CBOFamRelation,TTDFamDOB,CBOFamSex,CBOFamSpouse,CBOFamIsEmp,TXTFamOccu,TXTFamDesig,TXTFamComNam,TXTFamComAdd,TXTFamAnnuInc,TTDFamDOJOrg,CBOFamWheTrans" /> <input type="button" id="btnAddToGRDGrdFamily" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdFamily" runat="server" /></div>
+<div><wel:Grid ID="GRDGrdLang" runat="server" ColumnControls="CBOLang,CBOLangsp,CBOLangRd,CBOLangWt" /> <input type="button" id="btnAddToGRDGrdLang" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdLang" runat="server" /></div>
+<div><wel:Grid ID="GRDGrdQulification" runat="server" ColumnControls="TXTCourse,TXTCourDesc,TXTPlace,TXTUnversty,TTDFrmDT,TTDToDT,TXTYrPass,TXTClsObt,CBOIsTech,CBOIsProf" /> <input type="button" id="btnAddToGRDGrdQulification" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdQulification" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_PersonalDetails" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_Qualification" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_FamilyDetails" runat="server" /></div>

@@ -22,7 +22,7 @@
 </div>
 <div id="divDet" runat="server">
 <div><asp:Label ID="LTXTFY6" runat="server" /> <tt:TTtext ID="TXTFY6" runat="server" /></div>
-<div><wel:Grid ID="GRDDSADet1" runat="server" /></div>
+<div><wel:Grid ID="GRDDSADet1" runat="server" ColumnControls="TXTNameofinscom,TTDInsurfrom,TTDInsurto,TTDDOFREN" /></div>
 <div><asp:Label ID="LTXTConstCode" runat="server" /> <tt:TTtext ID="TXTConstCode" runat="server" /> <asp:Label ID="VTXTConstCode" runat="server" /></div>
 <div><asp:Label ID="LTXTProof" runat="server" /> <tt:TTtext ID="TXTProof" runat="server" /></div>
 <div><asp:Label ID="LTXTFatherName" runat="server" /> <tt:TTtext ID="TXTFatherName" runat="server" /></div>

@@ -63,7 +63,7 @@
 <div><asp:Label ID="LTTDLFCLevToDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDLFCLevToDt" runat="server" /> <asp:Label ID="VTTDLFCLevToDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTTDLFCCarryDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDLFCCarryDt" runat="server" /> <asp:Label ID="VTTDLFCCarryDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTTCBasic" runat="server" /> <tt:TTtext ID="TTCBasic" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdIncrement" runat="server" /> <input type="button" id="btnAddToGRDGrdIncrement" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdIncrement" runat="server" /></div>
+<div><wel:Grid ID="GRDGrdIncrement" runat="server" ColumnControls="TTCBasic,TTCIncreAmt,TTDIncreDt,TTDNextIncDt,TXTRemarks" /> <input type="button" id="btnAddToGRDGrdIncrement" runat="server" value="Add to grid" /> <asp:Label ID="VGRDGrdIncrement" runat="server" /></div>
 <div><asp:Label ID="LTXTBalance" runat="server" /> <tt:TTtext ID="TXTBalance" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_IncrementDetails" runat="server" /></div>
 <div><asp:Label ID="LTXTGN_EducationBenefit" runat="server" /></div>

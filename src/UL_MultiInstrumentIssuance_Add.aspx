@@ -26,7 +26,7 @@
 <div id="divKeyF" runat="server"></div>
 <div id="divDet" runat="server">
 <div><asp:Label ID="LCBOCyID" runat="server" /> <asp:DropDownList ID="CBOCyID" runat="server" /> <asp:TextBox ID="DCBOCyID" runat="server" /></div>
-<div><wel:Grid ID="GRDDataGrid" runat="server" /> <asp:Label ID="VGRDDataGrid" runat="server" /> <input type="button" id="btnAddToGRDDataGrid" runat="server" value="Add to grid" /></div>
+<div><wel:Grid ID="GRDDataGrid" runat="server" ColumnControls="TXTAcctID,TXTInstrNo,TXTMemberID,TXTInFavourOf,TXTInstrAmt,TXTCommAmt,TTDInstDate,TTDValueDt" /> <asp:Label ID="VGRDDataGrid" runat="server" /> <input type="button" id="btnAddToGRDDataGrid" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTTDBusnDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDBusnDt" runat="server" /> <asp:Label ID="VTTDBusnDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTTDCheqDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDCheqDt" runat="server" /> <asp:TextBox ID="DTTDCheqDt" runat="server" /> <asp:Label ID="VTTDCheqDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LTTDInstDate_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDInstDate" runat="server" /> <asp:Label ID="VTTDInstDate_TEXT" runat="server" /></div>

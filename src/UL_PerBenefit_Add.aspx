@@ -47,8 +47,8 @@
 <div><asp:Label ID="LTTDPaidDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDPaidDt" runat="server" /> <asp:Label ID="VTTDPaidDt_TEXT" runat="server" /></div>
 <div><asp:Label ID="LCBOCertiObtain" runat="server" /> <asp:DropDownList ID="CBOCertiObtain" runat="server"><asp:ListItem Value="" Text="&lt;Select&gt;" /><asp:ListItem Value="Y">Yes</asp:ListItem><asp:ListItem Value="N">No</asp:ListItem></asp:DropDownList></div>
 <div><asp:Label ID="LTTDSanctionDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDSanctionDt" runat="server" /> <asp:Label ID="VTTDSanctionDt_TEXT" runat="server" /></div>
-<div><wel:Grid ID="GRDNotableContriGrd" runat="server" /> <input type="button" id="btnAddToGRDNotableContriGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDNotableContriGrd" runat="server" /></div>
-<div><wel:Grid ID="GRDTrainingGrd" runat="server" /> <input type="button" id="btnAddToGRDTrainingGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDTrainingGrd" runat="server" /></div>
+<div><wel:Grid ID="GRDNotableContriGrd" runat="server" ColumnControls="TTDContriDt,TXTContribution,TXTContriIncentives" /> <input type="button" id="btnAddToGRDNotableContriGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDNotableContriGrd" runat="server" /></div>
+<div><wel:Grid ID="GRDTrainingGrd" runat="server" ColumnControls="CBOInstiName,CBOCourseTyp,TTDCourStDt,TTDCourEndDt,TXTPlace,TTCFeePaid,CBOPaidBy,TTDPaidDt,CBOCertiObtain" /> <input type="button" id="btnAddToGRDTrainingGrd" runat="server" value="Add to grid" /> <asp:Label ID="VGRDTrainingGrd" runat="server" /></div>
 <div><asp:Label ID="LTTCNewBasic" runat="server" /> <tt:TTtext ID="TTCNewBasic" runat="server" /> <input type="button" id="TTFTTCNewBasic" runat="server" value="Find" /></div>
 <div><asp:Label ID="LTTCOldBasic" runat="server" /> <tt:TTtext ID="TTCOldBasic" runat="server" /></div>
 <div><asp:Label ID="LTTDEffDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDEffDt" runat="server" /> <asp:Label ID="VTTDEffDt_TEXT" runat="server" /></div>

@@ -33,7 +33,7 @@
 <div><asp:Label ID="LCBONewHra" runat="server" /> <asp:DropDownList ID="CBONewHra" runat="server" /></div>
 <div><asp:Label ID="LCBOOldHra" runat="server" /> <asp:DropDownList ID="CBOOldHra" runat="server" /></div>
 <div><asp:Label ID="LCBOProbation" runat="server" /> <asp:DropDownList ID="CBOProbation" runat="server" /></div>
-<div><wel:Grid ID="GRDGrdtransfer" runat="server" /> <asp:Label ID="VGRDGrdtransfer" runat="server" /> <input type="button" id="btnAddToGRDGrdtransfer" runat="server" value="Add to grid" /></div>
+<div><wel:Grid ID="GRDGrdtransfer" runat="server" ColumnControls="TXTOptype,TTDSanctionDt,TTDFrmDt,TTDToDt,TXTNewBrID,TXTNewDesig,TXTNewScal,TTCNewBasic" /> <asp:Label ID="VGRDGrdtransfer" runat="server" /> <input type="button" id="btnAddToGRDGrdtransfer" runat="server" value="Add to grid" /></div>
 <div><asp:Label ID="LTTCNewBasic" runat="server" /> <tt:TTtext ID="TTCNewBasic" runat="server" /> <input type="button" id="TTFTTCNewBasic" runat="server" value="Find" /></div>
 <div><asp:Label ID="LTTCOldBasic" runat="server" /> <tt:TTtext ID="TTCOldBasic" runat="server" /></div>
 <div><asp:Label ID="LTTDFrmDt_TEXT" runat="server" /> <ttd:TTDateWeb ID="TTDFrmDt" runat="server" /> <asp:Label ID="VTTDFrmDt_TEXT" runat="server" /></div>

@@ -143,6 +143,24 @@ Public Class CustomerScreenTests
     End Sub
 
     <Fact>
+    Public Sub DirectorGridTakesTheRowsOfItsEntryToTheChecker()
+        Customer("C1D4", "Hari Iyer")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_DirectorDetail_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "C1B", "TXTCusID", "C1D4")
+        Assert.Matches("<div[^>]*id=""GRDGrdDirDetl""[^>]*data-cols=""DirectorID,DirCustID,DirReln,DirLName,Exist,CurrentWorth,Dateofvalue"" " &
+                       "data-ctls=""TXTDirectorID,TXTDirCustID,TXTDirReln,TXTDirLName,CHKExist,TTNCurrentWorth,TTDDateofvalue""", objMaker.Html)
+        Assert.Contains("/Includes/TTGrid.js", objMaker.Html)
+        objMaker.Toolbar("C", "btnToolHidden", "TXTDirectorID", "C1DR5", "TXTDirLName", "Mira Sen",
+                         "GRDGrdDirDetl", "<GRID><ROW><DirectorID>C1DR4</DirectorID><DirLName>Hari Iyer</DirLName></ROW><ROW><DirectorID>C1DR5</DirectorID><DirLName>Mira Sen</DirLName></ROW></GRID>",
+                         "GRDGrdDirDetl$GridRecCnt", "2")
+        Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_DirectorDetail_Add")
+        objChecker.Toolbar("U", "btnGHUHidden", "TXTBrID", "C1B", "TXTCusID", "C1D4")
+        Assert.Contains("<td>C1DR4</td><td></td><td></td><td>Hari Iyer</td>", objChecker.Html)
+        Assert.Contains("<td>C1DR5</td><td></td><td></td><td>Mira Sen</td>", objChecker.Html)
+        Assert.Matches("id=""GRDGrdDirDetl_GridRecCnt"" value=""2""", objChecker.Html)
+    End Sub
+
+    <Fact>
     Public Sub DirectorViewOpensFromItsAddPageAndLeadsBack()
         ViewLeadsBack("UL_DirectorDetail_Add", "UL_DirectorDetail_View", "TXTBrID", "TXTCusID", "C1D3", "TXTDirLName", "HDNDirLName")
     End Sub

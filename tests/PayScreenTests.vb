@@ -146,6 +146,25 @@ Public Class PayScreenTests
         Assert.Contains("Record not found", objMaker.Html)
     End Sub
 
+    <Fact>
+    Public Sub CareerDetailGridsKeepTheirOwnRows()
+        AddEmployee("P5E7")
+        Dim Keys() As String = {"TXTBranchID", "001", "TXTEmpNo", "P5E7"}
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CrDetail_Add")
+        objMaker.Toolbar("N", "btnToolHidden", Keys)
+        objMaker.Toolbar("C", "btnToolHidden", "TXTOrgNme", "City Bank",
+                         "GRDGrdservice", "<GRID><ROW><OrgNme>City Bank</OrgNme></ROW><ROW><OrgNme>Town Bank</OrgNme></ROW></GRID>", "GRDGrdservice$GridRecCnt", "2",
+                         "GRDGrdtrans", "<GRID><ROW><Optype>PR</Optype><Branch>002</Branch></ROW></GRID>", "GRDGrdtrans$GridRecCnt", "1")
+        Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_CrDetail_Add")
+        objChecker.Toolbar("U", "btnGHUHidden", Keys)
+        Dim StrService As String = Regex.Match(objChecker.Html, "id=""GRDGrdservice_Table"".*?</table>", RegexOptions.Singleline).Value
+        Dim StrTrans As String = Regex.Match(objChecker.Html, "id=""GRDGrdtrans_Table"".*?</table>", RegexOptions.Singleline).Value
+        Assert.Equal(2, Regex.Matches(StrService, "<tr>\s*<td>").Count)
+        Assert.Contains("<td>Town Bank</td>", StrService)
+        Assert.Equal(1, Regex.Matches(StrTrans, "<tr>\s*<td>").Count)
+        Assert.Contains("<td>PR</td><td></td><td></td><td>002</td>", StrTrans)
+    End Sub
+
     ''' <summary>An employee of the main branch added on the employee master and approved, once.</summary>
     Private Sub AddEmployee(StrEmpNo As String)
         If objApp.Query("SELECT RecId FROM OM_REC WHERE Family = 'OM_EmpMaster' AND RecKey = @p0", "P|" & StrEmpNo).Rows.Count > 0 Then Exit Sub

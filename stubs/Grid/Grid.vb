@@ -1,7 +1,10 @@
 ' Stands in for the grid control library: a grid whose whole state is four values (its data as
 ' XML, the totals, the deleted rows and the row count). They go to the browser in four hidden
 ' inputs (<id>_GrdXml, <id>_TotXml, <id>_DelRows, <id>_GridRecCnt), come back with the post
-' and are kept in ViewState; the grid data is shown as a plain table.
+' and are kept in ViewState; the grid data is shown as a plain table. A grid whose markup names
+' the controls of its columns (ColumnControls) has the row entry of the library's client part
+' (/Includes/TTGrid.js): the page's button btnAddTo<grid ID> adds one row of those controls' values
+' to the grid XML and the row count, and shows it in the table at once.
 Public Class Grid
     Inherits System.Web.UI.WebControls.WebControl
     Implements System.Web.UI.IPostBackDataHandler
@@ -47,6 +50,17 @@ Public Class Grid
         End Set
     End Property
 
+    'The IDs of the page's controls whose values make a row (comma separated, in column order); the
+    'column of each is its ID without the three-letter type prefix (TXTDirLName: DirLName).
+    Public Property ColumnControls As String
+        Get
+            Return If(CStr(ViewState("ColumnControls")), "")
+        End Get
+        Set(ByVal value As String)
+            ViewState("ColumnControls") = value
+        End Set
+    End Property
+
     Public Sub ClearGrid()
         GetGridXml = ""
         GetTotXml = ""
@@ -68,6 +82,32 @@ Public Class Grid
     Public Sub RaisePostDataChangedEvent() Implements System.Web.UI.IPostBackDataHandler.RaisePostDataChangedEvent
     End Sub
 
+    Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
+        MyBase.OnPreRender(e)
+        If ColumnControls <> "" Then Page.ClientScript.RegisterClientScriptInclude(GetType(Grid), "TTGrid", ResolveUrl("~/Includes/TTGrid.js"))
+    End Sub
+
+    'The entry's columns and the browser IDs of their controls, for the client part.
+    Protected Overrides Sub AddAttributesToRender(ByVal writer As System.Web.UI.HtmlTextWriter)
+        MyBase.AddAttributesToRender(writer)
+        If ColumnControls = "" Then Exit Sub
+        Dim ArrClientIds As New List(Of String)
+        For Each StrCtl As String In FnColumnCtls()
+            Dim objCtl As System.Web.UI.Control = NamingContainer.FindControl(StrCtl)
+            ArrClientIds.Add(If(objCtl Is Nothing, StrCtl, objCtl.ClientID))
+        Next
+        writer.AddAttribute("data-cols", String.Join(",", FnColumnNames()))
+        writer.AddAttribute("data-ctls", String.Join(",", ArrClientIds))
+    End Sub
+
+    Private Function FnColumnCtls() As String()
+        Return Array.ConvertAll(ColumnControls.Split(","c), Function(StrCtl As String) Trim(StrCtl))
+    End Function
+
+    Private Function FnColumnNames() As String()
+        Return Array.ConvertAll(FnColumnCtls(), Function(StrCtl As String) Mid(StrCtl, 4))
+    End Function
+
     Protected Overrides Sub RenderContents(ByVal writer As System.Web.UI.HtmlTextWriter)
         ProcRenderHidden(writer, UniqueID, "GrdXml", GetGridXml)
         ProcRenderHidden(writer, UniqueID & IdSeparator & "TotXml", "TotXml", GetTotXml)
@@ -75,24 +115,36 @@ Public Class Grid
         ProcRenderHidden(writer, UniqueID & IdSeparator & "GridRecCnt", "GridRecCnt", CStr(GetRecCnt))
 
         Dim dtRows As DataTable = FnGridTable()
-        If dtRows Is Nothing Then Exit Sub
+        Dim ArrCols As New List(Of String)
+        If ColumnControls <> "" Then
+            ArrCols.AddRange(FnColumnNames())
+        ElseIf dtRows IsNot Nothing Then
+            For Each dcCol As DataColumn In dtRows.Columns
+                ArrCols.Add(dcCol.ColumnName)
+            Next
+        Else
+            Exit Sub
+        End If
+        writer.AddAttribute(System.Web.UI.HtmlTextWriterAttribute.Id, ClientID & "_Table")
         writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Table)
         writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
-        For Each dcCol As DataColumn In dtRows.Columns
+        For Each StrCol As String In ArrCols
             writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Th)
-            writer.WriteEncodedText(dcCol.ColumnName)
+            writer.WriteEncodedText(StrCol)
             writer.RenderEndTag()
         Next
         writer.RenderEndTag()
-        For Each drRow As DataRow In dtRows.Rows
-            writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
-            For Each dcCol As DataColumn In dtRows.Columns
-                writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Td)
-                writer.WriteEncodedText(Convert.ToString(drRow(dcCol)))
+        If dtRows IsNot Nothing Then
+            For Each drRow As DataRow In dtRows.Rows
+                writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Tr)
+                For Each StrCol As String In ArrCols
+                    writer.RenderBeginTag(System.Web.UI.HtmlTextWriterTag.Td)
+                    If dtRows.Columns.Contains(StrCol) Then writer.WriteEncodedText(Convert.ToString(drRow(StrCol)))
+                    writer.RenderEndTag()
+                Next
                 writer.RenderEndTag()
             Next
-            writer.RenderEndTag()
-        Next
+        End If
         writer.RenderEndTag()
     End Sub
 
