@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The upload and enquiry screens as a user works them: the maker keeps a record of a purpose (and, where the
 ''' screen keys on it, of the workbook chosen in the upload box) from the toolbar, the checker approves or rejects
-''' it; the upload button saves the workbook.
+''' it; the upload button saves the workbook, and Upload (or Upload then Generate) stores its sheet.
 ''' </summary>
 <Collection("app")>
 Public Class UploadScreenTests
@@ -107,6 +107,30 @@ Public Class UploadScreenTests
         objMaker.Attach = Tuple.Create("Fil_ECS1", "u8ecs.txt", New Byte() {65})
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "DR"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
         Assert.Contains("alert('Excel is not in Correct Format')", objMaker.Html)
+
+        ' A sheet lacking a column the page selects: the page's own message, nothing stored.
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "u8ecs2.xlsx", UploadRuleTests.FnWorkbook({"Consumercode", "Branch", "CustomerName"}, {"U8C1", "001", "Ravi"}))
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "DR"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+        Assert.Contains("alert('Excel is not in Correct Format')", objMaker.Html)
+        Assert.Equal(0, objApp.Query("SELECT * FROM OM_UPLOAD WHERE FileName = 'u8ecs2.xlsx'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CollectionUploadStoresTheSheetAndStreamsTheExport()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Collection_Add")
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "u8exp.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"U8K1", "01/01/2026", "31/01/2026"}, {"U8K2", "01/02/2026", "28/02/2026"}))
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "MON"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+        Assert.StartsWith("AcctID,FromDt,ToDt,Status," & vbCrLf & "U8K1,01/01/2026,31/01/2026,Loaded," & vbCrLf & "U8K2,", objMaker.Html)
+        Assert.Equal(2, objApp.Query("SELECT * FROM OM_UPLOAD WHERE FileName = 'u8exp.xlsx' AND Status = 'Loaded'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub BulkRegistrationUploadStoresTheSheetAndAppliesIt()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Cersai_Bulk")
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "u8app.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "SecID", "PropID"}, {"U8A1", "S1", "P1"}, {"U8A2", "S2", "P2"}))
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "REG"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+        Assert.Contains("The file has been uploaded.", objMaker.Html)
+        Assert.Equal({"Processed", "Processed"}, objApp.Query("SELECT Status FROM OM_UPLOAD WHERE FileName = 'u8app.xlsx'").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Status"))))
     End Sub
 
     <Fact>
@@ -123,11 +147,11 @@ Public Class UploadScreenTests
     End Sub
 
     ''' <summary>The upload button of the account enquiry screens saves the workbook under ExcelSavePath and keeps
-    ''' its path for Generate; it asks for the purpose first and takes .xls and .xlsx files only.</summary>
+    ''' its path for Generate, which stores the sheet's rows; it asks for the purpose first and takes .xls and .xlsx files only.</summary>
     <Fact>
-    Public Sub AccountEnquiryUploadSavesTheWorkbookOnly()
+    Public Sub AccountEnquiryUploadSavesTheWorkbookAndGenerateStoresItsRows()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_AcctEnq_Add")
-        objMaker.Attach = Tuple.Create("Fil_ECS1", "u8enq.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"U8ACC1", "01/01/2026", "31/01/2026"}))
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "u8enq.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"U8ACC1", "01/01/2026", "31/01/2026"}, {"U8ACC2", "01/02/2026", "28/02/2026"}))
         objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BTNBtnSubmit"}})
         Assert.Contains("alert('Enter Valid purpose')", objMaker.Html)
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
@@ -139,7 +163,11 @@ Public Class UploadScreenTests
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
         Assert.Contains("alert('Excel is not in Correct Format')", objMaker.Html)
         Assert.False(File.Exists(Path.ChangeExtension(StrSaved, ".csv")))
-        File.Delete(StrSaved)
+
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"TTDValuedt$TEXT", "15/01/2026"}, {"__EVENTTARGET", "BTNBtnGen"}})
+        Assert.Contains("The file has been uploaded.", objMaker.Html)
+        Assert.Equal(2, objApp.Query("SELECT * FROM OM_UPLOAD WHERE Family = 'DAL_AcctEnq' AND FileName = 'u8enq.xlsx'").Rows.Count)
+        Assert.False(File.Exists(StrSaved))
     End Sub
 
     ''' <summary>Opens the screen with a workbook chosen in its upload box, which these screens key their records on.</summary>
@@ -169,8 +197,8 @@ Public Class UploadScreenTests
 End Class
 
 ''' <summary>
-''' The rows of an uploaded workbook, as the upload pages hand them on once they have read the sheet (through
-''' OleDb, which can't run here): the screen's DAL class stores them, the export gives them back with their
+''' The rows of an uploaded workbook, as the upload pages hand them on once they have read the sheet: the
+''' screen's DAL class stores them, the export gives them back with their
 ''' status, and the bulk registration screen applies them.
 ''' </summary>
 <Collection("database")>
