@@ -145,6 +145,16 @@ Partial Public Class UL_Purchase_View
         End Try
     End Sub
 
+    Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Data set and controls"

@@ -292,6 +292,37 @@ Partial Public Class UL_ShareOpening_Add
         End Try
     End Sub
 
+    Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
+        Try
+            ProcBtnUp()
+            Session("BtnTriggered") = "BtnParent"
+        Catch ex As Exception
+            TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
+        Try
+            ProcBtnClose()
+        Catch ex As Exception
+            TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+    Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
 #End Region
 
 End Class

@@ -219,4 +219,14 @@ Partial Public Class UL_SuplBillUpdation_Add
         End Try
     End Sub
 
+    Private Sub btnGetIt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            objErr.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
 End Class

@@ -44,4 +44,18 @@ Public Class ShellTests
         Assert.Contains("MID=LN102", objSession.Url)
     End Sub
 
+    <Fact>
+    Public Sub GetItAndCloseAnswerOnEveryScreenThatHoldsThem()
+        For Each StrPage As String In {"UL_ShareOpening_Add", "UL_BillUpdation_Add", "UL_SuplBillUpdation_Add", "UL_CCRPritaLixIssue_Add", "UL_Purchase_View"}
+            Dim objSession As WebSession = app.OpenScreen("MAKER", "maker123", StrPage)
+            objSession.PostBack(New Dictionary(Of String, String) From {{"txtGetIt", "advcrt"}, {"__EVENTTARGET", "btnGetIt"}, {"__EVENTARGUMENT", ""}})
+            Assert.Contains("/UL_AdvacateCreation_Add.aspx?", objSession.Url)
+        Next
+        For Each StrPage As String In {"UL_ShareOpening_Add", "UL_CCRPritaLixIssue_Add"}
+            Dim objSession As WebSession = app.OpenScreen("MAKER", "maker123", StrPage)
+            objSession.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BtnClose"}, {"__EVENTARGUMENT", ""}})
+            Assert.Contains("FnLinkUp('/UI_Menu.aspx')", objSession.Html)
+        Next
+    End Sub
+
 End Class
