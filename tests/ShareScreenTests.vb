@@ -50,6 +50,20 @@ Public Class ShareScreenTests
     End Sub
 
     <Fact>
+    Public Sub OpeningAsAChildPageRunsTheAccountFieldOnTheFieldsOwnPostbackAndGoesUp()
+        AddInstance("S2C20", "S2A20")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrId", "001", "TXTCusID", "S2A20")
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "btnChildMnu"}, {"__EVENTARGUMENT", ""}})
+        objMaker.Get("/UL_ShareOpening_Add.aspx?ACR=ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK&MID=SH101&SCR=SHROPN&MPT=Shares/ShareOpening&CHILD=YES")
+        Assert.Contains("fnOMCall(document.getElementById('TXTAcctID'),event)", objMaker.Html)
+        Change(objMaker, "TXTAcctID", "S2A20")
+        Assert.Contains("id=""HDNCusID"" type=""hidden"" value=""S2C20""", objMaker.Html)
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BtnParent"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("FnLinkUp('/UI_Menu.aspx')", objMaker.Html)
+    End Sub
+
+    <Fact>
     Public Sub AccountLookUpsRefuseAnUnknownOrUnopenedAccount()
         AddInstance("S2C12", "S2A12")
         Dim objOpening As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_ShareOpening_Add")

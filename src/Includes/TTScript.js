@@ -118,6 +118,11 @@ function FnTaskGroupsProp(id, enable, visible, readonly, rowhide, clear) {
     if (clear == 'y') el.value = '';
 }
 
+// Fires a field's change event from script (e.g. on load): its own change handler, the postback.
+function fnOMCall(el, e) {
+    if (el && el.onchange) el.onchange(e);
+}
+
 // Busy indicator while a request runs.
 function fnOnProcessStart() { document.body.style.cursor = 'wait'; }
 function fnOnProcessEnd() { document.body.style.cursor = ''; }

@@ -12,5 +12,10 @@ Namespace TTtext.FRW
                 Return 0
             End Get
         End Property
+
+        'A postback the box starts itself (its change, or script firing it) raises TextChanged.
+        Protected Overrides Function LoadPostData(ByVal postDataKey As String, ByVal postCollection As System.Collections.Specialized.NameValueCollection) As Boolean
+            Return MyBase.LoadPostData(postDataKey, postCollection) Or (AutoPostBack AndAlso postCollection("__EVENTTARGET") = UniqueID)
+        End Function
     End Class
 End Namespace
