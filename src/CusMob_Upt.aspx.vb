@@ -235,6 +235,7 @@ Partial Public Class UL_CustomerMob_Upt
                 .Add("SurType", Type.GetType("System.String"))
                 .Add("MemFatHusLName", Type.GetType("System.String"))
                 .Add("Remarks", Type.GetType("System.String"))
+                .Add("MobNo", Type.GetType("System.String"))
             End With
 
             dsFlds.Tables.Add("TBLCONTROL")

@@ -32,6 +32,7 @@ Partial Public Class UL_CustomerMob_Upt
             DTXTCusID.Text = FnChkDBNull(rowCUS_tCusMst("DCusID"), "String")
             CType(TXTCusID, TextBox).Text = FnChkDBNull(rowCUS_tCusMst("CusID"), "String")
             CType(TXTMemLName, TextBox).Text = FnChkDBNull(rowCUS_tCusMst("MemLName"), "String")
+            CType(TXTMobNo, TextBox).Text = FnChkDBNull(rowCUS_tCusMst("MobNo"), "String")
             ' CheckSum and SNo are held in hidden fields so they travel with the page and come
             ' back on the next post.
             HDNCheckSum.Value = FnChkDBNull(rowCUS_tCusMst("CheckSum"), "String")

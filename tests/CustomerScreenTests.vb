@@ -59,6 +59,7 @@ Public Class CustomerScreenTests
 
         Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_CustomerMob_Upt")
         objChecker.Toolbar("U", "btnGHUHidden", "TXTBrId", "C1B", "TXTCusID", "C1U1")
+        Assert.Matches("value=""9876543210""[^>]*name=""TXTMobNo""", objChecker.Html)
         objChecker.Toolbar("A", "btnToolHidden")
         Assert.Contains("Change approved", objChecker.Html)
         Dim RowRec As DataRow = Stored("OM_CustomerMaster", "C1B|C1U1")
