@@ -508,15 +508,15 @@ Partial Class UL_15GH_mst_Add
     End Function
 
     ''' <summary>
-    ''' Enables or disables every detail field with one flag. TXTBrID is not set here; only
-    ''' FnEnableKeyCtls changes it.
+    ''' Enables or disables every detail field with one flag. TXTBrID and TXTAcct are not set
+    ''' here; only FnEnableKeyCtls changes them.
     ''' </summary>
     Function FnEnableCtls(ByVal Enabled As Boolean)
 
         Try
 
             DirectCast(TXTAgentName, WebControl).Enabled = Enabled
-            DirectCast(TXTAcct, WebControl).Enabled = Enabled
+            DirectCast(TXTAcctID, WebControl).Enabled = Enabled
             CBOEligible.Enabled = Enabled
             CBOAgentStatus.Enabled = Enabled
             CBONatrserv.Enabled = Enabled
@@ -603,15 +603,14 @@ Partial Class UL_15GH_mst_Add
     End Function
 
     ''' <summary>
-    ''' Toggles the key inputs TXTBrID and TXTAcctID. TXTAcct, which the other methods use, is
-    ''' switched by FnEnableCtls instead.
+    ''' Toggles the key inputs TXTBrID and TXTAcct, the account the other methods read.
     ''' </summary>
     Function FnEnableKeyCtls(ByVal Enabled As Boolean)
 
         Try
 
             DirectCast(TXTBrID, WebControl).Enabled = Enabled
-            DirectCast(TXTAcctID, WebControl).Enabled = Enabled
+            DirectCast(TXTAcct, WebControl).Enabled = Enabled
 
         Catch
 

@@ -33,6 +33,7 @@ Public Class LoanMasterScreenTests
         Assert.Equal("L", Stored("OM_Nach_mst_Add", "001|L6G1")("State"))
 
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_15GH_mst_Add")
+        Assert.DoesNotMatch("name=""TXTAcct""[^>]*disabled", objMaker.Html)
         objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAcct", "L6G1")
         Assert.Contains("/UL_15GH_mst_Add.aspx", objMaker.Url)
         Assert.Matches("<input[^>]*value=""SB09""[^>]*disabled", objMaker.Html)
