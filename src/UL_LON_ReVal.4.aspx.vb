@@ -44,6 +44,9 @@ Partial Public Class UL_LON_ReVal
             strFromMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strFrmACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
+            ' The selected file may be viewed when it has re-validation data stored, and added when not.
+            hdnviewdetl.Value = objOMan.FnViewDetl(TXTBrID.Text, TXTAcctID.Text)
+
             Select Case Action
                 Case "F"
                     If blnFrmShowMsg = False Then

@@ -87,16 +87,16 @@ Public Class LoanMasterScreenTests
         Assert.Equal("L", Stored("OM_LON_ReVal", "001|L6R1")("State"))
 
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_LON_ReVal")
-        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R1")
+        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R2")
         Assert.Contains("alert('Selected File is not eligible for View')", objMaker.Html)
-        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R1", "hdnviewdetl", "Yes")
+        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R1")
         Assert.Contains("/UL_LON_ReVal_Data.aspx", objMaker.Url)
         Assert.Matches("<input[^>]*value=""Revalued""[^>]*disabled", objMaker.Html)
         Assert.Matches("<input[^>]*value=""L6R1""[^>]*name=""TXTFileno""", objMaker.Html)
         objMaker.Toolbar("M", "btnToolHidden")
         Assert.Contains("/UL_LON_ReVal.aspx", objMaker.Url)
 
-        objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R2", "hdnviewdetl", "Yes")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTAcctID", "L6R1")
         Assert.Contains("alert('Selected File is not eligible for New Entry')", objMaker.Html)
     End Sub
 

@@ -7,6 +7,11 @@ Namespace OM_CustInfo
             MyBase.New("BrID", "AcctID")
         End Sub
 
+        ''' <summary>"Yes" when the file (branch, file number) has re-validation data stored, the live record; else "No".</summary>
+        Public Function FnViewDetl(ByVal StrBrID As String, ByVal StrAcctID As String) As String
+            Return If(FnFindRow("L", StrBrID & "|" & StrAcctID) Is Nothing, "No", "Yes")
+        End Function
+
     End Class
 
 End Namespace
