@@ -187,11 +187,11 @@ Public Class CustomerScreenTests
         objApp.Query("INSERT INTO USR_MST VALUES ('C1REC', 'rec123', 'Reconciler', 'MKR', '135', 'Branch 135', 'WELNONO Bank', 'WELNONO', '14/12/2026', 'INR', 'EN', 'Back office')")
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CDSCRecon")
         objMaker.PostBack(New Dictionary(Of String, String) From {{"upt", "Update"}, {"TXTBrId", "C1B"}})
-        Assert.Matches("<select[^>]*ddlcdsc[^>]*aspNetDisabled", objMaker.Html)
+        Assert.Matches("<select[^>]*ddlcdsc[^>]*disabled=""disabled""", objMaker.Html)
 
         Dim objRecon As WebSession = objApp.OpenScreen("C1REC", "rec123", "UL_CDSCRecon")
         objRecon.PostBack(New Dictionary(Of String, String) From {{"upt", "Update"}, {"TXTBrId", "C1B"}})
-        Assert.DoesNotMatch("<select[^>]*ddlcdsc[^>]*aspNetDisabled", objRecon.Html)
+        Assert.DoesNotMatch("<select[^>]*ddlcdsc[^>]*disabled", objRecon.Html)
         Dim StrRow As String = Regex.Match(objRecon.Html, "C1R2</td>.*?<select name=""([^""]+)""", RegexOptions.Singleline).Groups(1).Value
         objRecon.PostBack(New Dictionary(Of String, String) From {{"save", "Save"}, {StrRow, "Y"}})
         Assert.Contains("Reconciliation saved", objRecon.Html)
