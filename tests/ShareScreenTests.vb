@@ -170,17 +170,17 @@ Public Class ShareScreenTests
 
     <Fact>
     Public Sub ImageWindowKeepsAnImageForItsAccountAndRefusesText()
-        AddInstance("S2C20", "S2A20")
-        AddInstance("S2C21", "S2A21")
-        Dim objWindow As WebSession = ImageWindow("S2A20")
+        AddInstance("S2C22", "S2A22")
+        AddInstance("S2C23", "S2A23")
+        Dim objWindow As WebSession = ImageWindow("S2A22")
         objWindow.Attach = Tuple.Create("FILImage", "notes.txt", Encoding.UTF8.GetBytes("not an image"))
         objWindow.PostBack(New Dictionary(Of String, String) From {{"btnUpload", "Upload"}})
         Assert.Contains("The file is not an image", objWindow.Html)
         objWindow.Attach = Tuple.Create("FILImage", "seal.png", Convert.FromBase64String(StrPng))
         objWindow.PostBack(New Dictionary(Of String, String) From {{"btnUpload", "Upload"}})
         Assert.Contains("<img alt=""seal.png"" src=""data:image/png;base64," & StrPng & """", objWindow.Html)
-        Assert.Equal("A|001|S2SHR|S2A20|S2C20", CStr(objApp.Query("SELECT Purpose || '|' || BrID || '|' || PrdID || '|' || AcctID || '|' || CusID FROM IMG_DETL WHERE FileName = 'seal.png'").Rows(0)(0)))
-        Assert.DoesNotContain("seal.png", ImageWindow("S2A21").Html)
+        Assert.Equal("A|001|S2SHR|S2A22|S2C22", CStr(objApp.Query("SELECT Purpose || '|' || BrID || '|' || PrdID || '|' || AcctID || '|' || CusID FROM IMG_DETL WHERE FileName = 'seal.png'").Rows(0)(0)))
+        Assert.DoesNotContain("seal.png", ImageWindow("S2A23").Html)
     End Sub
 
     Private Const StrPng As String = "iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8BQDwAEhQGAhKmMIQAAAABJRU5ErkJggg=="

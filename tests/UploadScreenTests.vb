@@ -87,10 +87,10 @@ Public Class UploadScreenTests
         objMaker.Toolbar("V", "btnToolHidden", "CBOPurpose", "MON")
         Assert.Contains("/UL_Collection_Add.aspx?", objMaker.Url)
         Assert.Contains("value=""U8 monthly""", objMaker.Html)
-        Assert.Contains("aspNetDisabled", Regex.Match(objMaker.Html, "<select name=""CBOPurpose""[^>]*>").Value)
+        Assert.Contains("disabled", Regex.Match(objMaker.Html, "<select name=""CBOPurpose""[^>]*>").Value)
         objMaker.Toolbar("M", "btnToolHidden")
         Assert.Contains("/UL_Collection_Add.aspx?", objMaker.Url)
-        Assert.DoesNotContain("aspNetDisabled", Regex.Match(objMaker.Html, "<select name=""CBOPurpose""[^>]*>").Value)
+        Assert.DoesNotContain("disabled", Regex.Match(objMaker.Html, "<select name=""CBOPurpose""[^>]*>").Value)
     End Sub
 
     <Fact>
