@@ -91,11 +91,15 @@ Public Class InvestmentEntryScreenTests
     End Sub
 
     <Fact>
-    Public Sub CcrTransactionShowsTheMessageOfAKeyTakenTwice()
-        AddApproved("UL_CCRPritaLixIssue_Add", StrTxnKey, "CBOCyID", "INR", "TXTCheqNo", "7001")
+    Public Sub CcrTransactionShowsTheMessageOfAKeyTakenTwiceAndIsKeyedByItsNumberOfDDs()
+        AddApproved("UL_CCRPritaLixIssue_Add", StrTxnKey.Concat({"TXTNumDD", "1"}).ToArray(), "CBOCyID", "INR", "TXTCheqNo", "7001")
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CCRPritaLixIssue_Add")
-        objMaker.Toolbar("N", "btnToolHidden", StrTxnKey)
+        objMaker.Toolbar("N", "btnToolHidden", StrTxnKey.Concat({"TXTNumDD", "1"}).ToArray())
         Assert.Contains("Record already exists", objMaker.Html)
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_CCRPritaLixIssue_Add")
+        objMaker.Toolbar("N", "btnToolHidden", StrTxnKey.Concat({"TXTNumDD", "2"}).ToArray())
+        objMaker.Toolbar("C", "btnToolHidden", "CBOCyID", "INR")
+        Assert.Contains("Record saved and sent for approval", objMaker.Html)
     End Sub
 
     <Fact>

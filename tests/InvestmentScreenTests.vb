@@ -15,7 +15,7 @@ Public Class InvestmentScreenTests
     <Fact>
     Public Sub InvestmentAccountIsOpenedApprovedAndOpenedOnlyOnce()
         OpenAccount("I2OPN1", "I2ACC1")
-        Dim RowRec As DataRow = Stored("OM_MutualFundOpening", "001|I2OPN1|" & BusnDt & "|1")
+        Dim RowRec As DataRow = Stored("OM_MutualFundOpening", "001|I2OPN1|" & BusnDt & "|1|N")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<PurchaseValue>5000</PurchaseValue>", CStr(RowRec("DataXml")))
 
@@ -41,7 +41,7 @@ Public Class InvestmentScreenTests
         Dim objChecker As WebSession = Authorise("UL_Sales_Add", "I2SAL", "A")
         Assert.Contains("Change approved", objChecker.Html)
         Assert.Contains("value=""1200""", objChecker.Html)
-        Dim RowRec As DataRow = Stored("OM_Sales", "001|I2SAL|" & BusnDt & "|1")
+        Dim RowRec As DataRow = Stored("OM_Sales", "001|I2SAL|" & BusnDt & "|1|N")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<CyID>USD</CyID>", CStr(RowRec("DataXml")))
     End Sub
@@ -58,7 +58,7 @@ Public Class InvestmentScreenTests
         Assert.Contains("Record saved and sent for approval", objMaker.Html)
 
         Assert.Contains("Change rejected", Authorise("UL_Selling_Add", "I2SEL", "R").Html)
-        Assert.Equal("R", Stored("OM_Selling", "001|I2SEL|" & BusnDt & "|1")("State"))
+        Assert.Equal("R", Stored("OM_Selling", "001|I2SEL|" & BusnDt & "|1|N")("State"))
     End Sub
 
     <Fact>
@@ -76,7 +76,7 @@ Public Class InvestmentScreenTests
         objMaker.Toolbar("C", "btnToolHidden")
 
         Authorise("UL_Transfer_Add", "I2TRF", "A")
-        Dim RowRec As DataRow = Stored("OM_Transfer", "I2TRF|" & BusnDt & "|1")
+        Dim RowRec As DataRow = Stored("OM_Transfer", "N|I2TRF|" & BusnDt & "|1")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<DepreAmt>750</DepreAmt>", CStr(RowRec("DataXml")))
     End Sub

@@ -42,11 +42,11 @@ Public Class LoanMasterScreenTests
 
     <Fact>
     Public Sub OutsourceAgentIsViewedOnItsViewPageAndModifyLeadsBack()
-        AddApproved("UL_DSAgentCreation_Add", {"TXTBrID", "001", "TXTAgentID", "L6D1"}, "TXTAgentName", "Kiran Rao", "TXTCity", "Nashik", "TTDBuilder", "Builder")
-        Assert.Contains("<Category>Builder</Category>", CStr(Stored("OM_DSAgentCreation", "001|L6D1")("DataXml")))
+        AddApproved("UL_DSAgentCreation_Add", {"TXTBrID", "001", "TXTAgentID", "L6D1", "TTDBuilder", "Builder"}, "TXTAgentName", "Kiran Rao", "TXTCity", "Nashik")
+        Assert.Contains("<Category>Builder</Category>", CStr(Stored("OM_DSAgentCreation", "001|L6D1|Builder")("DataXml")))
 
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_DSAgentCreation_Add")
-        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "L6D1")
+        objMaker.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "L6D1", "TTDBuilder", "Builder")
         Assert.Contains("/UL_DSAgentCreation_View.aspx", objMaker.Url)
         Assert.Matches("<input[^>]*value=""Nashik""[^>]*disabled", objMaker.Html)
         objMaker.Toolbar("M", "btnToolHidden")

@@ -43,7 +43,7 @@ Public Class ShareScreenTests
         Assert.Contains("Record saved and sent for approval", objMaker.Html)
 
         Approve("UL_ShareOpening_Add", "TXTOprID", "S2OPEN", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "11")
-        Dim RowRec As DataRow = Stored("OM_CUSInstLdgr", "001|S2OPEN|14/12/2026|11")
+        Dim RowRec As DataRow = Stored("OM_CUSInstLdgr", "001|S2OPEN|14/12/2026|11|N")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<AcctID>S2A11</AcctID>", CStr(RowRec("DataXml")))
         Assert.Contains("<ShareAmount>60</ShareAmount>", CStr(RowRec("DataXml")))
@@ -83,7 +83,7 @@ Public Class ShareScreenTests
         objChecker.Toolbar("U", "btnGHUHidden", "TXTOprID", "S2PUR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "13")
         objChecker.Toolbar("R", "btnToolHidden")
         Assert.Contains("Change rejected", objChecker.Html)
-        Assert.Equal("R", Stored("OM_CUSInstLdgr", "001|S2PUR|14/12/2026|13")("State"))
+        Assert.Equal("R", Stored("OM_CUSInstLdgr", "001|S2PUR|14/12/2026|13|N")("State"))
     End Sub
 
     <Fact>
@@ -99,7 +99,7 @@ Public Class ShareScreenTests
         Assert.Contains("Record saved and sent for approval", objMaker.Html)
 
         Approve("UL_ShareSales_Add", "TXTOprID", "S2SAL", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "14")
-        Assert.Equal("L", Stored("OM_CUSInstLdgr", "001|S2SAL|14/12/2026|14")("State"))
+        Assert.Equal("L", Stored("OM_CUSInstLdgr", "001|S2SAL|14/12/2026|14|N")("State"))
     End Sub
 
     <Fact>
@@ -118,7 +118,7 @@ Public Class ShareScreenTests
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_ShareClosure_Add")
         objMaker.Toolbar("D", "btnToolHidden", "TXTOprID", "S2CLS", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "15")
         Assert.Contains("Delete sent for approval", objMaker.Html)
-        Dim RowRec As DataRow = Stored("OM_CUSInstLdgr", "001|S2CLS|14/12/2026|15")
+        Dim RowRec As DataRow = Stored("OM_CUSInstLdgr", "001|S2CLS|14/12/2026|15|N")
         Assert.Equal("D", RowRec("PendOp"))
         Assert.Contains("<CertNo>S2CL</CertNo>", CStr(RowRec("DataXml")))
     End Sub
@@ -151,7 +151,7 @@ Public Class ShareScreenTests
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_DivPayment_Add")
         objMaker.Toolbar("H", "btnGHUHidden", "TXTOprID", "S2PAY", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "17")
         Assert.Contains("value=""40""", objMaker.Html)
-        Assert.Contains("<DinAmt>45</DinAmt>", CStr(Stored("OM_DivPayLdgr", "001|S2PAY|14/12/2026|17")("DataXml")))
+        Assert.Contains("<DinAmt>45</DinAmt>", CStr(Stored("OM_DivPayLdgr", "001|S2PAY|14/12/2026|17|N")("DataXml")))
     End Sub
 
     ''' <summary>A field typed into a box that posts back when it changes.</summary>

@@ -4,7 +4,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH", "NumDD")
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "CHKForIDH", "NoOfDD")
         End Sub
 
     End Class

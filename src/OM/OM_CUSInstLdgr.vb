@@ -9,7 +9,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "CHKForIDH")
         End Sub
 
         Protected Overrides Function FnUIEvent(ByVal CtlName As String, ByVal EventName As String, ByVal Arg4 As Object, ByVal Arg5 As Object) As String

@@ -4,7 +4,7 @@ Namespace OM_Loans
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("BrID", "AgentID", "Builder")
+            MyBase.New("BrID", "AgentID", "Category")
         End Sub
 
     End Class

@@ -4,7 +4,7 @@ Namespace CustInfo.OM
         Inherits WELNONO.OMCore.OMScreen
 
         Public Sub New()
-            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "CHKForIDH")
         End Sub
 
         ''' <summary>The account look-up on TXTAcctID: an investment account is opened once, so an account id that

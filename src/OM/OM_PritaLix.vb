@@ -4,7 +4,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMAccountTxn
 
         Public Sub New()
-            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "ForIDH")
+            MyBase.New("OprBrID", "OprID", "BusnDt", "InsGrpID", "CHKForIDH")
         End Sub
 
     End Class

@@ -4,7 +4,7 @@ Namespace OM_CustInfo
         Inherits WELNONO.OMCore.OMInvestmentTxn
 
         Public Sub New()
-            MyBase.New("ForIDH", "OprID", "BusnDt", "InsGrpID")
+            MyBase.New("CHKForIDH", "OprID", "BusnDt", "InsGrpID")
         End Sub
 
     End Class
