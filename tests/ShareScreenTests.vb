@@ -124,6 +124,30 @@ Public Class ShareScreenTests
     End Sub
 
     <Fact>
+    Public Sub LookUpsAnswerFromTheOpeningAndAClosureClosesTheAccount()
+        OpenAccount("S2C18", "S2A18", "18")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_SharePurchase_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2PUR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        Change(objMaker, "TXTAcctID", "S2A18")
+        objMaker.Toolbar("C", "btnToolHidden", "LBLShrAmt", "40", "CBOCyID", "EUR")
+        Approve("UL_SharePurchase_Add", "TXTOprID", "S2PUR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_ShareSales_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2SAL", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        Change(objMaker, "TXTAcctID", "S2A18")
+        Assert.Contains("value=""25"" name=""LBLShrAmt""", objMaker.Html)
+        Assert.Contains("selected=""selected"" value=""INR""", objMaker.Html)
+
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_ShareClosure_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2CLS", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTAcctID", "S2A18", "TTNNoOfShr", "10")
+        Approve("UL_ShareClosure_Add", "TXTOprID", "S2CLS", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_DividendEntry_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2DIV", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        Change(objMaker, "TXTAcctID", "S2A18")
+        Assert.Contains("Share account S2A18 is not opened", objMaker.Html)
+    End Sub
+
+    <Fact>
     Public Sub DividendIsEnteredOnTheOpenedAccountAndApproved()
         OpenAccount("S2C16", "S2A16", "16")
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_DividendEntry_Add")

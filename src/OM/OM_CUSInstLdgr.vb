@@ -2,8 +2,8 @@ Namespace OM_CustInfo
 
     ''' <summary>
     ''' Share transactions of a share account: opening, purchase, sales and closure. The opening finds
-    ''' the account among the live account instances; the other transactions find it among the live
-    ''' transactions of this family, that is, an opened account.
+    ''' the account among the live account instances; the other transactions find it by its approved
+    ''' opening, that is, an opened account that no approved closure closed.
     ''' </summary>
     Public Class OM_CUSInstLdgr
         Inherits WELNONO.OMCore.OMScreen
@@ -34,11 +34,20 @@ Namespace OM_CustInfo
                 If RowInst Is Nothing Then Return FnRefuse("Share account " & StrAcctID & " not found")
                 ProcCopyAcct(dsFlds, RowInst, "BrID", "DBrID", "DAcctID", "CusID", "PrdID", "CyID=AcctCyID")
             Else
-                Dim RowOpen As DataRow = FnFindLive(FnFamily(), "AcctID", StrAcctID)
+                Dim RowOpen As DataRow = FnFindOpening(StrAcctID)
                 If RowOpen Is Nothing Then Return FnRefuse("Share account " & StrAcctID & " is not opened")
                 ProcCopyAcct(dsFlds, RowOpen, "BrID", "DBrID", "DAcctID", "CusID", "PrdID", "CyID", "ShrAmt")
             End If
             Return "-1"
+        End Function
+
+        ''' <summary>The account's approved opening (screen SHROPN); Nothing when it has none or an approved
+        ''' closure (screen SHRCLS) closed it.</summary>
+        Friend Shared Function FnFindOpening(ByVal StrAcctID As String) As DataRow
+            Dim Tbl As DataTable = WELNONO.OMCore.OMDatabase.FnQuery("SELECT * FROM OM_REC WHERE Family = 'OM_CUSInstLdgr' AND State = 'L' AND ScrId IN ('SHROPN', 'SHRCLS') AND DataXml LIKE @p0 ORDER BY ScrId = 'SHRCLS' DESC, RecId DESC LIMIT 1",
+                                                                   "%<AcctID>" & System.Security.SecurityElement.Escape(StrAcctID) & "</AcctID>%")
+            If Tbl.Rows.Count = 0 OrElse CStr(Tbl.Rows(0)("ScrId")) = "SHRCLS" Then Return Nothing
+            Return Tbl.Rows(0)
         End Function
 
         ''' <summary>The share amount is the number of shares times the per share amount.</summary>
