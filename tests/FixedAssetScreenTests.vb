@@ -42,16 +42,18 @@ Public Class FixedAssetScreenTests
     End Sub
 
     <Fact>
-    Public Sub DepreciationAddsToTheLastApprovedProvision()
+    Public Sub DepreciationAddsToTheLastApprovedProvisionAndIsThePurchasesProvision()
         Purchase("F4P2", "500")
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Purchase_Add_1")
-        objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P2")
+        objMaker.Toolbar("M", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P2")
         Depreciate(objMaker, "1000")
         Assert.Contains("value=""Laptop F4P2""", objMaker.Html)
         Assert.Contains("value=""1500""", objMaker.Html)
         objMaker.Toolbar("C", "btnToolHidden")
         Approve("UL_Purchase_Add_1", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P2")
-        Assert.Contains("<ProvForDepre>1500</ProvForDepre>", CStr(Stored("OM_Purchase_1", "001|FA|F4P2")("DataXml")))
+        Dim objView As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Purchase_View")
+        objView.Toolbar("V", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P2")
+        Assert.Contains("value=""1500""", objView.Html)
 
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_Purchase_Add_1")
         objMaker.Toolbar("M", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P2")
@@ -68,7 +70,7 @@ Public Class FixedAssetScreenTests
 
         Purchase("F4P3", "0")
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_Purchase_Add_1")
-        objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P3")
+        objMaker.Toolbar("M", "btnToolHidden", "TXTBrID", "001", "TXTPrdID", "FA", "TXTAccountID", "F4P3")
         Depreciate(objMaker, "ten")
         Assert.Contains("Enter the depreciation as an amount above zero", objMaker.Html)
     End Sub
