@@ -644,6 +644,7 @@ Partial Public Class UL_Claim
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value
                 ViewState("ClrKeyFlds") = False
                 ViewState("ClrNonKeyFlds") = False

@@ -349,6 +349,7 @@ Partial Public Class UL_Claim
             End If
 
             FnRetriveFromDs()
+            ProcShowRecGrid()
 
             ' When the record is marked as modified, "D|Y:" is inserted after the task code.
             ' For example, "E" and "X" give "E#D|Y:X" instead of "E#X".
@@ -456,6 +457,7 @@ Partial Public Class UL_Claim
             ToolTxt.Value = "V"
             FnChangeToPreTBAction()
             FnRetriveFromDs()
+            ProcShowRecGrid()
             HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
             ViewState("ClrKeyFlds") = False
             ViewState("ClrNonKeyFlds") = False

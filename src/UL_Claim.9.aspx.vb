@@ -114,4 +114,18 @@ Partial Public Class UL_Claim
 
 #End Region
 
+    ''' <summary>The grid a fetched record keeps (TBLCONTROL.datagrid_claim): its accounts with their own marks, shown
+    ''' and kept in btnHidden for the next confirm, as U shows the pending one.</summary>
+    Private Sub ProcShowRecGrid()
+        Dim StrGrid As String = dsFlds.Tables("TBLCONTROL").Rows(0)("datagrid_claim").ToString
+        If StrGrid = "" Then Exit Sub
+        btnHidden.Value = StrGrid
+        datagrid_claim.DataSource = objTdll.FnXMLToDS(StrGrid, "")
+        datagrid_claim.DataBind()
+    End Sub
+
+    ''' <summary>Each account's list shows its own mark, so that a confirm keeps the marks the grid shows.</summary>
+    Private Sub datagrid_claim_ItemDataBound(ByVal sender As Object, ByVal e As DataGridItemEventArgs) Handles datagrid_claim.ItemDataBound
+        If e.Item.FindControl("drpdwnclaim") IsNot Nothing Then CType(e.Item.FindControl("drpdwnclaim"), DropDownList).SelectedValue = DataBinder.Eval(e.Item.DataItem, "Claimed")
+    End Sub
 End Class

@@ -362,6 +362,7 @@ Partial Public Class UL_Claim_Excess
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
                 ViewState("ClrKeyFlds") = False
                 ViewState("ClrNonKeyFlds") = False

@@ -136,6 +136,7 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 If FnRtnColValue("evRecModifiedStatus") = "Y" Then
                     ' A record whose modified status is "Y" gets the extra "D|Y:" marker; with
                     ' action "E" and an empty previous value the result is "E#D|Y:".
@@ -226,6 +227,7 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
             ToolTxt.Value = "V"
             FnChangeToPreTBAction()
             FnRetriveFromDs()
+            ProcShowRecGrid()
             HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
             ViewState("ClrKeyFlds") = False
             ViewState("ClrNonKeyFlds") = False

@@ -163,7 +163,7 @@ Partial Public Class UL_Claim_Excess
             With dsFlds.Tables("TBLCONTROL").Rows(0)
                 .Item("OprBrID") = HDNOprBrID.Value.ToString
                 ' The grid column is filled from the hidden button's value, not from either grid.
-                ' FnRetriveFromDs never writes it back to the page.
+                ' FnRetriveFromDs never writes it back to the page; M, V and G show it through ProcShowRecGrid.
                 .Item("datagrid_claim") = btnHidden.Value.ToString
             End With
 

@@ -324,6 +324,7 @@ Partial Class UL_Claim_Reject
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
                 ViewState("ClrKeyFlds") = False
                 ViewState("ClrNonKeyFlds") = False

@@ -126,6 +126,7 @@ Partial Public Class UL_Claim_Reject
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 If FnRtnColValue("evRecModifiedStatus") = "Y" Then
                     ' A modified record adds "D|Y:" after the "#", e.g. "E#D|Y:" followed by the
                     ' earlier value.
@@ -216,6 +217,7 @@ Partial Public Class UL_Claim_Reject
             ToolTxt.Value = "V"
             FnChangeToPreTBAction()
             FnRetriveFromDs()
+            ProcShowRecGrid()
             HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value ' It is used to send msg to Info from childpages 
             ViewState("ClrKeyFlds") = False
             ViewState("ClrNonKeyFlds") = False

@@ -200,4 +200,19 @@ Function FnGridUpdate()
         Throw
     End Try
 End Function
+
+    ''' <summary>The grid a fetched record keeps (TBLCONTROL.gridclaimdet): its accounts with their own marks, shown
+    ''' and kept in btnHidden for the next confirm, as U shows the pending one.</summary>
+    Private Sub ProcShowRecGrid()
+        Dim StrGrid As String = dsFlds.Tables("TBLCONTROL").Rows(0)("gridclaimdet").ToString
+        If StrGrid = "" Then Exit Sub
+        btnHidden.Value = StrGrid
+        gridclaimDet.DataSource = objTdll.FnXMLToDS(StrGrid, "").Tables("Table1")
+        gridclaimDet.DataBind()
+    End Sub
+
+    ''' <summary>Each account's list shows its own mark, so that a confirm keeps the marks the grid shows.</summary>
+    Private Sub gridclaimDet_ItemDataBound(ByVal sender As Object, ByVal e As DataGridItemEventArgs) Handles gridclaimDet.ItemDataBound
+        If e.Item.FindControl("drpdwnclaim") IsNot Nothing Then CType(e.Item.FindControl("drpdwnclaim"), DropDownList).SelectedValue = DataBinder.Eval(e.Item.DataItem, "Claimed")
+    End Sub
 End Class

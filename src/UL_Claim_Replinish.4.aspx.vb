@@ -318,6 +318,7 @@ Partial Public Class UL_Claim_Replinish
             Else
                 'Successful Completion 
                 FnRetriveFromDs()
+                ProcShowRecGrid()
                 HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
                 ViewState("ClrKeyFlds") = False
                 ViewState("ClrNonKeyFlds") = False

@@ -142,6 +142,7 @@ Partial Public Class UL_Claim_Replinish
                 'REM ::FOR SUB SCREEN/ DISPINFO SCREEN WHICH HAS PREVIOUS/NEXT FACILITY ::REM '
 
                 FnRetriveFromDs()    'Function to display all the data values and change the flow to required values -which depends on the screen type 
+                ProcShowRecGrid()
 
                 If FnRtnColValue("evRecModifiedStatus") = "Y" Then
                     ' A record whose evRecModifiedStatus is "Y" gets the "D|Y:" marker ahead of
@@ -272,6 +273,7 @@ Partial Public Class UL_Claim_Replinish
             FnChangeToPreTBAction()
 
             FnRetriveFromDs()     'Function to display all the data values and change the flow to required values -which depends on the screen type 
+            ProcShowRecGrid()
 
             'REM ::FOR SUB SCREEN/ DISPINFO SCREEN WHICH HAS PREVIOUS/NEXT FACILITY ::REM '
             HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value ' DETERMINES THE ACTION OF CHANGE OF TOOLBAR BTN.
