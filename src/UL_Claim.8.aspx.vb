@@ -721,6 +721,10 @@ Partial Public Class UL_Claim
                 btnHidden.Value = dsclaim.GetXml
 
                 datagrid_claim.DataBind()
+            Else
+                ' The middle tier's refusal (no account to claim, or the refinance closed) is shown.
+                objXmlMsg.FuncGetXMLString(ResValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+                FnShowMsgPage(ToolTxt.Value.Trim, False)
             End If
         Catch
         End Try

@@ -354,6 +354,8 @@ Partial Public Class UL_RefinanceClosure
                 FnShowMsgPage(ToolTxt.Value.Trim, False)                            'Show the error in the message page
             Else
                 FnRetriveFromDs()
+                ' The grid the closure keeps (its accounts) is listed from the hidden button's value.
+                btnHidden.Value = dsFlds.Tables("TBLCONTROL").Rows(0)("datagrid_claim").ToString
                 FnGridUpdate()
                 HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value
                 ViewState("ClrKeyFlds") = False

@@ -106,4 +106,8 @@ Partial Public Class UL_RefinanceClosure
         End Try
     End Function
 
+    ''' <summary>Each account's list shows its own mark, so that a confirm keeps the marks the grid shows.</summary>
+    Private Sub gridclaimDet_ItemDataBound(ByVal sender As Object, ByVal e As DataGridItemEventArgs) Handles gridclaimDet.ItemDataBound
+        If e.Item.FindControl("drpdwnclaim") IsNot Nothing Then CType(e.Item.FindControl("drpdwnclaim"), DropDownList).SelectedValue = DataBinder.Eval(e.Item.DataItem, "Claimed")
+    End Sub
 End Class

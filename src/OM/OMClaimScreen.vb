@@ -20,7 +20,8 @@ Namespace OMCore
 
         ''' <summary>A confirm that comes without the grid (TBLCONTROL.datagrid_claim, or gridclaimdet on the
         ''' rejection screen; a modify or a draft saved without listing the accounts again) keeps the grid of the
-        ''' record's draft, pending or live version: the pages read the pending grid back out of the reply.</summary>
+        ''' record's draft, pending or live version (when none has one, the grid FnGridToKeep gives): the pages
+        ''' read the pending grid back out of the reply.</summary>
         Public Shadows Function FnSetToDB(ByVal StrXml As String, Optional ByVal blnOverride As Object = False) As String()
             Dim objMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
             Dim ColnReq() As Collection = New Collection() {}
@@ -42,9 +43,45 @@ Namespace OMCore
                             Exit For
                         End If
                     Next
+                    If FnField(dsReq, StrGridCol) = "" Then
+                        Dim StrKept As String = FnGridToKeep(StrXml, dsReq)
+                        If Not String.IsNullOrEmpty(StrKept) Then
+                            dsReq.Tables("TBLCONTROL").Rows(0)(StrGridCol) = StrKept
+                            StrXml = objMsg.FuncSetXMLString(ColnReq, dsReq, StrReqErr)
+                        End If
+                    End If
                 End If
             Next
             Return MyBase.FnSetToDB(StrXml, blnOverride)
+        End Function
+
+        ''' <summary>The grid that a confirm coming without one keeps when no version of the record has one (Nothing:
+        ''' none); it may set the amounts of the request's data set (dsReq) that go with it.</summary>
+        Protected Overridable Function FnGridToKeep(ByVal StrXml As String, ByVal dsReq As DataSet) As String
+            Return Nothing
+        End Function
+
+        ''' <summary>The answer to U carries a GRID in the grid column even when it has none to give (nothing pending,
+        ''' or a change kept without its grid): the pages cut the grid out of the reply at its GRID tag before they
+        ''' read the answer, then show its message.</summary>
+        Public Shadows Function FnFetchFrmDB(ByVal StrXml As String, Optional ByVal blnOverride As Object = False) As String()
+            Dim StrRtn() As String = MyBase.FnFetchFrmDB(StrXml, blnOverride)
+            Dim objMsg As New WELNONOFRW.FRW.TTXMLMessage.clsXMLMessage
+            Dim ColnRtn() As Collection = New Collection() {}
+            Dim dsRtn As New DataSet("DETAIL")
+            Dim StrRtnErr As String = ""
+            If StrRtn(1).Contains("<GRID>") OrElse Not objMsg.FuncGetXMLString(StrRtn(1), ColnRtn, dsRtn, StrRtnErr, ScrXmlSchema) Then Return StrRtn
+            If Not Left(FnTag(), 1) = "U" OrElse Not dsRtn.Tables.Contains("TBLCONTROL") OrElse dsRtn.Tables("TBLCONTROL").Rows.Count = 0 Then Return StrRtn
+            Dim dsEmpty As New DataSet("GRID")
+            dsEmpty.Tables.Add(FnGridTable())
+            Using Wrt As New System.IO.StringWriter
+                dsEmpty.WriteXml(Wrt, XmlWriteMode.WriteSchema)
+                For Each StrGridCol As String In New String() {"datagrid_claim", "gridclaimdet"}
+                    If dsRtn.Tables("TBLCONTROL").Columns.Contains(StrGridCol) Then dsRtn.Tables("TBLCONTROL").Rows(0)(StrGridCol) = Wrt.ToString
+                Next
+            End Using
+            StrRtn(1) = objMsg.FuncSetXMLString(ColnRtn, dsRtn, StrRtnErr)
+            Return StrRtn
         End Function
 
         ''' <summary>BTNClaimProcess_new answers the GRID data set as the second element (the pages read it as a

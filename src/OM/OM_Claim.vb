@@ -3,8 +3,9 @@ Namespace OM_CustInfo
     ''' <summary>
     ''' A claim on a refinance (RefiId) for an eligibility (EligiId). BTNClaimProcess lists, as the third
     ''' element, the claimable accounts: the approved accounts created for claim under the refinance (only
-    ''' the account RefiAc when given) that no other claim holds as claimed. The page marks them Yes or No and
-    ''' keeps the grid with the claim; FnCallFrmUnauthorized gives the grid of the pending claim.
+    ''' the account RefiAc when given) that no other claim holds as claimed; none once a closure of the
+    ''' refinance is approved. The page marks them Yes or No and keeps the grid with the claim;
+    ''' FnCallFrmUnauthorized gives the grid of the pending claim.
     ''' </summary>
     Public Class OM_Claim
         Inherits WELNONO.OMCore.OMClaimScreen
@@ -18,6 +19,9 @@ Namespace OM_CustInfo
             Dim StrRefiId As String = FnField(dsFlds, "RefiId")
             Dim StrRefiAc As String = FnField(dsFlds, "RefiAc")
             If String.IsNullOrEmpty(StrRefiId) Then Return FnRefuse("Enter the refinance id")
+            If FnQuery("SELECT RecId FROM OM_REC WHERE Family = 'OM_RefinanceClosure' AND State = 'L' AND substr(RecKey, 1, length(@p0)) = @p0", StrRefiId & "|").Rows.Count > 0 Then
+                Return FnRefuse("The refinance is closed: no account can be claimed on it")
+            End If
             Dim LstClaimed As List(Of String) = FnClaimedAccounts()
             Dim dsGrid As New DataSet("GRID")
             Dim TblGrid As DataTable = FnGridTable()
