@@ -135,17 +135,57 @@ Public Class RefinanceScreenTests
     End Sub
 
     <Fact>
-    Public Sub ClosureOfAClaimIsApprovedAndAnUnknownClaimListsNothing()
+    Public Sub ClosureKeepsTheClaimsAccountsAndOnceApprovedClosesTheRefinance()
         Dim objMaker As WebSession = ClaimedAccountsOn("UL_RefinanceClosure", "R7FA")
         objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BTNClaimProcess_new"}, {"__EVENTARGUMENT", ""}})
         Assert.Contains(">R7A1</td>", objMaker.Html)
         objMaker.Toolbar("C", "btnToolHidden")
-        Checker("UL_RefinanceClosure", "A", "TXTRefiId", "R7FA", "TXTClaimNo", "R7C7")
+        Dim StrKept As String = CStr(Stored("OM_RefinanceClosure", "R7FA|R7C7")("DataXml"))
+        Assert.Contains("&lt;ACCTID&gt;R7A2&lt;/ACCTID&gt;", StrKept)
+        Assert.Contains("<ClaimAmt>6600</ClaimAmt>", StrKept)
+        Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_RefinanceClosure")
+        objChecker.Toolbar("U", "btnGHUHidden", "TXTRefiId", "R7FA", "TXTClaimNo", "R7C7")
+        Assert.Contains(">R7A2</td>", objChecker.Html)
+        objChecker.Toolbar("A", "btnToolHidden")
         Assert.Equal("L", Stored("OM_RefinanceClosure", "R7FA|R7C7")("State"))
+        Assert.Contains("The refinance is closed", ClaimProcess("R7FA", "EL2", "R7C8").Html)
 
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_Claim_Excess")
         objMaker.Toolbar("N", "btnToolHidden", "TXTRefiId", "R7FA", "TXTClaimNo", "R7C0")
         Assert.DoesNotContain("drpdwnclaim", objMaker.Html)
+    End Sub
+
+    <Fact>
+    Public Sub UnauthorisedWithNothingPendingAnswersItsMessageOnEachClaimScreen()
+        For Each StrPage As String In {"UL_Claim", "UL_Claim_Excess", "UL_Claim_Reject", "UL_Claim_Replinish"}
+            Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", StrPage)
+            objMaker.Toolbar("U", "btnGHUHidden", "TXTRefiId", "R7U1", "TXTClaimNo", "R7C1", "TXTEligiId", "EL1")
+            Assert.Contains("No unauthorised change found for this key", objMaker.Html)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ExcessModifiedShowsItsOwnMarksAndConfirmedKeepsItsTotal()
+        Dim objMaker As WebSession = ClaimedAccountsOn("UL_Claim_Excess", "R7FB")
+        objMaker.Toolbar("C", "btnToolHidden", "gridclaimDet$ctl01$drpdwnclaim", "Yes")
+        Checker("UL_Claim_Excess", "A", "TXTRefiId", "R7FB", "TXTClaimNo", "R7C7")
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_Claim_Excess")
+        objMaker.Toolbar("M", "btnToolHidden", "TXTRefiId", "R7FB", "TXTClaimNo", "R7C7")
+        Assert.Contains("<option selected=""selected"" value=""Yes"">", objMaker.Html)
+        objMaker.Toolbar("C", "btnToolHidden")
+        Assert.Contains("<ClaimAmt>4100</ClaimAmt>", CStr(Stored("OM_Claim_Excess", "R7FB|R7C7")("DataXml")))
+    End Sub
+
+    <Fact>
+    Public Sub FetchTabsAnswerTheEligibilityAndAccountsOfARefinanceAndRefuseAnUnknownOne()
+        AddAccount("R7FC", "R7A1", "B100", "4100")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_RefinanceMst")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTRefiID", "R7FC", "TXTEId", "E1")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTRefiInsti", "NABARD", "TXTEAppliPrd", "HL01")
+        Checker("UL_RefinanceMst", "A", "TXTRefiID", "R7FC", "TXTEId", "E1")
+        Assert.Matches("<td>E1</td><td>HL01</td>.*<td>NABARD</td>", objMaker.Get("/RefiEnq.ashx?fn=FnRefiEligibleDetl&refiId=R7FC"))
+        Assert.Contains("<td>R7A1</td><td>B100</td>", objMaker.Get("/RefiEnq.ashx?fn=FnRefiAccDetails&refiId=R7FC"))
+        Assert.Equal("No refinance master record for R7F0", objMaker.Get("/RefiEnq.ashx?fn=FnRefiAccDetails&refiId=R7F0"))
     End Sub
 
     ''' <summary>An account created for claim under the refinance and approved.</summary>
