@@ -119,8 +119,13 @@ Public Class UploadScreenTests
     Public Sub CollectionUploadStoresTheSheetAndStreamsTheExport()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Collection_Add")
         objMaker.Attach = Tuple.Create("Fil_ECS1", "u8exp.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"U8K1", "01/01/2026", "31/01/2026"}, {"U8K2", "01/02/2026", "28/02/2026"}))
+        ' As a browser does, ask for the site icon as well: its "not found" must not let the page follow the file.
+        For IntI As Integer = 1 To 10
+            objApp.NewSession().Get("/favicon.ico")
+        Next
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "MON"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
-        Assert.StartsWith("AcctID,FromDt,ToDt,Status," & vbCrLf & "U8K1,01/01/2026,31/01/2026,Loaded," & vbCrLf & "U8K2,", objMaker.Html)
+        ' The response is the file alone: Response.End stops the page before it renders.
+        Assert.Equal("AcctID,FromDt,ToDt,Status," & vbCrLf & "U8K1,01/01/2026,31/01/2026,Loaded," & vbCrLf & "U8K2,01/02/2026,28/02/2026,Loaded," & vbCrLf, objMaker.Html)
         Assert.Equal(2, objApp.Query("SELECT * FROM OM_UPLOAD WHERE FileName = 'u8exp.xlsx' AND Status = 'Loaded'").Rows.Count)
     End Sub
 
