@@ -14,25 +14,27 @@ Public Class InvestmentEntryScreenTests
     End Sub
 
     <Fact>
-    Public Sub BuyingEntryIsApprovedAndItsViewOpensTheViewPage()
-        AddApproved("UL_BuyingEntry_Add", {"TXTAcctID", "I3BE1"}, "TXTFundName", "Alpha fund", "CBOFundType", "EQ", "TXTQuantity", "10")
+    Public Sub BuyingEntryIsApprovedAndItsViewPageShowsTheRecordAndModifyLeadsBack()
+        AddApproved("UL_BuyingEntry_Add", {"TXTAcctID", "I3BE1"}, "TXTFundName", "Alpha fund", "CBOFundType", "EQ", "TXTQuantity", "25")
         Assert.Contains("<FundName>Alpha fund</FundName>", Stored("OM_BuyingEntry", "I3BE1"))
 
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_BuyingEntry_Add")
         objMaker.Toolbar("V", "btnToolHidden", "TXTAcctID", "I3BE1")
         Assert.Contains("UL_BuyingEntry_View.aspx", objMaker.Url)
-        Assert.Contains("value=""EQ""", objMaker.Html)
-    End Sub
-
-    <Fact>
-    Public Sub BuyingEntryViewPageShowsTheRecordAndModifyLeadsBack()
-        AddApproved("UL_BuyingEntry_Add", {"TXTAcctID", "I3BE2"}, "TXTQuantity", "25")
-        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_BuyingEntry_View")
-        objMaker.Toolbar("V", "btnToolHidden", "TXTAcctID", "I3BE2")
         Assert.Contains(">Authorised<", objMaker.Html)
+        Assert.Contains("value=""EQ""", objMaker.Html)
         Assert.Contains("value=""25""", objMaker.Html)
         objMaker.Toolbar("M", "btnToolHidden")
         Assert.Contains("UL_BuyingEntry_Add.aspx", objMaker.Url)
+    End Sub
+
+    <Fact>
+    Public Sub ViewPagesHaveNoMenuRowOfTheirOwn()
+        Dim StrMenu As String = objApp.SignIn("MAKER", "maker123").Html
+        Assert.Contains("/UL_BuyingEntry_Add.aspx", StrMenu)
+        For Each StrPage As String In {"UL_BuyingEntry_View", "UL_GOIInvestments_View", "UL_MasterEntryForInvestment_View"}
+            Assert.DoesNotContain("/" & StrPage & ".aspx", StrMenu)
+        Next
     End Sub
 
     <Fact>
@@ -46,8 +48,9 @@ Public Class InvestmentEntryScreenTests
     <Fact>
     Public Sub GovernmentInvestmentViewPageShowsTheRecord()
         AddApproved("UL_GOIInvestments_Add", {"TXTAcctID", "I3GO2"}, "TXTNameSecurity", "GOI 2031", "TXTPurchasePrice", "99.25")
-        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_GOIInvestments_View")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_GOIInvestments_Add")
         objMaker.Toolbar("V", "btnToolHidden", "TXTAcctID", "I3GO2")
+        Assert.Contains("UL_GOIInvestments_View.aspx", objMaker.Url)
         Assert.Contains("value=""GOI 2031""", objMaker.Html)
         Assert.Contains("value=""99.25""", objMaker.Html)
     End Sub
@@ -67,8 +70,9 @@ Public Class InvestmentEntryScreenTests
     <Fact>
     Public Sub MasterEntryViewPageShowsTheRecord()
         AddApproved("UL_MasterEntryForInvestment_Add", {"TXTAcctID", "I3ME2"}, "TXTNameOftheInstitution", "Central Bank")
-        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_MasterEntryForInvestment_View")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_MasterEntryForInvestment_Add")
         objMaker.Toolbar("V", "btnToolHidden", "TXTAcctID", "I3ME2")
+        Assert.Contains("UL_MasterEntryForInvestment_View.aspx", objMaker.Url)
         Assert.Contains("value=""Central Bank""", objMaker.Html)
     End Sub
 

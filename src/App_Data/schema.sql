@@ -120,16 +120,10 @@ INSERT INTO MNU_MST VALUES ('SH107', 'M000', 'DIVPAY', 'Dividend payment', '/UL_
 -- Investment and internal transaction screens.
 INSERT INTO MNU_MST VALUES ('IN201', 'M000', 'BUYENT', 'Buying entry', '/UL_BuyingEntry_Add.aspx', 'S',
   'Investments/BuyingEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 500);
-INSERT INTO MNU_MST VALUES ('IN202', 'M000', 'BUYENTV', 'Buying entry (view)', '/UL_BuyingEntry_View.aspx', 'S',
-  'Investments/BuyingEntryView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 501);
 INSERT INTO MNU_MST VALUES ('IN203', 'M000', 'GOIINV', 'Government investments', '/UL_GOIInvestments_Add.aspx', 'S',
   'Investments/GOIInvestments', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 502);
-INSERT INTO MNU_MST VALUES ('IN204', 'M000', 'GOIINVV', 'Government investments (view)', '/UL_GOIInvestments_View.aspx', 'S',
-  'Investments/GOIInvestmentsView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 503);
 INSERT INTO MNU_MST VALUES ('IN205', 'M000', 'MEINV', 'Master entry for investment', '/UL_MasterEntryForInvestment_Add.aspx', 'S',
   'Investments/MasterEntry', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 504);
-INSERT INTO MNU_MST VALUES ('IN206', 'M000', 'MEINVV', 'Master entry for investment (view)', '/UL_MasterEntryForInvestment_View.aspx', 'S',
-  'Investments/MasterEntryView', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 505);
 INSERT INTO MNU_MST VALUES ('IN207', 'M000', 'MULINS', 'Multi instrument issuance', '/UL_MultiInstrumentIssuance_Add.aspx', 'S',
   'Investments/MultiInstrumentIssuance', 'ALW_NEW,ALW_EDT,ALW_SRH,ALW_VRF,ALW_HIS,ALW_SGN,ALW_LNK', 506);
 INSERT INTO MNU_MST VALUES ('IN208', 'M000', 'PLXISS', 'Internal account transaction (issue)', '/UL_PritaLixIssue_Add.aspx', 'S',
