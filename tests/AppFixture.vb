@@ -105,29 +105,35 @@ Public Class WebSession
     End Function
 
     ''' <summary>
-    ''' Posts the last page's form: every input (but buttons), select and textarea with its current
-    ''' value, then the changes over them.
+    ''' Posts the last page's form as a browser does: every enabled input (but buttons), select and
+    ''' textarea with its current value, then the changes over them. A change to a disabled control
+    ''' fails, as nobody can type into one.
     ''' </summary>
     Public Function PostBack(changes As Dictionary(Of String, String)) As String
         Dim objFields As New Dictionary(Of String, String)
+        Dim objDisabled As New HashSet(Of String)
         Dim objForm As Match = Regex.Match(Html, "<form[^>]*>(.*?)</form>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
         Dim StrForm As String = objForm.Groups(1).Value
         For Each objInput As Match In Regex.Matches(StrForm, "<input\b[^>]*>", RegexOptions.IgnoreCase)
             Dim StrType As String = Attr(objInput.Value, "type").ToLower()
             If StrType = "button" OrElse StrType = "submit" OrElse StrType = "image" Then Continue For
+            If IsDisabled(objInput.Value, objDisabled) Then Continue For
             If (StrType = "checkbox" OrElse StrType = "radio") AndAlso Not objInput.Value.Contains("checked") Then Continue For
             If Attr(objInput.Value, "name") <> "" Then objFields(Attr(objInput.Value, "name")) = Attr(objInput.Value, "value")
         Next
         For Each objSelect As Match In Regex.Matches(StrForm, "<select\b([^>]*)>(.*?)</select>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            If IsDisabled(objSelect.Groups(1).Value, objDisabled) Then Continue For
             Dim objSelected As Match = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*selected[^>]*>", RegexOptions.IgnoreCase)
             If Not objSelected.Success Then objSelected = Regex.Match(objSelect.Groups(2).Value, "<option[^>]*>", RegexOptions.IgnoreCase)
             ' A list without items posts nothing, as in a browser.
             If objSelected.Success Then objFields(Attr(objSelect.Groups(1).Value, "name")) = Attr(objSelected.Value, "value")
         Next
         For Each objArea As Match In Regex.Matches(StrForm, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            If IsDisabled(objArea.Groups(1).Value, objDisabled) Then Continue For
             objFields(Attr(objArea.Groups(1).Value, "name")) = WebUtility.HtmlDecode(objArea.Groups(2).Value).TrimStart(ChrW(13), ChrW(10))
         Next
         For Each objChange In changes
+            If objDisabled.Contains(objChange.Key) Then Throw New InvalidOperationException("The control " & objChange.Key & " is disabled: nothing can be typed into it")
             objFields(objChange.Key) = objChange.Value
         Next
         Dim StrAction As String = WebUtility.HtmlDecode(Attr(objForm.Value.Substring(0, objForm.Value.IndexOf(">"c) + 1), "action"))
@@ -190,6 +196,13 @@ Public Class WebSession
             _Url = objResponse.ResponseUri.ToString()
         End Using
         Return Html
+    End Function
+
+    ''' <summary>Whether the tag has the disabled attribute; notes a disabled control's name.</summary>
+    Private Shared Function IsDisabled(StrTag As String, objDisabled As HashSet(Of String)) As Boolean
+        If Not Regex.IsMatch(Regex.Replace(StrTag, "=\s*(""[^""]*""|'[^']*')", ""), "\sdisabled\b", RegexOptions.IgnoreCase) Then Return False
+        objDisabled.Add(Attr(StrTag, "name"))
+        Return True
     End Function
 
     Private Shared Function Attr(StrTag As String, StrName As String) As String

@@ -23,6 +23,7 @@ Public Class LoanMasterScreenTests
         Assert.Equal("U", RowRec("State"))
         Assert.Contains("<Cycle>Monthly</Cycle>", CStr(RowRec("DataXml")))
 
+        objMaker.Toolbar("Z", "btnToolHidden")
         objMaker.Toolbar("M", "btnToolHidden", "TXTBrID", "001", "TXTNACAcct", "L6N1", "TXTunique", "")
         Assert.Contains("alert('Select the Unique id for modification')", objMaker.Html)
     End Sub

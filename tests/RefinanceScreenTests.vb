@@ -22,6 +22,7 @@ Public Class RefinanceScreenTests
         Checker("UL_RefinanceMst", "A", "TXTRefiID", "R7M1", "TXTEId", "E1")
         Assert.Equal("L", Stored("OM_RefinanceMst", "R7M1|E1")("State"))
 
+        objMaker.Toolbar("Z", "btnToolHidden")
         objMaker.Toolbar("V", "btnToolHidden", "TXTRefiID", "R7M1", "TXTEId", "E1")
         Assert.Contains("/UL_RefinanceMst.aspx", objMaker.Url)
         Assert.Contains("value=""NABARD""", objMaker.Html)
@@ -32,6 +33,7 @@ Public Class RefinanceScreenTests
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_RefinanceMst")
         objMaker.Toolbar("N", "btnToolHidden", "TXTRefiID", "R7M2", "TXTEId", "E1")
         objMaker.Toolbar("C", "btnToolHidden", "TXTRefiInsti", "SIDBI")
+        objMaker.Toolbar("Z", "btnToolHidden")
         objMaker.Toolbar("N", "btnToolHidden", "TXTRefiID", "R7M2", "TXTEId", "E1")
         Assert.Contains("Record already exists", objMaker.Html)
 
@@ -159,7 +161,8 @@ Public Class RefinanceScreenTests
     Public Sub UnauthorisedWithNothingPendingAnswersItsMessageOnEachClaimScreen()
         For Each StrPage As String In {"UL_Claim", "UL_Claim_Excess", "UL_Claim_Reject", "UL_Claim_Replinish"}
             Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", StrPage)
-            objMaker.Toolbar("U", "btnGHUHidden", "TXTRefiId", "R7U1", "TXTClaimNo", "R7C1", "TXTEligiId", "EL1")
+            ' The claim is keyed by its eligibility; the other three screens by the claim number.
+            objMaker.Toolbar("U", "btnGHUHidden", "TXTRefiId", "R7U1", If(StrPage = "UL_Claim", "TXTEligiId", "TXTClaimNo"), "R7C1")
             Assert.Contains("No unauthorised change found for this key", objMaker.Html)
         Next
     End Sub

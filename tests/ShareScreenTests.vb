@@ -107,6 +107,7 @@ Public Class ShareScreenTests
         objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2SAL", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "14")
         objMaker.Toolbar("F", "btnToolHidden", "TXTAcctID", "S2A14", "TTNNoOfShr", "2", "TXTCertNo", "S2CERT")
         Assert.Contains("Draft saved", objMaker.Html)
+        objMaker.Toolbar("Z", "btnToolHidden")
         objMaker.Toolbar("G", "btnGHUHidden", "TXTOprID", "S2SAL", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "14")
         Assert.Contains("value=""S2CERT""", objMaker.Html)
         objMaker.Toolbar("C", "btnToolHidden")
