@@ -640,7 +640,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim BL_TabCaption As String
+        Dim BL_TabCaption As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim index As Integer
