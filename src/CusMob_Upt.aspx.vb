@@ -51,8 +51,9 @@ Partial Public Class UL_CustomerMob_Upt
             FnAssignToDataset()
             ' The stamp is the formatted date, two spaces, then TimeSpan.ToString of the time
             ' of day, which keeps fractional seconds, e.g. "<date>  14:07:09.1234567". Now is
-            ' read once for the date and again for the time.
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            ' read once and used for both the date and the time.
+            Dim dtNow As DateTime = Now
+            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
             ' FuncSetXMLString reads ColnEntVar and dsFlds at this point, so any value set
             ' after this line is not sent with the request.
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -80,7 +81,8 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Dim dtNow As DateTime = Now
+            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -98,7 +100,8 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Dim dtNow As DateTime = Now
+            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -116,7 +119,8 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Dim dtNow As DateTime = Now
+            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -134,7 +138,8 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Dim dtNow As DateTime = Now
+            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
             strRetArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
