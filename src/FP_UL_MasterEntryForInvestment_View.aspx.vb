@@ -312,7 +312,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             Dim xmlNode As System.Xml.XmlNode
             Dim strXpath As String
             Dim xmlNdList As System.Xml.XmlNodeList
-            Dim strPgPrefix As String
+            Dim strPgPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For iRowCnt = 0 To DView.Count - 1
                 strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(iRowCnt)("Name"), strPgPrefix.Length + 2) & "']/" & "PageCtlName"
