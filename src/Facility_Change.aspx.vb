@@ -117,6 +117,7 @@ Partial Public Class UL_Claim_Excess
                 gridclaimDet.DataBind()
             End If
         Catch
+            Throw
         End Try
     End Sub
 
@@ -134,7 +135,6 @@ Partial Public Class UL_Claim_Excess
             gridclaim.DataBind()
         End If
 
-        gridclaim.DataBind()
     End Sub
     Public Function FnGridUpdate()
         Try
