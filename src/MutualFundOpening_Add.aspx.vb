@@ -289,7 +289,7 @@ Partial Public Class UL_MutualFundOpening_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrFunParam4 & "', 'Alert',true,'" & StrFunParam2 & "','" & StrFunParam1 & "','" & StrFunParam3 & "');"
+                ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrFunParam4 & "', 'Alert',true,'" & StrFunParam2 & "','" & StrFunParam1 & "','" & HttpUtility.JavaScriptStringEncode(StrFunParam3) & "');"
                 ' Process takes precedence over Validations. The Validations branch also runs when
                 ' AfterTbAction is False.
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
