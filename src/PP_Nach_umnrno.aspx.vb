@@ -456,7 +456,7 @@ Partial Public Class UL_Nach_umnrno
     '--- Input Param 2:        DView - DataView holding the control names and their Captions
     '--- Output:               Returns Nothing
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim ctlIdPfx As String
+        Dim ctlIdPfx As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRowCtr As Integer
             Dim PgXmlList As XmlNodeList
