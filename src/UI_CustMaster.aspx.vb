@@ -518,10 +518,12 @@ Partial Public Class UL_CustomerMaster_View
         Try
             Dim strShowModalScript As String
             HDNAddressHdn.Value = FnChangeAttrib(HDNAddressHdn.Value)
-            ' Modes "V", "U" and "H" open the address dialog read-only. This handler only ever
-            ' sets the flag and never clears it.
+            ' Modes "V", "U" and "H" open the address dialog read-only. Other modes clear the
+            ' flag.
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddressRdOnly.Value = "Y"
+            Else
+                HDNAddressRdOnly.Value = ""
             End If
 
             ' The dialog receives the read-only flag and the current address value. Its returned
