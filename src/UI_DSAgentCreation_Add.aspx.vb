@@ -23,6 +23,7 @@ Partial Public Class UL_DSAgentCreation_Add
     Protected WithEvents CBOGSTApplic As System.Web.UI.WebControls.DropDownList
     Protected WithEvents TTDBuilder As System.Web.UI.WebControls.DropDownList
     Protected WithEvents TXTResid As System.Web.UI.WebControls.CheckBox
+    Private blnSkipPostBackEvents As Boolean = False
 
 #End Region
 
@@ -61,6 +62,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 Dim strNewScript As String
                 strNewScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strNewScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -97,6 +99,9 @@ Partial Public Class UL_DSAgentCreation_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = MnuValidReturn(1)
                     FnShowMsgPage("PB", False)
+                    ' The posted action is not run. The answer to this message posts
+                    ' btnHdnErrMsg, whose handler still runs and clears the page's stored state.
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
 
@@ -274,6 +279,13 @@ Partial Public Class UL_DSAgentCreation_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then
+            Exit Sub
+        End If
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
