@@ -173,8 +173,8 @@ Partial Public Class UL_FAM_Vehinsur
                 ' The second argument is the element id of the combo entries.
                 FnFillcombo(CBOTypeofvechi, "Typeofvec") 'Comboname and Combo Element Id 
 
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
