@@ -75,6 +75,9 @@ Partial Class UI_OpenAttachmentRe_Val
                     ' in one call.
                     Response.AddHeader("content-length", buffer.Length.ToString())
                     Response.BinaryWrite(buffer)
+                    Response.Flush()
+                    Response.SuppressContent = True
+                    Context.ApplicationInstance.CompleteRequest()
                 Else
                     Response.Write("Only PDF Extension Files are Allowed")
                 End If
