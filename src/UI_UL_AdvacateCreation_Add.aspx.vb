@@ -117,8 +117,8 @@ Partial Public Class UL_AdvacateCreation_Add
 
                 FnFillcombo(CBOAgentStatus, "DSAStatus")
                 FnFillcombo(CBOResidential, "DSAResiPrf")
-                Format(Me.TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(Me.TTDExpiryDate.Text, Global_asax.DateFormat)
+                If IsDate(Me.TTDJoinDate.Text) Then Me.TTDJoinDate.Text = Format(CDate(Me.TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(Me.TTDExpiryDate.Text) Then Me.TTDExpiryDate.Text = Format(CDate(Me.TTDExpiryDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
