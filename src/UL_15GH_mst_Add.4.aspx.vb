@@ -352,10 +352,12 @@ Partial Public Class UL_15GH_mst_Add
                 End If
                 dtmTab = Nothing
             End If
-            ' The earlier selection must still be in the refreshed list. FindByValue returns
-            ' Nothing otherwise, and setting Selected on it throws. With no earlier selection the
+            ' The earlier selection is restored only when it is still in the refreshed list.
+            ' FindByValue returns Nothing otherwise. With no earlier selection the
             ' value is "", which matches the placeholder added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strCodeVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strCodeVal, "String"))) Then
+                ctrlName.Items.FindByValue(FnChkDBNull(strCodeVal, "String")).Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -384,7 +386,7 @@ Partial Public Class UL_15GH_mst_Add
 
                 End Select
             Next intCount
-            If ArrStr.Length > 1 Then
+            If ArrStr.Length > 2 Then
                 StrToolbarVal = ArrStr(2)
                 ' Mode "C" keeps "C" in ToolTxt but runs the "M" toolbar actions. An empty mode
                 ' becomes "Z".
@@ -400,7 +402,7 @@ Partial Public Class UL_15GH_mst_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-element list sets mode "Z" without running any toolbar actions.
+                ' A list with fewer than three elements sets mode "Z" without running any toolbar actions.
                 ToolTxt.Value = "Z"
             End If
 
