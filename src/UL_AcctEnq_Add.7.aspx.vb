@@ -372,10 +372,10 @@ Partial Public Class UL_AcctEnq_Add
                     End If
                 End With
             End If
-            ' If the earlier value is not in the new list, FindByValue returns Nothing and setting
-            ' Selected throws. With no earlier selection the value is "", which matches the
+            ' If the earlier value is not in the new list, FindByValue returns Nothing and no entry
+            ' is selected again. With no earlier selection the value is "", which matches the
             ' "<Select>" entry.
-            ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -434,9 +434,9 @@ Partial Public Class UL_AcctEnq_Add
                         FILFilePath.Value = arrKeyWords(4).ToString
                 End Select
             Next
-            ' When the split gives exactly two parts, reading part 2 throws. With one part,
+            ' With fewer than three parts,
             ' ToolTxt becomes "Z" and no toolbar action runs.
-            If arrKeyWords.Length > 1 Then
+            If arrKeyWords.Length > 2 Then
                 operator_ = arrKeyWords(2)
                 Select Case operator_
                     ' "C" is stored in ToolTxt as it is, but the toolbar runs action "M".
