@@ -75,6 +75,7 @@ Partial Public Class UL_AcctEnq_Add
 
 
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 xcn.Close()
                 Dim stralert1 As String
                 stralert1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
