@@ -581,6 +581,7 @@ Partial Public Class UL_Asset_Add
             Dim i As Integer
             Dim strLbl As String
             Dim strTmp As String
+            strLbl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
                 ' Only the first PageCtlCaption under a matching PageCtlName is overwritten; names
                 ' with no matching node are skipped without error.
