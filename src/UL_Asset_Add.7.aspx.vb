@@ -380,7 +380,8 @@ Partial Public Class UL_Asset_Add
                 End If
                 dtTable = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strlistvalue, "String")).Selected = True
+            Dim liSelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strlistvalue, "String"))
+            If Not liSelItem Is Nothing Then liSelItem.Selected = True
         Catch
             Throw
         End Try
@@ -408,7 +409,7 @@ Partial Public Class UL_Asset_Add
                 End Select
             Next
 
-            If StrToken.Length > 1 Then
+            If StrToken.Length > 2 Then
                 StrVal = StrToken(2)
                 Select Case StrVal
                     ' Mode "C" is shown in ToolTxt as "C", but the toolbar is set up as for "M".
