@@ -194,6 +194,7 @@ Partial Public Class UL_AssetsLiablities_Add
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript, StrPageId As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             StrPageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' Load has already read the page-keyed parent toolbar action and CALLED entries,
@@ -218,6 +219,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnToolHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             FnToolbarActions(ToolTxt.Value.Trim(), False)
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -230,6 +232,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Dim ObjRtnVal As Object
         Dim StrScript As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
             ObjRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" shows a prompt. The event is recorded with the control
@@ -255,6 +258,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnGHUHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ' "1" resets both current and previous toolbar values to "Z" before the
             ' previous-action view is restored.
             If HdnErrMsgvalue.Value = "1" Then
@@ -273,6 +277,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ProcBtnUp()
             Session("BtnTriggered") = "BtnParent"
         Catch ex As Exception
@@ -284,6 +289,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ProcBtnClose()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -294,6 +300,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             FnGetIt()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -306,6 +313,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Dim StrErrMsgVal As String
         Dim StrEventParts() As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             StrErrMsgVal = HdnErrMsgvalue.Value
             ' "Y" accepts the override. The previous toolbar action is restored as the operation
             ' tag and the action runs again. The hidden value is then cleared so the override is
