@@ -275,7 +275,7 @@ Partial Class UL_AssetsLiablities_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strScrPgName As String
+        Dim strScrPgName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intI As Integer
             Dim tmpFlNode As XmlNodeList, tmpSingleNode As XmlNode
