@@ -351,8 +351,9 @@ Partial Public Class UL_AssetsLiablities_Add
 
             ' The empty value always matches the "<Select>" entry added above, so a first fill,
             ' with nothing selected yet, lands on the placeholder. Otherwise the earlier choice is
-            ' selected again in the refreshed list.
-            ctrlName.Items.FindByValue(FnChkDBNull(strListValue, "String")).Selected = True
+            ' selected again in the refreshed list when it is still present.
+            Dim selItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strListValue, "String"))
+            If Not IsNothing(selItem) Then selItem.Selected = True
         Catch
             Throw
         End Try
@@ -376,7 +377,7 @@ Partial Public Class UL_AssetsLiablities_Add
                 End Select
 
             Next
-            If ar.Length > 1 Then
+            If ar.Length > 2 Then
                 ' A copy ("C") keeps "C" in ToolTxt but runs the toolbar as a modify. An empty
                 ' action falls back to "Z".
                 Select Case ar(2)
