@@ -274,7 +274,7 @@ Partial Public Class UL_AssetsLiablities_View
                 FnRetriveFromDs()
             Else
                 Dim StrScript As String
-                StrScript = "<SCRIPT language='javascript'>" + "FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnType & "', " & "'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
+                StrScript = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', " & "'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
 
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
