@@ -294,7 +294,7 @@ Partial Public Class UL_AssetsLiablities_View
                 End Select
             Next
 
-            If arr.Length > 1 Then
+            If arr.Length > 2 Then
                 Select Case arr(2)
                     ' Action "C" keeps "C" in ToolTxt but drives the toolbar as "M".
                     Case "C"
@@ -308,7 +308,7 @@ Partial Public Class UL_AssetsLiablities_View
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single part there is no action, so "Z" is stored without calling
+                ' With fewer than three parts there is no action, so "Z" is stored without calling
                 ' FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
