@@ -251,7 +251,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ValScr = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrConfirmation & "');"
+                ValScr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmation) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
 
                     If ViewState("ScrType") <> Nothing Then
