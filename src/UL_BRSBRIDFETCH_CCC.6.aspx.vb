@@ -487,7 +487,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 End Select
             Next
 
-            If KeyWordValArr.Length > 1 Then
+            If KeyWordValArr.Length > 2 Then
                 Select Case KeyWordValArr(2)
                     ' Mode "C" is shown as "C" on the toolbar, but the toolbar action run is "M".
                     Case "C"
