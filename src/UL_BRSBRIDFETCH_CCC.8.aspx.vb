@@ -96,9 +96,15 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Else
                 If Fil_ECS1.HasFile Then
                     Dim FileName As String = IO.Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                    Dim Extension As String = IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                    Dim Extension As String = IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
+                    If Extension <> ".xls" AndAlso Extension <> ".xlsx" Then
+                        Dim strscript As String
+                        strscript = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
+                        RegisterStartupScript("CloseMenu", strscript)
+                        Exit Sub
+                    End If
                     Dim FolderPath As String = System.Configuration.ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                    fileLocation = Server.MapPath(FolderPath & FileName)
+                    fileLocation = Server.MapPath(FolderPath & Guid.NewGuid().ToString("N") & Extension)
                     Fil_ECS1.SaveAs(fileLocation)
 
 
