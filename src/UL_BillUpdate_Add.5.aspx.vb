@@ -249,6 +249,7 @@ Partial Public Class UL_BillUpdate_Add
         Dim XPAth As String
         Dim fldname As String
         Try
+            fldname = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 1)
             'Select the node from xml with fname values of each row of Dview.
             'if one node is available then asigning values from dataview..
             For i = 0 To DView.Count - 1
