@@ -392,7 +392,7 @@ Partial Public Class UL_BillUpdate_Add
                 End If
                 dtList = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String")).Selected = True
 
         Catch
             Throw
@@ -419,12 +419,16 @@ Partial Public Class UL_BillUpdate_Add
                         CType(TXTYear, TextBox).Text = StrArray(5).ToString
                     Case 6
                         ' Selects by value, so the month list must already hold this value.
-                        CBOMonth.Items.FindByValue(StrArray(6).ToString).Selected = True
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(StrArray(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         CType(TXTDesig, TextBox).Text = StrArray(7).ToString
                 End Select
             Next
-            If StrArray.Length > 1 Then
+            If StrArray.Length > 2 Then
                 StrCurFuncality = StrArray(2)
                 Select Case StrCurFuncality
                     ' Code "C" is shown in ToolTxt as "C" but runs the toolbar action "M".
@@ -443,7 +447,7 @@ Partial Public Class UL_BillUpdate_Add
 
                 End Select
             Else
-                ' With a single part, ToolTxt becomes "Z" without FnToolbarActions being called.
+                ' With fewer than three parts, ToolTxt becomes "Z" without FnToolbarActions being called.
                 ToolTxt.Value = "Z"
             End If
 
