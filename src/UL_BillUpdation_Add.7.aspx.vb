@@ -230,7 +230,7 @@ Partial Public Class UL_BillUpdation_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             objXNode = XDoc.SelectSingleNode("ERRMSG")
-            intCtrlCnt = objXNode.SelectNodes(MsgType).Count
+            intCtrlCnt = objXNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If intCtrlCnt > 0 Then
                 Return True
             End If
@@ -275,10 +275,9 @@ Partial Public Class UL_BillUpdation_Add
                         strdeffocus = "ok"
                         strdefevent = "ok"
                     Case "C", "A", "E"
-                        ' The message is upper-cased only for this test, so tag names match
-                        ' regardless of case. When a BRExceptions element is present, the resource
-                        ' text is appended and the dialog asks yes/no.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        ' Tag names are matched regardless of case. When a BRExceptions element is
+                        ' present, the resource text is appended and the dialog asks yes/no.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             strdeffocus = "yes"
@@ -311,12 +310,12 @@ Partial Public Class UL_BillUpdation_Add
             Else
                 ' The message XML goes inside a single-quoted JavaScript string passed to
                 ' FnDispMsg. strErrParam is set only in the "CN" child-page case.
-                strScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & strdeffocus & "','" & strdefevent & "','" & strErrParam & "');"
+                strScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & strdeffocus & "','" & strdefevent & "','" & HttpUtility.JavaScriptStringEncode(strErrParam) & "');"
 
                 ' A Process message after a toolbar action hands the toolbar type to
                 ' FnAfterTBaction. A Validations message instead restores the previous toolbar
                 ' action and rebuilds the toolbar.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' In a late-bound VB comparison an empty string equals Nothing, so an empty
                     ' ScrType counts as unset and the child-page flag picks "Y" or "N".
                     If Not ViewState("ScrType") = Nothing Then
@@ -332,7 +331,7 @@ Partial Public Class UL_BillUpdation_Add
                     strScript += "FnAfterTBaction('" & Trim(strScrType) & "');"
 
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If Not ViewState("ScrType") = Nothing Then
                             strScrType = ViewState("ScrType")
