@@ -349,7 +349,7 @@ Partial Public Class UL_BillUpdation_Add
 
                 End Select
             Next
-            If arrStr.Length > 1 Then
+            If arrStr.Length > 2 Then
                 ' Position 2 holds the toolbar action. "C" is kept in ToolTxt but handled as "M",
                 ' and an empty action becomes "Z".
                 Select Case arrStr(2)
@@ -364,7 +364,7 @@ Partial Public Class UL_BillUpdation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A key string with no separator sets "Z" without running any toolbar action.
+                ' A key string with fewer than two separators sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch
