@@ -266,9 +266,10 @@ Partial Public Class UL_BillUpdation_Add
                 ' the new one.
                 CBOMonth.ClearSelection()
                 ' The stored month must equal the value of an item in CBOMonth. When it does not,
-                ' for example a blank row, FindByValue returns Nothing and setting Selected
-                ' throws.
-                CBOMonth.Items.FindByValue(FnChkDBNull(.Item("Month"), "String")).Selected = True
+                ' for example a blank row, FindByValue returns Nothing and no month is
+                ' selected.
+                Dim liMonth As ListItem = CBOMonth.Items.FindByValue(FnChkDBNull(.Item("Month"), "String"))
+                If Not liMonth Is Nothing Then liMonth.Selected = True
                 TXTDesig.Text = FnChkDBNull(.Item("Desig"), "String")
                 ' Numeric columns come back into the controls as text via FnChkDBNull, not through
                 ' NumericValue.
