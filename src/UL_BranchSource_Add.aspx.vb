@@ -266,7 +266,7 @@ Partial Class UL_BranchDetl_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrScrType + "');"
+                StrErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrScrType) + "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(Microsoft.VisualBasic.UCase(StrRtnErrMsg), Microsoft.VisualBasic.UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         StrPreAction = ViewState("ScrType")
