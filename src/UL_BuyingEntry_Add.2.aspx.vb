@@ -127,8 +127,8 @@ Partial Public Class UL_BuyingEntry_Add
                 FnFillcombo(CBOInvestmentType, "INVEST") 'To Fill the Investment type from MiscCode table
 
 
-                Format(TTDBuyDate.Text, Global_asax.DateFormat)
-                Format(TTDVoucherDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDBuyDate.Text) Then TTDBuyDate.Text = Format(CDate(TTDBuyDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDVoucherDate.Text) Then TTDVoucherDate.Text = Format(CDate(TTDVoucherDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
