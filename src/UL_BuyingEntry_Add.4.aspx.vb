@@ -284,7 +284,7 @@ Partial Public Class UL_BuyingEntry_Add
     ''' matches the row Name. Rows without a matching node are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRow As Integer
             Dim xmlNodes As XmlNodeList
