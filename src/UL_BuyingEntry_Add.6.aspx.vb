@@ -218,7 +218,7 @@ Partial Public Class UL_BuyingEntry_Add
                 FnRetriveFromDs()
             Else
                 Dim StrMsgFunCal As String
-                StrMsgFunCal = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrMsgFun + "');"
+                StrMsgFunCal = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrMsgFun) + "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrSctType = Me.ViewState("ScrType")
