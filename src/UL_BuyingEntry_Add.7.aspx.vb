@@ -321,7 +321,8 @@ Partial Public Class UL_BuyingEntry_Add
                 End If
                 tblCurTable = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(ValueVal, "String")).Selected = True
+            Dim liSelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(ValueVal, "String"))
+            If liSelItem IsNot Nothing Then liSelItem.Selected = True
         Catch ex As Exception
             Throw
         End Try
@@ -340,7 +341,7 @@ Partial Public Class UL_BuyingEntry_Add
                         CType(TXTAcctID, TextBox).Text = strKeyFlds(3).ToString
                 End Select
             Next
-            If strKeyFlds.Length > 1 Then
+            If strKeyFlds.Length > 2 Then
                 Select Case strKeyFlds(2)
                     Case "C"
                         ToolTxt.Value = strKeyFlds(2)
