@@ -332,7 +332,8 @@ Partial Public Class UL_BuyingEntry_View
             For ctr = 3 To strArrKeys.Length - 1
             Next
             If strArrKeys.Length > 1 Then '' To handle the MODIFY state when it comes from query function from Browse.
-                Dim strTlbrValue As String = strArrKeys(2)
+                Dim strTlbrValue As String = ""
+                If strArrKeys.Length > 2 Then strTlbrValue = strArrKeys(2)
                 If strTlbrValue = "C" Then
                     ToolTxt.Value = strArrKeys(2)
                     FnToolbarActions("M", True)
