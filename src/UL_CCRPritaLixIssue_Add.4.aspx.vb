@@ -343,7 +343,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             Dim xmlNdLstCaptn As XmlNodeList
             Dim xmlNdCaptn As XmlNode
             Dim strXmlCtlName As String
-            Dim xmlCtlNameLen As String
+            Dim xmlCtlNameLen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intViewCounter = 0 To DView.Count - 1
                 ' Each row's Name has a prefix cut off before it is matched against PageCtlName.
                 ' Rows with no matching node in the document are skipped.
