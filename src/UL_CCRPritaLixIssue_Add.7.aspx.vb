@@ -483,7 +483,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                         TTNInsGrpID.Text = StrKeyValue(7).ToString
                 End Select
             Next
-            If StrKeyValue.Length > 1 Then
+            If StrKeyValue.Length > 2 Then
                 Dim StrToolTxtValue As String
                 StrToolTxtValue = StrKeyValue(2)
                 ' "C" is shown as "M" and an empty mode as "Z"; any other code is used as it
