@@ -239,8 +239,8 @@ Partial Public Class UL_CDSCRecon
     End Function
 
     ''' <summary>
-    ''' True only when the ERRMSG root has at least one child element named MsgType. Callers
-    ''' upper-case both the XML and the type, so the match ignores case.
+    ''' True only when the ERRMSG root has at least one child element named MsgType. The name
+    ''' match ignores case.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim XRoot As XmlNode
@@ -253,7 +253,7 @@ Partial Public Class UL_CDSCRecon
 
             XRoot = XDoc.SelectSingleNode("ERRMSG")
 
-            iCnt = XRoot.SelectNodes(MsgType).Count
+            iCnt = XRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If iCnt > 0 Then
                 Return True
@@ -316,7 +316,7 @@ Partial Public Class UL_CDSCRecon
                     Case "C", "A", "E"
                         ' Business-rule exceptions on C, A or E append resource P038 to MSGVALUE.
                         ' They show a yes/no box with focus on yes and no as the default event.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
 
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
@@ -352,10 +352,10 @@ Partial Public Class UL_CDSCRecon
                 Exit Function
             Else
 
-                StrJs = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrHelpButton & "');"
+                StrJs = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrHelpButton) & "');"
                 ' After a toolbar action that returned a Process message, the client is told which
                 ' toolbar type to restore.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                     ' The ScrType in ViewState wins. Otherwise the toolbar type is "Y" with a
                     ' child page and "N" without one.
@@ -369,7 +369,7 @@ Partial Public Class UL_CDSCRecon
                     End If
                     HdnScrType.Value = Trim(StrToolBar)
                     StrJs += "FnAfterTBaction('" & Trim(StrToolBar) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
 
                     ' On validation failure the toolbar goes back to the action stored before this
                     ' one, and the client toolbar is rebuilt.
