@@ -451,6 +451,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim tmpXMLNode, Node As XmlNode
         Dim StrScrName As String
         Try
+            StrScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For icnt = 0 To DView.Count - 1
                 StrSrchStr = "DETAIL/Table[PageCtlName='" & (Mid(DView(icnt)("Name"), StrScrName.Length + 2)) & "']/PageCtlName"
                 tmpXMLNode = xmlDoc.SelectSingleNode(StrSrchStr)
