@@ -404,7 +404,7 @@ Partial Public Class UL_Cersai_Bulk
 
     '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        ' Callers upper-case both the XML and the type, so element names match regardless of case.
+        ' Element names are compared with the type regardless of case.
         ' The root must be ERRMSG, or oNode is Nothing and the count call throws. Only direct
         ' children of ERRMSG are counted, and the result stays False when there are none.
         Try
@@ -415,7 +415,7 @@ Partial Public Class UL_Cersai_Bulk
             oDom.LoadXml(StrXML)
             oNode = oDom.SelectSingleNode("ERRMSG")
 
-            StrVal = oNode.SelectNodes(MsgType).Count
+            StrVal = oNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If StrVal > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -507,7 +507,7 @@ Partial Public Class UL_Cersai_Bulk
                         ' When business-rule exceptions are present, the P038 resource text is
                         ' appended to MSGVALUE and a yes/no prompt is shown, with focus on yes and
                         ' no as the default event.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrEnableType = "yesno"
                             StrDefFocus = "yes"
@@ -539,11 +539,11 @@ Partial Public Class UL_Cersai_Bulk
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrScripts = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrEnableType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrBtnType & "');"
+                StrScripts = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrEnableType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "');"
             End If
 
             ' AfterTbAction Case-Post/Authorize/Reject/Delete/Unauthorize/Confirm
-            If AfterTbAction And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) Then
+            If AfterTbAction And (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) Then
                 ' This is reached only after a toolbar action whose message has a Process node. VB
                 ' compares Nothing equal to "", so an empty ScrType in ViewState also falls back
                 ' to Y or N from blnHasChildPage.
@@ -558,7 +558,7 @@ Partial Public Class UL_Cersai_Bulk
                 End If
                 HdnScrType.Value = Trim(StrScrType)
                 StrScripts = StrScripts & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ' For Validations messages, the previous toolbar action is restored from ViewState
                 ' and the toolbar is rebuilt for the screen type.
                 ToolTxt.Value = Me.ViewState.Item("PreTBAction")
