@@ -379,7 +379,9 @@ Partial Public Class UL_Cersai_Bulk
                 End If
                 dtbTmpList = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            If Not ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")) Is Nothing Then
+                ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -427,7 +429,7 @@ Partial Public Class UL_Cersai_Bulk
                         FILFilePath.Value = StrValsSplit(4).ToString
                 End Select
             Next
-            If StrValsSplit.Length > 1 Then
+            If StrValsSplit.Length > 2 Then
                 ' Field 2 holds the toolbar mode. "C" keeps ToolTxt as "C" but draws the toolbar
                 ' as "M". An empty mode becomes "Z".
                 Select Case StrValsSplit(2)
@@ -442,7 +444,7 @@ Partial Public Class UL_Cersai_Bulk
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single field, ToolTxt is set to "Z" but FnToolbarActions is not called.
+                ' With fewer than three fields, ToolTxt is set to "Z" but FnToolbarActions is not called.
                 ToolTxt.Value = "Z"
             End If
         Catch
