@@ -671,7 +671,7 @@ Partial Public Class UL_Cersai_Bulk
                 ' Fills  the Dataset from the Excelsheet
                 Dim dtSheet As DataTable = oleExcelConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                 Dim sheet1 As String = dtSheet.Rows(0)("Table_Name").ToString
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where" + _
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & sheet1 & "]  where" + _
                        "   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 dataAdapter.SelectCommand = cmd
 
