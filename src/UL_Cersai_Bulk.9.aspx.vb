@@ -27,7 +27,7 @@ Partial Public Class UL_Cersai_Bulk
             End If
             If Fil_ECS1.HasFile Then
                 Dim filename As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
 
                 If extension <> ".xls" AndAlso extension <> ".xlsx" Then
                     ScriptErr = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -66,7 +66,7 @@ Partial Public Class UL_Cersai_Bulk
                     Dim fileNameText As String = DCBOPurpose.Text
                     Dim dt As DataTable = connection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                     Dim sheet1 As String = dt.Rows(0)("Table_Name").ToString()
-                    cmd.CommandText = "Select [AcctID],[SecID],[PropID] from [Sheet1$] where  [AcctID]<>Null OR[SecID]<>Null OR[PropID]"
+                    cmd.CommandText = "Select [AcctID],[SecID],[PropID] from [" & sheet1 & "] where  [AcctID]<>Null OR[SecID]<>Null OR[PropID]"
 
                     adapter.SelectCommand = cmd
                     adapter.Fill(dtExcelRecords)
@@ -98,6 +98,7 @@ Partial Public Class UL_Cersai_Bulk
                 Catch ex As Exception
                     connection.Close()
                     fileflag = "1"
+                    ExceptionManager.Publish(ex)
                     Dim script1 As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                     RegisterStartupScript("CloseMenu", script1)
 
@@ -115,9 +116,13 @@ Partial Public Class UL_Cersai_Bulk
                 End Try
 
             End If
-        Catch ex As Exception
+        Catch ex As IOException
             Dim script As String = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             RegisterStartupScript("CloseMenu", script)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
             If fileflag = "1" Then
                 FileToDelete = fileLocation
