@@ -339,7 +339,10 @@ Partial Public Class UL_Claim
                 dt = Nothing
             End If
             ' An empty earlier value matches the "<Select>" entry added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectVal, "String")).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectVal, "String"))
+            If Not IsNothing(SelItem) Then
+                SelItem.Selected = True
+            End If
         Catch Err As Exception
             Throw
         End Try
@@ -365,7 +368,7 @@ Partial Public Class UL_Claim
                     Case Else
                 End Select
             Next
-            If Strin.Length > 1 Then
+            If Strin.Length > 2 Then
                 Dim strTmpStr As String
                 strTmpStr = Strin(2)
                 Select Case strTmpStr
@@ -381,7 +384,7 @@ Partial Public Class UL_Claim
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in the keywords, only ToolTxt is set to "Z" and no toolbar
+                ' With fewer than two separators in the keywords, only ToolTxt is set to "Z" and no toolbar
                 ' action runs.
                 ToolTxt.Value = "Z"
             End If
