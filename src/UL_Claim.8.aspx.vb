@@ -243,7 +243,7 @@ Partial Public Class UL_Claim
     Function FnFocusToFirstCtl()
 
         Try
-            SetFocus("TXTRefiId")
+            SetFocus("TXTRefiAc")
         Catch
             Throw
         End Try
@@ -391,6 +391,8 @@ Partial Public Class UL_Claim
                 .Item("ClaimNo") = ""
                 .Item("ClaimAmt") = ""
                 .Item("EligiId") = ""
+                .Item("TXTClaimAmt") = ""
+                .Item("Totamt") = ""
             End With
 
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
@@ -455,7 +457,7 @@ Partial Public Class UL_Claim
             FnEnableSubKeyCtls(Not ShwNonKeyflds)
 
             If IsSetFocus Then
-                ' Focus goes to TXTRefiId when non-key fields are shown; otherwise it goes to
+                ' Focus goes to TXTRefiAc when non-key fields are shown; otherwise it goes to
                 ' FnFocusToFirstKCtl.
                 If ShwNonKeyflds Then
                     FnFocusToFirstCtl()
@@ -727,6 +729,7 @@ Partial Public Class UL_Claim
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             End If
         Catch
+            Throw
         End Try
 
     End Sub
@@ -747,8 +750,6 @@ Partial Public Class UL_Claim
             gridclaim.DataBind()
         End If
 
-        gridclaim.DataBind()
-
     End Sub
 
     Protected Sub datagrid_claim_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles datagrid_claim.SelectedIndexChanged
@@ -765,9 +766,11 @@ Partial Public Class UL_Claim
         'add the new Row to the DataTable 
 
         tbl.Rows.Add(row)
-        'make the Grid Source as the DataTable 
+        'make the Grid Source as the claim rows kept in btnHidden 
 
-        datagrid_claim.DataSource = tbl
+        Dim dsSel As New DataSet()
+        dsSel.ReadXml(New System.IO.StringReader(btnHidden.Value))
+        datagrid_claim.DataSource = dsSel
         'DataBind 
         datagrid_claim.DataBind()
 
