@@ -236,7 +236,7 @@ Partial Class UL_Claim_Excess
             XDoc.LoadXml(StrXML)
 
             XeRoot = XDoc.SelectSingleNode("ERRMSG")
-            MsgCount = XeRoot.SelectNodes(MsgType).Count
+            MsgCount = XeRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MsgCount > 0 Then FnIsMsgTypeExist = True
 
         Catch
@@ -295,7 +295,7 @@ Partial Class UL_Claim_Excess
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         Dim MsgExist As Boolean
-                        MsgExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        MsgExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If MsgExist = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno"
@@ -320,7 +320,7 @@ Partial Class UL_Claim_Excess
                                 System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & _
                                 System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & _
                                 System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "');"
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 'this is for after save  or modify  we may not get the value in the
                 'hidden variable .if the screen has child then we will get the value .
                 'if the user clicks the save in less time then this will come in to effect.
@@ -334,7 +334,7 @@ Partial Class UL_Claim_Excess
 
                 HdnScrType.Value = Trim(StrScrType)
                 FinalScript = FinalScript & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = Me.ViewState("PreTBAction")
                 If Me.ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
