@@ -324,7 +324,7 @@ Partial Public Class UL_Claim_Excess
             End If
             ' Reselects the value chosen before the rebuild. With no earlier selection Catid is ""
             ' and the "<Select>" placeholder is chosen.
-            ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")).Selected = True
+            If ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")) IsNot Nothing Then ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -351,7 +351,7 @@ Partial Public Class UL_Claim_Excess
                         CType(TXTRefiAc, System.Web.UI.WebControls.TextBox).Text = StrFields(5).ToString()
                 End Select
             Next
-            If StrFields.Length > 1 Then
+            If StrFields.Length > 2 Then
                 ' Action "C" keeps "C" in ToolTxt but runs the "M" toolbar path. An empty action
                 ' becomes "Z".
                 Select Case StrFields(2)
@@ -510,8 +510,8 @@ Partial Public Class UL_Claim_Excess
             Dim xmlHeader As String
             Dim strDynmString As String
             Dim xmlDet As String
-            xmlDet = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - Len(strDynmString) - 2)
             strDynmString = Mid(strXMLString, 1, InStr(strXMLString, "<TBLCONTROL>") + 15)
+            xmlDet = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - InStr(strXMLString, "<SAM_tClaim>") + Len("</SAM_tClaim>"))
             strXMLHeader1 = xmlDet
         Catch Ex As Exception
             Throw
