@@ -318,6 +318,7 @@ Partial Public Class UL_Claim_Reject
         Dim FirstNode As XmlNode
         Try
             ' to assign caption of control into xml or TB
+            StrModPgName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
                 StrCaptnNode = "DETAIL/Table[PageCtlName='" + Mid(DView(i).Item("Name"), StrModPgName.Length + 2) + "']/PageCtlName"
                 FirstNode = xmlDoc.SelectSingleNode(StrCaptnNode)
