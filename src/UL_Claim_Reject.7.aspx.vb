@@ -307,7 +307,10 @@ Partial Public Class UL_Claim_Reject
                 dt = Nothing
             End If
             ' An empty previous value reselects the "<Select>" entry added first.
-            ctrlName.Items.FindByValue(FnChkDBNull(val, "String")).Selected = True
+            Dim itmPrev As System.Web.UI.WebControls.ListItem = ctrlName.Items.FindByValue(FnChkDBNull(val, "String"))
+            If Not IsNothing(itmPrev) Then
+                itmPrev.Selected = True
+            End If
 
         Catch ex As Exception
             Throw
