@@ -99,6 +99,9 @@ Partial Class UL_Claim_Reject
                 gridclaimdet.DataBind()
             End If
         Catch
+            gridclaim.Visible = False
+            gridclaimdet.Visible = False
+            Throw
         End Try
     End Sub
 
