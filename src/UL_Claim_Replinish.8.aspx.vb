@@ -365,7 +365,8 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 dt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            Dim selItm As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))
+            If Not IsNothing(selItm) Then selItm.Selected = True
         Catch
             Throw
         End Try
@@ -402,7 +403,7 @@ Partial Public Class UL_Claim_Replinish
                 End Select
             Next
 
-            If strCollKeyVal.Length > 1 Then
+            If strCollKeyVal.Length > 2 Then
                 ' Slot 2 carries the mode. "C" keeps "C" in ToolTxt but drives the toolbar as "M",
                 ' and an empty mode becomes "Z".
                 Select Case strCollKeyVal(2)
