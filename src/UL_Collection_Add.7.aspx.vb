@@ -613,9 +613,9 @@ Partial Public Class UL_Collection_Add
         Else
 
 
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
 
-            Dim PSourcePath As String = DCBOPurpose.Text
+            Dim PSourcePath As String = Convert.ToString(Session("filelocation"))
 
 
             Dim PDestinationFilePath As String = Session("filename")
@@ -623,9 +623,9 @@ Partial Public Class UL_Collection_Add
             CycleId = CBOPurpose.SelectedItem.Value.ToString
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", PSourcePath, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", PSourcePath, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             Dim conn As OleDbConnection = New OleDbConnection(connectionString)
@@ -668,6 +668,7 @@ Partial Public Class UL_Collection_Add
 
             Catch ex As Exception
                 conn.Close()
+                FileToDelete = Session("filelocation")
 
                 Dim lscript As String
                 lscript = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
