@@ -28,7 +28,7 @@ Partial Public Class UL_Collection_Add
 
                 Dim FileName As String = System.IO.Path.GetFileName(Fil_ECS1.PostedFile.FileName)
 
-                Dim Extension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim Extension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
 
                 If Extension <> ".xls" AndAlso Extension <> ".xlsx" Then
                     Dim msgFormat As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -97,6 +97,7 @@ Partial Public Class UL_Collection_Add
                 Catch ex As Exception
                     con.Close()
                     fileflag = Convert.ToString("1")
+                    If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                     Dim msg As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                     Me.RegisterStartupScript("CloseMenu", msg)
                 Finally
@@ -110,10 +111,14 @@ Partial Public Class UL_Collection_Add
                     End If
                 End Try
             End If
-        Catch ex As Exception
+        Catch ex As IOException
 
             Dim msg As String = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             Me.RegisterStartupScript("CloseMenu", msg)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
             If fileflag = "1" Then
                 FileToDelete = fileLocation
