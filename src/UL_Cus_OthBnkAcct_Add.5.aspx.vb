@@ -252,7 +252,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Try
             Dim ctr As Integer
-            Dim Prefix As String
+            Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim Postfix As String
             For ctr = 0 To DView.Count - 1
                 Postfix = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(ctr).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
