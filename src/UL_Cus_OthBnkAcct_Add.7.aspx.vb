@@ -255,7 +255,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                 FnRetriveFromDs()
             Else
 
-                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + BtnOk + "', 'Alert',true,'" + BtnNo + "','" + BtnYes + "');"
+                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnOk + "', 'Alert',true,'" + BtnNo + "','" + BtnYes + "');"
 
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
