@@ -316,7 +316,8 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                 DtCreditCard = Nothing
             End If
             ' Reselects the value chosen before the list was cleared.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectedValue, "String")).Selected = True
+            Dim ItmPrevSel As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectedValue, "String"))
+            If Not IsNothing(ItmPrevSel) Then ItmPrevSel.Selected = True
         Catch
             Throw
         End Try
@@ -339,7 +340,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         TXTCusId.Text = Array(4).ToString
                 End Select
             Next i
-            If Array.Length > 1 Then
+            If Array.Length > 2 Then
                 ' Part 2 is the toolbar action. "C" runs the "M" actions while ToolTxt keeps "C",
                 ' and an empty action becomes "Z".
                 Select Case Array(2)
