@@ -80,6 +80,7 @@ Partial Public Class UL_CustomerMaster_Add
                                                     ByVal DView As DataView)
         Dim StrPrefix As String
         Try
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim nodeList As XmlNodeList
             Dim node As XmlNode
             Dim strXMLTag As String
