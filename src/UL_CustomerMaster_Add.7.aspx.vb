@@ -260,7 +260,7 @@ Partial Public Class UL_CustomerMaster_Add
                 FnRetriveFromDs()
             Else
                 StrStartupScr = "<SCRIPT language='javascript'>"
-                StrStartupScr = StrStartupScr & "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & strMsg & "');"
+                StrStartupScr = StrStartupScr & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strTbBuildClName = Me.ViewState("ScrType")
