@@ -426,9 +426,10 @@ Partial Public Class UL_CustomerMaster_Add
                 End If
                 objDataTable = Nothing
             End If
-            ' Restore the earlier choice by value. With nothing chosen before, cId is "" and this
-            ' picks the "<Select>" placeholder added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(cId, "String")).Selected = True
+            ' Restore the earlier choice by value when it is still listed. With nothing chosen
+            ' before, cId is "" and this picks the "<Select>" placeholder added above.
+            Dim selItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(cId, "String"))
+            If Not IsNothing(selItem) Then selItem.Selected = True
 
         Catch
             Throw
