@@ -39,9 +39,9 @@ Partial Public Class UL_CustomerMaster_View : Inherits System.Web.UI.Page
             Dim strOpenWin As String = "FnOpenWindow("
             For cnt As Integer = 0 To AryAllID.Length - 1
                 If cnt = AryAllID.Length - 1 Then
-                    strOpenWin = strOpenWin & "'" & AryAllID(cnt) & "')"
+                    strOpenWin = strOpenWin & "'" & HttpUtility.JavaScriptStringEncode(AryAllID(cnt)) & "')"
                 Else
-                    strOpenWin = strOpenWin & "'" & AryAllID(cnt) & "',"
+                    strOpenWin = strOpenWin & "'" & HttpUtility.JavaScriptStringEncode(AryAllID(cnt)) & "',"
                 End If
             Next
             HDNCommon.Value = ""
