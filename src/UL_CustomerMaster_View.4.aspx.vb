@@ -343,6 +343,7 @@ Partial Public Class UL_CustomerMaster_View
         Dim oNode As XmlNode
         Dim oNodeList As XmlNodeList
         Try
+            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For I = 0 To DView.Count - 1
                 strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(I).Item("Name"), strCtlName.Length + 2) & "']/PageCtlName"
                 oNode = xmlDoc.SelectSingleNode(strXPath)
