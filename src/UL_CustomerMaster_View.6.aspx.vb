@@ -206,7 +206,7 @@ Partial Class UL_CustomerMaster_View
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then   'When Entire Data Successfully Completed
                 FnRetriveFromDs()
             Else
-                StrMsgBoxCnt = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrShowChildMsg & "');"
+                StrMsgBoxCnt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrShowChildMsg) & "');"
                 Dim ScrType As String
                 If (AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) Then
                     If ViewState("ScrType") <> Nothing Then
