@@ -273,7 +273,7 @@ Partial Public Class UL_CustomerMob_Upt
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtrl As String
+        Dim strCtrl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim iLoop As Integer
             Dim CtrlName As String
