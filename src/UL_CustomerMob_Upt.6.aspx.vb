@@ -276,7 +276,7 @@ Partial Public Class UL_CustomerMob_Upt
                 Exit Function
             End If
 
-            StrRtnMsg = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnTye & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & MsgTitle & "');"
+            StrRtnMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnTye) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(MsgTitle) & "');"
 
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
 
