@@ -69,6 +69,7 @@ Partial Public Class UL_DivPayment_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim StrTblName As String
         Try
+            StrTblName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim i As Integer
             Dim XmlNodes As XmlNodeList
             Dim XmlNode As XmlNode
