@@ -308,7 +308,7 @@ Partial Public Class UL_AcctEnq_Add
 		'Done for displaying the Property values dynamically
 		'------------------------------------------------------------
 		Dim strXPath As String
-		Dim strTableID As String
+		Dim strTableID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 		Dim xmlNodeList As XmlNodeList
 		Dim Idx As Integer
 		Dim xmlNod As XmlNode

@@ -563,7 +563,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Dim xNodRead As XmlNode
         Dim xNodList As XmlNodeList
         Dim sbXpath As String
-        Dim CtlName As String
+        Dim CtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Try
             For intCnt = 0 To DView.Count - 1

@@ -281,7 +281,7 @@ Partial Public Class UL_AssetsLiablities_View
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         'This will Assign Caption
-        Dim strBlkCtlName As String
+        Dim strBlkCtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim xNdList As XmlNodeList
         Dim xNd As XmlNode
         Dim strXPath As String

@@ -852,7 +852,7 @@ Partial Public Class UL_BranchDetl_Add
     ''----------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim xmlNodes As XmlNodeList
-        Dim Ctlidlen As String
+        Dim Ctlidlen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim strlookupnode As String
         Dim xmlnode As XmlNode
         Dim iCountCtls As Integer

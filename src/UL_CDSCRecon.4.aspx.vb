@@ -705,7 +705,7 @@ Partial Public Class UL_CDSCRecon
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strControlsId As String
+        Dim strControlsId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nodlist As XmlNodeList
             Dim node As XmlNode

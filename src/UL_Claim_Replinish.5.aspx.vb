@@ -386,7 +386,7 @@ Partial Public Class UL_Claim_Replinish
         'Check whether the existing subscreene aspx has control name, if so use that and call the Function
         'FnReadCtlCaption located in XMLread.vb file
         'If the Parent page has some other control names, then modify the given below routine.
-        Dim strName As String
+        Dim strName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim XMLNode As XmlNode
         Dim part As String
         Dim Result As XmlNodeList

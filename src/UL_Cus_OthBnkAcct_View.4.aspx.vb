@@ -615,7 +615,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 #End Region
 #Region "User Procs"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrScrName As String
+        Dim StrScrName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim strPageCtrl As XmlNodeList

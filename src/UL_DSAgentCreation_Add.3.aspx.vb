@@ -324,7 +324,7 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' is set.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim IDPrefix As String
+        Dim IDPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim strFindString As String

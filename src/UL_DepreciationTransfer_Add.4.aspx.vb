@@ -294,7 +294,7 @@ Partial Public Class UL_DepreciationTransfer_Add
     '                     xml to the controls
     '----------------------------------------------------------------------------------------------------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageName As String
+        Dim strPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCntr As Integer
             Dim intMax As Integer

@@ -545,7 +545,7 @@ Public Partial Class UL_DirectorDetail_Add
             Dim ctlNode As XmlNodeList
             Dim RefNode As XmlNode
             Dim XPath As String
-            Dim UserReln As String
+            Dim UserReln As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For iRow = 0 To DView.Count - 1
                 'Retrieve the Control ID

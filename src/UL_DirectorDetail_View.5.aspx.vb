@@ -289,7 +289,7 @@ Partial Public Class UL_DirectorDetail_View
 
 #Region "Assign Captions"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strTblName As String
+        Dim strTblName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Dim strNodePath As String
         Dim node As XmlNode

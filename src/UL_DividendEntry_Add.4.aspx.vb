@@ -253,7 +253,7 @@ Partial Public Class UL_DividendEntry_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strFrmName As String
+        Dim strFrmName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim IntCtr As Integer
             Dim xNdLst As XmlNodeList

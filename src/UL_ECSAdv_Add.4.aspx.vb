@@ -427,7 +427,7 @@ Partial Public Class UL_ECSAdv_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrefix As String
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRowCnt As Integer = DView.Count - 1
             Dim intCnt As Integer

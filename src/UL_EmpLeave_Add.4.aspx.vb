@@ -337,7 +337,7 @@ Partial Class UL_EmpLeave_Add
     ''Arguments   :xmlDoc - Xml output of the Page, DView - DataView Object
     ''Return Type : 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strNmSpace As String
+        Dim strNmSpace As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCnt As Integer
             Dim Cap As XmlNodeList

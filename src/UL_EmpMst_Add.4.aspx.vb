@@ -253,7 +253,7 @@ Partial Public Class UL_EmpMst_Add
 
 #Region "Proc Assign Captions"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strModCode As String
+        Dim strModCode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim strId As String
             Dim xmlNodeList As XmlNodeList

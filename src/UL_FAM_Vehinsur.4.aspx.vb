@@ -509,7 +509,7 @@ Partial Public Class UL_FAM_Vehinsur
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
-            Dim strCtlPrefix As String
+            Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strPath As String
             Dim xmlNodeColl As System.Xml.XmlNodeList
             Dim xmlNode As System.Xml.XmlNode

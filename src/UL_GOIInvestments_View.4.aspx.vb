@@ -358,7 +358,7 @@ Partial Public Class UL_GOIInvestments_View
 
     'To put the captions which are fetched from the XMl file
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrCtlPrefix As String
+        Dim StrCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim xptr As Integer
             Dim xNodeLst As XmlNodeList

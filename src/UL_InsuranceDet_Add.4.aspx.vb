@@ -444,7 +444,7 @@ Partial Class UL_InsuranceDet_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal DView As DataView)
-        Dim strDtlObjNm As String = Nothing
+        Dim strDtlObjNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nRowCount As Integer = DView.Count - 1
             Dim nRow As Integer

@@ -480,7 +480,7 @@ Partial Public Class UL_LFC_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtlPrefix As String
+        Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim rowCnt As Integer
             Dim strXpath As String

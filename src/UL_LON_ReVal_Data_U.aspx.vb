@@ -368,7 +368,7 @@ Partial Public Class UL_LON_ReVal_Data
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim strXpath As String
             Dim intCount As Integer

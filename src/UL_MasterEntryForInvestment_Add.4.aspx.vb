@@ -397,7 +397,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
             Dim i As Integer
-            Dim ctlname As String
+            Dim ctlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xmlNode As XmlNode
             Dim SearchString As String
             Dim XmlList As XmlNodeList

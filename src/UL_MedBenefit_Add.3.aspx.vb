@@ -280,7 +280,7 @@ Partial Public Class UL_MedBenefit_Add
 #Region " Ouput Xml Generation Block "
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrgCode As String
+        Dim StrPrgCode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim xmlNodes As XmlNodeList
             Dim xmlNode As XmlNode

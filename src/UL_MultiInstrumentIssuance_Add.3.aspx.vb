@@ -468,7 +468,7 @@ Partial Class UL_MultiInstrumentIssuance_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim iCou As Integer
             Dim xmlTmpNode As XmlNode

@@ -353,7 +353,7 @@ Partial Public Class UL_MutualFundOpening_Add
             Dim strXPath As String
             Dim node As System.Xml.XmlNode
             Dim nodelist As System.Xml.XmlNodeList
-            Dim strPreFix As String
+            Dim strPreFix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             introwcount = DView.Count - 1
             For intCount = 0 To introwcount
                 strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intCount)("Name"), strPreFix.Length + 2) & "']/PageCtlName" 'Prefix removed 

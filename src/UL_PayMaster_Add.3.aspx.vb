@@ -473,7 +473,7 @@ Partial Class UL_PayMaster_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrefix As String
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim len As Integer
             Dim iLoopCounter As Integer

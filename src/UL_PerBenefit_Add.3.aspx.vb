@@ -515,7 +515,7 @@ Partial Public Class UL_PerBenefit_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtlPrefix As String
+        Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim IntlY As Integer
             Dim PageCtlCaptn As XmlNodeList

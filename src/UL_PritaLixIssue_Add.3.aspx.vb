@@ -570,7 +570,7 @@ Partial Public Class UL_PritaLixIssue_Add
     ''' node is changed.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim strXPath As String
             Dim nodeCurNode As XmlNode

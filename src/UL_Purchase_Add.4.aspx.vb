@@ -645,6 +645,7 @@ Partial Public Class UL_Purchase_Add
         Dim xNode As XmlNode
         Dim XMLANodelist As XmlNodeList
         Try
+            StrXnode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ''Total No OF records in XML FILE
             For intCount = 0 To DView.Count - 1
                 xFldName = Mid(DView(intCount)("Name"), (StrXnode.Length + 2))

@@ -319,7 +319,7 @@ Partial Public Class UL_Purchase_Add_1
             Dim FullName As String
             Dim xDoc As XmlNode
             Dim xNodeList As XmlNodeList
-            Dim strPrefix As String
+            Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For i = 0 To DView.Count - 1
                 xpath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"

@@ -531,7 +531,7 @@ Partial Public Class UL_Purchase_View
     ''' in the caption document are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim SrcCtrlName As String
+        Dim SrcCtrlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim j As Integer
             For j = 0 To DView.Count - 1

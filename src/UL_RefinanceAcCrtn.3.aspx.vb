@@ -588,7 +588,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
 #Region "Private Sub ProcAsgnCaptn"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPgCtlIdPrefix As String
+        Dim StrPgCtlIdPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim j As Integer
             For j = 0 To DView.Count - 1

@@ -290,7 +290,7 @@ Partial Public Class UL_RefinanceMst
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrOpenPageName As String
+        Dim StrOpenPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim XMLChildNodes As XmlNodeList

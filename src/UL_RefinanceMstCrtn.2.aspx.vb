@@ -356,7 +356,7 @@ Partial Public Class UL_RefinanceMstCrtn
             Dim xmlNode As System.Xml.XmlNode
             Dim xmlNodeLst As System.Xml.XmlNodeList
             Dim iCtr As Integer
-            Dim strPrefix As String
+            Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For iCtr = 0 To DView.Count - 1
                 strXpath = "DETAIL/Table[PageCtlName='" + Mid(DView(iCtr)("Name"), strPrefix.Length + 2) + "']/PageCtlName"

@@ -237,7 +237,7 @@ Partial Public Class UL_Sales_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As System.Data.DataView)
-        Dim StrRepVal As String
+        Dim StrRepVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim key As String

@@ -274,7 +274,7 @@ Partial Public Class UL_Selling_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, DView As DataView)
-        Dim CtlName1 As String
+        Dim CtlName1 As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim CtlName As String
             Dim cnt, DviewCnt As Integer

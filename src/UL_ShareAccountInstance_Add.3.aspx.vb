@@ -306,7 +306,7 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     'To Assign the Captions from EntCol to the Columns in the Grid.
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strComboCaptnOf As String
+        Dim strComboCaptnOf As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim Count As Integer
             Dim RCount As Integer

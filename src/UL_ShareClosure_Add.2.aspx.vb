@@ -465,7 +465,7 @@ Partial Public Class UL_ShareClosure_Add
             Dim xpathXML As String
             Dim xNodeList As XmlNodeList
             Dim i As Integer
-            Dim strID As String
+            Dim strID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xNode As XmlNode
             For i = 0 To DView.Count - 1
                 xpathXML = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(i).Item("Name"), String), strID.Length + 2) + "']/PageCtlName"

@@ -663,7 +663,7 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
         Dim nodeList As XmlNodeList
         Dim node As XmlNode
         Dim strPath As String
-        Dim strCtrlName As String
+        Dim strCtrlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             For i = 0 To (DView.Count - 1)
                 ' Each view row's Name minus its prefix and one separator character is matched

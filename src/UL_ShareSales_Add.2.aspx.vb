@@ -382,7 +382,7 @@ Partial Public Class UL_ShareSales_Add
 
 #End Region
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageName As String
+        Dim strPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCnt As Integer
             Dim PageCtlName As String

@@ -505,7 +505,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim Strpagectlname As String
+        Dim Strpagectlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim xmlndPageCtlCaption As XmlNodeList
         Dim icount As Integer
         Dim strxpNode As String

@@ -576,7 +576,7 @@ Partial Public Class UL_TransferDetl_Add
 
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim PageName As String
+        Dim PageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim idx As Integer
             Dim nlNodes As XmlNodeList

@@ -626,7 +626,7 @@ Partial Public Class UL_ValuerCreation_Add
 
     ' Assigns the data view values to the control captions of the menu xml
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim CtrlId As String
+        Dim CtrlId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim CtlCaptions As XmlNodeList
         Dim XmlStr As String
         Dim XmlNod As XmlNode
