@@ -531,7 +531,7 @@ Partial Public Class UL_Collection_Add
                 End Select
             Next
 
-            If strKeyValues.Length > 1 Then
+            If strKeyValues.Length > 2 Then
                 Select Case strKeyValues(2)
 
                     ' Mode "C" is shown as "C" but runs as action "M".
@@ -548,7 +548,7 @@ Partial Public Class UL_Collection_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' KeyWords without the separator leaves mode "Z" and runs no action.
+                ' KeyWords with fewer than three parts leaves mode "Z" and runs no action.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -456,9 +456,7 @@ Partial Public Class UL_AdvacateCreation_Add
                         FnSetBlnValue(CHKPrimary, Splitter(4).ToString())
                 End Select
             Next
-            ' A value that splits at all must have at least three parts, because index 2 is read
-            ' whenever the length exceeds one.
-            If Splitter.Length > 1 Then
+            If Splitter.Length > 2 Then
                 Select Case Splitter(2)
                     ' Mode "C" is kept in ToolTxt, but the toolbar is driven as "M". An empty mode
                     ' becomes "Z".
@@ -473,7 +471,7 @@ Partial Public Class UL_AdvacateCreation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-part value sets "Z" without calling FnToolbarActions.
+                ' A value of fewer than three parts sets "Z" without calling FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
 

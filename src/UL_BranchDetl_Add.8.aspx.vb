@@ -637,7 +637,7 @@ Partial Public Class UL_BranchDetl_Add
                         TXTBrID.Text = StrKeyWords(3).ToString
                 End Select
             Next
-            If StrKeyWords.Length > 1 Then
+            If StrKeyWords.Length > 2 Then
                 Dim StrTempVal As String = StrKeyWords(2)
                 Select Case StrTempVal
                     ' Action "C" is shown on the toolbar as "C", but the toolbar action performed
@@ -653,7 +653,7 @@ Partial Public Class UL_BranchDetl_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single segment sets "Z" without calling FnToolbarActions.
+                ' Fewer than three segments set "Z" without calling FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
         Catch

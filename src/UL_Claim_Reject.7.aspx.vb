@@ -338,7 +338,7 @@ Partial Public Class UL_Claim_Reject
                 End Select
             Next
 
-            If arKeyVals.Length > 1 Then
+            If arKeyVals.Length > 2 Then
                 ' Element 2 is the toolbar mode. "C" is shown as "C" but the toolbar is driven as
                 ' "M". An empty mode falls back to "Z".
                 Select Case arKeyVals(2)

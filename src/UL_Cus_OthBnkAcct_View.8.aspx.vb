@@ -346,9 +346,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
                 End Select
             Next
-            If StrKeyFldValAry.Length > 1 Then
+            If StrKeyFldValAry.Length > 2 Then
                 ' Action "C" is kept in ToolTxt but the toolbar is driven as "M", and an empty
-                ' action becomes "Z". A single-item string also sets "Z", but it does not call
+                ' action becomes "Z". A string of fewer than three items also sets "Z", but it does not call
                 ' FnToolbarActions.
                 Select Case StrKeyFldValAry(2)
                     Case "C"

@@ -32,7 +32,7 @@ Partial Public Class UL_CustomerMaster_Add
                         TXTPanNo.Text = ArrKeyVal(5).ToString()
                 End Select
             Next
-            If ArrKeyVal.Length > 1 Then
+            If ArrKeyVal.Length > 2 Then
                 Select Case ArrKeyVal(2)
                     ' "C" is kept in ToolTxt, but the toolbar is driven as "M".
                     Case "C"
@@ -47,7 +47,7 @@ Partial Public Class UL_CustomerMaster_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A string with no separator sets "Z" in ToolTxt only. FnToolbarActions is not
+                ' A string with fewer than two separators sets "Z" in ToolTxt only. FnToolbarActions is not
                 ' called on this path.
                 ToolTxt.Value = "Z"
             End If

@@ -439,9 +439,9 @@ Partial Public Class UL_CustomerMaster_View
                 End Select
             Next
 
-            ' With a single part only ToolTxt is set to "Z" and the toolbar actions are not run;
-            ' more than one part requires at least three.
-            If strKeyVal.Length > 1 Then
+            ' With fewer than three parts only ToolTxt is set to "Z" and the toolbar actions are
+            ' not run.
+            If strKeyVal.Length > 2 Then
                 ' Mode "C" is kept in ToolTxt but the toolbar is driven as "M"; an empty mode
                 ' becomes "Z".
                 Select Case strKeyVal(2)

@@ -412,7 +412,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 End Select
             Next
 
-            If StrDetKeyValue.Length > 1 Then
+            If StrDetKeyValue.Length > 2 Then
                 Dim StrData As String
                 StrData = StrDetKeyValue(2)
                 Select Case StrData
@@ -429,7 +429,7 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single element the toolbar is not redrawn, and only ToolTxt is set to
+                ' With fewer than three elements the toolbar is not redrawn, and only ToolTxt is set to
                 ' "Z".
                 ToolTxt.Value = "Z"
             End If

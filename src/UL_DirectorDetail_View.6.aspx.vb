@@ -584,9 +584,9 @@ Partial Public Class UL_DirectorDetail_View
                 End Select
             Next
             ' Part 2 picks the toolbar action: "C" keeps "C" in the toolbar but runs "M", an empty
-            ' part runs "Z", and any other code runs as given. With a single part the toolbar is
+            ' part runs "Z", and any other code runs as given. With fewer than three parts the toolbar is
             ' set to "Z" and no action runs.
-            If StrKeyVals.Length > 1 Then
+            If StrKeyVals.Length > 2 Then
                 Select Case StrKeyVals(2)
                     Case "C"
                         ToolTxt.Value = StrKeyVals(2)

@@ -781,7 +781,7 @@ Partial Public Class UL_DivPayment_Add
                     Case 7 : TTNInsGrpID.Text = arrValues(7).ToString
                 End Select
             Next
-            If arrValues.Length > 1 Then
+            If arrValues.Length > 2 Then
                 Select Case arrValues(2)
                     Case "C"
                         ToolTxt.Value = "M"

@@ -543,7 +543,7 @@ Partial Public Class UL_DividendEntry_Add
                 End Select
             Next
 
-            If strSesValues.Length > 1 Then
+            If strSesValues.Length > 2 Then
                 Dim StrParentAction As String = strSesValues(2)
                 ' Parent action "C" becomes "M" and an empty action becomes "Z"; any other action
                 ' is used as it is.

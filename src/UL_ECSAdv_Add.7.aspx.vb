@@ -406,7 +406,7 @@ Partial Public Class UL_ECSAdv_Add
                         FILFilePath.Value = StrTmpAry(4).ToString()
                 End Select
             Next
-            If StrTmpAry.Length > 1 Then
+            If StrTmpAry.Length > 2 Then
                 Select Case StrTmpAry(2)
                     Case "C"
                         'FOR COPY
@@ -420,7 +420,7 @@ Partial Public Class UL_ECSAdv_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-segment key sets "Z" without running any toolbar action.
+                ' A key of fewer than three segments sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -434,7 +434,7 @@ Partial Public Class UL_EmpLeave_Add
                 End Select
             Next
 
-            If (strKeyWords.Length() > 1) Then
+            If (strKeyWords.Length() > 2) Then
                 Select Case strKeyWords(2)
                     ' Copy keeps "C" as the visible mode, but the toolbar is driven as "M".
                     Case "C" 'Copy

@@ -622,7 +622,7 @@ Partial Public Class UL_EmpMst_Add
                 End Select
             Next
 
-            If (strKeyWords.Length() > 1) Then
+            If (strKeyWords.Length() > 2) Then
                 Select Case strKeyWords(2)
                     Case "C"
                         ToolTxt.Value = strKeyWords(2)

@@ -410,7 +410,7 @@ Partial Public Class UL_Enquire
                         FILFilePath.Value = StrKeyVals(4).ToString()
                 End Select
             Next
-            If StrKeyVals.Length > 1 Then
+            If StrKeyVals.Length > 2 Then
                 Select Case StrKeyVals(2)
                     ' Action "C" keeps "C" in ToolTxt but runs the toolbar as "M". An empty code
                     ' becomes "Z".
@@ -425,7 +425,7 @@ Partial Public Class UL_Enquire
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-part key string sets "Z" without running any toolbar action.
+                ' A key string of fewer than three parts sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch ex As Exception

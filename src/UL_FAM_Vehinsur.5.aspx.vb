@@ -533,7 +533,7 @@ Partial Public Class UL_FAM_Vehinsur
                 End Select
             Next
 
-            If StrKeyWords.Length > 1 Then
+            If StrKeyWords.Length > 2 Then
                 strToolbarAction = StrKeyWords(2)
                 Select Case strToolbarAction
                     ' ToolTxt keeps "C", but the toolbar runs action "M". An empty action becomes
@@ -549,7 +549,7 @@ Partial Public Class UL_FAM_Vehinsur
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single key part sets ToolTxt to "Z" without running any toolbar action.
+                ' Fewer than three key parts set ToolTxt to "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch ex As Exception

@@ -347,7 +347,7 @@ Partial Public Class UL_GOIInvestments_Add
                         TXTAcctID.Text = sKeys(3).ToString
                 End Select
             Next
-            If sKeys.Length > 1 Then
+            If sKeys.Length > 2 Then
                 StrOpr = sKeys(2)
                 Select Case StrOpr
                     ' Operation "C" shows "C" in ToolTxt but runs the "M" toolbar action.
@@ -363,7 +363,7 @@ Partial Public Class UL_GOIInvestments_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two fields ToolTxt becomes "Z" and no toolbar action is run.
+                ' With fewer than three fields ToolTxt becomes "Z" and no toolbar action is run.
                 ToolTxt.Value = "Z"
             End If
 

@@ -387,7 +387,7 @@ Partial Public Class UL_GOIInvestments_View
 
             'If it is child Window then set the key value fields from the session and execute the task.
             'Check whether it has been called from parent page, if yes then set the SFD
-            If arrPrev.Length > 1 Then
+            If arrPrev.Length > 2 Then
                 ' The third part of the key string is the action. "C" is shown as C but runs
                 ' toolbar action "M"; an empty action becomes "Z".
                 Select Case arrPrev(2)
@@ -403,7 +403,7 @@ Partial Public Class UL_GOIInvestments_View
                 End Select
 
             Else
-                ' Without a separator, ToolTxt is set to "Z" but no toolbar action runs.
+                ' With fewer than two separators, ToolTxt is set to "Z" but no toolbar action runs.
                 ToolTxt.Value = "Z"
             End If
 

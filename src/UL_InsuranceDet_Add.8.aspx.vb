@@ -229,7 +229,7 @@ Partial Class UL_InsuranceDet_Add
                         TXTFileNo.Text = StrArrKeyValuePair(4).ToString
                 End Select
             Next
-            If StrArrKeyValuePair.Length > 1 Then
+            If StrArrKeyValuePair.Length > 2 Then
                 Select Case StrArrKeyValuePair(2)
                     Case "C"
                         ToolTxt.Value = StrArrKeyValuePair(2)

@@ -441,7 +441,7 @@ Partial Public Class UL_LFC_Add
                         CType(TXTBenefitID, TTtext.FRW.TTtext).Text = StrSplitValues(5).ToString
                 End Select
             Next
-            If StrSplitValues.Length > 1 Then                           ' When Menu  is clicked
+            If StrSplitValues.Length > 2 Then                           ' When Menu  is clicked
                 Select Case StrSplitValues(2)
                     ' ToolTxt keeps "C" while the toolbar is configured as for "M".
                     Case "C"

@@ -326,7 +326,7 @@ Partial Public Class UL_LON_ReVal_Data
 
             '---getting toolbar action and fire it
 
-            If strarr.Length > 1 Then
+            If strarr.Length > 2 Then
                 ' Index 2 is the toolbar action. "C" is kept in ToolTxt but fired as "M", and an
                 ' empty action becomes "Z".
                 Select Case strarr(2)
@@ -341,7 +341,7 @@ Partial Public Class UL_LON_ReVal_Data
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With one field or fewer, ToolTxt is set to "Z" but no toolbar action is fired.
+                ' With two fields or fewer, ToolTxt is set to "Z" but no toolbar action is fired.
                 ToolTxt.Value = "Z"
             End If
 

@@ -355,7 +355,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 End Select
             Next
             'Main Page Active Record
-            If StrDelimArray.Length > 1 Then
+            If StrDelimArray.Length > 2 Then
                 Select Case StrDelimArray(2)
                     ' Mode "C" is shown as "C" but runs the toolbar as "M"; an empty mode becomes
                     ' "Z".

@@ -441,7 +441,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             Next
 
 
-            If Values.Length() > 1 Then
+            If Values.Length() > 2 Then
 
                 Dim StrToolVal As String
                 StrToolVal = Values(2)

@@ -412,7 +412,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         TXTInsgrpID.Text = strKeyVal(4).ToString
                 End Select
             Next
-            If strKeyVal.Length > 1 Then
+            If strKeyVal.Length > 2 Then
                 Select Case strKeyVal(2)
                     Case "C"
                         ToolTxt.Value = strKeyVal(2)

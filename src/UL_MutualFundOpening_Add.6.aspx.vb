@@ -459,7 +459,7 @@ Partial Public Class UL_MutualFundOpening_Add
                     Case 7 : TTNInsGrpID.Text = ChrVr(7).ToString()
                 End Select
             Next
-            If ChrVr.Length > 1 Then
+            If ChrVr.Length > 2 Then
                 ' The mode from part 2 is mapped: "C" becomes "M" and empty becomes "Z"; any other
                 ' value is used as given.
                 Select Case ChrVr(2)

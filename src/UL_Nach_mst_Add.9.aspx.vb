@@ -363,7 +363,7 @@ Partial Public Class UL_Nach_mst_Add
                         TXTNACAcct.Text = StrKeyWords(4).ToString
                 End Select
             Next
-            If StrKeyWords.Length > 1 Then
+            If StrKeyWords.Length > 2 Then
                 Dim StrTempVal As String = StrKeyWords(2)
                 Select Case StrTempVal
                     ' Action "C" is shown on the toolbar as "C", but the toolbar action performed
@@ -379,7 +379,7 @@ Partial Public Class UL_Nach_mst_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single segment sets "Z" without calling FnToolbarActions.
+                ' Fewer than three segments set "Z" without calling FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -409,7 +409,7 @@ Partial Public Class UL_Nach_umnrno
                 End Select
             Next
             Dim ToolAction As String
-            If ListVal.Length > 1 Then
+            If ListVal.Length > 2 Then
                 ToolAction = ListVal(2)
                 ' Field 2 is the toolbar action. "C" is shown in ToolTxt but run as "M", and an
                 ' empty action becomes "Z". Fields after 4 are ignored.

@@ -514,7 +514,7 @@ Partial Public Class UL_PritaLixIssue_Add
 
                 End Select
             Next
-            If (StrArr_KeyWords.Length > 1) Then  ',i.e.,No Task Mode -V,M,D Vals Injected back expressly through URL.
+            If (StrArr_KeyWords.Length > 2) Then  ',i.e.,No Task Mode -V,M,D Vals Injected back expressly through URL.
                 Dim strTaskMode As String = StrArr_KeyWords(2)
                 Select Case strTaskMode  ' Task Mode
                     Case "C"

@@ -420,7 +420,7 @@ Partial Public Class UL_Purchase_Add
                         TXTAccountID.Text = StrArrKeyValuePair(5).ToString
                 End Select
             Next
-            If StrArrKeyValuePair.Length > 1 Then
+            If StrArrKeyValuePair.Length > 2 Then
                 Select Case StrArrKeyValuePair(2)
                     ' Action "C" is shown in ToolTxt as "C", but the toolbar runs it as "M".
                     Case "C"
@@ -434,7 +434,7 @@ Partial Public Class UL_Purchase_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With one segment or none, the action falls back to "Z" and FnToolbarActions is
+                ' With two segments or fewer, the action falls back to "Z" and FnToolbarActions is
                 ' not called.
                 ToolTxt.Value = "Z"
             End If

@@ -619,7 +619,7 @@ Partial Public Class UL_Purchase_Add_1
                         TXTAccountID.Text = StrArrKeyValuePair(5).ToString
                 End Select
             Next
-            If StrArrKeyValuePair.Length > 1 Then
+            If StrArrKeyValuePair.Length > 2 Then
                 Select Case StrArrKeyValuePair(2)
                     Case "C"
                         ToolTxt.Value = StrArrKeyValuePair(2)

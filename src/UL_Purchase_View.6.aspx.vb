@@ -394,7 +394,7 @@ Partial Public Class UL_Purchase_View
             Next
 
             'This Portion Sets the Tool bar Status According to the Passed Key Values
-            If AryKeyFldVals.Length > 1 Then ' Key Values needs to set
+            If AryKeyFldVals.Length > 2 Then ' Key Values needs to set
                 StrOprnTag = AryKeyFldVals(2)
                 ' The operation tag is index 2. "C" shows "C" on the toolbar but applies the "M"
                 ' toolbar actions, and an empty tag is treated as enquiry "Z".
@@ -410,7 +410,7 @@ Partial Public Class UL_Purchase_View
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else  'Remain at Same Status
-                ' With a single part, the toolbar shows "Z" but FnToolbarActions is not called.
+                ' With fewer than three parts, the toolbar shows "Z" but FnToolbarActions is not called.
                 ToolTxt.Value = "Z"
             End If
         Catch

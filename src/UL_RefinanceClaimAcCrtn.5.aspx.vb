@@ -415,9 +415,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
                 End Select
             Next
-            If strSessionValues.Length > 1 Then
+            If strSessionValues.Length > 2 Then
                 ' Field 2 is the toolbar action. "C" keeps "C" in ToolTxt but runs the toolbar as
-                ' "M", and an empty action becomes "Z". A string with no separator also sets "Z"
+                ' "M", and an empty action becomes "Z". A string with fewer than two separators also sets "Z"
                 ' but runs no toolbar action.
                 Select Case strSessionValues(2)
                     Case "C" : ToolTxt.Value = strSessionValues(2)

@@ -333,7 +333,7 @@ Partial Public Class UL_RefinanceClosure
 
                 End Select
             Next
-            If strArr.Length > 1 Then
+            If strArr.Length > 2 Then
                 Select Case strArr(2)
                     ' "C" is shown on the toolbar as C but runs the M action.
                     Case "C"

@@ -319,7 +319,7 @@ Partial Public Class UL_RefinanceMst
                 End Select
             Next
             Dim strOprtnTag As String
-            If arrSession.Length > 1 Then
+            If arrSession.Length > 2 Then
                 strOprtnTag = arrSession(2)
                 Select Case strOprtnTag
                     Case "C" ' When delete button is clicked in the help screen
@@ -334,7 +334,7 @@ Partial Public Class UL_RefinanceMst
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two elements the toolbar is reset to "Z" and no action is run.
+                ' With fewer than three elements the toolbar is reset to "Z" and no action is run.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -368,7 +368,7 @@ Partial Public Class UL_RefinanceMstCrtn : Inherits System.Web.UI.Page
 
 
 
-            If strKF.Length > 1 Then
+            If strKF.Length > 2 Then
                 Select Case strKF(2)
                     Case Is = "C"
                         ToolTxt.Value = strKF(2)

@@ -505,7 +505,7 @@ Partial Public Class UL_Sales_Add
             ' To facilitate Multiple Modify from LV
             ' HDNQryVUAcronym()- Column to store query and Record view unique acronym
             ' While calling multiple modify session value is used to bring the Unique acronym 
-            If Arr.Length > 1 Then
+            If Arr.Length > 2 Then
                 CtlID = Arr(2)
 
                 ' "C" opens in modify mode "M" and an empty mode gives "Z". Any other value is
@@ -536,7 +536,7 @@ Partial Public Class UL_Sales_Add
                 ' one load only.
                 Session("PRIMARYKEY") = Nothing
             Else
-                ' A single-part key string gives mode "Z".
+                ' A key string of fewer than three parts gives mode "Z".
                 ToolTxt.Value = "Z"
             End If
 

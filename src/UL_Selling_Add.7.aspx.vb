@@ -518,7 +518,7 @@ Partial Public Class UL_Selling_Add
                         CType(TTNInsGrpID, TextBox).Text = strSessionContainer(7).ToString
                 End Select
             Next intCnt
-            If strSessionContainer.Length > 1 Then
+            If strSessionContainer.Length > 2 Then
                 ' "C" is shown as "M" and an empty action as "Z"; any other letter is used as is.
                 Select Case strSessionContainer(2)
                     Case "C"
@@ -543,8 +543,8 @@ Partial Public Class UL_Selling_Add
                 ' the record.
                 Session("PRIMARYKEY") = Nothing
             Else
-                ' A string with no separator means no action was passed, so the page falls back to
-                ' "Z".
+                ' A string with fewer than two separators passes no action, so the page falls back
+                ' to "Z".
                 ToolTxt.Value = "Z"
             End If
         Catch

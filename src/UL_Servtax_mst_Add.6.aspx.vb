@@ -390,7 +390,7 @@ Partial Public Class UL_Servtax_mst_Add
 
                 End Select
             Next
-            If StrArrVal.Length > 1 Then
+            If StrArrVal.Length > 2 Then
                 Select Case StrArrVal(2)
                     ' "C" stays in ToolTxt, but the toolbar is drawn in "M" mode.
                     Case "C"

@@ -463,7 +463,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                         TXTCusID.Text = StrKeyVals(4).ToString
                 End Select
             Next
-            If StrKeyVals.Length > 1 Then
+            If StrKeyVals.Length > 2 Then
                 ' Action "C" keeps "C" in ToolTxt but runs toolbar action "M". An empty action
                 ' becomes "Z" for both.
                 Select Case StrKeyVals(2)

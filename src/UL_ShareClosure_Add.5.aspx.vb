@@ -1111,7 +1111,7 @@ Partial Public Class UL_ShareClosure_Add
                     Case 7 : TTNInsGrpID.Text = arrValues(7).ToString
                 End Select
             Next
-            If arrValues.Length > 1 Then
+            If arrValues.Length > 2 Then
                 Select Case arrValues(2)
                     Case "C"
                         ToolTxt.Value = "M"

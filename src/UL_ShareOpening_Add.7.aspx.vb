@@ -464,7 +464,7 @@ Partial Public Class UL_ShareOpening_Add
                         TTNInsGrpID.Text = strTmp(7).ToString
                 End Select
             Next
-            If strTmp.Length > 1 Then
+            If strTmp.Length > 2 Then
                 ' "C" is shown as "M", and an empty mode as "Z".
                 Select Case strTmp(2)
                     Case "C"

@@ -406,7 +406,7 @@ Partial Public Class UL_ShareSales_Add
                     Case 7 : TTNInsGrpID.Text = arrValues(7).ToString
                 End Select
             Next
-            If arrValues.Length > 1 Then
+            If arrValues.Length > 2 Then
                 ' Slot 2 is the mode: "C" maps to "M", an empty value to "Z", and any other value
                 ' is used as is.
                 Select Case arrValues(2)

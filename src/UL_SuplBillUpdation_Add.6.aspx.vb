@@ -337,7 +337,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                         TXTDesig.Text = strArr(7).ToString
                 End Select
             Next
-            If strArr.Length > 1 Then
+            If strArr.Length > 2 Then
                 axn = strArr(2)
                 ' Action "C" runs the "M" toolbar action while the tag still shows "C". An empty
                 ' action becomes "Z".
@@ -353,7 +353,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With only one part the tag is set to "Z" and no toolbar action runs.
+                ' With fewer than three parts the tag is set to "Z" and no toolbar action runs.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -502,7 +502,7 @@ Partial Public Class UL_TransferDetl_Add
                 End If
 
             Next
-            If StrSecondArr.Length > 1 Then
+            If StrSecondArr.Length > 2 Then
                 ' Element 2 is the toolbar action. "C" stays in ToolTxt but runs the toolbar as
                 ' "M". An empty action becomes "Z". For example, parts (a, b, "C", "1001") give
                 ' employee number "1001", ToolTxt "C" and toolbar actions for "M".
@@ -518,7 +518,7 @@ Partial Public Class UL_TransferDetl_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two parts, ToolTxt is set to "Z" but FnToolbarActions is not
+                ' With fewer than three parts, ToolTxt is set to "Z" but FnToolbarActions is not
                 ' called.
                 ToolTxt.Value = "Z"
             End If

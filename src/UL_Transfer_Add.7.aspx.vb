@@ -611,10 +611,10 @@ Partial Class UL_Transfer_Add
                         TTNInsGrpID.Text = rVal(7).ToString
                 End Select
             Next
-            If rVal.Length > 1 Then
+            If rVal.Length > 2 Then
                 RtrnValue = rVal(2)
                 ' Returned action "C" becomes "M", an empty one becomes "Z", and anything else is
-                ' used as is. A key list with one part also gives "Z".
+                ' used as is. A key list of fewer than three parts also gives "Z".
                 If RtrnValue = "C" Then
                     ToolTxt.Value = "M"                    '"FIND"
                 ElseIf RtrnValue = "" Then

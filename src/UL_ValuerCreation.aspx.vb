@@ -426,9 +426,9 @@ Partial Public Class UL_ValuerCreation_Add
             Next
 
             ' An action slot of "C" keeps "C" in ToolTxt but drives the toolbar as "M". An empty
-            ' slot becomes "Z". Text with no separator at all sets "Z" without calling
+            ' slot becomes "Z". Text with fewer than two separators sets "Z" without calling
             ' FnToolbarActions.
-            If strKeyVal.Length > 1 Then
+            If strKeyVal.Length > 2 Then
                 Select Case strKeyVal(2)
                     Case "C"
                         ToolTxt.Value = strKeyVal(2)

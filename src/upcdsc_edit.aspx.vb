@@ -479,7 +479,7 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
                     Case 5
                 End Select
             Next
-            If StrTmp.Length > 1 Then
+            If StrTmp.Length > 2 Then
                 strSesType = StrTmp(2)
                 ' "C" sets ToolTxt to "C" but runs the toolbar as "M". An empty action becomes
                 ' "Z", and any other action is passed through.
