@@ -462,10 +462,10 @@ Partial Public Class UL_Collection_Add
                 End If
                 Listdt = Nothing
             End If
-            ' The earlier value must exist in the reloaded list, or FindByValue returns Nothing
-            ' and setting Selected throws. With no earlier selection the value is "" and the
+            ' The earlier value is selected again only when it is still in the reloaded list;
+            ' FindByValue returns Nothing otherwise. With no earlier selection the value is "" and the
             ' placeholder is selected.
-            ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String")).Selected = True
 
         Catch
             Throw

@@ -427,9 +427,9 @@ Partial Public Class UL_AdvacateCreation_Add
                 End If
                 tbl = Nothing
             End If
-            ' If the earlier key is not in the new list, FindByValue returns Nothing and this line
-            ' throws. An empty key selects the "<Select>" item added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strInitialKey, "String")).Selected = True
+            ' If the earlier key is not in the new list, FindByValue returns Nothing and nothing is
+            ' selected again. An empty key selects the "<Select>" item added above.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strInitialKey, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strInitialKey, "String")).Selected = True
 
         Catch
             Throw

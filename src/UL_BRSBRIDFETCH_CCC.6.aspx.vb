@@ -422,8 +422,8 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 End With
             End If
 
-            ' The value selected before the refill must exist in the rebuilt list.
-            ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String")).Selected = True
+            ' The value selected before the refill is selected again if it is in the rebuilt list.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String")).Selected = True
         Catch Exp As Exception
             Throw
         End Try

@@ -319,9 +319,9 @@ Partial Public Class UL_BillUpdation_Add
             End If
 
             ' Reselects the earlier value after the reload. If that value is no longer listed,
-            ' FindByValue returns Nothing and the assignment throws. An empty earlier selection
+            ' FindByValue returns Nothing and nothing is reselected. An empty earlier selection
             ' always matches the "<Select>" item.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String")).Selected = True
         Catch
             Throw
         End Try

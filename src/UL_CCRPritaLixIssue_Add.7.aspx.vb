@@ -358,9 +358,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                     End If
                 End With
             End If
-            ' The earlier value must still be among the new items, since FindByValue returns
-            ' Nothing otherwise.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
+            ' The earlier value is selected again only when it is still among the new items, since
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -379,9 +379,9 @@ Partial Public Class UL_DSAgentCreation_Add
                 End With
             End If
             ' FindByValue returns Nothing when the earlier value is not in the refreshed list, so
-            ' a selection that the new list lacks raises an exception here, which is rethrown. An
+            ' a selection that the new list lacks is not selected again. An
             ' empty earlier value always matches the "<Select>" item added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String")).Selected = True
         Catch
             Throw
         End Try

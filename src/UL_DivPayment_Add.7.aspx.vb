@@ -696,7 +696,7 @@ Partial Public Class UL_DivPayment_Add
                 End If
                 DTbl = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -427,8 +427,8 @@ Partial Public Class UL_DividendEntry_Add
             End If
             ' The earlier selection is restored by value. With no earlier selection, strGrpDg is
             ' "" and matches the "<Select>" item. A value no longer in the list makes FindByValue
-            ' return Nothing, and setting Selected then throws.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String"))).Selected = True
+            ' return Nothing, and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String"))).Selected = True
         Catch
             Throw
         End Try

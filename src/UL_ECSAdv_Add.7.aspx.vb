@@ -352,9 +352,9 @@ Partial Public Class UL_ECSAdv_Add
                 End If
                 objDTab = Nothing
             End If
-            ' The earlier selection is restored after the refill, so its value must exist in the
+            ' The earlier selection is restored after the refill when its value exists in the
             ' new list. The empty "<Select>" value always does.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
         Catch
             Throw
         End Try

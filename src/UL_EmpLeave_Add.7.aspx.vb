@@ -403,7 +403,7 @@ Partial Public Class UL_EmpLeave_Add
             End If
             ' The previous value goes through FnChkDBNull, so it is trimmed and stripped of line
             ' breaks before lookup.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String")).Selected = True
         Catch
             Throw
         End Try

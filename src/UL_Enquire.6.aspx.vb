@@ -363,9 +363,9 @@ Partial Public Class UL_Enquire
                 End If
                 dtList = Nothing
             End If
-            ' The previous value must still be in the rebuilt list, or FindByValue returns Nothing
-            ' and setting Selected throws.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String"))).Selected = True
+            ' The previous value is selected again only when it is still in the rebuilt list;
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String"))).Selected = True
         Catch ex As Exception
             Throw
         End Try

@@ -504,9 +504,9 @@ Partial Public Class UL_FAM_Vehinsur
                 End If
                 tbllistitem = Nothing
             End If
-            ' The earlier value must exist in the new list. The empty value always does, because
-            ' of the placeholder.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String")).Selected = True
+            ' The earlier value is selected again when it exists in the new list. The empty value
+            ' always does, because of the placeholder.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String")).Selected = True
 
         Catch ex As Exception
             Throw

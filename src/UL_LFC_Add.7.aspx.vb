@@ -406,7 +406,7 @@ Partial Public Class UL_LFC_Add
                     End If
                 End With
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String")).Selected = True
 
         Catch
             Throw

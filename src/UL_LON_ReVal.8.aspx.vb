@@ -711,7 +711,7 @@ Partial Public Class UL_LON_ReVal
             End If
             ' The earlier selection is restored by value. With nothing selected before, the empty
             ' value picks the "<Select>" item added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String")).Selected = True
         Catch
             Throw
         End Try

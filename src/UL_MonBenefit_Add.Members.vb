@@ -555,7 +555,7 @@ Partial Public Class UL_MonBenefit_Add
                     End If
                 Next
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSltVal, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -394,7 +394,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                     Next
                 End With
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String"))).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String"))).Selected = True
         Catch
             Throw
         End Try

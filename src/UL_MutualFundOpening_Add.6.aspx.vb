@@ -346,7 +346,7 @@ Partial Public Class UL_MutualFundOpening_Add
                 End If
                 DT = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(SelectedValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(SelectedValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(SelectedValue, "String")).Selected = True
         Catch
             Throw
         End Try

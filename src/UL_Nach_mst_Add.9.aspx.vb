@@ -340,8 +340,8 @@ Partial Public Class UL_Nach_mst_Add
             End If
             ' The earlier selection is restored by value after the refill. The first item's value
             ' is "", so with no earlier selection the "<Select>" item is chosen. If the earlier
-            ' value is not in the new list, FindByValue returns Nothing and this line throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrtxtID, "String")).Selected = True
+            ' value is not in the new list, FindByValue returns Nothing and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrtxtID, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrtxtID, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -359,8 +359,8 @@ Partial Public Class UL_Nach_umnrno
             End If
             ' Reselects by the old value. On first fill SelText stays "" and the "<Select>"
             ' placeholder is picked. A previous value missing from the refreshed list makes
-            ' FindByValue return Nothing, and setting Selected then throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String")).Selected = True
+            ' FindByValue return Nothing, and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -384,7 +384,7 @@ Partial Public Class UL_Purchase_Add
                 End If
                 dttable = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strTempVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strTempVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strTempVal, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -368,7 +368,7 @@ Partial Public Class UL_Purchase_View
             End If
             ' With no earlier selection the saved value is "", so the "<Select>" placeholder added
             ' above is the item selected again.
-            ctrlName.Items.FindByValue(CType(FnChkDBNull(strValueSelected, "String"), String)).Selected = True ' Assign back the Selected Value
+            If Not IsNothing(ctrlName.Items.FindByValue(CType(FnChkDBNull(strValueSelected, "String"), String))) Then ctrlName.Items.FindByValue(CType(FnChkDBNull(strValueSelected, "String"), String)).Selected = True ' Assign back the Selected Value
         Catch
             Throw
         End Try

@@ -389,10 +389,10 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 End With
             End If
 
-            ' The earlier selection must still exist in the refreshed list. FindByValue returns
-            ' Nothing for a missing value, and setting Selected then throws. With nothing selected
+            ' The earlier selection is restored when it still exists in the refreshed list. FindByValue
+            ' returns Nothing for a missing value, and nothing is selected again. With nothing selected
             ' before, the value is "" and matches the blank entry.
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -294,7 +294,7 @@ Partial Public Class UL_RefinanceMst
                 End If
                 dtLstItem = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(CtlKey, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(CtlKey, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(CtlKey, "String")).Selected = True
         Catch
             Throw
         End Try

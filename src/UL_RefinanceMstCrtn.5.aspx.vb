@@ -336,7 +336,7 @@ Partial Public Class UL_RefinanceMstCrtn : Inherits System.Web.UI.Page
                     End If
                 End With
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrDrpValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrDrpValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrDrpValue, "String")).Selected = True
         Catch ex As Exception
             Throw
         End Try

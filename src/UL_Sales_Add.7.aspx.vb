@@ -377,9 +377,9 @@ Partial Public Class UL_Sales_Add
                 End If
                 dtTemp = Nothing
             End If
-            ' The previous value must still be in the refreshed list; FindByValue returns Nothing
-            ' otherwise.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
+            ' The previous value is selected again only when it is still in the refreshed list;
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
         Catch ex As Exception
             Throw ex
         End Try

@@ -362,7 +362,7 @@ Partial Public Class UL_Servtax_mst_Add
                     End If
                 End With
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(tempValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(tempValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(tempValue, "String")).Selected = True
         Catch
             Throw
         End Try

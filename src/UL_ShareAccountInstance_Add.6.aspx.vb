@@ -428,10 +428,10 @@ Partial Public Class UL_ShareAccountInstance_Add
                     End If
                 End With
             End If
-            ' The earlier selection must be a value in the refilled list or empty, which matches
-            ' the "<Select>" item added above. Otherwise FindByValue returns Nothing and setting
-            ' Selected throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            ' The earlier selection is restored when it is a value in the refilled list or empty,
+            ' which matches the "<Select>" item added above. Otherwise FindByValue returns Nothing
+            ' and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
         Catch
             Throw
         End Try

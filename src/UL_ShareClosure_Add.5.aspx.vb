@@ -1026,7 +1026,7 @@ Partial Public Class UL_ShareClosure_Add
                 End If
                 DTbl = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -322,7 +322,7 @@ Partial Public Class UL_ShareOpening_Add
     ''' <summary>
     ''' Reloads the list and keeps the previous selection by value. The "&lt;Select&gt;" entry with
     ''' value "" is added first, so an empty earlier selection lands on it. If the earlier value is
-    ''' not in the new list, FindByValue returns Nothing and setting Selected raises an exception.
+    ''' not in the new list, FindByValue returns Nothing and nothing is selected again.
     ''' </summary>
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
@@ -353,7 +353,7 @@ Partial Public Class UL_ShareOpening_Add
                 End If
                 dt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -309,7 +309,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                 End If
                 dtTab = Nothing
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String"))).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String"))).Selected = True
         Catch
             Throw
         End Try

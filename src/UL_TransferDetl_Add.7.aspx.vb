@@ -467,10 +467,10 @@ Partial Public Class UL_TransferDetl_Add
                     End If
                 End With
             End If
-            ' The previously selected value must be present in the refilled list, because
-            ' FindByValue is used directly. An empty previous value matches the "<Select>" entry
+            ' The previously selected value is selected again when it is present in the refilled
+            ' list. An empty previous value matches the "<Select>" entry
             ' added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
         Catch
             Throw
         End Try

@@ -466,9 +466,9 @@ Partial Class UL_Transfer_Add
                 End If
                 ctrlTable = Nothing
             End If
-            ' The previous value, or "" for the placeholder, must exist in the reloaded list.
-            ' Otherwise FindByValue returns Nothing and setting Selected throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String")).Selected = True
+            ' The previous value, or "" for the placeholder, is selected again when it exists in
+            ' the reloaded list; otherwise FindByValue returns Nothing and nothing is selected.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String")).Selected = True
 
         Catch
             Throw
