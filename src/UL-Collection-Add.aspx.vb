@@ -522,9 +522,12 @@ Partial Public Class UL_Collection_Add
             For i = 3 To strKeyValues.Length - 1
                 Select Case i
                     Case 3
-                        ' The stored purpose must already be one of CBOPurpose's items, or
-                        ' FindByValue returns Nothing and this throws.
-                        CBOPurpose.Items.FindByValue(strKeyValues(3).ToString).Selected = True
+                        ' The stored purpose is selected only when it is one of CBOPurpose's items.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(strKeyValues(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = strKeyValues(4).ToString
 

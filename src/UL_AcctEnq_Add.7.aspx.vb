@@ -427,9 +427,12 @@ Partial Public Class UL_AcctEnq_Add
             For i = 3 To j
                 Select Case i
                     Case 3
-                        ' The restored value must exist in CBOPurpose by now. Otherwise
-                        ' FindByValue returns Nothing and this line throws.
-                        CBOPurpose.Items.FindByValue(arrKeyWords(3).ToString).Selected = True
+                        ' The restored value is selected only when it exists in CBOPurpose by now.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(arrKeyWords(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = arrKeyWords(4).ToString
                 End Select

@@ -481,7 +481,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     Case 3
                         ' CBOPurpose must already be filled, because FindByValue looks up the
                         ' value in the existing items.
-                        CBOPurpose.Items.FindByValue(KeyWordValArr(3).ToString).Selected = True
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(KeyWordValArr(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = KeyWordValArr(4).ToString()
                 End Select

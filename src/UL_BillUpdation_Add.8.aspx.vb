@@ -341,9 +341,12 @@ Partial Public Class UL_BillUpdation_Add
                     Case 5
                         TXTYear.Text = arrStr(5).ToString
                     Case 6
-                        ' The month must already be in CBOMonth, or FindByValue returns Nothing
-                        ' and setting Selected throws.
-                        CBOMonth.Items.FindByValue(arrStr(6).ToString).Selected = True
+                        ' The month is selected only when CBOMonth already holds it.
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(arrStr(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         TXTDesig.Text = arrStr(7).ToString
 

@@ -424,7 +424,11 @@ Partial Public Class UL_Cersai_Bulk
             For IntCnt = 3 To IntKeysCnt
                 Select Case IntCnt
                     Case 3
-                        CBOPurpose.Items.FindByValue(StrValsSplit(3).ToString).Selected = True
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrValsSplit(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrValsSplit(4).ToString
                 End Select

@@ -399,9 +399,13 @@ Partial Public Class UL_ECSAdv_Add
             For intIndx = 3 To intIndxUB
                 Select Case intIndx
                     Case 3
-                        ' FindByValue returns Nothing when the value is not in the list, so the
-                        ' purpose must already be loaded with this value or this line throws.
-                        CBOPurpose.Items.FindByValue(StrTmpAry(3).ToString()).Selected = True
+                        ' FindByValue returns Nothing when the value is not in the list, and the
+                        ' purpose is then left as it is.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrTmpAry(3).ToString())
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrTmpAry(4).ToString()
                 End Select

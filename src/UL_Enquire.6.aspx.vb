@@ -404,8 +404,12 @@ Partial Public Class UL_Enquire
             For intCnt = 3 To intUBound
                 Select Case intCnt
                     Case 3
-                        ' The purpose value must already be in the list, or this throws.
-                        CBOPurpose.Items.FindByValue(StrKeyVals(3).ToString()).Selected = True
+                        ' The purpose value is selected only when it is in the list.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrKeyVals(3).ToString())
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrKeyVals(4).ToString()
                 End Select

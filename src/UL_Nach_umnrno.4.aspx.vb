@@ -401,9 +401,13 @@ Partial Public Class UL_Nach_umnrno
             For i = 3 To ListVal.Length - 1
                 Select Case i
                     Case 3
-                        ' Field 3 must be a value already present in CBOPurpose. Otherwise
-                        ' FindByValue returns Nothing and the exception is rethrown.
-                        CBOPurpose.Items.FindByValue(ListVal(3).ToString).Selected = True
+                        ' Field 3 is selected only when CBOPurpose already holds it; otherwise
+                        ' FindByValue returns Nothing and the list is left as it is.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(ListVal(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = ListVal(4).ToString
                 End Select

@@ -332,7 +332,11 @@ Partial Public Class UL_SuplBillUpdation_Add
                     Case 5
                         TXTYear.Text = strArr(5).ToString
                     Case 6
-                        CBOMonth.Items.FindByValue(strArr(6).ToString).Selected = True
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(strArr(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         TXTDesig.Text = strArr(7).ToString
                 End Select
