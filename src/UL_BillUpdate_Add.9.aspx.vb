@@ -243,8 +243,9 @@ Partial Public Class UL_BillUpdate_Add
                 ' differs from the current choice.
                 CBOMonth.ClearSelection()
                 ' FindByValue returns Nothing when the stored month is not one of the list
-                ' values, and the .Selected access then throws.
-                CBOMonth.Items.FindByValue(CType(FnChkDBNull(.Item("Month"), "String"), String)).Selected = True
+                ' values, and no month is selected.
+                Dim liMonth As ListItem = CBOMonth.Items.FindByValue(CType(FnChkDBNull(.Item("Month"), "String"), String))
+                If Not liMonth Is Nothing Then liMonth.Selected = True
                 TXTDesig.Text = CType(FnChkDBNull(.Item("Desig"), "String"), String)
                 ' Amounts are written back through Text, while FnAssignToDataset reads them
                 ' through NumericValue. Both directions must be kept in step when a field is

@@ -286,10 +286,10 @@ Partial Class UL_SuplBillUpdation_Add
             ' Clearing first ensures only one item ends up selected. A DropDownList with two
             ' selected items throws when rendered.
             CBOMonth.ClearSelection()
-            ' FindByValue returns Nothing when no item has the stored value, and setting Selected
-            ' then throws NullReferenceException. The stored month must therefore be one of
-            ' CBOMonth's item values.
-            CBOMonth.Items.FindByValue(FnChkDBNull(rowCTL.Item("Month"), "String")).Selected = True
+            ' FindByValue returns Nothing when no item has the stored value, and no month is
+            ' selected.
+            Dim liMonth As ListItem = CBOMonth.Items.FindByValue(FnChkDBNull(rowCTL.Item("Month"), "String"))
+            If Not liMonth Is Nothing Then liMonth.Selected = True
             CType(TXTDesig, TextBox).Text = FnChkDBNull(rowCTL.Item("Desig"), "String")
             ' The TTC amount controls are written as plain TextBox text. Each one must derive from
             ' TextBox for this cast to succeed.
