@@ -265,7 +265,7 @@ Partial Public Class UL_RefinanceMst
                 FnRetriveFromDs()
                 Exit Function
             End If
-            StrExecStr = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefBtn & "');"
+            StrExecStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefBtn & "');"
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrTyp = ViewState("ScrType")

@@ -315,9 +315,9 @@ Partial Public Class UL_Servtax_mst_Add
             Else
 
                 Dim strXML As String = "<SCRIPT language='javascript'>" & _
-                                "FnDispMsg('" & StrRtnErrMsg & "','','','" & _
+                                "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
                                 StrMsgBoxType & "', 'Alert',true,'" & StrDefaultFocus & _
-                                "','" & StrDefaultEvent & "','" & strProperty & "');"
+                                "','" & StrDefaultEvent & "','" & HttpUtility.JavaScriptStringEncode(strProperty) & "');"
 
                 ''To Call a function "FnAfterTBaction" after processall action for Error message
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then

@@ -292,7 +292,7 @@ Partial Public Class UL_15GH_mst_Add
             Else
                 'Passing values to javascript function
                 Dim StrMsg As String
-                StrMsg = "<SCRIPT language='javascript'>" & "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & strmsgbox & "');"
+                StrMsg = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(strmsgbox) & "');"
 
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     'Initialising Toolbar after successful save

@@ -325,7 +325,7 @@ Partial Public Class UL_AcctEnq_Add
             End If
 
             Dim StrCode As String, strsts As String, StrJavaCode As String
-            StrJavaCode = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & Linj & "');"
+            StrJavaCode = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(Linj) & "');"
             ' A Process message after a toolbar action restores the toolbar from ViewState
             ' ScrType, falling back to Y when the screen has a child page and N otherwise. A
             ' Validations message instead puts the previous toolbar action back into ToolTxt and

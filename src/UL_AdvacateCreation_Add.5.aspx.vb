@@ -253,7 +253,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrCnfText & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrCnfText) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     Dim StrScrType As String
                     If Not Me.ViewState("ScrType") = Nothing Then

@@ -355,7 +355,7 @@ Partial Public Class UL_Asset_Add
             End If
             'Start of Code for After TB Action
             StrShowMsg = "<SCRIPT language='javascript'>" & _
-                        "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtn & "', 'Alert',true,'" & strDefEvent & "','" & strDefFocus & "','" & StrAddMsg & "');"
+                        "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtn & "', 'Alert',true,'" & strDefEvent & "','" & strDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrAddMsg) & "');"
 
 
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then

@@ -228,7 +228,7 @@ Partial Public Class UL_AssetsLiablities_Add
                 FnRetriveFromDs()
 
             Else
-                StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
+                StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If Not ViewState("ScrType") = Nothing Then
                         StrSetScrType = ViewState("ScrType")

@@ -251,7 +251,7 @@ Partial Public Class UL_Claim_Reject
             If Action = "E" And (FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "") Then
                 FnRetriveFromDs()
             Else
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg(" & "'" & StrRtnErrMsg & "'" & "," & "''" & "," & "''" & "," & "'" & BtnType & "'" & ", " & "'Alert'" & ",true" & "," & "'" & DefEvent & "'" & "," & "'" & DefFocus & "'" & ");"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg(" & "'" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "'" & "," & "''" & "," & "''" & "," & "'" & BtnType & "'" & ", " & "'Alert'" & ",true" & "," & "'" & DefEvent & "'" & "," & "'" & DefFocus & "'" & ");"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = ViewState("ScrType")

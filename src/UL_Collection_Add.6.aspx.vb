@@ -285,7 +285,7 @@ Partial Public Class UL_Collection_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                AlertScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrButtonType & "', 'Alert',true,'" & StrDefnFocus & "','" & StrDefnEvent & "','" & StrBlkExcpMsg & "');"
+                AlertScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtonType & "', 'Alert',true,'" & StrDefnFocus & "','" & StrDefnEvent & "','" & HttpUtility.JavaScriptStringEncode(StrBlkExcpMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -264,7 +264,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                 FnRetriveFromDs()
                 Exit Function
             End If
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrMsgBtnType & "', 'Alert',true,'" & StrMsgDefFocus & "','" & StrMsgDefEvent & "','" & StrAlertMessage & "');"
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrMsgBtnType & "', 'Alert',true,'" & StrMsgDefFocus & "','" & StrMsgDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrAlertMessage) & "');"
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

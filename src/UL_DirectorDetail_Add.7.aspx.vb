@@ -188,7 +188,7 @@ Partial Class UL_DirectorDetail_Add
             End If
 
             StrScript = "<SCRIPT language='javascript'>" & _
-                        "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
+                        "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
 
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then

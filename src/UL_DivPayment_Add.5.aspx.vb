@@ -268,7 +268,7 @@ Partial Public Class UL_DivPayment_Add
             If Action = "E" And (FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "") Then
                 FnRetriveFromDs()
             Else
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + ButtonType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "','" + ChildMsg + "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + ButtonType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "','" + HttpUtility.JavaScriptStringEncode(ChildMsg) + "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         ShowPage = ViewState("ScrType")

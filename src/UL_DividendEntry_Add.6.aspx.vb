@@ -249,8 +249,8 @@ Partial Public Class UL_DividendEntry_Add
                 Exit Function
             End If
             StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & _
-             StrRtnErrMsg & "','','','" & _
-             StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChildPage & "');"
+             HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
+             StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPage) & "');"
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

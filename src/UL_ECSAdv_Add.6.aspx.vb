@@ -275,7 +275,7 @@ Partial Public Class UL_ECSAdv_Add
             Else
                 Dim StrScr As String
                 StrScr = "<SCRIPT language='javascript'>" _
-                      & "FnDispMsg('" & StrRtnErrMsg & "','','','" & FncStr & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrAfterTbAction & "');"
+                      & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & FncStr & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrAfterTbAction) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         strActn = ViewState("ScrType")

@@ -293,7 +293,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
                 FnRetriveFromDs()
             Else
 
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnsType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & strMsgTableOfTitle & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnsType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsgTableOfTitle) & "');"
                 Dim blnIsProcessMsg As Boolean
                 blnIsProcessMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))
                 If AfterTbAction = True And blnIsProcessMsg = True Then

@@ -266,7 +266,7 @@ Partial Public Class UL_Enquire
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + StrErrMsg + "');"
+                StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrErrMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         DocType = ViewState("ScrType")

@@ -263,7 +263,7 @@ Partial Class UL_GOIInvestments_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & Yesevent & "','" & NoEvent & "','" & StrConfirmMsg & "');"
+                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & Yesevent & "','" & NoEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strToolTxtValue = Me.ViewState("ScrType")

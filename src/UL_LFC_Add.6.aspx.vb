@@ -273,7 +273,7 @@ Partial Public Class UL_LFC_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                Str = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnTyp + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrMsg + "');"
+                Str = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnTyp + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState.Item("ScrType") <> Nothing Then
                         strCurScrType = ViewState.Item("ScrType")

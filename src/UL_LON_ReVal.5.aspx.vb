@@ -279,7 +279,7 @@ Partial Public Class UL_LON_ReVal
                 FnRetriveFromDs()
             Else
                 StrJs = "<SCRIPT language='javascript'>" & _
-                        "FnDispMsg('" & StrRtnErrMsg & "','','','" & _
+                        "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
                                      StrBtnType & "', 'Alert',true,'" & _
                                      StrDefFocus & "','" & StrDefEvent & "');"
                 ' Process messages after a toolbar action hand on to FnAfterTBaction. Validation

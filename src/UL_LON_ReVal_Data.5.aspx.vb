@@ -252,7 +252,7 @@ Partial Public Class UL_LON_ReVal_Data
                 Exit Function
             End If
 
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
 
             If (AfterTbAction = True) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True) Then
                 If Not ViewState("ScrType") = Nothing Then

@@ -319,7 +319,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                strscript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrErrButtons & "', 'Alert',true,'" & StrErrDefFocus & "','" & StrErrDefEvnt & "','" & strCnfrmMsg & "');"
+                strscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrErrButtons & "', 'Alert',true,'" & StrErrDefFocus & "','" & StrErrDefEvnt & "','" & HttpUtility.JavaScriptStringEncode(strCnfrmMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim StrScrType As String
                     If ViewState("ScrType") <> Nothing Then

@@ -339,7 +339,7 @@ Partial Public Class UL_MedBenefit_Add
                 FnRetriveFromDs()
             Else
                 StrScript = "<SCRIPT language='javascript'>"
-                StrScript += "FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrAddMsg + "');"
+                StrScript += "FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrAddMsg) + "');"
 
                 ' After a toolbar action a Process message calls FnAfterTBaction. Otherwise, a
                 ' Validations message restores the previous toolbar action and rebuilds the

@@ -299,9 +299,9 @@ Partial Public Class UL_MonBenefit_Add
             If (Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "") Then
                 FnRetriveFromDs()
             Else
-                strScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "'," & _
+                strScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "'," & _
                     "'','','" & StrBtnType & "', 'Alert',true,'" & _
-                    StrDefFocus & "','" & StrDefEvent & "','" & StrChildPageName & "');"
+                    StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPageName) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrTBActionToBeFired = Me.ViewState("ScrType")

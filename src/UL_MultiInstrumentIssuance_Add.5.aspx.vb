@@ -266,7 +266,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 FnRetriveFromDs()
                 Exit Function
             End If
-            objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + StrRtnErrMsg + "','','','" + StrDefEvent + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrBtnType + "','" + StrJustificationTxt + "');"
+            objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrDefEvent + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrBtnType + "','" + HttpUtility.JavaScriptStringEncode(StrJustificationTxt) + "');"
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 Dim StrsrcTyp As String
                 If ViewState("ScrType") <> Nothing Then

@@ -246,7 +246,7 @@ Partial Public Class UL_Nach_mst_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrXml = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrButtons & "', 'Alert',true,'" & StrDefautButn & "','" & StrDefautEvent + "','" & StrCustomMsg + "');"
+                StrXml = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtons & "', 'Alert',true,'" & StrDefautButn & "','" & StrDefautEvent + "','" & HttpUtility.JavaScriptStringEncode(StrCustomMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = Me.ViewState("ScrType")

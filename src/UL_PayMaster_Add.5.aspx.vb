@@ -300,7 +300,7 @@ Partial Public Class UL_PayMaster_Add
                 Me.FnRetriveFromDs()
                 Exit Function
             End If
-            asgnScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrSecResMsg & "');"
+            asgnScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrSecResMsg) & "');"
 
             ' A Process message takes precedence over Validations when both are present.
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then

@@ -289,7 +289,7 @@ Partial Public Class UL_PritaLixIssue_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrConfWeblink + "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrConfWeblink) + "');"
 
                 'v2.2 Change #11 Starts
 

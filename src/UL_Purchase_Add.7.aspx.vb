@@ -261,7 +261,7 @@ Partial Public Class UL_Purchase_Add
             Else
                 Dim StrBtn As String
                 StrBtn = "<SCRIPT language='javascript'>" & _
-                    "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrLinkTxt & "');"
+                    "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrLinkTxt) & "');"
                 '--- If Tb action has occured , then set the current tb action state again, becuase in postbackaction the defualt state will be set
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim TbState As String

@@ -342,9 +342,9 @@ Partial Class UL_Purchase_View
                 FnRetriveFromDs()
                 Exit Function
             End If
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & _
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
             "','','','" & StrDefEvent & "', 'Alert',true,'" & StrDefFocus & _
-            "','" & StrBtnType & "','" & StrNxtTrigger & "');"
+            "','" & StrBtnType & "','" & HttpUtility.JavaScriptStringEncode(StrNxtTrigger) & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     ScrType = ViewState("ScrType")

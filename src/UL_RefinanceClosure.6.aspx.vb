@@ -243,7 +243,7 @@ Partial Public Class UL_RefinanceClosure
                 FnRetriveFromDs()
             Else
                 strTemp = "<SCRIPT language='javascript'>" & _
-                            "FnDispMsg('" & StrRtnErrMsg & "','','','" & strBtnType & _
+                            "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strBtnType & _
                             "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim strScrType As String

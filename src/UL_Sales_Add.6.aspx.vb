@@ -256,7 +256,7 @@ Partial Public Class UL_Sales_Add
         Exit Function
       End If
 
-      StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & strBtnTyp & "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "','" & StrChildMsg & "');"
+      StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strBtnTyp & "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
 
       If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
         If Me.ViewState("ScrType") <> Nothing Then

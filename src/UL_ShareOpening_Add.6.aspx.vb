@@ -247,11 +247,11 @@ Partial Public Class UL_ShareOpening_Add
                 FnRetriveFromDs()
             Else
                 StrScrript = "<SCRIPT language='javascript'>" & _
-                           "FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert'," & _
+                           "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert'," & _
                            "true" & ",'" & _
                            StrDefFocus & "','" & _
                            StrDefEvent & "','" & _
-                           StrAddMsg & "');"
+                           HttpUtility.JavaScriptStringEncode(StrAddMsg) & "');"
                 If (AfterTbAction) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) Then
                     If Not ViewState("ScrType") = Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -289,8 +289,8 @@ Partial Public Class UL_SharePurchase_Add
                 ' The right-hand side reads XmlStr before it is reassigned, so the P039 text from
                 ' the "CN" case becomes the last FnDispMsg argument; for every other action XmlStr
                 ' is still Nothing and goes in as an empty string.
-                XmlStr = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnType &
-                    "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & XmlStr & "');"
+                XmlStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType &
+                    "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(XmlStr) & "');"
                 ' Process messages raised after a toolbar action also call FnAfterTBaction with
                 ' the screen type.
                 BrExists = (AfterTbAction) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")))

@@ -289,7 +289,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             Else
 
                 Dim StrScript As String 'to call message function in html page
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & btnvalue & "', 'Alert',true,'" & StrNoOnclick & "','" & StrYesOnclick & "','" & Childmsg & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & btnvalue & "', 'Alert',true,'" & StrNoOnclick & "','" & StrYesOnclick & "','" & HttpUtility.JavaScriptStringEncode(Childmsg) & "');"
                 ' Process replies after a toolbar action hand the screen type to FnAfterTBaction.
                 ' Validations replies restore the previous toolbar action and rebuild the toolbar.
                 ' Screen type comes from ViewState, else "Y" when child pages exist, else "N".

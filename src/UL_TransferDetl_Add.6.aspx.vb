@@ -275,11 +275,11 @@ Partial Public Class UL_TransferDetl_Add
                 FnRetriveFromDs()
                 Exit Function
             End If
-            strErr = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & _
+            strErr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
                                     MsgBtnType & "', 'Alert',true,'" & _
                                     MsgDefFocus & "','" & _
                                     MsgDefEvent & "','" & _
-                                    StrMsgPageName & "');"
+                                    HttpUtility.JavaScriptStringEncode(StrMsgPageName) & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

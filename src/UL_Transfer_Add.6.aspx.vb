@@ -334,7 +334,7 @@ Partial Public Class UL_Transfer_Add
                 Call FnRetriveFromDs()
                 Exit Function
             Else
-                Xscript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrDefEvent & "', 'Alert',true,'" & StrBtnType & "','" & StrDefFocus & "','" & StrChildMsg & "');"
+                Xscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefEvent & "', 'Alert',true,'" & StrBtnType & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             End If
             'although action is completed but some warnings are generated after updation is completed
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then

@@ -234,7 +234,7 @@ Partial Public Class UL_ValuerCreation_Add
                 Exit Function
             Else
                 'To show message in message area with msg type,button type,default focus & event
-                Dim StrScriptValue As String = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrReadWat + "');"
+                Dim StrScriptValue As String = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrReadWat) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then 'Call function after sucessful tollbar action       FnAfterTBaction
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType") 'handles ScreenType Manipulation after Postback
