@@ -269,10 +269,10 @@ Partial Public Class UL_FAM_Vehinsur
             Dim XnMsgSet As XmlNode
             Dim IntMsgCnt As Integer
             ' The root element must be ERRMSG; otherwise XnMsgSet is Nothing and the next line
-            ' throws. MsgType is an XPath relative to that root. The result is False when nothing
+            ' throws. MsgType names a child of that root, in any case. The result is False when nothing
             ' matches, because the return value is set only on a match.
             XnMsgSet = XDoc.SelectSingleNode("ERRMSG")
-            IntMsgCnt = XnMsgSet.SelectNodes(MsgType).Count
+            IntMsgCnt = XnMsgSet.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If IntMsgCnt > 0 Then
                 FnIsMsgTypeExist = True
             End If

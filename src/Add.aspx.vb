@@ -239,9 +239,9 @@ Partial Public Class UL_Selling_Add
             Dim xmlRootNode As XmlNode
             xmlRootNode = XMLDoc.SelectSingleNode("ERRMSG")
             Dim intCount As Integer
-            ' Counts only direct children of ERRMSG. Callers uppercase both the XML and MsgType,
-            ' so the match ignores case. A message without an ERRMSG root throws here.
-            intCount = xmlRootNode.SelectNodes(MsgType).Count
+            ' Counts only direct children of ERRMSG; the match ignores case. A message without an
+            ' ERRMSG root throws here.
+            intCount = xmlRootNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If intCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -288,7 +288,7 @@ Partial Public Class UL_Selling_Add
 
                     Case "C", "A", "E" 'Confirm record/Authorize/Validation
                         '-----Exceptions-----
-                        blnIsExptnExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsExptnExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsExptnExist Then 'Exception exist
                             ' Appends the P038 resource text to the existing MSGVALUE.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -322,7 +322,7 @@ Partial Public Class UL_Selling_Add
                 ' script tag stays open so the branches below can append calls before it is
                 ' closed.
                 StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrCustmsg) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' In VB, an empty string compares equal to Nothing. So an empty ScrType also
                     ' falls back to "Y" or "N" from blnHasChildPage.
                     If ViewState("ScrType") <> Nothing Then
@@ -336,7 +336,7 @@ Partial Public Class UL_Selling_Add
                     End If
                     HdnScrType.Value = Trim(StrScrtyp)
                     StrMsg = StrMsg + "FnAfterTBaction('" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(StrScrtyp)) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' On validation messages, the toolbar action is restored from ViewState to the
                     ' one before this attempt.
                     ToolTxt.Value = ViewState("PreTBAction")

@@ -207,7 +207,7 @@ Partial Public Class UL_RefinanceMst
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             XNd = XDoc.SelectSingleNode("ERRMSG")
-            Count = XNd.SelectNodes(MsgType).Count
+            Count = XNd.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -248,7 +248,7 @@ Partial Public Class UL_RefinanceMst
                         StrDefBtn = "ok"
 
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
 
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnTyp = "yesno"
@@ -266,7 +266,7 @@ Partial Public Class UL_RefinanceMst
                 Exit Function
             End If
             StrExecStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefBtn & "');"
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrTyp = ViewState("ScrType")
                 Else
@@ -279,7 +279,7 @@ Partial Public Class UL_RefinanceMst
                 End If
                 HdnScrType.Value = Trim(StrScrTyp)
                 StrExecStr += "FnAfterTBaction('" & Trim(StrScrTyp) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 If ViewState("ScrType") <> Nothing Then
                     StrScrTyp = ViewState("ScrType")

@@ -83,7 +83,7 @@ Partial Public Class UL_Claim
                 '
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

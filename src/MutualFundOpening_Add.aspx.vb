@@ -210,7 +210,7 @@ Partial Public Class UL_MutualFundOpening_Add
             ErrNode = XDoc.SelectSingleNode("ERRMSG")
             ' Only direct children of the root ERRMSG are counted. The root must be ERRMSG, or
             ' ErrNode is Nothing and this line throws.
-            iNodeCount = ErrNode.SelectNodes(MsgType).Count()
+            iNodeCount = ErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count()
             If iNodeCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -256,9 +256,8 @@ Partial Public Class UL_MutualFundOpening_Add
                         StrFunParam2 = "ok"
                         StrFunParam1 = "ok"
                     Case "C", "A", "E"
-                        ' The whole XML is upper-cased before the lookup, so element names are
-                        ' matched in upper case only.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        ' Element names are matched regardless of case.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             ' The P038 text is appended to MSGVALUE before the yes/no buttons are
                             ' chosen, and this changed message is what gets shown and kept in
                             ' ViewState.
@@ -292,7 +291,7 @@ Partial Public Class UL_MutualFundOpening_Add
                 ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrFunParam4 & "', 'Alert',true,'" & StrFunParam2 & "','" & StrFunParam1 & "','" & HttpUtility.JavaScriptStringEncode(StrFunParam3) & "');"
                 ' Process takes precedence over Validations. The Validations branch also runs when
                 ' AfterTbAction is False.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     Dim ScrType As String
                     ' ViewState values are Objects, so this compare is late-bound. An empty string
                     ' equals Nothing here, so a stored "" falls through to the Y/N default just
@@ -308,7 +307,7 @@ Partial Public Class UL_MutualFundOpening_Add
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     ErrMsgPath = ErrMsgPath & "FnAfterTBaction('" & Trim(ScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ' On validation messages the toolbar action goes back to the one saved before
                     ' this action, and the toolbar is rebuilt for the screen type.
                     ToolTxt.Value = Me.ViewState("PreTBAction")

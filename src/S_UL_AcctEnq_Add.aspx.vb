@@ -330,7 +330,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim BSessionExpire As Boolean
             BSessionExpire = False
             StrTmp = HdnErrMsgvalue.Value
-            If StrTmp = "Y" And Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrTmp = "Y" And Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 ' The override lasts only for this request, since page fields are reset on each
                 ' one.
                 blnAllowOverride = True
@@ -370,7 +370,7 @@ Partial Public Class UL_AcctEnq_Add
                     'Code for Cancel Button Click to close the Window on clicking Yes , No Match Found in the Error Page when
                     'invoked on Cancel Button Click of the Page
                     If ToolTxt.Value = "C" Then
-                        If Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrTmp = "N" Then
                                 ' Answering "N" to a process message on Cancel ends the screen
                                 ' through the cancel action, with previous action "Z".

@@ -393,7 +393,7 @@ Partial Public Class UL_CustomerMaster_View
 
             ' An override applies only when the user answered "Y" and the stored messages include
             ' BRExceptions. The pending toolbar action is then replayed with blnAllowOverride set.
-            If strRtnPreTBAction = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strRtnPreTBAction = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -432,7 +432,7 @@ Partial Public Class UL_CustomerMaster_View
                     ' when a child page exists, the operation tag is kept in OprtnTagTemp and "M"
                     ' becomes the pending action.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strRtnPreTBAction = "N" Then
                                 blnIsWarningExists = True
                             Else

@@ -458,7 +458,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
             ' "Y" on a business-rule exception means the user accepted the override, so the
             ' previous toolbar action runs again with override allowed.
-            If ErrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If ErrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CType(Me.ViewState("PreTBAction"), String), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -509,7 +509,7 @@ Partial Public Class UL_DSAgentCreation_Add
                         ' For a Process message on "C", "N" cancels. Otherwise, on a page with
                         ' child pages, the operation tag is saved and the previous action
                         ' becomes "M".
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If ErrVal = "N" Then
                                 blnIsBREXP = True
                             Else

@@ -464,7 +464,7 @@ Partial Public Class UL_EmpLeave_Add
             StrErrMsgVal = HdnErrMsgvalue.Value
             ' Answering "Y" to a business-rule exception re-runs the previous action with
             ' overriding allowed.
-            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -517,7 +517,7 @@ Partial Public Class UL_EmpLeave_Add
             If ViewState("IsFromEvent") <> "True" Then
                 ' New checks are included below for completing the BR tasks in Z Action
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' For a "Process" message on "C", answering "N" cancels. On a screen with
                         ' child pages, the operation tag is kept and editing continues in "M".
                         If StrErrMsgVal = "N" Then

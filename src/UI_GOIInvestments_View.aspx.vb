@@ -311,7 +311,7 @@ Partial Public Class UL_GOIInvestments_View
             StrValue = HdnErrMsgvalue.Value
             ' "Y" on a BRExceptions message allows the override and repeats the pending toolbar
             ' action. The hidden value is cleared so the confirmation is not applied again.
-            If StrValue = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrValue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -347,7 +347,7 @@ Partial Public Class UL_GOIInvestments_View
                     ' child page, the current operation tag is kept and the previous action
                     ' becomes "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrValue = "N" Then
                                 blnCancel = True
                             ElseIf blnHasChildPage Then

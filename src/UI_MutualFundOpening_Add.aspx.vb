@@ -369,7 +369,7 @@ Partial Class UL_MutualFundOpening_Add
 
             ' Answer "Y" to a BRExceptions message allows the override and reruns the previous
             ' toolbar action.
-            If StrMsgValue = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrMsgValue = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -413,7 +413,7 @@ Partial Class UL_MutualFundOpening_Add
                     ' answer on a screen with a child page keeps the operation tag and sets
                     ' PreTBAction to "M".
                     If ToolTxt.Value = "C" Then
-                        If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrMsgValue = "N" Then
                                 blnIsProcessMsg = True
                             ElseIf blnHasChildPage Then

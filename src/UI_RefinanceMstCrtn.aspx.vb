@@ -564,7 +564,7 @@ Partial Public Class UL_RefinanceMstCrtn
                     'assinging the Toolbar status - 
                     'Toolbar status will be used for refreshing the page
                     'when in postback condition 
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
 
                         If blnHasChildPage Then

@@ -230,7 +230,7 @@ Partial Public Class UL_Servtax_mst_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            intCount = XNode.SelectNodes(MsgType).Count
+            intCount = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If intCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -283,7 +283,7 @@ Partial Public Class UL_Servtax_mst_Add
                     Case "C", "A", "E"
                         ''If the message has Business Rule Exceptions,
                         ''ask the user for confirmation
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrMsgBoxType = "yesno"
                             StrDefaultFocus = "yes"
@@ -320,7 +320,7 @@ Partial Public Class UL_Servtax_mst_Add
                                 "','" & StrDefaultEvent & "','" & HttpUtility.JavaScriptStringEncode(strProperty) & "');"
 
                 ''To Call a function "FnAfterTBaction" after processall action for Error message
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         strBuildBar = Me.ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -330,7 +330,7 @@ Partial Public Class UL_Servtax_mst_Add
                     End If
                     HdnScrType.Value = Trim(strBuildBar)
                     strXML = strXML & "FnAfterTBaction('" & Trim(strBuildBar) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ''If the Error Type is validations then the values
                     ''of the Toolbar Setting and Screen Types are set
                     ToolTxt.Value = Me.ViewState("PreTBAction")

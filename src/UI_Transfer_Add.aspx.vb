@@ -468,7 +468,7 @@ Partial Public Class UL_Transfer_Add
             strErrMsgCmd = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows an override. It restores the
             ' previous action and runs it again.
-            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -506,7 +506,7 @@ Partial Public Class UL_Transfer_Add
             ' to the recovery below.
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' On Cancel with a Process message, "N" goes ahead with the cancel.
                         ' Any other answer on a page with a child page keeps the tag and falls
                         ' back to "M".

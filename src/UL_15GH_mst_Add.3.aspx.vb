@@ -40,7 +40,7 @@ Partial Class UL_15GH_mst_Add
         Try
             Dim blnAfterUsrMsg As Boolean = False
             Dim strAfePost As String = HdnErrMsgvalue.Value
-            If strAfePost = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strAfePost = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -72,7 +72,7 @@ Partial Class UL_15GH_mst_Add
                 'c010706 
                 If Me.ViewState("IsFromEvent") <> "True" Then 'from event = true means after successfull junk
                     'c100713-Modifed below condition
-                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then 'CheerAdd & Process Msg
+                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then 'CheerAdd & Process Msg
                         If strAfePost = "N" Then
                             blnAfterUsrMsg = True
                         Else

@@ -211,7 +211,7 @@ Partial Public Class UL_15GH_mst_Add
             DocMsg.XmlResolver = Nothing
             DocMsg.LoadXml(StrXML)
             XmlElm = DocMsg.SelectSingleNode("ERRMSG")
-            nodeCnt = XmlElm.SelectNodes(MsgType).Count
+            nodeCnt = XmlElm.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If nodeCnt > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -260,7 +260,7 @@ Partial Public Class UL_15GH_mst_Add
                     Case "C", "A", "E"
 
                         Dim blnIsMsgTypeExist As Boolean
-                        blnIsMsgTypeExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsMsgTypeExist = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
@@ -294,7 +294,7 @@ Partial Public Class UL_15GH_mst_Add
                 Dim StrMsg As String
                 StrMsg = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(strmsgbox) & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     'Initialising Toolbar after successful save
                     If ViewState("ScrType") <> Nothing Then
                         StrLocScrType = ViewState("ScrType")
@@ -307,7 +307,7 @@ Partial Public Class UL_15GH_mst_Add
                     End If
                     HdnScrType.Value = Trim(StrLocScrType)
                     StrMsg += "FnAfterTBaction('" & Trim(StrLocScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrLocScrType = ViewState("ScrType")

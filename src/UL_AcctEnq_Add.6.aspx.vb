@@ -223,7 +223,7 @@ Partial Public Class UL_AcctEnq_Add
     End Function
 
     ''' <summary>
-    ''' XPath names are case-sensitive, so callers upper-case both the XML and the tag name. Returns
+    ''' The tag name is matched regardless of case. Returns
     ''' False when no such node exists under ERRMSG. XML without an ERRMSG root fails with an
     ''' exception.
     ''' </summary>
@@ -236,7 +236,7 @@ Partial Public Class UL_AcctEnq_Add
             XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            MsgCount = XNode.SelectNodes(MsgType).Count
+            MsgCount = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If MsgCount > 0 Then
                 Return True
@@ -288,7 +288,7 @@ Partial Public Class UL_AcctEnq_Add
                         ' For create, amend and E, business-rule exceptions get the P038 text
                         ' appended and a yes/no dialog that fires yes by default while focusing
                         ' no.
-                        blnErrMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnErrMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
 
                         If blnErrMsg = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -330,7 +330,7 @@ Partial Public Class UL_AcctEnq_Add
             ' ScrType, falling back to Y when the screen has a child page and N otherwise. A
             ' Validations message instead puts the previous toolbar action back into ToolTxt and
             ' rebuilds the toolbar.
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
 
                 If Not Me.ViewState("ScrType") = Nothing Then
                     'To Initialize the Toolbar, Session.Item("ScrType") is needed for toolbar initialization 
@@ -343,7 +343,7 @@ Partial Public Class UL_AcctEnq_Add
                 HdnScrType.Value = Trim(strsts)
                 StrJavaCode += "FnAfterTBaction('" & Trim(strsts) & "');"
 
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
 
                 ToolTxt.Value = Me.ViewState("PreTBAction")
                 If Not Me.ViewState("ScrType") = Nothing Then

@@ -110,7 +110,7 @@ Partial Public Class UL_AdvacateCreation_Add
             Dim blnNavigate As Boolean = False
             Dim ErrState As String = HdnErrMsgvalue.Value
 
-            If ErrState = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If ErrState = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -147,7 +147,7 @@ Partial Public Class UL_AdvacateCreation_Add
 
                 If Not ViewState("IsFromEvent") = "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If ErrState = "N" Then
                                 blnNavigate = True
                             ElseIf blnHasChildPage Then

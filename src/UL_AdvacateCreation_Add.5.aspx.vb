@@ -186,7 +186,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
 
             objXmlDOC.LoadXml(StrXML)
             objErrNode = objXmlDOC.SelectSingleNode("ERRMSG")
-            MatchingNode = objErrNode.SelectNodes(MsgType).Count
+            MatchingNode = objErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MatchingNode > 0 Then
                 Return True
             End If
@@ -227,7 +227,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -254,7 +254,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
                 Call FnRetriveFromDs()
             Else
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrCnfText) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     Dim StrScrType As String
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = Me.ViewState("ScrType")
@@ -267,7 +267,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScript = StrScript + "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     Dim StrScrType As String
                     If Not Me.ViewState("ScrType") = Nothing Then

@@ -37,7 +37,7 @@ Partial Public Class UL_Asset_Add
             Dim blnCancelFlag As Boolean = False
             Dim StrErr As String = HdnErrMsgvalue.Value
 
-            If StrErr = "Y" And FnIsMsgTypeExist(UCase(ViewState.Item("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrErr = "Y" And FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState.Item("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -66,7 +66,7 @@ Partial Public Class UL_Asset_Add
 
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState.Item("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("Process")) Then
                             If StrErr = "N" Then
                                 blnCancelFlag = True
                             ElseIf blnHasChildPage Then

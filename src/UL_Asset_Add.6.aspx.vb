@@ -254,7 +254,7 @@ Partial Public Class UL_Asset_Add
             XMlllDom.LoadXml(StrXML)
 
             XMlllNde = XMlllDom.SelectSingleNode("ERRMSG")
-            RowCount = XMlllNde.SelectNodes(MsgType).Count
+            RowCount = XMlllNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If RowCount > 0 Then FnIsMsgTypeExist = True
 
         Catch
@@ -315,9 +315,8 @@ Partial Public Class UL_Asset_Add
                         strDefFocus = "ok"
 
                     Case "C", "A", "E"
-                        ' Both the XML and the tag name are upper-cased so that the element names
-                        ' match whatever case the message XML uses.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        ' The element names match whatever case the message XML uses.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             ' The P038 resource text is appended to the existing message. A yes/no
                             ' box with focus on "no" then asks whether to go on despite the
                             ' business-rule exceptions.
@@ -358,7 +357,7 @@ Partial Public Class UL_Asset_Add
                         "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtn & "', 'Alert',true,'" & strDefEvent & "','" & strDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrAddMsg) & "');"
 
 
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 ' A screen type in ViewState wins. Otherwise it is "Y" when the page has a child
                 ' page and "N" when it does not.
                 If Me.ViewState.Item("ScrType") <> Nothing Then
@@ -373,7 +372,7 @@ Partial Public Class UL_Asset_Add
 
                 StrShowMsg = StrShowMsg & "FnAfterTBaction('" & Trim(StrScrTyp) & "');"
 
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ' After a validation failure the toolbar goes back to the action held in ViewState
                 ' "PreTBAction", and the script rebuilds the toolbar for the screen type.
                 ToolTxt.Value = Me.ViewState.Item("PreTBAction")

@@ -354,7 +354,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     If ToolTxt.Value = "C" Then
                         ' For a "C" action whose message holds "Process" on a page with children,
                         ' the current tag is saved and "M" becomes the action to restore.
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

@@ -170,7 +170,7 @@ Partial Public Class UL_AssetsLiablities_Add
             XDoc = New XmlDocument
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            Cnt = XNode.SelectNodes(MsgType).Count
+            Cnt = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Cnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -212,7 +212,7 @@ Partial Public Class UL_AssetsLiablities_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -229,7 +229,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
             Else
                 StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Not ViewState("ScrType") = Nothing Then
                         StrSetScrType = ViewState("ScrType")
                     Else
@@ -241,7 +241,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     End If
                     HdnScrType.Value = Trim(StrSetScrType)
                     StrScrpt += "FnAfterTBaction('" & Trim(StrSetScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If Not ViewState("ScrType") = Nothing Then
                         StrSetScrType = ViewState("ScrType")

@@ -416,7 +416,7 @@ Partial Public Class UL_AssetsLiablities_View
 
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If Me.ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             'ONLY IF CONFIRMATION MESSAGE EXIST THEN SET THE FOLLOWING
                             If blnHasChildPage Then
                                 'storing the original operation tag value

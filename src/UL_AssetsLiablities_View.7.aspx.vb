@@ -214,7 +214,7 @@ Partial Public Class UL_AssetsLiablities_View
             Dim XPSet As Xml.XmlNode
             XDoc.LoadXml(StrXML)
             XPSet = XDoc.SelectSingleNode("ERRMSG")
-            If XPSet.SelectNodes(MsgType).Count > 0 Then
+            If XPSet.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch
@@ -258,7 +258,7 @@ Partial Public Class UL_AssetsLiablities_View
                         DefFocus = "ok"
                         DefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnType = "yesno"
                             DefFocus = "yes"
@@ -276,7 +276,7 @@ Partial Public Class UL_AssetsLiablities_View
                 Dim StrScript As String
                 StrScript = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', " & "'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     Else
@@ -288,7 +288,7 @@ Partial Public Class UL_AssetsLiablities_View
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScript = StrScript + "FnAfterTBaction('" + Trim(StrScrType) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -16,7 +16,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Dim strredirecturl, strPgActVal As String
             Dim strHasDetPage As Boolean = False
             ViewState("FLAG") = "1"
-            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction").ToString, False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -47,7 +47,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     End Select
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
-                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If HdnErrMsgvalue.Value = "N" Then
                             strHasDetPage = True
                         Else

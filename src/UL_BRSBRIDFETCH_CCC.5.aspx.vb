@@ -184,7 +184,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Dim NodList As Integer
             Dim Xnode As XmlNode
             Xnode = XDoc.SelectSingleNode("ERRMSG")
-            NodList = Xnode.SelectNodes(MsgType).Count
+            NodList = Xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodList > 0 Then Return True
         Catch
             Throw
@@ -225,7 +225,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -252,7 +252,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 FnRetriveFromDs()
             Else
                 ValScr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmation) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
 
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
@@ -265,7 +265,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     ValScr = ValScr & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

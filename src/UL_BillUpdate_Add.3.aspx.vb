@@ -305,7 +305,7 @@ Partial Class UL_BillUpdate_Add
             ' Override is allowed only when the user answered "Y" and the stored message includes
             ' the BRExceptions type. The previous action is then run again with blnAllowOverride
             ' set.
-            If strErrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -346,7 +346,7 @@ Partial Class UL_BillUpdate_Add
                     ' with child pages keeps the operation tag and switches the previous action to
                     ' "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strErrVal = "N" Then
                                 blnVal = True
                             ElseIf blnHasChildPage Then

@@ -190,7 +190,7 @@ Partial Public Class UL_BillUpdate_Add
             objDOMDocument.XmlResolver = Nothing
             objDOMDocument.LoadXml(StrXML)
             oNode = objDOMDocument.SelectSingleNode("ERRMSG")
-            NodeCount = oNode.SelectNodes(MsgType).Count
+            NodeCount = oNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCount > 0 Then FnIsMsgTypeExist = True
 
 
@@ -233,7 +233,7 @@ Partial Public Class UL_BillUpdate_Add
                         DefFocus = "ok"
                         DefEvent = "ok"
                     Case "C", "A", "E"
-                        blnIsValidations = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsValidations = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsValidations Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno"
@@ -263,7 +263,7 @@ Partial Public Class UL_BillUpdate_Add
             Else
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(BtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(DefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(DefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Custommsg) & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")
                     Else
@@ -275,7 +275,7 @@ Partial Public Class UL_BillUpdate_Add
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     StrScript = StrScript & "FnAfterTBaction('" & Trim(ScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")

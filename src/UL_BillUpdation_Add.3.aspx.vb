@@ -36,7 +36,7 @@ Partial Class UL_BillUpdation_Add
             Dim blnDoNotproceed As Boolean = False
             Dim blnReMsg As String = HdnErrMsgvalue.Value
 
-            If blnReMsg = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If blnReMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -66,7 +66,7 @@ Partial Class UL_BillUpdation_Add
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                             If blnReMsg = "N" Then
                                 'Checkbox is unchecked - In RE - No

@@ -151,7 +151,7 @@ Partial Public Class UL_BranchDetl_Add
             strMsgTypeRes = HdnErrMsgvalue.Value
 
             '-------- Checking for error override by the user
-            If strMsgTypeRes = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMsgTypeRes = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 Me.blnAllowOverride = True
                 Me.FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)                         '--- Change the operation tag based on the Toolbar action.
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -199,7 +199,7 @@ Partial Public Class UL_BranchDetl_Add
                 '---at any rate don't go to the success state until and unless strMsgTypeRes=Y
                 '-----------------------------------------------------------------------------------------------------------
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strMsgTypeRes = "N" Then
                             blnGBMsgFlag = True
                         ElseIf blnHasChildPage Then

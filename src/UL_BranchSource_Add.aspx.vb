@@ -181,7 +181,7 @@ Partial Class UL_BranchDetl_Add
             XmlMsgDoc.LoadXml(StrXML)
             CustMsgNode = XmlMsgDoc.SelectSingleNode("ERRMSG")
             'Get the Message Type
-            MsgTypeCount = CustMsgNode.SelectNodes(MsgType).Count
+            MsgTypeCount = CustMsgNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If MsgTypeCount > 0 Then
                 Return True
@@ -238,7 +238,7 @@ Partial Class UL_BranchDetl_Add
                     Case "C", "A", "E"
                         'If Message Type Value is PBS of Message.XML and child screen is defined for that page then
                         Dim blnFromProcess As Boolean
-                        blnFromProcess = FnIsMsgTypeExist(Microsoft.VisualBasic.UCase(StrRtnErrMsg), Microsoft.VisualBasic.UCase("BRExceptions"))
+                        blnFromProcess = FnIsMsgTypeExist(StrRtnErrMsg, Microsoft.VisualBasic.UCase("BRExceptions"))
                         If blnFromProcess = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
@@ -267,7 +267,7 @@ Partial Class UL_BranchDetl_Add
                 Exit Function
             Else
                 StrErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrScrType) + "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(Microsoft.VisualBasic.UCase(StrRtnErrMsg), Microsoft.VisualBasic.UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, Microsoft.VisualBasic.UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         StrPreAction = ViewState("ScrType")
                     Else
@@ -279,7 +279,7 @@ Partial Class UL_BranchDetl_Add
                     End If
                     HdnScrType.Value = Microsoft.VisualBasic.Trim(StrPreAction)
                     StrErrMsg += "FnAfterTBaction('" + Microsoft.VisualBasic.Trim(StrPreAction) + "');"
-                ElseIf FnIsMsgTypeExist(Microsoft.VisualBasic.UCase(StrRtnErrMsg), Microsoft.VisualBasic.UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, Microsoft.VisualBasic.UCase("Validations")) = True Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrPreAction = ViewState("ScrType")

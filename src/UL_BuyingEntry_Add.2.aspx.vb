@@ -379,7 +379,7 @@ Partial Public Class UL_BuyingEntry_Add
             strMsgValue = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows the override and reruns the previous
             ' toolbar action.
-            If strMsgValue = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMsgValue = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -428,7 +428,7 @@ Partial Public Class UL_BuyingEntry_Add
                     If ToolTxt.Value = "C" Then
                         'To Check whether there exists any exception in process
                         'if so set the variable as check
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" to a Process message cancels the action. Otherwise, with a child
                             ' page present, the tag is saved and the previous action becomes "M".
                             If strMsgValue = "N" Then

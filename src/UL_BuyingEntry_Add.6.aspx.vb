@@ -167,7 +167,7 @@ Partial Public Class UL_BuyingEntry_Add
             Dim NodeCount As Integer
             Dim xelTemp As XmlNode
             xelTemp = XDoc.SelectSingleNode("ERRMSG")
-            NodeCount = xelTemp.SelectNodes(MsgType).Count
+            NodeCount = xelTemp.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -200,7 +200,7 @@ Partial Public Class UL_BuyingEntry_Add
             ElseIf Action = "F" Or Action = "V" Or Action = "D" Or Action = "N" Or Action = "M" Or Action = "R" Or Action = "H" Or Action = "G" Or Action = "U" Or Action = "PB" Or Action = "Z" Or Action = "AP" Or Action = "P" Then
                 StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
             ElseIf Action = "C" Or Action = "A" Or Action = "E" Then
-                SplitTemp = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                SplitTemp = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                 If SplitTemp = True Then
                     StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                     StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
@@ -219,7 +219,7 @@ Partial Public Class UL_BuyingEntry_Add
             Else
                 Dim StrMsgFunCal As String
                 StrMsgFunCal = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrMsgFun) + "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrSctType = Me.ViewState("ScrType")
                     Else
@@ -232,7 +232,7 @@ Partial Public Class UL_BuyingEntry_Add
                     HdnScrType.Value = Trim(StrSctType)
                     StrMsgFunCal += "FnAfterTBaction('" + Trim(StrSctType) + "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
                         If Me.ViewState("ScrType") <> Nothing Then
                             StrSctType = Me.ViewState("ScrType")

@@ -199,7 +199,7 @@ Partial Class UL_BuyingEntry_View
             xmlDoc = New XmlDocument()
             xmlDoc.LoadXml(StrXML)
             xmlnode = xmlDoc.SelectSingleNode("ERRMSG")
-            cnt = xmlnode.SelectNodes(MsgType).Count
+            cnt = xmlnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If cnt > 0 Then
                 Return True
             End If
@@ -244,7 +244,7 @@ Partial Class UL_BuyingEntry_View
                         DefaultFocus = "ok"
                         DefaultEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             STrBtns = "yesno"
                             DefaultFocus = "yes"
@@ -273,7 +273,7 @@ Partial Class UL_BuyingEntry_View
                 Call FnRetriveFromDs()
             Else
                 StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(STrBtns) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(DefaultFocus) & "','" & HttpUtility.JavaScriptStringEncode(DefaultEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrCanConfirm) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Me.ViewState!ScrType <> Nothing Then
                         ScrType = Me.ViewState!ScrType
                     ElseIf blnHasChildPage Then
@@ -283,7 +283,7 @@ Partial Class UL_BuyingEntry_View
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     StrMsg = StrMsg & "FnAfterTBaction('" & Trim(ScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then   ' Else added to avoid error when saving  
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then   ' Else added to avoid error when saving  
                     ToolTxt.Value = Me.ViewState!PreTBAction
                     If Me.ViewState!ScrType <> Nothing Then
                         ScrType = Me.ViewState!ScrType

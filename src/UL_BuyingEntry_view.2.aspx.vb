@@ -407,7 +407,7 @@ Partial Public Class UL_BuyingEntry_View
 
             ' "Y" with a BRExceptions message allows an override. The earlier toolbar action is
             ' run again with blnAllowOverride set.
-            If strPageStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strPageStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
 
                 Me.blnAllowOverride = True
 
@@ -452,7 +452,7 @@ Partial Public Class UL_BuyingEntry_View
                     ' After "C" with a Process message, "N" cancels the page. Otherwise a page
                     ' with child pages keeps its operation tag and goes back to "M".
                     If Me.ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strPageStatus = "N" Then
                                 blnRelBasedCallback = True
                             ElseIf blnHasChildPage Then

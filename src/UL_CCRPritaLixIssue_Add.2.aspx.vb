@@ -463,7 +463,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             ' Overriding applies only when the user answered "Y" and the returned message is of
             ' the BRExceptions type. The previous operation tag is restored and the toolbar action
             ' is run again with blnAllowOverride set.
-            If StrPBTaskStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrPBTaskStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False) 'Operation tag
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -515,7 +515,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             If Not ViewState("IsFromEvent") = "True" Then
 
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' With the cancel toolbar action and a Process-type message, "N" cancels
                         ' the action. Otherwise, on a page that has child pages, the operation tag
                         ' is kept and the previous action becomes "M".

@@ -181,7 +181,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
             XDoc.LoadXml(StrXML)
             XMLEle = XDoc.SelectSingleNode("ERRMSG")
-            MsgTypeObj = XMLEle.SelectNodes(MsgType)
+            MsgTypeObj = XMLEle.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             intMsgCount = MsgTypeObj.Count
             If intMsgCount > 0 Then
                 FnIsMsgTypeExist = True
@@ -281,9 +281,8 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A"
-                        ' Both the XML and the type are upper-cased, so element names match
-                        ' regardless of case. The root must then be ERRMSG in upper case.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        ' Element names match regardless of case. The root must be ERRMSG.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             ' When business-rule exceptions are present, the P038 resource text is
                             ' appended to the message. The box becomes yes/no, with focus on yes
                             ' and no as the default event.
@@ -299,7 +298,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                         End If
 
                     Case "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -336,7 +335,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             strmsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildErrMsg) & "');"
             ' Process is checked first, and only after a toolbar action. Validations is only
             ' considered when that test fails. Each branch chooses a different client call.
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 ' ViewState("ScrType") takes precedence. Otherwise Y or N follows blnHasChildPage.
                 If Me.ViewState("ScrType") <> Nothing Then
                     StrWhichChild = ViewState("ScrType")
@@ -349,7 +348,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                 End If
                 HdnScrType.Value = Trim(StrWhichChild)
                 strmsg = strmsg & "FnAfterTBaction('" & Trim(StrWhichChild) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ' After a validation message, the toolbar code is set back to the action stored
                 ' before it, so the failed action does not stay selected.
                 ToolTxt.Value = Me.ViewState("PreTBAction")

@@ -167,7 +167,7 @@ Partial Public Class UL_CDSCRecon
             'not avaliable there are chances that it may show error message for Save/Authorise
             'If the Record has Business Rule Failure. In such cases, thie method will just confirm
             'from user to continue with original action specified by user
-            If strmsgtype = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strmsgtype = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -204,7 +204,7 @@ Partial Public Class UL_CDSCRecon
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     'It is for Page Closing When enter in Modify Mode and press the close-search button
                     If ToolTxt.Value = "C" Then
-                        If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                             If strmsgtype = "N" Then
                                 blncheck = True

@@ -33,7 +33,7 @@ Partial Public Class UL_CDSCRecon
                 dsRows.WriteXml(Wrt, XmlWriteMode.WriteSchema)
                 FnGridEvent("save", "Click", Wrt.ToString)
             End Using
-            If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 upt_Click(upt, e)
             End If

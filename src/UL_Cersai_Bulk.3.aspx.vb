@@ -28,7 +28,7 @@ Partial Public Class UL_Cersai_Bulk
             Dim blnCanProcess As Boolean = False
             Dim StrAlertChoice As String = HdnErrMsgvalue.Value
 
-            If StrAlertChoice = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrAlertChoice = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -62,7 +62,7 @@ Partial Public Class UL_Cersai_Bulk
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     'New condition checking to avoid refresh on success of cancel msg hadling and only for view
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrAlertChoice = "N" Then
                                 blnCanProcess = True
                             Else

@@ -203,7 +203,7 @@ Partial Public Class UL_Claim
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             xmlThnNode = XDoc.SelectSingleNode("ERRMSG")
-            Count = xmlThnNode.SelectNodes(MsgType).Count
+            Count = xmlThnNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -249,7 +249,7 @@ Partial Public Class UL_Claim
                         Strbtntype = "ok"
                     Case "C", "A", "E"
                         Dim l As Boolean
-                        l = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        l = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If l = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             strDefFocus = "yesno"
@@ -268,7 +268,7 @@ Partial Public Class UL_Claim
             Else
                 StrJs = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(strDefFocus) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Strbtntype) & "');"
             End If
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrScrTyp = Me.ViewState("ScrType")
                 ElseIf blnHasChildPage = True Then
@@ -279,7 +279,7 @@ Partial Public Class UL_Claim
                 HdnScrType.Value = Trim(StrScrTyp)
                 StrJs += "FnAfterTBaction('" & Trim(StrScrTyp) & "');"
 
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = Me.ViewState("PreTBAction")
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrScrTyp = Me.ViewState("ScrType")

@@ -349,7 +349,7 @@ Partial Public Class UL_Claim_Excess
                     ' On "C" with a Process message and child pages, the current tag is kept in
                     ' OprtnTagTemp. PreTBAction is forced to "M" before reverting.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

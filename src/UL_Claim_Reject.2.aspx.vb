@@ -363,7 +363,7 @@ Partial Public Class UL_Claim_Reject
                             ' After a Process-type message on "C" with a child page, the previous
                             ' action becomes "M" and the current operation tag is kept in
                             ' OprtnTagTemp.
-                            If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                            If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                                 If blnHasChildPage Then
                                     ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                     ViewState("PreTBAction") = "M"

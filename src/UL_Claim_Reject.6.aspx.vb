@@ -184,7 +184,7 @@ Partial Public Class UL_Claim_Reject
             xMLDocument.XmlResolver = Nothing
             xMLDocument.LoadXml(StrXML)
             xMLAttribute = xMLDocument.SelectSingleNode("ERRMSG")
-            nodeList = xMLAttribute.SelectNodes(MsgType).Count
+            nodeList = xMLAttribute.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If nodeList > 0 Then
                 Return True
             End If
@@ -233,7 +233,7 @@ Partial Public Class UL_Claim_Reject
                         DefFocus = "ok"
                     Case "C", "A", "E"                      'SAVE, ADD OR EXIT
                         Dim Res As Boolean
-                        Res = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        Res = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If Res = True Then
                             'NOTE :: 3 Param Send to Function are Required for FnSetTagValue Function. We cannot send these values as a Literals
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
@@ -252,7 +252,7 @@ Partial Public Class UL_Claim_Reject
                 FnRetriveFromDs()
             Else
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg(" & "'" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "'" & "," & "''" & "," & "''" & "," & "'" & BtnType & "'" & ", " & "'Alert'" & ",true" & "," & "'" & DefEvent & "'" & "," & "'" & DefFocus & "'" & ");"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = ViewState("ScrType")
                     Else
@@ -264,7 +264,7 @@ Partial Public Class UL_Claim_Reject
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScript = StrScript & "FnAfterTBaction(" & "'" & Trim(StrScrType) & "'" & ");"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
 
                     ToolTxt.Value = ViewState("PreTBAction")
                     If Not Me.ViewState("ScrType") = Nothing Then

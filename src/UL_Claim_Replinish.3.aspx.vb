@@ -408,7 +408,7 @@ Partial Public Class UL_Claim_Replinish
                     ' After a Process-type message on a page with a child page, the current
                     ' operation tag is kept and the previous action is forced to "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage = True Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

@@ -242,7 +242,7 @@ Partial Public Class UL_Claim_Replinish
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             errNode = XDoc.SelectSingleNode("ERRMSG") 'Get the error node
-            MsgCount = errNode.SelectNodes(MsgType).Count
+            MsgCount = errNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MsgCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -295,7 +295,7 @@ Partial Public Class UL_Claim_Replinish
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "CN", "AP" 'Firm, View, Delete, New, Modify, Reset
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"                                                  'Cancel, Authrise And Exit
-                        blnAskBR = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnAskBR = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnAskBR Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ") : StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
@@ -311,7 +311,7 @@ Partial Public Class UL_Claim_Replinish
 
                 StrShowMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrCurrScrType = Me.ViewState("ScrType")
                     Else
@@ -323,7 +323,7 @@ Partial Public Class UL_Claim_Replinish
                     End If
                     HdnScrType.Value = Trim(StrCurrScrType)
                     StrShowMsg = StrShowMsg & "FnAfterTBaction('" & Trim(StrCurrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrCurrScrType = Me.ViewState("ScrType")

@@ -22,7 +22,7 @@ Partial Public Class UL_Collection_Add
             Dim blnErrorPrstFlag As Boolean = False
             Dim StrErrMsgType As String
             StrErrMsgType = HdnErrMsgvalue.Value
-            If StrErrMsgType = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrErrMsgType = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -54,7 +54,7 @@ Partial Public Class UL_Collection_Add
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrErrMsgType = "N" Then
                                 blnErrorPrstFlag = True
                             Else

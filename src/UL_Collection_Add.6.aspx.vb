@@ -211,7 +211,7 @@ Partial Public Class UL_Collection_Add
             xDoc.LoadXml(StrXML)
             root = xDoc.SelectSingleNode("ERRMSG")
 
-            nodelist = root.SelectNodes(MsgType)
+            nodelist = root.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             cnt = nodelist.Count
             If cnt > 0 Then
                 FnIsMsgTypeExist = True
@@ -257,7 +257,7 @@ Partial Public Class UL_Collection_Add
                         StrDefnFocus = "ok"
                         StrDefnEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrButtonType = "yesno"
                             StrDefnFocus = "yes"
@@ -286,7 +286,7 @@ Partial Public Class UL_Collection_Add
                 FnRetriveFromDs()
             Else
                 AlertScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtonType & "', 'Alert',true,'" & StrDefnFocus & "','" & StrDefnEvent & "','" & HttpUtility.JavaScriptStringEncode(StrBlkExcpMsg) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     Else
@@ -299,7 +299,7 @@ Partial Public Class UL_Collection_Add
                     HdnScrType.Value = Trim(StrScrType)
                     AlertScriptBlock = AlertScriptBlock & "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If ViewState("ScrType") <> Nothing Then
                             StrScrType = ViewState("ScrType")

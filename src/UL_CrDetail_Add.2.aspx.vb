@@ -23,7 +23,7 @@ Partial Public Class UL_CrDetail_Add
             Dim arrHdnScrSeq() As String
             blnAsk = False 'To Trigger the btn cmd click from Account No Event,only if User choose 'Yes'
             StrYes = HdnErrMsgvalue.Value
-            If StrYes = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrYes = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -55,7 +55,7 @@ Partial Public Class UL_CrDetail_Add
 
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrYes = "N" Then
                                 blnAsk = True
                             Else

@@ -231,7 +231,7 @@ Partial Public Class UL_CrDetail_Add
     End Function
 
     ''' <summary>
-    ''' Callers upper-case both the XML and the type because XPath names are case-sensitive. The
+    ''' The type is matched regardless of case. The
     ''' root must be ERRMSG. Only direct children of the root are counted, and the result is False
     ''' when none match.
     ''' </summary>
@@ -245,7 +245,7 @@ Partial Public Class UL_CrDetail_Add
             Xdoc = New XmlDocument
             Xdoc.LoadXml(StrXML)
             ErrNode = Xdoc.SelectSingleNode("ERRMSG")
-            i = ErrNode.SelectNodes(MsgType).Count
+            i = ErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If i > 0 Then Return True
         Catch
             Throw
@@ -294,7 +294,7 @@ Partial Public Class UL_CrDetail_Add
                 ElseIf ActionName = "C" OrElse ActionName = "A" OrElse ActionName = "E" Then
                     ' For Copy/Add/Edit, a BRExceptions node turns the pop-up into a yes/no
                     ' prompt. The P038 resource text is appended to MSGVALUE.
-                    blnHasBrTransRule = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                    blnHasBrTransRule = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                     If blnHasBrTransRule = True Then
                         StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                         StrBtnType = "yesno"
@@ -331,7 +331,7 @@ Partial Public Class UL_CrDetail_Add
                 ' literal. This stops a quote or line break in the message from ending the
                 ' literal.
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDeffocuts) & "','" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrDirectMod) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
 
 
                     ' Screen type comes from ViewState when set, otherwise "Y" when the screen has
@@ -347,7 +347,7 @@ Partial Public Class UL_CrDetail_Add
                     StrScript = StrScript + "FnAfterTBaction('" & Trim(StrScrtyp) & "');"
 
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ' After a validation failure, the previous toolbar action is put back and
                         ' the toolbar is rebuilt for that state.
                         ToolTxt.Value = Me.ViewState("PreTBAction")

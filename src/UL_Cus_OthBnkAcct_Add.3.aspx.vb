@@ -467,7 +467,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         ' After a create that returned a Process-type message on a page with
                         ' children, the operation tag is kept and the previous action becomes
                         ' amend ("M").
-                        If Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

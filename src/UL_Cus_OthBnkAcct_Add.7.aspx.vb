@@ -190,7 +190,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             xdocument.XmlResolver = Nothing
             xdocument.LoadXml(StrXML)
             ErrorNode = xdocument.SelectSingleNode("ERRMSG")
-            CountofQustions = ErrorNode.SelectNodes(MsgType).Count
+            CountofQustions = ErrorNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If CountofQustions > 0 Then
                 FnIsMsgTypeExist = True
@@ -238,7 +238,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     Case "C", "A", "E"
 
                         Dim True_False As Boolean
-                        True_False = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        True_False = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If True_False = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnOk = "yesno"
@@ -257,7 +257,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
                 ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnOk + "', 'Alert',true,'" + BtnNo + "','" + BtnYes + "');"
 
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage = True Then
@@ -267,7 +267,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     ErrMsg = ErrMsg & "FnAfterTBaction('" + Trim(ScrType) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")

@@ -228,7 +228,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             End If
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If blnHasChildPage Then
                             Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                             Me.ViewState("PreTBAction") = "M"

@@ -219,7 +219,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             ERRMSG = XDoc.SelectSingleNode("ERRMSG")
-            ScsNode = ERRMSG.SelectNodes(MsgType).Count
+            ScsNode = ERRMSG.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If ScsNode > 0 Then Return True
         Catch
             Throw
@@ -268,9 +268,8 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                         StrDefFocus = "ok"
                         StrBtnType = "ok"
                     Case "C", "A", "E"
-                        ' Both the XML and the tag name are upper-cased, so the BRExceptions check
-                        ' ignores case.
-                        BlnInfoExists = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        ' The BRExceptions check ignores case.
+                        BlnInfoExists = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If BlnInfoExists Then
                             ' Business-rule exceptions on C, A or E turn the message into a yes/no
                             ' question, with focus on No.
@@ -292,7 +291,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                 FnRetriveFromDs()
             Else
                 FnString = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' Screen type comes from ViewState first, then "Y" if a child page exists,
                     ' else "N".
                     If Me.ViewState.Item("ScrType") <> Nothing Then
@@ -304,7 +303,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     FnString = FnString & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' On validation messages the toolbar goes back to the action held before this
                     ' one, so the user can retry.
                     ToolTxt.Value = Me.ViewState.Item("PreTBAction")

@@ -65,7 +65,7 @@ Partial Public Class UL_CustomerMaster_Add
             Dim StrMsgReturned As String
             Dim strOvrRdVlFrmCntrl As String
             strOvrRdVlFrmCntrl = HdnErrMsgvalue.Value
-            If strOvrRdVlFrmCntrl = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strOvrRdVlFrmCntrl = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 '''' RESET THE OPRTN TAG
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -99,7 +99,7 @@ Partial Public Class UL_CustomerMaster_Add
                     End If
                     If ViewState("IsFromEvent") <> "True" Then
                         If ToolTxt.Value = "C" Then
-                            If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                            If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                                 If strOvrRdVlFrmCntrl = "N" Then
                                     blnCancel = True
                                 ElseIf blnHasChildPage Then

@@ -181,7 +181,7 @@ Partial Public Class UL_CustomerMaster_Add
 
             xDoc.LoadXml(StrXML)
             xMsgNode = xDoc.SelectSingleNode("ERRMSG")
-            iNode = xMsgNode.SelectNodes(MsgType).Count
+            iNode = xMsgNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If iNode > 0 Then
                 Return True
@@ -233,7 +233,7 @@ Partial Public Class UL_CustomerMaster_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", Me.strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -261,7 +261,7 @@ Partial Public Class UL_CustomerMaster_Add
             Else
                 StrStartupScr = "<SCRIPT language='javascript'>"
                 StrStartupScr = StrStartupScr & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsg) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strTbBuildClName = Me.ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -271,7 +271,7 @@ Partial Public Class UL_CustomerMaster_Add
                     End If
                     HdnScrType.Value = Trim(strTbBuildClName)
                     StrStartupScr = StrStartupScr + "FnAfterTBaction('" + Trim(strTbBuildClName) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
                         strTbBuildClName = Me.ViewState("ScrType")

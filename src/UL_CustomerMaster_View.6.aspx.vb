@@ -157,7 +157,7 @@ Partial Class UL_CustomerMaster_View
             Dim NLst As XmlNodeList
             XDoc.LoadXml(StrXML)
             XRoot = XDoc.SelectSingleNode("ERRMSG") 'Gets Root Element
-            NLst = XRoot.SelectNodes(MsgType)
+            NLst = XRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             If NLst.Count > 0 Then Return True Else Return False
         Catch
             Throw
@@ -190,7 +190,7 @@ Partial Class UL_CustomerMaster_View
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG")) 'If Having Java Script Alert Message Then Ask confirm
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else : StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
@@ -208,7 +208,7 @@ Partial Class UL_CustomerMaster_View
             Else
                 StrMsgBoxCnt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrShowChildMsg) & "');"
                 Dim ScrType As String
-                If (AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) Then
+                If (AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) Then
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -217,7 +217,7 @@ Partial Class UL_CustomerMaster_View
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     StrMsgBoxCnt = StrMsgBoxCnt & "FnAfterTBaction('" & Trim(ScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")

@@ -247,7 +247,7 @@ Partial Public Class UL_CustomerMob_Upt
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        blnExcepType = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnExcepType = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnExcepType = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTye = "yesno"
@@ -278,7 +278,7 @@ Partial Public Class UL_CustomerMob_Upt
 
             StrRtnMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnTye) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(MsgTitle) & "');"
 
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrHdnScrTyp = Me.ViewState("ScrType")
@@ -292,7 +292,7 @@ Partial Public Class UL_CustomerMob_Upt
                 HdnScrType.Value = Trim(StrHdnScrTyp)
 
                 StrRtnMsg = StrRtnMsg + "FnAfterTBaction('" + Trim(StrHdnScrTyp) + "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = Me.ViewState("PreTBAction")
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrHdnScrTyp = Me.ViewState("ScrType")
@@ -325,7 +325,7 @@ Partial Public Class UL_CustomerMob_Upt
             Xdoc.XmlResolver = Nothing
             Xdoc.LoadXml(StrXML)
             xNdDoc = Xdoc.SelectSingleNode("ERRMSG")
-            IntCount = xNdDoc.SelectNodes(MsgType).Count
+            IntCount = xNdDoc.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If IntCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw

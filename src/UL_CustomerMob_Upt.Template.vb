@@ -165,7 +165,7 @@ Partial Public Class UL_CustomerMob_Upt
                 Exit Sub
             End If
             FnRetriveFromDs()
-            If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then FnShowMsgPage(ToolTxt.Value.Trim(), False)
+            If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then FnShowMsgPage(ToolTxt.Value.Trim(), False)
             If FnRtnColValue("evOMSplValue") <> "" Then RegisterStartupScript(CtlName, FnRtnColValue("evOMSplValue"))
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -228,7 +228,7 @@ Partial Public Class UL_CustomerMob_Upt
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
-            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)

@@ -200,7 +200,7 @@ Partial Public Class UL_DSAgentCreation_Add
         End Try
     End Function
     ''' <summary>
-    ''' Callers pass both arguments uppercased, and XML names are case-sensitive. Input without an
+    ''' The message type is matched regardless of case. Input without an
     ''' ERRMSG root raises an exception, because SelectSingleNode returns Nothing.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
@@ -212,7 +212,7 @@ Partial Public Class UL_DSAgentCreation_Add
             XmlDoc.XmlResolver = Nothing
             XmlDoc.LoadXml(StrXML)
             XmlNod = XmlDoc.SelectSingleNode("ERRMSG")
-            Msg = XmlNod.SelectNodes(MsgType).Count
+            Msg = XmlNod.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If Msg > 0 Then
                 FnIsMsgTypeExist = True
@@ -268,7 +268,7 @@ Partial Public Class UL_DSAgentCreation_Add
                     Case "C", "A", "E"
                         ' For C, A and E, a BRExceptions message gets resource text P038 appended
                         ' and is shown with yes/no buttons.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             shwCan = "yesno"
                             shwNo = "yes"
@@ -299,7 +299,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 ' Every value is placed inside single-quoted JavaScript literals, so it is encoded
                 ' first.
                 msg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & shwCan & "', 'Alert',true,'" & shwNo & "','" & shwOk & "','" & HttpUtility.JavaScriptStringEncode(ConfirmMsg) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState.Item("ScrType") <> Nothing Then
                         StrScrType = CStr(ViewState.Item("ScrType"))
                     Else
@@ -311,7 +311,7 @@ Partial Public Class UL_DSAgentCreation_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     msg = msg + "FnAfterTBaction('" + Trim(StrScrType) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ' After a validation failure, the toolbar action that was in place before is
                     ' restored and the toolbar is rebuilt for that screen type.
                     ToolTxt.Value = CStr(ViewState.Item("PreTBAction"))

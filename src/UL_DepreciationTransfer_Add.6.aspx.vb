@@ -196,7 +196,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             BaseNode = XDoc.SelectSingleNode("ERRMSG")
-            NoOfNodes = BaseNode.SelectNodes(MsgType).Count
+            NoOfNodes = BaseNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NoOfNodes > 0 Then FnIsMsgTypeExist = True
         Catch ex As Exception
             Throw
@@ -237,7 +237,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                         StrMsgDefFocus = "ok"
                         StrMsgDefEvent = "ok"
                     Case "C", "A", "E"
-                        If (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))) Then
+                        If (FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrMsgBtnType = "yesno"
                             StrMsgDefFocus = "yes"
@@ -265,7 +265,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                 Exit Function
             End If
             StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrMsgBtnType & "', 'Alert',true,'" & StrMsgDefFocus & "','" & StrMsgDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrAlertMessage) & "');"
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
                 ElseIf blnHasChildPage = True Then
@@ -275,7 +275,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                 End If
                 HdnScrType.Value = Trim(StrScrType)
                 StrScript += "FnAfterTBaction('" + Trim(StrScrType) + "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

@@ -275,7 +275,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strRtnValChkEvent() As String
 
             strErrMsgCmd = HdnErrMsgvalue.Value
-            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -306,7 +306,7 @@ Partial Public Class UL_DepreciationTransfer_Add
 
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strErrMsgCmd = "N" Then
                             blnFrmOk = True
                         Else

@@ -400,7 +400,7 @@ Partial Public Class UL_DirectorDetail_Add
                     If ToolTxt.Value = "C" Then
                         ' With toolbar "C", a "Process" message type and child pages, the current
                         ' tag is kept in OprtnTagTemp and the previous action becomes "M".
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

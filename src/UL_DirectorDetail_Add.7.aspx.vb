@@ -122,7 +122,7 @@ Partial Class UL_DirectorDetail_Add
             Dim XNRoot As XmlNode
             XNRoot = XDoc.SelectSingleNode("ERRMSG")
 
-            Dim Cnt As Integer = XNRoot.SelectNodes(MsgType).Count
+            Dim Cnt As Integer = XNRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Cnt > 0 Then
                 Return True
             Else
@@ -169,7 +169,7 @@ Partial Class UL_DirectorDetail_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -190,7 +190,7 @@ Partial Class UL_DirectorDetail_Add
             StrScript = "<SCRIPT language='javascript'>" & _
                         "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
 
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
                 Else
@@ -203,7 +203,7 @@ Partial Class UL_DirectorDetail_Add
 
                 HdnScrType.Value = Trim(StrScrType)
                 StrScript += "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

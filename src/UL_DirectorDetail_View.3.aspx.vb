@@ -274,7 +274,7 @@ Partial Public Class UL_DirectorDetail_View
                     ' the page has a child, the current operation tag is kept and the previous
                     ' action is forced to "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) = True Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) = True Then
                             If blnHasChildPage = True Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

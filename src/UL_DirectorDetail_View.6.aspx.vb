@@ -52,7 +52,7 @@ Partial Public Class UL_DirectorDetail_View
             Dim XDoc As XmlDocument = New XmlDocument
             XDoc.LoadXml(StrXML)
             Dim XErrMsg As XmlNode = XDoc.SelectSingleNode("ERRMSG")
-            Dim MsgCnt As Integer = XErrMsg.SelectNodes(MsgType).Count
+            Dim MsgCnt As Integer = XErrMsg.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MsgCnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -100,10 +100,8 @@ Partial Public Class UL_DirectorDetail_View
                         DefFocus = "ok"
                         DefEvent = "ok"
                     Case "C", "A"
-                        ' UCase is applied to the whole XML, so tag names match whatever case the
-                        ' message uses. The text added below goes into the original, not the
-                        ' upper-cased copy.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        ' Tag names match whatever case the message uses.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnType = "yesno"
                             DefFocus = "yes"
@@ -127,7 +125,7 @@ Partial Public Class UL_DirectorDetail_View
                 ' After a toolbar action, a Process message hands over to FnAfterTBaction. A
                 ' Validations message instead restores the previous toolbar action and rebuilds
                 ' the toolbar.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim aScr As String
                     ' The screen type saved in ViewState wins. Otherwise it is "Y" when the page
                     ' has a child page and "N" when it does not.
@@ -143,7 +141,7 @@ Partial Public Class UL_DirectorDetail_View
                     HdnScrType.Value = Trim(aScr)
                     StrScript = StrScript & "FnAfterTBaction('" & HttpUtility.JavaScriptStringEncode(Trim(aScr)) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         Dim aScr As String
                         If ViewState("ScrType") <> Nothing Then

@@ -199,7 +199,7 @@ Partial Public Class UL_DivPayment_Add
             Xdoc.LoadXml(StrXML)
 
             RootNode = Xdoc.SelectSingleNode("ERRMSG")
-            NodeCount = RootNode.SelectNodes(MsgType).Count
+            NodeCount = RootNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCount > 0 Then Return True
         Catch
             Throw
@@ -239,7 +239,7 @@ Partial Public Class UL_DivPayment_Add
                         DefFocus = "ok"
                         DefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             ButtonType = "yesno"
                             DefFocus = "yes"
@@ -269,7 +269,7 @@ Partial Public Class UL_DivPayment_Add
                 FnRetriveFromDs()
             Else
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + ButtonType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "','" + HttpUtility.JavaScriptStringEncode(ChildMsg) + "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         ShowPage = ViewState("ScrType")
                     ElseIf (blnHasChildPage = True) Then
@@ -279,7 +279,7 @@ Partial Public Class UL_DivPayment_Add
                     End If
                     Me.HdnScrType.Value = Trim(ShowPage)
                     StrScript = StrScript + "FnAfterTBaction('" & Trim(ShowPage) & "');"
-                ElseIf (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations"))) Then
+                ElseIf (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations"))) Then
                     Me.ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         ShowPage = ViewState("ScrType")

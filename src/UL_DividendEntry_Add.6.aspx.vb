@@ -184,7 +184,7 @@ Partial Public Class UL_DividendEntry_Add
             Dim xDoc As New XmlDocument
             xDoc.LoadXml(StrXML)
             xNode = xDoc.SelectSingleNode("ERRMSG")
-            i = xNode.SelectNodes(MsgType).Count
+            i = xNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If i > 0 Then Return True
 
         Catch
@@ -221,7 +221,7 @@ Partial Public Class UL_DividendEntry_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -251,7 +251,7 @@ Partial Public Class UL_DividendEntry_Add
             StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & _
              HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
              StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPage) & "');"
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
                 ElseIf blnHasChildPage Then
@@ -261,7 +261,7 @@ Partial Public Class UL_DividendEntry_Add
                 End If
                 Me.HdnScrType.Value = Trim(StrScrType)
                 StrMsg = StrMsg & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

@@ -33,7 +33,7 @@ Partial Public Class UL_ECSAdv_Add
 
             strOptionValue = HdnErrMsgvalue.Value
 
-            If (strOptionValue = "Y" And (FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True)) Then
+            If (strOptionValue = "Y" And (FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True)) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
@@ -71,7 +71,7 @@ Partial Public Class UL_ECSAdv_Add
 
                 If (Me.ViewState("IsFromEvent") <> "True") Then
                     If (ToolTxt.Value = "C") Then
-                        If (FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) = True) Then
+                        If (FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) = True) Then
 
                             If (strOptionValue = "N") Then
                                 blnCancelBtn = True

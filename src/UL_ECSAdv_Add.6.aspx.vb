@@ -205,7 +205,7 @@ Partial Public Class UL_ECSAdv_Add
             Dim objRoot As XmlNode
             objRoot = Xdoc.SelectSingleNode("ERRMSG")
 
-            Dim ICnt As Integer = objRoot.SelectNodes(MsgType).Count
+            Dim ICnt As Integer = objRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If ICnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -250,7 +250,7 @@ Partial Public Class UL_ECSAdv_Add
 
                     Case "C", "A", "E"
 
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
 
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
 
@@ -276,7 +276,7 @@ Partial Public Class UL_ECSAdv_Add
                 Dim StrScr As String
                 StrScr = "<SCRIPT language='javascript'>" _
                       & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & FncStr & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrAfterTbAction) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         strActn = ViewState("ScrType")
                     Else
@@ -291,7 +291,7 @@ Partial Public Class UL_ECSAdv_Add
 
                     StrScr = StrScr & "FnAfterTBaction('" & Trim(strActn) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If ViewState("ScrType") <> Nothing Then
                             strActn = ViewState("ScrType")

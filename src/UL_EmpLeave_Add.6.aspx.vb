@@ -220,7 +220,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
             xdoc.LoadXml(StrXML)
             xRoot = xdoc.SelectSingleNode("ERRMSG")
             Dim blnIsMsgTypeExist As Integer
-            blnIsMsgTypeExist = xRoot.SelectNodes(MsgType).Count
+            blnIsMsgTypeExist = xRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If blnIsMsgTypeExist > 0 Then Return True
         Catch
             Throw
@@ -264,7 +264,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
                         DefEvent = "ok"
                     Case "C", "A", "E"
                         Dim blnIsMsgTypeExist As Boolean
-                        blnIsMsgTypeExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsMsgTypeExist Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnsType = "yesno"
@@ -295,7 +295,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
 
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnsType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsgTableOfTitle) & "');"
                 Dim blnIsProcessMsg As Boolean
-                blnIsProcessMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))
+                blnIsProcessMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
                 If AfterTbAction = True And blnIsProcessMsg = True Then
                     If Me.ViewState.Item("ScrType") <> Nothing Then
                         strPgScrType = Me.ViewState.Item("ScrType")
@@ -307,7 +307,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
                     HdnScrType.Value = Trim(strPgScrType)
                     StrScript = StrScript & "FnAfterTBaction('" & Trim(strPgScrType) & "');"
                 Else
-                    blnIsProcessMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations"))
+                    blnIsProcessMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations"))
                     If blnIsProcessMsg = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If Me.ViewState.Item("ScrType") <> Nothing Then

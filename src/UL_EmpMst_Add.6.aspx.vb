@@ -194,7 +194,7 @@ Partial Public Class UL_EmpMst_Add
 
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            IntCnt = XNode.SelectNodes(MsgType).Count
+            IntCnt = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If IntCnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -242,7 +242,7 @@ Partial Public Class UL_EmpMst_Add
                         StrDefFocus = "ok"
                     Case "C", "A", "E"
                         Dim IsMsgType As Boolean
-                        IsMsgType = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        IsMsgType = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If IsMsgType Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
@@ -275,7 +275,7 @@ Partial Public Class UL_EmpMst_Add
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & _
                 StrDefEvent & "','" & StrDefFocus & "','" & System.Web.HttpUtility.JavaScriptStringEncode(strChildTBHelpTxt) & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim strAftrTbScrType As String
                     If ViewState("ScrType") <> Nothing Then
                         strAftrTbScrType = ViewState("ScrType")
@@ -289,7 +289,7 @@ Partial Public Class UL_EmpMst_Add
                     HdnScrType.Value = Trim(strAftrTbScrType)
                     StrScript += "FnAfterTBaction('" & Trim(strAftrTbScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         Dim strAftrTbScrType As String
                         If ViewState("ScrType") <> Nothing Then

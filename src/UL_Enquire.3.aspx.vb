@@ -432,7 +432,7 @@ Inherits System.Web.UI.Page
 
             ' A Yes to a BRExceptions message allows an override and replays the previous toolbar
             ' action under the old operation tag.
-            If strMessageType = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMessageType = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -488,7 +488,7 @@ Inherits System.Web.UI.Page
                 ' on a page with a child keeps the current tag and sets the previous action to
                 ' "M".
                 If ToolTxt.Value = "C" Then
-                    If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strMessageType = "N" Then
                             blnResult = True
                         Else

@@ -189,7 +189,7 @@ Partial Public Class UL_Enquire
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             File = XDoc.SelectSingleNode("ERRMSG")
-            ByEnt = File.SelectNodes(MsgType).Count
+            ByEnt = File.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If ByEnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -240,7 +240,7 @@ Partial Public Class UL_Enquire
                         DefFocus = "ok"
                         DefEvnt = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno"
                             DefFocus = "yes"
@@ -267,7 +267,7 @@ Partial Public Class UL_Enquire
                 FnRetriveFromDs()
             Else
                 StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrErrMsg) + "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         DocType = ViewState("ScrType")
                     Else
@@ -280,7 +280,7 @@ Partial Public Class UL_Enquire
                     HdnScrType.Value = Trim(DocType)
                     StrURL = StrURL + "FnAfterTBaction('" & Trim(DocType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If ViewState("ScrType") <> Nothing Then
                             DocType = ViewState("ScrType")

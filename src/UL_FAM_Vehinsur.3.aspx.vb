@@ -147,7 +147,7 @@ Partial Public Class UL_FAM_Vehinsur
             'IN Vco technology There was no way to set this.
             'NOw By setting the global variable ,developer does the same.
 
-            If blnOverRide = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If blnOverRide = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
 
                 blnAllowOverride = True
 
@@ -196,7 +196,7 @@ Partial Public Class UL_FAM_Vehinsur
 
 
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnOverRide = "N" Then
                                 blnCancel = True
                             ElseIf Me.blnHasChildPage Then

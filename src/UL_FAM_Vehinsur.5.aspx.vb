@@ -37,7 +37,7 @@ Partial Public Class UL_FAM_Vehinsur
                     Case "C", "A", "E"
                         ' On create, amend or edit, a BRExceptions message gets Yes/No buttons,
                         ' with the P038 text added after the existing message.
-                        blnYesOrNo = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnYesOrNo = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnYesOrNo = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             yesOption = "yesno"
@@ -69,7 +69,7 @@ Partial Public Class UL_FAM_Vehinsur
             Else
                 ' The message is escaped because it goes into a single-quoted JavaScript literal.
                 Dim strScript As String = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & yesOption & "', 'Alert',true,'" & NoOption & "','" & CnclOption & "','" & HttpUtility.JavaScriptStringEncode(strButtons) & "');"
-                Dim blnProcessMsg As Boolean = AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))
+                Dim blnProcessMsg As Boolean = AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
 
                 If blnProcessMsg Then 'This is done because CloseMsgBox is not executed when it is a Process Message.
                     ' Without a stored ScrType, the mode is "Y" when this page has child pages and
@@ -86,7 +86,7 @@ Partial Public Class UL_FAM_Vehinsur
                     HdnScrType.Value = Trim(strScrMode)
                     strScript = strScript + "FnAfterTBaction('" + Trim(strScrMode) + "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ' A validation failure puts back the toolbar action from before this
                         ' attempt and rebuilds the toolbar in that mode.
                         ToolTxt.Value = ViewState("PreTBAction")

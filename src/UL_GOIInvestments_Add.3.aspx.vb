@@ -361,7 +361,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             strHdnStatus = HdnErrMsgvalue.Value
             ' Answering "Y" to a BRExceptions message allows the override and reruns the action
             ' that was pending before the message, taken from PreTBAction.
-            If strHdnStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase(CStr("BRExceptions"))) Then
+            If strHdnStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase(CStr("BRExceptions"))) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -405,7 +405,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                 ' next message is not taken for one.
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase(CStr("Process"))) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase(CStr("Process"))) Then
                             ' After a commit that returned a Process message, "N" cancels.
                             ' Otherwise a page with children keeps its operation tag and returns
                             ' to modify mode ("M").

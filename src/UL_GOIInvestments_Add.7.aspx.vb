@@ -190,7 +190,7 @@ Partial Class UL_GOIInvestments_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             xnode = XDoc.SelectSingleNode("ERRMSG")
-            xnodes = xnode.SelectNodes(MsgType)
+            xnodes = xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             l_intc = xnodes.Count
             If l_intc > 0 Then
                 Return True
@@ -237,7 +237,7 @@ Partial Class UL_GOIInvestments_Add
                         Yesevent = "ok"
                         NoEvent = "ok"
                     Case "C", "A", "E"
-                        If (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))) Then
+                        If (FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             Yesevent = "yes"
@@ -264,7 +264,7 @@ Partial Class UL_GOIInvestments_Add
                 FnRetriveFromDs()
             Else
                 StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & Yesevent & "','" & NoEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmMsg) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strToolTxtValue = Me.ViewState("ScrType")
                     Else
@@ -276,7 +276,7 @@ Partial Class UL_GOIInvestments_Add
                     End If
                     HdnScrType.Value = Trim(strToolTxtValue)
                     StrMsg += "FnAfterTBaction('" & Trim(strToolTxtValue) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
                         strToolTxtValue = Me.ViewState("ScrType")

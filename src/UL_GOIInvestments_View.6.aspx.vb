@@ -195,7 +195,7 @@ Partial Public Class UL_GOIInvestments_View
         Try
             xmlDoc.LoadXml(StrXML)
             root = xmlDoc.SelectSingleNode("ERRMSG")
-            node = root.SelectNodes(MsgType)
+            node = root.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             i = node.Count
             If i > 0 Then
                 FnIsMsgTypeExist = True
@@ -247,7 +247,7 @@ Partial Public Class UL_GOIInvestments_View
                         StrDefFocus = "ok"
                         StrDfEvt = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -274,7 +274,7 @@ Partial Public Class UL_GOIInvestments_View
                 FnRetriveFromDs()
             Else
                 msgpgstring = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDfEvt) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrAddPageName) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     Else
@@ -286,7 +286,7 @@ Partial Public Class UL_GOIInvestments_View
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     msgpgstring = msgpgstring & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -28,7 +28,7 @@ Partial Public Class UL_InsuranceDet_Add
             Dim bRedirect As Boolean = False
 
             Dim strMsgValue As String = HdnErrMsgvalue.Value
-            If strMsgValue = "Y" And (FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions"))) Then
+            If strMsgValue = "Y" And (FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions"))) Then
                 blnAllowOverride = True
                 'Previously Checking with BRExceptions, but BR is not giving statement for break hence blocking all authorized btn click(In commonvalidate only)
                 '----need to work only for override---
@@ -67,7 +67,7 @@ Partial Public Class UL_InsuranceDet_Add
 
             If (ViewState("IsFromEvent") <> "True") Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strMsgValue = "N" Then
                             bRedirect = True
                         ElseIf blnHasChildPage Then 'User confirms Yes

@@ -159,7 +159,7 @@ Partial Public Class UL_InsuranceDet_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            intCount = XNode.SelectNodes(MsgType).Count
+            intCount = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If intCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -197,7 +197,7 @@ Partial Public Class UL_InsuranceDet_Add
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrDefEvent = "ok" : StrDefFocus = "ok" : StrBtnType = "ok"
                     Case "C", "A", "E"
-                        kk = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        kk = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If kk = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrDefEvent = "yesno" : StrDefFocus = "yes" : StrBtnType = "no"
@@ -220,7 +220,7 @@ Partial Public Class UL_InsuranceDet_Add
             Else
                 StrShowErrWin = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsg) & "');"
             End If
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Not (Me.ViewState("ScrType") = Nothing) Then
                     strScriptType = Me.ViewState("ScrType")
                 Else
@@ -233,7 +233,7 @@ Partial Public Class UL_InsuranceDet_Add
                 HdnScrType.Value = Trim(strScriptType)
                 StrShowErrWin = StrShowErrWin & "FnAfterTBaction('" & Trim(strScriptType) & "');"
             Else
-                If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction") 'IF THERE ARE VALIDATIONS THEN SET THE TOOLTXT.VALUE(pREVIOUSLY CLICKED TB BTN) WITH "PREVIOUSLY CLICKED TB BTN" VIEW STATE VALUE
                     If Not (Me.ViewState("ScrType") = Nothing) Then
                         strScriptType = Me.ViewState("ScrType")

@@ -197,7 +197,7 @@ Partial Public Class UL_LFC_Add
             CurXmlNode = XDoc.SelectSingleNode("ERRMSG")
 
             Dim count As Integer
-            count = CurXmlNode.SelectNodes(MsgType).Count
+            count = CurXmlNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -244,7 +244,7 @@ Partial Public Class UL_LFC_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTyp = "yesno"
                             StrDefFocus = "yes"
@@ -274,7 +274,7 @@ Partial Public Class UL_LFC_Add
                 FnRetriveFromDs()
             Else
                 Str = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnTyp + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrMsg) + "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState.Item("ScrType") <> Nothing Then
                         strCurScrType = ViewState.Item("ScrType")
                     Else
@@ -286,7 +286,7 @@ Partial Public Class UL_LFC_Add
                     End If
                     HdnScrType.Value = Trim(strCurScrType)
                     Str += "FnAfterTBaction('" + Trim(strCurScrType) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState.Item("PreTBAction")
                     If ViewState.Item("ScrType") <> Nothing Then
                         strCurScrType = ViewState.Item("ScrType")

@@ -209,7 +209,7 @@ Partial Public Class UL_LON_ReVal
             NodeErr = XDoc.SelectSingleNode("ERRMSG")
             ' The root must be ERRMSG, or NodeErr is Nothing and this throws. When no node
             ' matches, the result stays False.
-            i = NodeErr.SelectNodes(MsgType).Count
+            i = NodeErr.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If i > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -259,9 +259,9 @@ Partial Public Class UL_LON_ReVal
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' Business-rule exceptions on C, A or E become a yes/no question with
-                        ' focus on yes and no as the default event. The XML and the tag name are
-                        ' upper-cased because XML names are case sensitive.
-                        If (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))) Then
+                        ' focus on yes and no as the default event. The tag name is matched
+                        ' regardless of case.
+                        If (FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -286,7 +286,7 @@ Partial Public Class UL_LON_ReVal
                 ' messages put the previous toolbar action back and rebuild the toolbar. In both,
                 ' the screen type comes from ViewState, else "Y" for a page with children, else
                 ' "N".
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -296,7 +296,7 @@ Partial Public Class UL_LON_ReVal
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrJs = StrJs & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -364,7 +364,7 @@ Partial Public Class UL_LON_ReVal
                         ' When a Process-type message appears for action "C" on a page with a
                         ' child, the operation tag is kept and the action to return to becomes
                         ' "M".
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

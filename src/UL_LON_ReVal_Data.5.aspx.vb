@@ -199,7 +199,7 @@ Partial Public Class UL_LON_ReVal_Data
             XDoc = New XmlDocument
             XDoc.LoadXml(StrXML)
             XEle = XDoc.SelectSingleNode("ERRMSG")
-            NodeCnt = XEle.SelectNodes(MsgType).Count
+            NodeCnt = XEle.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCnt > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -238,7 +238,7 @@ Partial Public Class UL_LON_ReVal_Data
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "CN", "AP"
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
@@ -254,7 +254,7 @@ Partial Public Class UL_LON_ReVal_Data
 
             StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
 
-            If (AfterTbAction = True) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True) Then
+            If (AfterTbAction = True) And (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True) Then
                 If Not ViewState("ScrType") = Nothing Then
                     strScrType = CStr(ViewState("ScrType"))
                 Else
@@ -266,7 +266,7 @@ Partial Public Class UL_LON_ReVal_Data
                 End If
                 HdnScrType.Value = Trim(strScrType)
                 StrScript += "FnAfterTBaction('" & Trim(strScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = CStr(ViewState("PreTBAction"))
 
                 If Not ViewState("ScrType") = Nothing Then

@@ -406,7 +406,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             strErrType = HdnErrMsgvalue.Value
             ' A "Y" reply to a business-rule exception allows an override and reruns the previous
             ' toolbar action.
-            If strErrType = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrType = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -444,7 +444,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                     ' For a process message on "C", "N" cancels. Otherwise a page with child pages
                     ' keeps its operation tag and switches to "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strErrType = "N" Then
                                 blnAction = True
                             Else

@@ -216,7 +216,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             XMLDoc.LoadXml(StrXML)
             XMLNde = XMLDoc.SelectSingleNode("ERRMSG")
             Dim NdeList As System.Xml.XmlNodeList
-            NdeList = XMLNde.SelectNodes(MsgType)
+            NdeList = XMLNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             If NdeList.Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -269,7 +269,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                         ' When a business-rule exception is returned on C, A or E, resource P038
                         ' is appended to the message and a yes/no box is shown with focus on yes
                         ' and no as the default event.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrShowControls = "yesno"
                             StrDefFocus = "yes"
@@ -301,7 +301,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 ' Each value is encoded because it sits inside a single-quoted JavaScript literal,
                 ' and a quote in the message would otherwise break the script.
                 StrScriptMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrShowControls) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrNextAction) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' Screen-type priority is ViewState ScrType first, then Y for pages with a
                     ' child, then N.
                     If ViewState("ScrType") <> Nothing Then
@@ -313,7 +313,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                     End If
                     HdnScrType.Value = Trim(StrHidenDopAction)
                     StrScriptMsg += "FnAfterTBaction('" & Trim(StrHidenDopAction) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' A validation failure puts ToolTxt back to the action before the toolbar
                     ' click, so the toolbar is rebuilt in its earlier state.
                     ToolTxt.Value = ViewState("PreTBAction")

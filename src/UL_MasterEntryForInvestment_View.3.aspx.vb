@@ -414,7 +414,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             ' "Y" on a business-rule exception means the user chose to override, so the previous
             ' toolbar action is rerun with blnAllowOverride set. The flag is a page field, so it
             ' holds only for this request.
-            If strErrMsgValue = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgValue = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -461,7 +461,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                     ' On save ("C") with a Process message, "N" cancels the record. Any other
                     ' answer, when the page has a child page, keeps the operation tag and makes
                     ' "M" the action to return to.
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strErrMsgValue = "N" Then
                             blnIsCancel = True
                         Else

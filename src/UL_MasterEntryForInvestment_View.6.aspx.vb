@@ -252,7 +252,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             objXMLDom = New XmlDocument
             objXMLDom.LoadXml(StrXML)
             objERRMSGElmt = objXMLDom.SelectSingleNode("ERRMSG")
-            intTypeCnt = objERRMSGElmt.SelectNodes(MsgType).Count
+            intTypeCnt = objERRMSGElmt.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If intTypeCnt > 0 Then
                 FnIsMsgTypeExist = True
@@ -293,7 +293,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                         StrErrDefFocus = "ok"
                         StrErrDefEvnt = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrErrButtons = "yesno"
                             StrErrDefFocus = "yes"
@@ -320,7 +320,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 FnRetriveFromDs()
             Else
                 strscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrErrButtons & "', 'Alert',true,'" & StrErrDefFocus & "','" & StrErrDefEvnt & "','" & HttpUtility.JavaScriptStringEncode(strCnfrmMsg) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim StrScrType As String
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
@@ -333,7 +333,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     strscript = strscript & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     Dim StrScrType As String
                     If ViewState("ScrType") <> Nothing Then

@@ -240,8 +240,8 @@ Partial Public Class UL_MedBenefit_Add
     End Function
 
     ''' <summary>
-    ''' Counts children of the root ERRMSG with that name, and the root must be ERRMSG. Callers
-    ''' upper-case both the XML and the name, so the match ignores case. Returns False when there
+    ''' Counts children of the root ERRMSG with that name, and the root must be ERRMSG. The
+    ''' match ignores case. Returns False when there
     ''' are none.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
@@ -254,7 +254,7 @@ Partial Public Class UL_MedBenefit_Add
             Xdoc = New System.Xml.XmlDocument
             Xdoc.LoadXml(StrXML)
             Xnode = Xdoc.SelectSingleNode("ERRMSG")
-            Xchk = Xnode.SelectNodes(MsgType).Count
+            Xchk = Xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Xchk > 0 Then Return True
         Catch
             Throw
@@ -306,7 +306,7 @@ Partial Public Class UL_MedBenefit_Add
                         ' For C, A and E, a business-rule exception adds resource P038 to the
                         ' message. The result is a yes/no box with focus on yes and no as the
                         ' default.
-                        blnMsgValue = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnMsgValue = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
 
                         If blnMsgValue Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -344,7 +344,7 @@ Partial Public Class UL_MedBenefit_Add
                 ' After a toolbar action a Process message calls FnAfterTBaction. Otherwise, a
                 ' Validations message restores the previous toolbar action and rebuilds the
                 ' toolbar.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                     ' The screen type saved in ViewState wins. Without it, Y means a child page
                     ' exists and N means none.
@@ -360,7 +360,7 @@ Partial Public Class UL_MedBenefit_Add
                     HdnScrType.Value = Trim(StrLocalScrType)
                     StrScript += "FnAfterTBaction('" + Trim(StrLocalScrType) + "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
 
                         If ViewState("ScrType") <> Nothing Then

@@ -252,7 +252,7 @@ Partial Public Class UL_MedBenefit_Add
         Try
             blnResetTool = False
             StrErrMsgVal = HdnErrMsgvalue.Value
-            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -287,7 +287,7 @@ Partial Public Class UL_MedBenefit_Add
 
             If ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If StrErrMsgVal = "N" Then
                             blnResetTool = True
                         ElseIf blnHasChildPage Then

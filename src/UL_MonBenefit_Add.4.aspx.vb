@@ -225,7 +225,7 @@ Partial Public Class UL_MonBenefit_Add
             xDoc.XmlResolver = Nothing
             xDoc.LoadXml(StrXML)
             xNode = xDoc.SelectSingleNode("ERRMSG")
-            xNodeList = xNode.SelectNodes(MsgType)
+            xNodeList = xNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             If xNodeList.Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -273,7 +273,7 @@ Partial Public Class UL_MonBenefit_Add
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         'yesno
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -302,7 +302,7 @@ Partial Public Class UL_MonBenefit_Add
                 strScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "'," & _
                     "'','','" & StrBtnType & "', 'Alert',true,'" & _
                     StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPageName) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrTBActionToBeFired = Me.ViewState("ScrType")
                     Else
@@ -315,7 +315,7 @@ Partial Public Class UL_MonBenefit_Add
                     HdnScrType.Value = Trim(StrTBActionToBeFired)
                     strScript = strScript & "FnAfterTBaction('" & Trim(StrTBActionToBeFired) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
                         If Me.ViewState("ScrType") <> Nothing Then
                             StrTBActionToBeFired = Me.ViewState("ScrType")

@@ -28,7 +28,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Try
             BlnIsProcess = False
             strpopupvalue = HdnErrMsgvalue.Value
-            If strpopupvalue = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strpopupvalue = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
 
@@ -63,7 +63,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) = True Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) = True Then
                             If strpopupvalue = "N" Then
                                 BlnIsProcess = True
                             Else

@@ -190,7 +190,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             objXMlRead = New System.Xml.XmlDocument
             objXMlRead.LoadXml(StrXML)
             objXmlNode = objXMlRead.SelectSingleNode("ERRMSG")
-            cntNode = objXmlNode.SelectNodes(MsgType).Count()
+            cntNode = objXmlNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count()
             If cntNode > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -236,7 +236,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         StrBtnType = "ok"
 
                     Case "C", "A", "E"
-                        blnShow = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnShow = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If (blnShow = True) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrDefEvent = "yesno"
@@ -267,7 +267,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 Exit Function
             End If
             objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrDefEvent + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrBtnType + "','" + HttpUtility.JavaScriptStringEncode(StrJustificationTxt) + "');"
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 Dim StrsrcTyp As String
                 If ViewState("ScrType") <> Nothing Then
                     StrsrcTyp = ViewState("ScrType")
@@ -278,7 +278,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 End If
                 HdnScrType.Value = Trim(StrsrcTyp)
                 objMsgBoxScript += "FnAfterTBaction('" + Trim(StrsrcTyp) + "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 Dim StrsrcTyp As String
                 If ViewState("ScrType") <> Nothing Then

@@ -383,7 +383,7 @@ Partial Public Class UL_Nach_mst_Add
             blnAllowMsgOverride = False
             StrBtnActionValue = HdnErrMsgvalue.Value
 
-            If (StrBtnActionValue = "Y") And (FnIsMsgTypeExist(UCase(ViewState.Item("StrRtnErrMsg")), UCase("BRExceptions"))) Then
+            If (StrBtnActionValue = "Y") And (FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("BRExceptions"))) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState.Item("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -416,7 +416,7 @@ Partial Public Class UL_Nach_mst_Add
 
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState.Item("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("Process")) Then
                             If StrBtnActionValue = "N" Then
                                 blnAllowMsgOverride = True
                             ElseIf blnHasChildPage Then

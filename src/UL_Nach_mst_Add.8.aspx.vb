@@ -175,7 +175,7 @@ Partial Public Class UL_Nach_mst_Add
             XDoc.LoadXml(StrXML)
             Dim XNode As XmlNode
             XNode = XDoc.SelectSingleNode("ERRMSG")
-            If XNode.SelectNodes(MsgType).Count > 0 Then
+            If XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch
@@ -219,7 +219,7 @@ Partial Public Class UL_Nach_mst_Add
                         StrDefautButn = "ok"
                         StrDefautEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrButtons = "yesno"
                             StrDefautButn = "yes"
@@ -247,7 +247,7 @@ Partial Public Class UL_Nach_mst_Add
                 Exit Function
             Else
                 StrXml = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtons & "', 'Alert',true,'" & StrDefautButn & "','" & StrDefautEvent + "','" & HttpUtility.JavaScriptStringEncode(StrCustomMsg) + "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = Me.ViewState("ScrType")
                     Else
@@ -260,7 +260,7 @@ Partial Public Class UL_Nach_mst_Add
                     HdnScrType.Value = Trim(StrScrType)
                     StrXml += "FnAfterTBaction('" + Trim(StrScrType) + "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
                         If Not Me.ViewState("ScrType") = Nothing Then
                             StrScrType = Me.ViewState("ScrType")

@@ -20,7 +20,7 @@ Partial Public Class UL_Nach_umnrno
             ViewState("FLAG") = "1"
             Dim blnOpenFa As Boolean = False
             Dim strMsgValue As String = HdnErrMsgvalue.Value
-            If strMsgValue = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMsgValue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -56,7 +56,7 @@ Partial Public Class UL_Nach_umnrno
 
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             'CHECK-UP THE POPUP VALUE TO CANCEL FURTHER ACTION AND CLOSE THE POPUP
                             If strMsgValue = "N" Then
                                 blnOpenFa = True

@@ -211,7 +211,7 @@ Partial Public Class UL_Nach_umnrno
             Dim RtNode, eleMsgXML As System.Xml.XmlNode, nodelist, NodeListRW As System.Xml.XmlNodeList, lenRW As Integer
             xDoc.LoadXml(StrXML)
             RtNode = xDoc.SelectSingleNode("ERRMSG")
-            nodelist = RtNode.SelectNodes(MsgType)
+            nodelist = RtNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             lenRW = nodelist.Count()
             If lenRW > 0 Then
                 Return True
@@ -266,7 +266,7 @@ Partial Public Class UL_Nach_umnrno
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         'Match case should show yesno
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             ' The P038 text is appended to the existing MSGVALUE text, not put in
                             ' its place.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -305,7 +305,7 @@ Partial Public Class UL_Nach_umnrno
                 ' A Process message takes precedence over Validations. When ViewState("ScrType")
                 ' holds an empty string it compares equal to Nothing in Visual Basic, so the code
                 ' falls through to "Y" (has child page) or "N".
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage = True Then
@@ -315,7 +315,7 @@ Partial Public Class UL_Nach_umnrno
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScript += "FnAfterTBaction('" + Trim(StrScrType) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ' Puts back the toolbar action saved in ViewState("PreTBAction").
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then

@@ -201,7 +201,7 @@ Partial Public Class UL_PayMaster_Add
     End Function
 
     ''' <summary>
-    ''' Callers pass the XML and MsgType already upper-cased, so the tag match ignores case. Returns
+    ''' The tag match ignores case. Returns
     ''' False when no such child exists under ERRMSG. A missing ERRMSG root throws.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
@@ -213,7 +213,7 @@ Partial Public Class UL_PayMaster_Add
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrXML)
             VarXMLNde = XMLDoc.SelectSingleNode("ERRMSG")
-            i = VarXMLNde.SelectNodes(MsgType).Count
+            i = VarXMLNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If i > 0 Then
                 Return True
             End If
@@ -266,7 +266,7 @@ Partial Public Class UL_PayMaster_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             ' Appends the P038 resource text to the existing MSGVALUE and makes it
                             ' a yes/no prompt whose default event is "no".
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -303,7 +303,7 @@ Partial Public Class UL_PayMaster_Add
             asgnScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrSecResMsg) & "');"
 
             ' A Process message takes precedence over Validations when both are present.
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Me.ViewState("ScrType") <> Nothing Then
                     StrScrCall = CStr(Me.ViewState("ScrType"))
                 Else
@@ -315,7 +315,7 @@ Partial Public Class UL_PayMaster_Add
                 End If
                 Me.HdnScrType.Value = Trim(StrScrCall)
                 asgnScript = asgnScript & "FnAfterTBaction('" & Trim(StrScrCall) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ' After a failed validation, the toolbar state goes back to the action saved
                 ' before this one.
                 ToolTxt.Value = CStr(Me.ViewState("PreTBAction"))

@@ -32,7 +32,7 @@ Partial Public Class UL_PerBenefit_Add
         Try
             Dim Blncancel As Boolean = False
             Dim strYesnoval As String = HdnErrMsgvalue.Value
-            If strYesnoval = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+            If strYesnoval = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -71,7 +71,7 @@ Partial Public Class UL_PerBenefit_Add
 
                 If ToolTxt.Value = "C" Then
 
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strYesnoval = "N" Then
                             Blncancel = True
                         Else

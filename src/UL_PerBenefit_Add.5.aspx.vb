@@ -210,8 +210,8 @@ Partial Public Class UL_PerBenefit_Add
     End Function
 
     ''' <summary>
-    ''' True only when the ERRMSG root has a direct child named MsgType. Callers upper-case both
-    ''' arguments, so the match ignores case. A document without ERRMSG raises an exception.
+    ''' True only when the ERRMSG root has a direct child named MsgType; the match ignores case.
+    ''' A document without ERRMSG raises an exception.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim XMLDoc As XmlDocument
@@ -223,7 +223,7 @@ Partial Public Class UL_PerBenefit_Add
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrXML)
             RootNode = XMLDoc.SelectSingleNode("ERRMSG")
-            TotRTNMsgNode = RootNode.SelectNodes(MsgType).Count
+            TotRTNMsgNode = RootNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If TotRTNMsgNode > 0 Then
                 Return True
             End If
@@ -276,7 +276,7 @@ Partial Public Class UL_PerBenefit_Add
                     ' When business-rule exceptions are present, the P038 text is appended to the
                     ' message and the user is asked yes or no.
                     Case "C", "A", "E"
-                        blnHasValidations = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnHasValidations = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnHasValidations = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrDefEvent = "yesno"
@@ -314,7 +314,7 @@ Partial Public Class UL_PerBenefit_Add
                 ' A Process message after a toolbar action hands the screen type to
                 ' FnAfterTBaction. Otherwise, a Validations message puts back the earlier toolbar
                 ' action and rebuilds the toolbar.
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     ' A screen type kept in ViewState wins. Otherwise it is "Y" for a page with a
                     ' child page and "N" for one without.
                     If ViewState("ScrType") <> Nothing Then
@@ -329,7 +329,7 @@ Partial Public Class UL_PerBenefit_Add
                     HdnScrType.Value = Trim(StrScrType)
                     StrMsgBox = StrMsgBox & "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If ViewState("ScrType") <> Nothing Then
                             StrScrType = ViewState("ScrType")

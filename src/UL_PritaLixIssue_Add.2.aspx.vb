@@ -38,7 +38,7 @@ Partial Public Class UL_PritaLixIssue_Add
 
             Dim blnCanca As Boolean = False
             Dim strcheck As String = HdnErrMsgvalue.Value
-            If strcheck = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+            If strcheck = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 Call FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -70,7 +70,7 @@ Partial Public Class UL_PritaLixIssue_Add
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) = True Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) = True Then
                             If strcheck = "N" Then
                                 blnCanca = True
                             ElseIf blnHasChildPage = True Then

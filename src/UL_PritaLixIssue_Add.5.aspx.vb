@@ -211,7 +211,7 @@ Partial Public Class UL_PritaLixIssue_Add
             Dim objNode As XmlNode
             Dim MsgCnt As Integer
             objNode = xmlDoc.SelectSingleNode("ERRMSG")
-            MsgCnt = objNode.SelectNodes(MsgType).Count
+            MsgCnt = objNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MsgCnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -259,7 +259,7 @@ Partial Public Class UL_PritaLixIssue_Add
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         'Handled exce err msgs.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -293,7 +293,7 @@ Partial Public Class UL_PritaLixIssue_Add
 
                 'v2.2 Change #11 Starts
 
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = CStr(ViewState("ScrType"))
                     Else
@@ -306,7 +306,7 @@ Partial Public Class UL_PritaLixIssue_Add
                     HdnScrType.Value = Trim(StrScrType)
                     StrScript += "FnAfterTBaction('" + Trim(StrScrType) + "');"
 
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = CStr(ViewState("ScrType"))

@@ -51,7 +51,7 @@ Partial Class UL_Purchase_Add
         Try
             Dim blnSkip As Boolean = False
             Dim strHdnErrMsg As String = HdnErrMsgvalue.Value
-            If strHdnErrMsg = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strHdnErrMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(Me.ToolTxt.Value.Trim, True)
@@ -83,7 +83,7 @@ Partial Class UL_Purchase_Add
                     End If
                     If ViewState("IsFromEvent") <> "True" Then
                         If Me.ToolTxt.Value = "C" Then
-                            If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                            If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                                 If strHdnErrMsg = "N" Then
                                     blnSkip = True
                                 ElseIf blnHasChildPage Then

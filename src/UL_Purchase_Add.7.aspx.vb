@@ -193,7 +193,7 @@ Partial Public Class UL_Purchase_Add
             XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(StrXML)
             XItems = XDoc.SelectSingleNode("ERRMSG")
-            ICount = XItems.SelectNodes(MsgType).Count
+            ICount = XItems.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If ICount > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -238,7 +238,7 @@ Partial Public Class UL_Purchase_Add
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"   'Field Verification
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"        'Database Validation,Acknowledge
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
@@ -263,7 +263,7 @@ Partial Public Class UL_Purchase_Add
                 StrBtn = "<SCRIPT language='javascript'>" & _
                     "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrLinkTxt) & "');"
                 '--- If Tb action has occured , then set the current tb action state again, becuase in postbackaction the defualt state will be set
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim TbState As String
                     If ViewState("ScrType") <> Nothing Then
                         TbState = ViewState("ScrType")
@@ -276,7 +276,7 @@ Partial Public Class UL_Purchase_Add
                     HdnScrType.Value = Trim(TbState)
 
                     StrBtn = StrBtn & "FnAfterTBaction('" & Trim(TbState) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     Dim TbState As String
                     '---------- Check button state in ToolBar has to change as per the status  
                     ToolTxt.Value = ViewState("PreTBAction")

@@ -190,9 +190,9 @@ Partial Public Class UL_Purchase_Add_1
             Dim XNdLst As Integer
             xdoc.LoadXml(StrXML)
             xelm = xdoc.SelectSingleNode("ERRMSG")
-            ' Counts child elements of the ERRMSG root with this name. Callers upper-case both the
-            ' XML and the name so the case-sensitive XPath still matches. A missing root throws.
-            XNdLst = xelm.SelectNodes(MsgType).Count
+            ' Counts child elements of the ERRMSG root with this name, in any case. A missing root
+            ' throws.
+            XNdLst = xelm.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If XNdLst > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -237,7 +237,7 @@ Partial Public Class UL_Purchase_Add_1
                     Case "C", "A", "E"
                         ' For C, A and E, business-rule exceptions get the P038 text appended to
                         ' MSGVALUE and become a yes/no question whose default event is "no".
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -270,7 +270,7 @@ Partial Public Class UL_Purchase_Add_1
                 ' Every value is encoded because it is placed inside single-quoted JavaScript
                 ' literals.
                 StrSTr = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     ' A screen type saved in ViewState wins. Otherwise it is Y with a child page
                     ' and N without.
                     If Not ViewState.Item("ScrType") = Nothing Then
@@ -285,7 +285,7 @@ Partial Public Class UL_Purchase_Add_1
                     HdnScrType.Value = Trim(StrScrType)
                     StrSTr = StrSTr + "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ' After validation messages the previous toolbar action is restored and
                         ' the toolbar is rebuilt for the screen type.
                         ToolTxt.Value = ViewState.Item("PreTBAction")

@@ -8,7 +8,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim blnReturnVal As Boolean = False
             Dim StrConfirm As String = HdnErrMsgvalue.Value
-            If StrConfirm = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrConfirm = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -38,7 +38,7 @@ Partial Public Class UL_Purchase_View
                 If ViewState("IsFromEvent") <> "True" Then
 
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrConfirm = "N" Then
                                 blnReturnVal = True
                             Else

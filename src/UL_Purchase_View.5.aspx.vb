@@ -266,7 +266,7 @@ Partial Class UL_Purchase_View
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             XmlNde = XDoc.SelectSingleNode("ERRMSG")
-            IntMsgCnt = XmlNde.SelectNodes(MsgType).Count
+            IntMsgCnt = XmlNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If IntMsgCnt > 0 Then
                 Return True
             End If
@@ -313,7 +313,7 @@ Partial Class UL_Purchase_View
                         StrDefFocus = "ok"
                         StrBtnType = "ok"
                     Case "C", "A", "E"
-                        blnIsMsgTypeExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsMsgTypeExist = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrDefEvent = "yesno"
@@ -345,7 +345,7 @@ Partial Class UL_Purchase_View
             StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
             "','','','" & StrDefEvent & "', 'Alert',true,'" & StrDefFocus & _
             "','" & StrBtnType & "','" & HttpUtility.JavaScriptStringEncode(StrNxtTrigger) & "');"
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     ScrType = ViewState("ScrType")
                 Else
@@ -358,7 +358,7 @@ Partial Class UL_Purchase_View
                 HdnScrType.Value = Trim(ScrType)
                 StrScript += "FnAfterTBaction('" & Trim(ScrType) & "');"
             Else
-                If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")

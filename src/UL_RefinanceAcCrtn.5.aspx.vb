@@ -263,7 +263,7 @@ Partial Public Class UL_RefinanceAcCrtn
             XDoc.LoadXml(StrXML)
             XErrMsg = XDoc.SelectSingleNode("ERRMSG")
 
-            ErrNodeCount = XErrMsg.SelectNodes(MsgType).Count
+            ErrNodeCount = XErrMsg.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
             If ErrNodeCount > 0 Then
                 Return True
@@ -325,7 +325,7 @@ Partial Public Class UL_RefinanceAcCrtn
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         Dim BlnIsBRMsgExist As Boolean
-                        BlnIsBRMsgExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        BlnIsBRMsgExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         StrBtnType = "ok"
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
@@ -352,7 +352,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
                 StrShowMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim StrScrType As String
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrScrType = Me.ViewState("ScrType")
@@ -367,7 +367,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
 
                     StrShowMsg = StrShowMsg & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     Dim StrScrType As String
                     If Me.ViewState("ScrType") <> Nothing Then

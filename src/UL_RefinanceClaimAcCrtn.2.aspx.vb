@@ -55,7 +55,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 				End If
 				If Me.ViewState("IsFromEvent") <> "True" Then
 					If ToolTxt.Value = "C" Then
-						If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+						If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
 							If blnHasChildPage Then
 								Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
 								Me.ViewState("PreTBAction") = "M"

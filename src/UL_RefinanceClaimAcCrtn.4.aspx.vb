@@ -221,7 +221,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             xmlDoc.LoadXml(StrXML)
             xmlNode = xmlDoc.SelectSingleNode("ERRMSG")
 
-            NodeCnt = xmlNode.SelectNodes(MsgType).Count
+            NodeCnt = xmlNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -272,7 +272,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -291,7 +291,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             Else
 
                 TStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -303,7 +303,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
                     HdnScrType.Value = Trim(StrScrType)
                     TStr &= "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")

@@ -445,7 +445,7 @@ Partial Public Class UL_RefinanceClosure
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     'The Message hides the full page while user presses on any of the toolbar tasks.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(Strings.UCase(ViewState("StrRtnErrMsg")), Strings.UCase(("Process"))) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), Strings.UCase(("Process"))) Then
                             If blnHasChildPage Then
                                 me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 me.ViewState("PreTBAction") = "M"

@@ -186,7 +186,7 @@ Partial Public Class UL_RefinanceClosure
             xDoc.XmlResolver = Nothing
             xDoc.LoadXml(StrXML)
             objErrNode = xDoc.SelectSingleNode("ERRMSG")
-            objNdLst = objErrNode.SelectNodes(MsgType)
+            objNdLst = objErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']")
             If objNdLst.Count > 0 Then
                 Return True
             End If
@@ -227,7 +227,7 @@ Partial Public Class UL_RefinanceClosure
                         strDefFocus = "ok"
                         strDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             strBtnType = "yesno"
                             strDefFocus = "yes"
@@ -245,7 +245,7 @@ Partial Public Class UL_RefinanceClosure
                 strTemp = "<SCRIPT language='javascript'>" & _
                             "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strBtnType & _
                             "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim strScrType As String
                     If Not ViewState("ScrType") = Nothing Then
                         strScrType = ViewState("ScrType")
@@ -258,7 +258,7 @@ Partial Public Class UL_RefinanceClosure
                     End If
                     HdnScrType.Value = Trim(strScrType)
                     strTemp = strTemp & "FnAfterTBaction('" & Trim(strScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
 
                     Dim strScrType As String

@@ -190,7 +190,7 @@ Partial Public Class UL_RefinanceMstCrtn
             xDoc = New XmlDocument
             xDoc.LoadXml(StrXML)
             xEle = xDoc.SelectSingleNode("ERRMSG")
-            Cnt = xEle.SelectNodes(MsgType).Count
+            Cnt = xEle.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Cnt > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -235,7 +235,7 @@ Partial Public Class UL_RefinanceMstCrtn
                         StrMsgBoxDefFocus = "ok"
                         StrMsgBoxDefEvent = "ok"
                     Case "C", "A", "E"
-                        Dim blnMsgTypeEx As Boolean = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        Dim blnMsgTypeEx As Boolean = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnMsgTypeEx Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrMsgBoxBtnType = "yesno"
@@ -256,7 +256,7 @@ Partial Public Class UL_RefinanceMstCrtn
             Else
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsgBoxBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsgBoxDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsgBoxDefEvent) & "');"
             End If
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrScrType = Me.ViewState("ScrType")
                 Else
@@ -264,7 +264,7 @@ Partial Public Class UL_RefinanceMstCrtn
                 End If
                 HdnScrType.Value = Trim(StrScrType)
                 StrScript += "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = Me.ViewState("PreTBAction")
                 If Not Me.ViewState("ScrType") = Nothing Then
                     StrScrType = Me.ViewState("ScrType")

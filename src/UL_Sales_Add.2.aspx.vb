@@ -354,7 +354,7 @@ Partial Public Class UL_Sales_Add
             Dim StrMsg() As String
             ' A "Y" answer on a BRExceptions message allows the override. The toolbar action is
             ' then replayed under the operation tag saved before the message.
-            If StrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
@@ -404,7 +404,7 @@ Partial Public Class UL_Sales_Add
                     ' becomes the action to restore.
                     If ToolTxt.Value = "C" Then 'clicked delete then process btn is triggered and then error msg is clicked and modify is clicked then Old toobar action is activated and also in viewmode process button will be visible.
 
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                             If StrVal = "N" Then
 

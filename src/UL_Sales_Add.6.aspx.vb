@@ -181,7 +181,7 @@ Partial Public Class UL_Sales_Add
       MsgXDoc.XmlResolver = Nothing
       MsgXDoc.LoadXml(StrXML)
       XmlNd = MsgXDoc.SelectSingleNode("ERRMSG")
-      StrRtn = XmlNd.SelectNodes(MsgType).Count
+      StrRtn = XmlNd.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
       If StrRtn > 0 Then FnIsMsgTypeExist = True
     Catch Ex As Exception
       Throw
@@ -227,7 +227,7 @@ Partial Public Class UL_Sales_Add
             strDefFocus = "ok"
             strDefEvent = "ok"
           Case "C", "A", "E" 'Close,Reopen,Authorize
-            If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+            If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
               StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
               strBtnTyp = "yesno"
               strDefFocus = "yes"
@@ -258,7 +258,7 @@ Partial Public Class UL_Sales_Add
 
       StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strBtnTyp & "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
 
-      If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+      If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
         If Me.ViewState("ScrType") <> Nothing Then
           strScrTyp = ViewState("ScrType")
         Else
@@ -272,7 +272,7 @@ Partial Public Class UL_Sales_Add
         HdnScrType.Value = Trim(strScrTyp)
         StrMsg = StrMsg & "FnAfterTBaction('" & Trim(strScrTyp) & "');"
       Else
-        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
           ToolTxt.Value = ViewState("PreTBAction")
           If Me.ViewState("ScrType") <> Nothing Then
             strScrTyp = Me.ViewState("ScrType")

@@ -374,7 +374,7 @@ Partial Public Class UL_Selling_Add
             Dim StrQryStr As String
             ' "Y" on a BRExceptions message allows an override. The toolbar action from before the
             ' message is re-run with the tag restored.
-            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -406,7 +406,7 @@ Partial Public Class UL_Selling_Add
                 End If
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" on a Process message after a "C" action marks the page for the
                             ' cancel path below. A page with children instead keeps the current
                             ' tag and switches the previous action to "M".

@@ -410,7 +410,7 @@ Partial Public Class UL_Servtax_mst_Add
             'In case the Hidden Field for the UI Error Message is "N" it means, the user presses Cancel. 
             'In case the Hidden Field for the UI Error Message is "C" it means, the user just closed the MessageBox.
             'Before doing this check that the ErrorMessage in the ViewState is of Type BRException.
-            If RetMsg = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If RetMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -453,7 +453,7 @@ Partial Public Class UL_Servtax_mst_Add
 
 
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" on a process message after toolbar action "C" means the user
                             ' declined, so the record is cancelled to the "Z" state.
                             If RetMsg = "N" Then

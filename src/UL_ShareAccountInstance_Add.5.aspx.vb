@@ -240,7 +240,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             ' no node matches, the function returns False.
             xRoot = XDoc.SelectSingleNode("ERRMSG")
             Dim NodeCount As Integer
-            NodeCount = xRoot.SelectNodes(MsgType).Count
+            NodeCount = xRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCount > 0 Then
                 Return True
             End If
@@ -286,10 +286,8 @@ Partial Public Class UL_ShareAccountInstance_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        ' The existence check runs on upper-cased XML, so element names must match
-                        ' in upper case. The text is upper-cased only for the check: the message
-                        ' shown keeps its case.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        ' The existence check matches element names regardless of case.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             ' For create, add or edit with business-rule exceptions, the question
                             ' is appended to MSGVALUE and a yes/no box defaults its event to "no".
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
@@ -315,7 +313,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             End If
             ' Process messages add the after-action script only when AfterTbAction is set.
             ' Validations messages are handled whether or not it is set.
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 'As we are storing which type of screen was this immediate Last Screen,
                 'therefore we are accessing the type of Screen from stored screen type.
 
@@ -334,7 +332,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 HdnScrType.Value = Trim(StrPAckTyp)
                 'set focus to next control on ok keypress
                 StrScriptdetail = StrScriptdetail & "FnAfterTBaction('" & Trim(StrPAckTyp) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 'Purpose     :	When Checker gives back the screen in modify mode, it goes to validations with its previous 
                 'toolbar action.
                 '			    Because of this it looses its TB Action (MODIFY) before going to validations. So, we need to 

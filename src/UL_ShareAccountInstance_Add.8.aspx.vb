@@ -260,7 +260,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             Dim blnNavigate As Boolean = False
             Dim ErrState As String = HdnErrMsgvalue.Value
-            If ErrState = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If ErrState = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -288,7 +288,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             End If
             If Not ViewState("IsFromEvent") = "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If ErrState = "N" Then
                             blnNavigate = True
                         ElseIf blnHasChildPage Then

@@ -223,9 +223,8 @@ Partial Public Class UL_ShareClosure_Add
             Xdoc.XmlResolver = Nothing
             Xdoc.LoadXml(StrXML)
             xnode = Xdoc.SelectSingleNode("ERRMSG")
-            ' This counts direct children of the ERRMSG root. XPath is case-sensitive, so callers
-            ' pass both the XML and the tag name uppercased.
-            MsgNdsCnt = xnode.SelectNodes(MsgType).Count
+            ' This counts direct children of the ERRMSG root with the tag name, in any case.
+            MsgNdsCnt = xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If MsgNdsCnt > 0 Then FnIsMsgTypeExist = True
 
         Catch
@@ -275,7 +274,7 @@ Partial Public Class UL_ShareClosure_Add
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
                         'To set the Message boxes according to the different toolbar actions
-                        blnIsMsgTypeExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsMsgTypeExist = True Then
                             ' Resource P038 text is appended to the message, which then asks
                             ' yes/no with "no" as the default event.
@@ -310,7 +309,7 @@ Partial Public Class UL_ShareClosure_Add
                 StrErrScipt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(MsgParm) & "');"
                 ' Screen type is taken from ViewState first, then "Y" if child pages exist,
                 ' otherwise "N". This local hides the field of the same name.
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage = True Then
@@ -320,7 +319,7 @@ Partial Public Class UL_ShareClosure_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrErrScipt += "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ' On validation messages, the previous toolbar action is put back and the
                     ' toolbar is rebuilt for that screen type.
                     ToolTxt.Value = ViewState("PreTBAction")

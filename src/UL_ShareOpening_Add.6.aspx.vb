@@ -183,7 +183,7 @@ Partial Public Class UL_ShareOpening_Add
             XDoc.LoadXml(StrXML)
             'Select the Root Node 'ERRMSG'
             Dim XNode As Xml.XmlNode = XDoc.SelectSingleNode("ERRMSG")
-            If XNode.SelectNodes(MsgType).Count > 0 Then
+            If XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch
@@ -220,7 +220,7 @@ Partial Public Class UL_ShareOpening_Add
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
@@ -252,7 +252,7 @@ Partial Public Class UL_ShareOpening_Add
                            StrDefFocus & "','" & _
                            StrDefEvent & "','" & _
                            HttpUtility.JavaScriptStringEncode(StrAddMsg) & "');"
-                If (AfterTbAction) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) Then
+                If (AfterTbAction) And (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) Then
                     If Not ViewState("ScrType") = Nothing Then
                         StrScrType = ViewState("ScrType")
                     Else
@@ -264,7 +264,7 @@ Partial Public Class UL_ShareOpening_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScrript &= "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If Not ViewState("ScrType") = Nothing Then
                         StrScrType = ViewState("ScrType")

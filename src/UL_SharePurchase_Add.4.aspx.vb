@@ -205,8 +205,7 @@ Partial Public Class UL_SharePurchase_Add
 
     ''' <summary>
     ''' True when the ERRMSG root has at least one direct child named MsgType; otherwise the default
-    ''' False is returned. Callers pass both the XML and the name uppercased, so the match ignores
-    ''' case. A message without an ERRMSG root throws.
+    ''' False is returned. The match ignores case. A message without an ERRMSG root throws.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim Xdoc As New System.Xml.XmlDocument
@@ -217,7 +216,7 @@ Partial Public Class UL_SharePurchase_Add
             Xdoc.XmlResolver = Nothing
             Xdoc.LoadXml(StrXML)
             xEl = Xdoc.SelectSingleNode("ERRMSG")
-            iCnt = xEl.SelectNodes(MsgType).Count
+            iCnt = xEl.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If iCnt > 0 Then Return True
         Catch
             Throw
@@ -262,7 +261,7 @@ Partial Public Class UL_SharePurchase_Add
                     Case "C", "A", "E"
                         ' Business-rule exceptions get the P038 text appended and a yes/no dialog
                         ' that defaults to no.
-                        BrExists = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        BrExists = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If BrExists Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno" : DefFocus = "yes" : DefEvent = "no"
@@ -293,7 +292,7 @@ Partial Public Class UL_SharePurchase_Add
                     "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(XmlStr) & "');"
                 ' Process messages raised after a toolbar action also call FnAfterTBaction with
                 ' the screen type.
-                BrExists = (AfterTbAction) And (FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")))
+                BrExists = (AfterTbAction) And (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")))
                 If BrExists Then
                     ' Comparing an Object to Nothing treats an empty string as Nothing, so an
                     ' empty ScrType also falls back to the child-page test.
@@ -309,7 +308,7 @@ Partial Public Class UL_SharePurchase_Add
                     HdnScrType.Value = Trim(ScrType)
                     XmlStr += "FnAfterTBaction('" & Trim(ScrType) & "');"
                 Else
-                    BrExists = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations"))
+                    BrExists = FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations"))
                     If BrExists Then
                         ' Validation messages return the toolbar to its previous action.
                         ToolTxt.Value = ViewState("PreTBAction")

@@ -290,7 +290,7 @@ Partial Public Class UL_SharePurchase_Add
         Try
             Dim blnProcess As Boolean = False
             Dim pstrBtnAction As String = HdnErrMsgvalue.Value
-            Dim blnIsOverride As Boolean = pstrBtnAction = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions"))
+            Dim blnIsOverride As Boolean = pstrBtnAction = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions"))
             If blnIsOverride = True Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -325,7 +325,7 @@ Partial Public Class UL_SharePurchase_Add
 
             If ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If pstrBtnAction = "N" Then
                             blnProcess = True
                         ElseIf blnHasChildPage Then

@@ -247,10 +247,9 @@ Partial Public Class UL_ShareSales_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             xMsgNode = XDoc.SelectSingleNode("ERRMSG")
-            ' SelectNodes with a bare name matches only direct children of ERRMSG. Callers
-            ' upper-case both the XML and the type, so the case-sensitive match works regardless
-            ' of case. With no match the function returns False.
-            i = xMsgNode.SelectNodes(MsgType).Count
+            ' Only direct children of ERRMSG are matched, regardless of case. With no match the
+            ' function returns False.
+            i = xMsgNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If i > 0 Then
                 Return True
             End If
@@ -297,7 +296,7 @@ Partial Public Class UL_ShareSales_Add
                     Case "C", "A", "E"
                         ' For these actions, a business-rule exception adds resource P038 to the
                         ' message and asks yes/no, with focus on no.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno"
                             DefEvent = "yes"
@@ -335,7 +334,7 @@ Partial Public Class UL_ShareSales_Add
                 ' Only a Process message after a toolbar action calls FnAfterTBaction. The screen
                 ' type comes from ViewState, or is Y or N depending on whether the page has a
                 ' child page.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim StrScrType As String
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrScrType = Me.ViewState("ScrType")
@@ -348,7 +347,7 @@ Partial Public Class UL_ShareSales_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     dispValue = dispValue & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' After a validation message the toolbar goes back to the action recorded
                     ' before this one and is rebuilt.
                     ToolTxt.Value = Me.ViewState("PreTBAction")

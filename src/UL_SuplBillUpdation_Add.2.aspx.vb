@@ -20,7 +20,7 @@ Partial Class UL_SuplBillUpdation_Add
             blnChckAll = False
             StrChkErrMsg = HdnErrMsgvalue.Value
 
-            If StrChkErrMsg = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrChkErrMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 'call row color changing function
@@ -62,7 +62,7 @@ Partial Class UL_SuplBillUpdation_Add
 
             If ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then 'Code modified for Premier Warning / Cross sell message validations-if toolbar is New,instead of calling fnretrieve from ds call the process procedure to carry forward values.
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                         If StrChkErrMsg = "N" Then
                             blnChckAll = True

@@ -205,9 +205,9 @@ Partial Public Class UL_SuplBillUpdation_Add
 
             xmlDoc.LoadXml(StrXML)
             xmlElmt = xmlDoc.SelectSingleNode("ERRMSG")
-            ' SelectNodes(MsgType) matches direct children of ERRMSG only. The result stays False
+            ' Only direct children of ERRMSG match, in any case. The result stays False
             ' when none exist.
-            Count = xmlElmt.SelectNodes(MsgType).Count
+            Count = xmlElmt.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If Count > 0 Then
                 FnIsMsgTypeExist = True
             End If
@@ -255,10 +255,9 @@ Partial Public Class UL_SuplBillUpdation_Add
                         StrNoOnclick = "ok"
                         StrYesOnclick = "ok"
                     Case "C", "A", "E"
-                        ' Both the reply and the type are upper-cased, so the tag match ignores
-                        ' case. Business-rule exceptions append resource P038 and switch to a
-                        ' yes/no box.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then 'if same message type come for on form load version validation and BR also then branch priority is less so less priority message will display
+                        ' The tag match ignores case. Business-rule exceptions append resource P038
+                        ' and switch to a yes/no box.
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then 'if same message type come for on form load version validation and BR also then branch priority is less so less priority message will display
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             btnvalue = "yesno"
                             StrNoOnclick = "yes" : StrYesOnclick = "no"
@@ -293,7 +292,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                 ' Process replies after a toolbar action hand the screen type to FnAfterTBaction.
                 ' Validations replies restore the previous toolbar action and rebuild the toolbar.
                 ' Screen type comes from ViewState, else "Y" when child pages exist, else "N".
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strScrtyp = ViewState("ScrType")
                     ElseIf blnHasChildPage = True Then
@@ -303,7 +302,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                     End If
                     HdnScrType.Value = Trim(strScrtyp)
                     StrScript = StrScript & "FnAfterTBaction('" & Trim(strScrtyp) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
                         strScrtyp = ViewState("ScrType")

@@ -38,7 +38,7 @@ Partial Public Class UL_TransferDetl_Add
             Dim strHdnResult As String
             Dim StrSplitValue() As String
             strHdnResult = HdnErrMsgvalue.Value
-            If strHdnResult = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+            If strHdnResult = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -65,7 +65,7 @@ Partial Public Class UL_TransferDetl_Add
                     End Select
                 End If
                 If Me.ViewState("IsFromEvent") <> "True" Then
-                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strHdnResult = "N" Then
                             blnStayInPg = True
                         Else

@@ -203,7 +203,7 @@ Partial Public Class UL_TransferDetl_Add
             Dim intCount As Integer
             xa.LoadXml(StrXML)
             xnErr = xa.SelectSingleNode("ERRMSG")
-            intCount = xnErr.SelectNodes(MsgType).Count()
+            intCount = xnErr.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count()
             If intCount > 0 Then
                 Return True
             End If
@@ -243,7 +243,7 @@ Partial Public Class UL_TransferDetl_Add
                         MsgDefEvent = "ok"
                     Case "C", "A", "E"
                         Dim HasBRExceptions As Boolean
-                        HasBRExceptions = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        HasBRExceptions = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If HasBRExceptions = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             MsgBtnType = "yesno"
@@ -280,7 +280,7 @@ Partial Public Class UL_TransferDetl_Add
                                     MsgDefFocus & "','" & _
                                     MsgDefEvent & "','" & _
                                     HttpUtility.JavaScriptStringEncode(StrMsgPageName) & "');"
-            If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+            If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
                 ElseIf blnHasChildPage Then
@@ -290,7 +290,7 @@ Partial Public Class UL_TransferDetl_Add
                 End If
                 HdnScrType.Value = Trim(StrScrType)
                 strErr = strErr + "FnAfterTBaction('" + Trim(StrScrType) + "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

@@ -245,7 +245,7 @@ Partial Public Class UL_Transfer_Add
             XChildNode = XMLDoc.SelectSingleNode("ERRMSG")
             ' A missing ERRMSG root leaves XChildNode as Nothing and throws. With no matching
             ' child nodes the function returns False by default.
-            intChildNodeCount = XChildNode.SelectNodes(MsgType).Count
+            intChildNodeCount = XChildNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If intChildNodeCount > 0 Then FnIsMsgTypeExist = True
         Catch
             Throw
@@ -294,14 +294,11 @@ Partial Public Class UL_Transfer_Add
                         StrBtnType = "ok"
                         StrDefFocus = "ok"
                     Case "C", "A", "E"
-                        ' Both strings are upper-cased before the check. The tag lookup
-                        ' therefore matches any casing of the message type, and the ERRMSG
-                        ' root is found whatever its casing.
-                        blnHasMsgExist = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        ' The tag lookup matches any casing of the message type.
+                        blnHasMsgExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         ' If "BRExceptions" exist then "Do you want to Continue" should display 
                         If blnHasMsgExist = True Then
-                            ' Upper-case matching is used only for the check. The resource
-                            ' text is appended to the message in its original casing.
+                            ' The resource text is appended to the message.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrDefEvent = "yesno"
                             StrBtnType = "yes"
@@ -337,7 +334,7 @@ Partial Public Class UL_Transfer_Add
                 Xscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefEvent & "', 'Alert',true,'" & StrBtnType & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             End If
             'although action is completed but some warnings are generated after updation is completed
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                 ' Screen type comes from ViewState first. Without it, "Y" means the page has a
                 ' child page and "N" means it has none.
@@ -350,7 +347,7 @@ Partial Public Class UL_Transfer_Add
                 End If
                 HdnScrType.Value = Trim(StrScrType)
                 Xscript = Xscript & "FnAfterTBaction('" & Trim(StrScrType) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then 'Validations exceptions 
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then 'Validations exceptions 
                 ' After validation exceptions the toolbar text goes back to the action saved
                 ' before this one, so the rebuilt toolbar shows the earlier state.
                 ToolTxt.Value = ViewState("PreTBAction")

@@ -68,7 +68,7 @@ Partial Public Class UL_ValuerCreation_Add
             Dim blnIsErrOverride As Boolean = False
             Dim StrHdnErrVal As String = HdnErrMsgvalue.Value                                       'value of the hidden error message field
             Dim StrBrId As String                                                                   'string variable for Branch Id
-            If StrHdnErrVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrHdnErrVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState.Item("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -104,7 +104,7 @@ Partial Public Class UL_ValuerCreation_Add
 
                 If ViewState.Item("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrHdnErrVal = "N" Then
                                 blnIsErrOverride = True
                             Else

@@ -172,7 +172,7 @@ Partial Public Class UL_ValuerCreation_Add
             Xdoc = New XmlDocument
             Xdoc.LoadXml(StrXML)
             XNode = Xdoc.SelectSingleNode("ERRMSG")
-            NodeCount = XNode.SelectNodes(MsgType).Count
+            NodeCount = XNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If NodeCount > 0 Then Return True
         Catch oExcp As Exception
             Throw
@@ -213,7 +213,7 @@ Partial Public Class UL_ValuerCreation_Add
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
@@ -235,7 +235,7 @@ Partial Public Class UL_ValuerCreation_Add
             Else
                 'To show message in message area with msg type,button type,default focus & event
                 Dim StrScriptValue As String = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrReadWat) + "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then 'Call function after sucessful tollbar action       FnAfterTBaction
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then 'Call function after sucessful tollbar action       FnAfterTBaction
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType") 'handles ScreenType Manipulation after Postback
                     ElseIf blnHasChildPage Then
@@ -245,7 +245,7 @@ Partial Public Class UL_ValuerCreation_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrScriptValue = StrScriptValue + "FnAfterTBaction('" + Trim(StrScrType) + "');" 'Call function after sucessful tollbar action based on Sceen type
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then 'when there is any validation msg,toolbar action not to perform 
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then 'when there is any validation msg,toolbar action not to perform 
                     'but have to undo changes accorss toolbar & Screen Type hidden variables
                     ToolTxt.Value = ViewState("PreTBAction") 'To revert the toolbar type action
                     If ViewState("ScrType") <> Nothing Then
