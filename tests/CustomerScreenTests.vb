@@ -97,6 +97,16 @@ Public Class CustomerScreenTests
         Assert.Contains("Constitution code Q not found", objMaker.Html)
     End Sub
 
+    ''' <summary>A refusal that repeats a typed value holding an ampersand is shown on the screen, not the error page.</summary>
+    <Fact>
+    Public Sub ConstitutionCodeWithAnAmpersandIsRefusedOnTheScreen()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrId", "D1B", "TXTCusID", "D1K1")
+        Field(objMaker, "TXTConstCode", "D&B")
+        Assert.Contains("/UL_CustomerMaster_Add.aspx", objMaker.Url)
+        Assert.Contains("Constitution code D&amp;B not found", objMaker.Html)
+    End Sub
+
     <Fact>
     Public Sub OtherBankAccountOpensFromTheCustomerChildMenuWithItsKey()
         Customer("C1O1", "Leela Iyer")
