@@ -40,6 +40,7 @@ Partial Public Class UL_RefinanceClosure
 
             End If
         Catch
+            Throw
         End Try
     End Sub
     Protected Sub gridclaim_PageIndexChanging(ByVal sender As Object, ByVal e As GridViewPageEventArgs)
