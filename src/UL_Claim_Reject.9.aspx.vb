@@ -116,7 +116,6 @@ Partial Class UL_Claim_Reject
             gridclaim.DataSource = dsclaim
             gridclaim.DataBind()
         End If
-        gridclaim.DataBind()
     End Sub
     Public Function FnGridUpdate()
         Try

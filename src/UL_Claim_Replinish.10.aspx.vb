@@ -138,7 +138,6 @@ Partial Public Class UL_Claim_Replinish
             gridclaim.DataSource = dsclaim
             gridclaim.DataBind()
         End If
-        gridclaim.DataBind()
 
     End Sub
 

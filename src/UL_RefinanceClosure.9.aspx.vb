@@ -55,7 +55,6 @@ Partial Public Class UL_RefinanceClosure
             gridclaim.DataSource = dsclaim
             gridclaim.DataBind()
         End If
-        gridclaim.DataBind()
     End Sub
     Function FnGridUpdate()
         Try
