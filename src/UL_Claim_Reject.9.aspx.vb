@@ -35,19 +35,19 @@ Partial Class UL_Claim_Reject
                    "  </Table>" & _
                    " <Table>" & _
                    "    <PageCtlName>ClaimNo</PageCtlName>" & _
-                   "    <PageCtlCaption>Sanction Amount</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Claim No</PageCtlCaption>" & _
                    "  </Table>" & _
                    "<Table>" & _
                    "    <PageCtlName>ClaimAmt</PageCtlName>" & _
-                   "    <PageCtlCaption>Loan Amount</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Claim Amount</PageCtlCaption>" & _
                    "  </Table>" & _
                    "<Table>" & _
                    "    <PageCtlName>RevClaimAmt</PageCtlName>" & _
-                   "    <PageCtlCaption>Revised Loan Amount</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Revised Claim Amount</PageCtlCaption>" & _
                    "  </Table>" & _
                    "<Table>" & _
                    "    <PageCtlName>ContPersn</PageCtlName>" & _
-                   "    <PageCtlCaption>Revised EMI</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Contact Person</PageCtlCaption>" & _
                    "  </Table>" & _
                    "<Table>" & _
                    "    <PageCtlName>RevTenr</PageCtlName>" & _
@@ -55,11 +55,11 @@ Partial Class UL_Claim_Reject
                    "  </Table>" & _
                     " <Table>" & _
                    "    <PageCtlName>Email</PageCtlName>" & _
-                   "    <PageCtlCaption>Revised Mbl</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Email</PageCtlCaption>" & _
                    "  </Table>" & _
                     " <Table>" & _
                    "    <PageCtlName>ExROI</PageCtlName>" & _
-                   "    <PageCtlCaption>Existing Mbl</PageCtlCaption>" & _
+                   "    <PageCtlCaption>Existing ROI</PageCtlCaption>" & _
                    "  </Table>" & _
                     " <Table>" & _
                    "    <PageCtlName>ExTenr</PageCtlName>" & _
