@@ -434,7 +434,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             Dim StrBank As String
             Dim StrTransNo As String
-            StrTransNo = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - Len(StrBank) - 2)
+            StrTransNo = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - InStr(strXMLString, "<SAM_tClaim>") + Len("</SAM_tClaim>"))
             StrBank = Mid(strXMLString, 1, InStr(strXMLString, "<TBLCONTROL>") + 15)
             strXMLHeader1 = StrTransNo
         Catch ex As Exception
