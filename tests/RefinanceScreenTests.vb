@@ -191,6 +191,16 @@ Public Class RefinanceScreenTests
         Assert.Equal("No refinance master record for R7F0", objMaker.Get("/RefiEnq.ashx?fn=FnRefiAccDetails&refiId=R7F0"))
     End Sub
 
+    <Fact>
+    Public Sub NewClaimPutsTheCursorInTheAccountBoxLeftOpen()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Claim")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTRefiId", "F7N1", "TXTEligiId", "FEL1")
+        ' The key boxes close once the new claim's fields open; the refinance account stays open.
+        Assert.Matches("<input[^>]*name=""TXTRefiId""[^>]*disabled", objMaker.Html)
+        Assert.DoesNotMatch("<input[^>]*name=""TXTRefiAc""[^>]*disabled", objMaker.Html)
+        Assert.Contains("document.getElementById('TXTRefiAc').focus()", objMaker.Html)
+    End Sub
+
     ''' <summary>An account created for claim under the refinance and approved.</summary>
     Private Sub AddAccount(StrRefiId As String, StrAcct As String, StrBorrower As String, StrOutstanding As String)
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_RefinanceAcCrtn")
