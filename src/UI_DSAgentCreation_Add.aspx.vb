@@ -173,8 +173,8 @@ Partial Public Class UL_DSAgentCreation_Add
                 FnFillcombo(Me.CBOGSTApplic, "DSAGST")
 
                 'Fix for the mantis-chg#154
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
 
                 '----------- Call Page Specific View Mode Action -------------
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then

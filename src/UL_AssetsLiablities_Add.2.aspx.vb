@@ -111,10 +111,10 @@ Partial Public Class UL_AssetsLiablities_Add
                 objAudTrl.FnCallFrmUIInsertAudit(CStr(Session("UNQID")), "Screen", CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOTypes, "ALT")
                 FnFillcombo(CBOAssetType, "AstLiab")
-                Format(TTDvaluedDt.Text, Global_asax.DateFormat)
-                Format(TTDAcquiredOn.Text, Global_asax.DateFormat)
-                Format(TTDValidFrom.Text, Global_asax.DateFormat)
-                Format(TTDValidTo.Text, Global_asax.DateFormat)
+                If IsDate(TTDvaluedDt.Text) Then TTDvaluedDt.Text = Format(CDate(TTDvaluedDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDAcquiredOn.Text) Then TTDAcquiredOn.Text = Format(CDate(TTDAcquiredOn.Text), Global_asax.DateFormat)
+                If IsDate(TTDValidFrom.Text) Then TTDValidFrom.Text = Format(CDate(TTDValidFrom.Text), Global_asax.DateFormat)
+                If IsDate(TTDValidTo.Text) Then TTDValidTo.Text = Format(CDate(TTDValidTo.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then ProcViewPgOpenAction()
                 ' BtnTriggered is set by the parent and prompt handlers before navigating. It is
                 ' read on the next first load and removed before acting, so it fires only once.

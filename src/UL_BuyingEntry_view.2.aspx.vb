@@ -131,7 +131,7 @@ Partial Public Class UL_BuyingEntry_View
                 ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
-                Format(TTDBuyDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDBuyDate.Text) Then TTDBuyDate.Text = Format(CDate(TTDBuyDate.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()

@@ -148,7 +148,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
                 strDateFormat = Global_asax.DateFormat
 
-                Format(TTDInstrDt.Text, strDateFormat)
+                If IsDate(TTDInstrDt.Text) Then TTDInstrDt.Text = Format(CDate(TTDInstrDt.Text), strDateFormat)
 
                 TTBIntAcctTxn.Language = CStr(Session("evUsrBrwLang"))
 

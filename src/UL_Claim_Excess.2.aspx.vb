@@ -101,7 +101,7 @@ Partial Public Class UL_Claim_Excess
 
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
-                Format(TTDAsonDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDAsonDate.Text) Then TTDAsonDate.Text = Format(CDate(TTDAsonDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If

@@ -128,15 +128,15 @@ Partial Public Class UL_CustomerMaster_Add
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOTitleShrtDescr, "TSD")
-                Format(TTDDOB.Text, Global_asax.DateFormat)
-                Format(TTDExpemFr.Text, Global_asax.DateFormat)
-                Format(TTDExpemto.Text, Global_asax.DateFormat)
+                If IsDate(TTDDOB.Text) Then TTDDOB.Text = Format(CDate(TTDDOB.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpemFr.Text) Then TTDExpemFr.Text = Format(CDate(TTDExpemFr.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpemto.Text) Then TTDExpemto.Text = Format(CDate(TTDExpemto.Text), Global_asax.DateFormat)
                 FnFillcombo(CBOGender, "Gendr")
                 FnFillcombo(CBOGradeLevel, "CUSGRdLVL")
                 FnFillcombo(CBOCustomerType, "CUSTYPE")
                 FnFillcombo(CBOWhetherRepatriate, "com")
-                Format(TTDDtOfLeaving.Text, Global_asax.DateFormat)
-                Format(TTDDtOfLandingIndia.Text, Global_asax.DateFormat)
+                If IsDate(TTDDtOfLeaving.Text) Then TTDDtOfLeaving.Text = Format(CDate(TTDDtOfLeaving.Text), Global_asax.DateFormat)
+                If IsDate(TTDDtOfLandingIndia.Text) Then TTDDtOfLandingIndia.Text = Format(CDate(TTDDtOfLandingIndia.Text), Global_asax.DateFormat)
                 FnFillcombo(CBOAcctCyID, "CY")
                 FnFillChkList(CKLChargeId, "LCharge", HDNAcctCharge)
                 FnFillcombo(CBOIncTaxReq, "ITREQ")
@@ -153,7 +153,7 @@ Partial Public Class UL_CustomerMaster_Add
                 FnFillcombo(CBOTitle, "TSD")
                 FnFillcombo(CBODepndReln, "RelTy")
 
-                Format(TTDDepndDOB.Text, Global_asax.DateFormat)
+                If IsDate(TTDDepndDOB.Text) Then TTDDepndDOB.Text = Format(CDate(TTDDepndDOB.Text), Global_asax.DateFormat)
                 ' These controls post back as soon as they change, so dependent values can be
                 ' filled on the server.
                 TXTConstCode.AutoPostBack = True

@@ -144,31 +144,31 @@ Partial Public Class UL_LFC_Add
 
                 'Create and Select the DropDown list
                 FnFillcombo(CBOLFCTyp, "LFCTyp")
-                Format(TTDLFCSancDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCSancDt.Text) Then TTDLFCSancDt.Text = Format(CDate(TTDLFCSancDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCBlk, "LFCBlk")
-                Format(TTDLFCBlkStDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCBlkStDt.Text) Then TTDLFCBlkStDt.Text = Format(CDate(TTDLFCBlkStDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCBlkEndDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCBlkEndDt.Text) Then TTDLFCBlkEndDt.Text = Format(CDate(TTDLFCBlkEndDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCWthFam, "WthFamily")
 
                 FnFillcombo(CBOLFCDomicPla, "WheRep")
 
 
-                Format(TTDLFCFrmDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCFrmDt.Text) Then TTDLFCFrmDt.Text = Format(CDate(TTDLFCFrmDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCToDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCToDt.Text) Then TTDLFCToDt.Text = Format(CDate(TTDLFCToDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCSurrDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCSurrDt.Text) Then TTDLFCSurrDt.Text = Format(CDate(TTDLFCSurrDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCSurrLEvTyp, "LFCLvTyp")
 
-                Format(TTDLFCLevFrmDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCLevFrmDt.Text) Then TTDLFCLevFrmDt.Text = Format(CDate(TTDLFCLevFrmDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCLevToDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCLevToDt.Text) Then TTDLFCLevToDt.Text = Format(CDate(TTDLFCLevToDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCCarryDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCCarryDt.Text) Then TTDLFCCarryDt.Text = Format(CDate(TTDLFCCarryDt.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     'Assigning Field Access information to the controls

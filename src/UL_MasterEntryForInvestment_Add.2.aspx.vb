@@ -153,10 +153,10 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 ' The audit entry is written only on the first load, never on postbacks.
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
-                Format(TTDDateOfIssue.Text, Global_asax.DateFormat)
-                Format(TTDDateOfPurchase.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
-                Format(TTDDateOfMaturity.Text, Global_asax.DateFormat)
+                If IsDate(TTDDateOfIssue.Text) Then TTDDateOfIssue.Text = Format(CDate(TTDDateOfIssue.Text), Global_asax.DateFormat)
+                If IsDate(TTDDateOfPurchase.Text) Then TTDDateOfPurchase.Text = Format(CDate(TTDDateOfPurchase.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDDateOfMaturity.Text) Then TTDDateOfMaturity.Text = Format(CDate(TTDDateOfMaturity.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
