@@ -176,6 +176,8 @@ Partial Public Class UL_CustomerMaster_Add
             HDNAddressHdn.Value = FnChangeAttrib(HDNAddressHdn.Value)
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddressRdOnly.Value = "Y"
+            Else
+                HDNAddressRdOnly.Value = ""
             End If
             Dim StrScript As String
             StrScript = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNAddressRdOnly').value; argobject.str=document.getElementById('HDNAddressHdn').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNAddressHdn').value=objAdd.str;document.getElementById('ADDAddress').focus();</script>"

@@ -48,6 +48,8 @@ Partial Public Class UL_DirectorDetail_Add
             HDNHdnAddr.Value = FnChangeAttrib(HDNHdnAddr.Value)
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNHdnAddrRd.Value = "Y"
+            Else
+                HDNHdnAddrRd.Value = ""
             End If
 
             Dim script As String = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNHdnAddrRd').value; argobject.str=document.getElementById('HDNHdnAddr').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNHdnAddr').value=objAdd.str;document.getElementById('ADDADDRESS').focus();</script>"

@@ -341,6 +341,8 @@ Partial Public Class UL_EmpMst_Add
             HDNADDHDN.Value = FnChangeAttrib(HDNADDHDN.Value)
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNADDREADHDN.Value = "Y"
+            Else
+                HDNADDREADHDN.Value = ""
             End If
             Dim StrScript As String
             StrScript = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNADDREADHDN').value; argobject.str=document.getElementById('HDNADDHDN').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNADDHDN').value=objAdd.str;document.getElementById('ADDEmpResadd').focus();</script>"

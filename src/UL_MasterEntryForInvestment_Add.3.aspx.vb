@@ -58,6 +58,8 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             HDNHdnAddress.Value = FnChangeAttrib(HDNHdnAddress.Value)
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNHdnAddressRead.Value = "Y"
+            Else
+                HDNHdnAddressRead.Value = ""
             End If
             Dim strScript As String
             strScript = "<script language='javascript'>" & _

@@ -539,10 +539,12 @@ Partial Public Class UL_MasterEntryForInvestment_View
     Private Sub ADDAddress_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ADDAddress.ServerClick
         Try
             HDNAddHdn.Value = FnChangeAttrib(HDNAddHdn.Value)
-            ' View and the "U" and "H" modes open the address dialog read-only. Other modes leave
-            ' HDNAddRdOnly as posted.
+            ' View and the "U" and "H" modes open the address dialog read-only. Other modes clear
+            ' HDNAddRdOnly.
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddRdOnly.Value = "Y"
+            Else
+                HDNAddRdOnly.Value = ""
             End If
             ' The str value returned by the dialog is written back into HDNAddHdn.
             Dim strscript As String = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNAddRdOnly').value; argobject.str=document.getElementById('HDNAddHdn').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNAddHdn').value=objAdd.str;document.getElementById('ADDAddress').focus();</script>"
