@@ -692,7 +692,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             End If
 
             'Om call
-            mDataSet = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Position.SCREEN_NAME) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
+            mDataSet = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Position.SCREEN_NAME) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
             mDataSet.DataSetName = ("menubars")
 
 

@@ -52,8 +52,7 @@ Partial Public Class UL_CustomerMob_Upt
             ' The stamp is the formatted date, two spaces, then TimeSpan.ToString of the time
             ' of day, which keeps fractional seconds, e.g. "<date>  14:07:09.1234567". Now is
             ' read once and used for both the date and the time.
-            Dim dtNow As DateTime = Now
-            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' FuncSetXMLString reads ColnEntVar and dsFlds at this point, so any value set
             ' after this line is not sent with the request.
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -81,8 +80,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Dim dtNow As DateTime = Now
-            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -100,8 +98,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Dim dtNow As DateTime = Now
-            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -119,8 +116,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Dim dtNow As DateTime = Now
-            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -138,8 +134,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Dim dtNow As DateTime = Now
-            Call FnChangeColValues("evDateTime", Format(dtNow.Date, Global_asax.DateFormat) & "  " & dtNow.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

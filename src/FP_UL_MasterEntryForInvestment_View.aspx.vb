@@ -358,7 +358,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             ' The first argument joins the user id, the screen id (position 2), today's date in
             ' Global_asax.DateFormat, two spaces and the time of day. A MID query-string value
             ' takes precedence over position 1 of the hidden field.
-            dsmenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strMenuID, Session("evJobRole"))
+            dsmenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), strMenuID, Session("evJobRole"))
             dsmenu.DataSetName = "menubars"
 
             If dsmenu.Tables.Count > 0 Then

@@ -30,7 +30,7 @@ Partial Public Class UL_CrDetail_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then TimeSpan text, for
             ' example "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrOMErrorMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The reply array must have at least two elements: element 1 is the XML that is parsed
             ' back into ColnEntVar and dsFlds, and element 0 is the message handed to the caller.
@@ -48,7 +48,7 @@ Partial Public Class UL_CrDetail_Add
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Printing sends the request through the same FnSetToDB call as FnExecuteValues, and
             ' then runs the returned tasks the same way.
@@ -66,7 +66,7 @@ Partial Public Class UL_CrDetail_Add
         Dim StrOMErrorMsg() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' CtlName and EventName tell the business layer which field raised the event; the
             ' entered values travel with the call in the same XML.
             StrOMErrorMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -82,7 +82,7 @@ Partial Public Class UL_CrDetail_Add
         Try
             ' Unlike the other entry points, this one does not call FnAssignToDataset first. The
             ' request carries whatever ColnEntVar and dsFlds already hold.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrOMErrorMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMErrorMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = StrOMErrorMsg(0)

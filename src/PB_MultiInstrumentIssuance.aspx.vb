@@ -170,7 +170,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             FnAssignToDataset()
             ' The stamp is the date in DateFormat, two spaces, then TimeOfDay.ToString. For
             ' example, "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now().Date, DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim strValueArr() As String
             strValueArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -189,7 +189,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             Dim strValueArr() As String
             ' This sends the same FnSetToDB request as FnExecuteValues. Save and print differ only
             ' in the caller.
@@ -206,7 +206,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim strValueArr() As String
             ' The back office is told which control and which event fired, along with the full
@@ -224,7 +224,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Try
             ' Unlike the other back-office calls, this does not call FnAssignToDataset first. The
             ' dataset is sent as it stands.
-            FnChangeColValues("evDateTime", Format(Now().Date, DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim strValueArr() As String
             strValueArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -494,7 +494,7 @@ Partial Public Class UL_Nach_umnrno
             Else
                 strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            ChildMnuds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + CStr(Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            ChildMnuds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             ChildMnuds.DataSetName = "menubars"
             If ChildMnuds.Tables.Count > 0 Then
                 ChildMnuds.Tables(0).TableName = "menus"

@@ -179,7 +179,7 @@ Partial Class UL_PerBenefit_Add
             ' The timestamp is set after the page values are copied in, so it is not overwritten
             ' by them. It is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' which carries fractional seconds when they are not zero.
-            FnChangeColValues("evDateTime", Format(DateTime.Now.Date, Global_asax.DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Create XMLMsg Use Function SetXMLString
             strXmlString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             'Use Function SetToDB of objOMan
@@ -202,7 +202,7 @@ Partial Class UL_PerBenefit_Add
             Dim VarRtn() As String
             ' Assigning Data Into DS
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(DateTime.Now.Date, Global_asax.DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Create XMLMsg Use Function SetXMLString
             strXmlString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             'Use Function SetToDB of objOMan
@@ -227,7 +227,7 @@ Partial Class UL_PerBenefit_Add
             Dim VarRtn() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(DateTime.Now.Date, Global_asax.DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strXmlString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg) 'Create XMLMsg Use Function SetXMLString
             VarRtn = objOMan.FnCallFrmUIEvent(strXmlString, CtlName, EventName, blnAllowOverride) 'Use Function SetToDB of objOMan
             objXmlMsg.FuncGetXMLString(VarRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -244,7 +244,7 @@ Partial Class UL_PerBenefit_Add
             Dim VarRtn() As String
             ' No FnAssignToDataset here: on first load the page has no entries yet, and the
             ' defaults come back from FnInitPage.
-            FnChangeColValues("evDateTime", Format(DateTime.Now.Date, Global_asax.DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strXmlString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg) 'Create XMLMsg Use Function SetXMLString
             VarRtn = objOMan.FnInitPage(strXmlString, blnAllowOverride) 'Use Function FnInitPage of objOMan
             objXmlMsg.FuncGetXMLString(VarRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

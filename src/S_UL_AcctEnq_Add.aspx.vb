@@ -47,7 +47,7 @@ Partial Public Class UL_AcctEnq_Add
             ' This runs on every request, postbacks included, so menu rights are checked each
             ' time. Element 0 is "-1" when the menu is allowed; otherwise element 1 holds the
             ' message that is shown.
-            BSesstionErr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            BSesstionErr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If BSesstionErr(0) <> "-1" Then
 
                 ' This flag makes a rights failure a two-step process. The first failing request

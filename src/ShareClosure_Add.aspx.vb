@@ -358,7 +358,7 @@ Partial Public Class UL_ShareClosure_Add
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the TimeSpan text
             ' of the time, for example "<date>  14:05:09.1234567". The fraction is dropped when it
             ' is zero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' FnSetToDB must return at least two elements: element 1 is the reply XML, which is
             ' read back into dsFlds, and element 0 is passed back to the caller. With fewer
             ' elements this throws IndexOutOfRangeException.
@@ -380,7 +380,7 @@ Partial Public Class UL_ShareClosure_Add
         Dim strReturnVal() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same sequence as FnExecuteValues, including the FnSetToDB call.
             strReturnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
@@ -398,7 +398,7 @@ Partial Public Class UL_ShareClosure_Add
         Dim strReturnVal() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The name of the control that raised the event and the event name go to the server
             ' together with the whole dataset.
             strReturnVal = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -418,7 +418,7 @@ Partial Public Class UL_ShareClosure_Add
         Try
             ' Unlike the other server calls, this one does not call FnAssignToDataset first. The
             ' dataset is sent as it is, without current control values.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strReturnVal = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strReturnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -338,7 +338,7 @@ Partial Public Class UL_ShareSales_Add
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day.
             ' For example, it might read 25/03/2011  14:05:09.1234567 when DateFormat is
             ' dd/MM/yyyy.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RtnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' RtnVal(1) holds the returned XML and is merged back into dsFlds. RtnVal(0) is the
             ' result handed to the caller.
@@ -358,7 +358,7 @@ Partial Public Class UL_ShareSales_Add
             Dim RtnVal() As String
             ' This follows the same order as FnExecuteValues: assign, timestamp, send, merge the
             ' reply, then run the tasks.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RtnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = RtnVal(0)
@@ -372,7 +372,7 @@ Partial Public Class UL_ShareSales_Add
         Try
             Call Me.FnAssignToDataset()
             Dim RtnVal() As String
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The control and event names tell the business layer which UI event it is handling.
             RtnVal = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -388,7 +388,7 @@ Partial Public Class UL_ShareSales_Add
             Dim RtnVal() As String
             ' No FnAssignToDataset here, so page initialisation sends the dataset as it already
             ' stands.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RtnVal = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = RtnVal(0)

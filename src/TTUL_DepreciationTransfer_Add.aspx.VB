@@ -261,7 +261,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strListItems As String = "<Select>", i As Integer, dsListItems As DataSet
             Dim strListSelVal As String = ""
             Dim ActRowsCount As Integer
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsListItems = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strListItems = ctrlName.SelectedItem.Text
@@ -439,7 +439,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strRtn() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("dd MM yyyy"), blnOmWriteXML)
             strRtn = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strRtn(0)
@@ -455,7 +455,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strReturn() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", "" + Format(Now.Date, "dd MM yyyy") + "  " + Now.TimeOfDay.ToString(), blnOmWriteXML)
+            FnChangeColValues("evDateTime", "" + FnDateTimeStamp("dd MM yyyy"), blnOmWriteXML)
             strReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strReturn(0)

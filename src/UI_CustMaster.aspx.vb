@@ -50,7 +50,7 @@ Partial Public Class UL_CustomerMaster_View
 
                 ' UNQID must be set before the rights check below, which passes it in.
                 Session("UNQID") = Session.SessionID 'Assigning unique id to session variable
-                strRtnValues = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+                strRtnValues = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
                 ' Any first value other than "-1" means menu rights were refused. The page then
                 ' exits before any storage is written.
                 If strRtnValues(0) <> "-1" Then 'check for rights

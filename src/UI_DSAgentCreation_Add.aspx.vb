@@ -82,7 +82,7 @@ Partial Public Class UL_DSAgentCreation_Add
             ' Element 0 is "-1" when the menu is valid; otherwise element 1 holds the message.
             ' The timestamp is the date in Global_asax.DateFormat, two spaces, then the time
             ' of day.
-            MnuValidReturn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            MnuValidReturn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             '-- Page validity check 
             If MnuValidReturn(0) <> "-1" Then

@@ -59,7 +59,7 @@ Partial Public Class UL_EmpLeave_Add
 
             ' A result of "-1" in element 0 means access was granted. Any other value carries the
             ' message text in element 1.
-            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             'The IF condition is added to check whether error occurs in the above function or not.
             If arrRetVal(0) <> "-1" Then

@@ -121,7 +121,7 @@ Partial Public Class UL_FAM_Vehinsur
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then TimeOfDay, for
             ' example "... 14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim TmpArr() As String
             ' TmpArr(0) is the value returned to the caller. TmpArr(1) is XML that is loaded back
             ' into ColnEntVar and dsFlds, so the array needs at least two elements.
@@ -144,7 +144,7 @@ Partial Public Class UL_FAM_Vehinsur
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim TmpArr() As String
             TmpArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(TmpArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -160,7 +160,7 @@ Partial Public Class UL_FAM_Vehinsur
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim TmpArr() As String
 
@@ -182,7 +182,7 @@ Partial Public Class UL_FAM_Vehinsur
     ''' </summary>
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim TmpArr() As String
             TmpArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(TmpArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -110,7 +110,7 @@ Partial Public Class UL_FAM_Vehinsur
             ' The menu-rights check runs on every request, first load and postback alike. Any
             ' first element other than "-1" stops the request before the storage save at the end
             ' of this method.
-            StrRtnMsgArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnMsgArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not StrRtnMsgArr(0) = "-1" Then
                 ' The first rejected request shows the returned message and sets the flag. Any
                 ' later rejected request with the flag set goes to ProcBtnUp instead.

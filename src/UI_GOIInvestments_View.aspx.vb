@@ -63,7 +63,7 @@ Partial Public Class UL_GOIInvestments_View
             ' The session id becomes UNQID, which the menu check and the audit entry below both
             ' send.
             Session("UNQID") = Session.SessionID
-            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' An element 0 other than "-1" means the menu check failed, and element 1 then holds
             ' the message. The first failure sets IsFromPostBack and shows the message. If the
             ' flag is already set, the page goes up instead of showing it again.

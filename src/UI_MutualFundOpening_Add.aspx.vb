@@ -42,7 +42,7 @@ Partial Class UL_MutualFundOpening_Add
             ' UNQID must be set before the menu check and the audit entry, because both use it.
             Session("UNQID") = Session.SessionID
 
-            StrExpMsg = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session.Item("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session.Item("evBrId")), CStr(Session.Item("evJobRole")), StrErrMsg)
+            StrExpMsg = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session.Item("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session.Item("evBrId")), CStr(Session.Item("evJobRole")), StrErrMsg)
 
             ' Any first element other than "-1" means the menu check failed, and element 1 holds
             ' the message. The first failure shows the message and sets IsFromPostBack. A later

@@ -84,7 +84,7 @@ Partial Public Class UL_Nach_umnrno
             ' The session id is stored as UNQID on every load because the menu check and the audit
             ' call both use it as their key.
             Session("UNQID") = Session.SessionID
-            Dim StrSecurity() As String = objSecurity.FuncisMnuValid(Session("UNQID"), CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrSecurity() As String = objSecurity.FuncisMnuValid(Session("UNQID"), CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Any first element other than "-1" keeps the user out of the screen. The first time,
             ' a message page is shown with StrSecurity(1). Once IsFromPostBack is set, later

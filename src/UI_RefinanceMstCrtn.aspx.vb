@@ -107,7 +107,7 @@ Partial Public Class UL_RefinanceMstCrtn
             ' Element 0 is "-1" when access is valid; otherwise element 1 carries the message
             ' text. The access time is sent as the formatted date, two spaces, then the time of
             ' day.
-            StrArrRtnMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrRtnMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             '''The data in the Hidden variables should get clear during the btn Up or Btn Close

@@ -60,7 +60,7 @@ Partial Public Class UL_Transfer_Add
             Session("UNQID") = Session.SessionID
 
             ''Validating the Menu
-            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" is a menu failure, and element 1 holds its
             ' message. The first failure shows the message and sets IsFromPostBack. A later
             ' pass with that flag set goes up a page instead.

@@ -62,7 +62,7 @@ Partial Public Class UL_AdvacateCreation_Add
             ' The menu check returns "-1" in the first element when the page is allowed for this
             ' user, branch and role; any other value is an error, with its text in the second
             ' element.
-            Dim arrvalid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim arrvalid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' The first failure sets the ViewState flag and shows the message page. A later
             ' postback that fails again goes to ProcBtnUp instead of showing the message a second
             ' time.

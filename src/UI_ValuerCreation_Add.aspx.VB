@@ -109,7 +109,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 IsChildPage = CBool(ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If ArrMnuAcs(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()

@@ -434,7 +434,7 @@ Partial Public Class UL_Collection_Add
             strVal = ""
             ' Stamped before the request XML is built, so the list request carries the current
             ' time: the date, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             objListDs = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -622,7 +622,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Save passes the override flag as text ("True" or "False"); the fetch and delete
             ' calls pass the Boolean itself.
             strTempArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -642,7 +642,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strTempArray(0)
@@ -659,7 +659,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; these requests differ only by what ColnEntVar
             ' and dsFlds already hold.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -679,7 +679,7 @@ Partial Public Class UL_Collection_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Same fetch call as FnRetValues and FnGetUnauthorised.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -698,7 +698,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same fetch call as FnRetValues and FnGetUnauthorised.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -717,7 +717,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTempArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = strTempArray(0)

@@ -78,7 +78,7 @@ Partial Public Class UL_PritaLixIssue_Add
             ' The session ID serves as the unique ID passed to the menu check and the audit entry.
             Session("UNQID") = Session.SessionID
 
-            Dim strarr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), (Format(Now.Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strarr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), (FnDateTimeStamp(Global_asax.DateFormat)), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' A result other than "-1" is shown once, with strarr(1) as the message.
             ' IsFromPostBack then makes the next request go up a level instead of showing it
             ' again.

@@ -56,7 +56,7 @@ Partial Public Class UL_15GH_mst_Add
             End If
 
             Session("UNQID") = Session.SessionID
-            Dim tmpFuncCollection() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, _
+            Dim tmpFuncCollection() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), _
                                       CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' "-1" means the menu right is valid. Any other value is a failure, and element 1
             ' holds its message.

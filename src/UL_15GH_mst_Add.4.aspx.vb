@@ -326,7 +326,7 @@ Partial Public Class UL_15GH_mst_Add
             ' evDateTime is written into the entity values before they are serialized for the list
             ' request. Example: the date in Global_asax.DateFormat, two spaces, then a time such
             ' as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             DsSearch = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             ' The selection is read before Items.Clear so it can be restored after the refill.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -454,7 +454,7 @@ Partial Public Class UL_15GH_mst_Add
             ' Screen values must be in the dataset before serialization, or stale values are sent.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the returned result. Element 1 is the reply XML, loaded back into the
             ' entity values before FnExecuteTask runs, so the tasks see the reply.
             StrArrValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -471,7 +471,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim Commit As Boolean
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArrValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrArrValues(0)
@@ -487,7 +487,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim Commit As Boolean
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This request is built and sent the same way as in FnRetValues.
             StrArrValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -504,7 +504,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim Commit As Boolean
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This request is built and sent the same way as in FnRetValues.
             StrArrValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -521,7 +521,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim Commit As Boolean
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This request is built and sent the same way as in FnRetValues.
             StrArrValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -538,7 +538,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim Commit As Boolean
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The reply is loaded the same way as for a save, so the screen reflects the delete
             ' result.
             StrArrValues = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

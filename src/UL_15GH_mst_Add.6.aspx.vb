@@ -746,7 +746,7 @@ Partial Public Class UL_15GH_mst_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' e.g. "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim SaveXml() As String
             ' FnAssignToDataset must run first so the serialised XML holds the current control
             ' values. SaveXml(0) is the value returned to the caller and SaveXml(1) is the dataset
@@ -767,7 +767,7 @@ Partial Public Class UL_15GH_mst_Add
     Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim SaveXml() As String
             ' This is the same round trip as FnExecuteValues, so printing also sends the entries
             ' through FnSetToDB.
@@ -785,7 +785,7 @@ Partial Public Class UL_15GH_mst_Add
         Dim SaveXml() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' CtlName and EventName go to the business layer with the data so it can apply the
             ' change handling for that field.
             SaveXml = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -804,7 +804,7 @@ Partial Public Class UL_15GH_mst_Add
             ' Page initialisation builds the dataset with FnInitDataset rather than
             ' FnAssignToDataset, so no control values are read.
             FnInitDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             SaveXml = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(SaveXml(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -353,7 +353,7 @@ Partial Public Class UL_AcctEnq_Add
 			End If
 			' The first argument joins user id, screen, today's date, two spaces and the time
 			' of day, so each call gets its own key.
-			dsChilddetl = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+			dsChilddetl = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 			dsChilddetl.DataSetName = "menubars"
 			If dsChilddetl.Tables.Count > 0 Then
 				dsChilddetl.Tables(0).TableName = "menus"

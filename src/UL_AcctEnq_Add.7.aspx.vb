@@ -346,7 +346,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim strFVAlue As String = "" ' Stores the generated String
             ' The value is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "<date>  14:05:09.1234567".
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             dsmsg = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear, which would otherwise discard it,
             ' so it can be selected again after the reload.
@@ -514,7 +514,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The override flag is sent as the text "True" or "False". The fetch methods pass it
             ' as a Boolean.
             StrReturn = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -536,7 +536,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The pending, history and draft methods make this same call. The requests differ only
             ' in what ColnEntVar and dsFlds hold at call time.
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), (blnAllowOverride))
@@ -556,7 +556,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), (blnAllowOverride))
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)
@@ -574,7 +574,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)
@@ -592,7 +592,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)

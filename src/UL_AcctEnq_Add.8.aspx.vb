@@ -19,7 +19,7 @@ Partial Public Class UL_AcctEnq_Add
             FnAssignToDataset()
             ' Stamps the request with the date in Global_asax.DateFormat, two spaces, then the
             ' time of day, for example "...  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim dsMsg() As String
             ' dsMsg(0) is returned to the caller and dsMsg(1) carries the reply XML, so the back
@@ -467,7 +467,7 @@ Partial Public Class UL_AcctEnq_Add
     Public Function FnExecuteValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim dsMsg() As String
             objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -481,7 +481,7 @@ Partial Public Class UL_AcctEnq_Add
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim dsMsg() As String
             objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -495,7 +495,7 @@ Partial Public Class UL_AcctEnq_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim dsMsg() As String
             ' blnAllowOverride travels as text here, so the back end receives "True" or "False".
@@ -510,7 +510,7 @@ Partial Public Class UL_AcctEnq_Add
     End Function
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim dsMsg() As String
             ' Page init does not call FnAssignToDataset, so dsFlds goes out as it already stands

@@ -607,7 +607,7 @@ Partial Public Class UL_AdvacateCreation_Add
             ' The first argument joins the user id, the screen id, today's date in
             ' Global_asax.DateFormat, two spaces and the current time of day, so it differs on
             ' every call.
-            dsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMid, Session("evJobRole"))
+            dsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMid, Session("evJobRole"))
             ' GetXml uses the DataSet name as the root tag and the table names as element
             ' tags, so these renames shape the XML that Xml2 receives.
             dsXml.DataSetName = "menubars"

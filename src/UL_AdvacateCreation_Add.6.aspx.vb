@@ -399,7 +399,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             ' The time stamp is set before the message is built, so the list request carries it.
             ' It is the date, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsPurpose = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
 
             ' The current selection is captured before Items.Clear so it can be reselected after
@@ -533,7 +533,7 @@ Partial Public Class UL_AdvacateCreation_Add
             ' Control values are copied to the dataset and the time stamp is set before the XML
             ' request is built, so both go in the same message.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' strVal(0) is the status returned to the caller. strVal(1) is XML that is parsed back
             ' into ColnEntVar and dsFlds before FnExecuteTask runs.
             strVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -551,7 +551,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             Dim strVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(strVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strVal(0)
@@ -567,7 +567,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             Dim strVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The unauthorised, history and draft fetches make the same FnFetchFrmDB call. Their
             ' requests differ only in the column values current at call time.
             strVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -584,7 +584,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             Dim strVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(strVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strVal(0)
@@ -600,7 +600,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             Dim strVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(strVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strVal(0)
@@ -616,7 +616,7 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
             Dim strVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The delete follows the same order as the save: dataset, time stamp, request, then
             ' parsing of the returned XML into the page state.
             strVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -269,7 +269,7 @@ Partial Public Class UL_AdvacateCreation_Add
             ' the time of day, so the time part looks like "14:07:09.1234567" (the fraction
             ' appears only when non-zero). It is stamped after FnAssignToDataset so the value sent
             ' is the one from this call.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRetMsg() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strRetMsg(0)
@@ -284,7 +284,7 @@ Partial Public Class UL_AdvacateCreation_Add
     Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRetMsg() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strRetMsg(0)
@@ -300,7 +300,7 @@ Partial Public Class UL_AdvacateCreation_Add
     Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRetMsg() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strRetMsg(0)
@@ -315,7 +315,7 @@ Partial Public Class UL_AdvacateCreation_Add
     ''' </summary>
     Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRetMsg() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strRetMsg(0)

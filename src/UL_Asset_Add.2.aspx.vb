@@ -59,7 +59,7 @@ Partial Public Class UL_Asset_Add
             ' UNQID must be set before the menu check and the audit call, which both pass it
             ' as the unique id.
             Session("UNQID") = Session.SessionID
-            ScrTypeArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ScrTypeArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Element 0 equal to "-1" means the menu is valid; any other value denies access,
             ' and element 1 holds the message to show.
             If ScrTypeArr(0) <> "-1" Then

@@ -619,7 +619,7 @@ Partial Public Class UL_Asset_Add
             End If
             ' The first argument joins user id, field 2 of the hidden value, today's date in
             ' Global_asax.DateFormat, two spaces and the time of day, so it differs on every call.
-            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMainTB, Session("evJobRole"))
+            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMainTB, Session("evJobRole"))
 
             dsMenuBars.DataSetName = "menubars"
             If dsMenuBars.Tables.Count > 0 Then

@@ -348,7 +348,7 @@ Partial Public Class UL_Asset_Add
             strlistvalue = ""
             ' The list request is stamped with the current date and time like every other request
             ' to objOMan.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, _
                     objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -475,7 +475,7 @@ Partial Public Class UL_Asset_Add
             ' Current field values are copied into the dataset before the request XML is built, so
             ' the saved data matches the screen.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             strArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' strArr(0) is the result returned to the caller, and strArr(1) is the reply XML,
@@ -491,7 +491,7 @@ Partial Public Class UL_Asset_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -505,7 +505,7 @@ Partial Public Class UL_Asset_Add
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             ' This request is built the same way as in FnRetValues, so which records come back
             ' depends only on the values already set in ColnEntVar and dsFlds.
@@ -521,7 +521,7 @@ Partial Public Class UL_Asset_Add
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -535,7 +535,7 @@ Partial Public Class UL_Asset_Add
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -549,7 +549,7 @@ Partial Public Class UL_Asset_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArr() As String
             ' The reply is loaded back and the field rules run again, as after a save, so the
             ' screen shows the state returned by the delete.

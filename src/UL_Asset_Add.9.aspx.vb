@@ -314,7 +314,7 @@ Partial Public Class UL_Asset_Add
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then
             ' TimeOfDay.ToString. The time part looks like 14:05:09.1234567 when there are
             ' fractional seconds, or 14:05:09 when there are none.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim SplitValue() As String
             ' The manager's reply must have at least two elements. Element 0 is the return value
@@ -336,7 +336,7 @@ Partial Public Class UL_Asset_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim SplitValue() As String
             SplitValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(SplitValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -355,7 +355,7 @@ Partial Public Class UL_Asset_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim SplitValue() As String
             SplitValue = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -374,7 +374,7 @@ Partial Public Class UL_Asset_Add
     ''' </summary>
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim SplitValue() As String
             SplitValue = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -58,7 +58,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' audit entry.
             Session("UNQID") = Session.SessionID
             ' The timestamp passed is the formatted date, two spaces, then the time of day.
-            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' Any result other than "-1" fails the menu check. The first failure shows
             ' StrMnuValid(1) as a prompt. If the check fails again once IsFromPostBack is set, the
             ' page moves up directly.

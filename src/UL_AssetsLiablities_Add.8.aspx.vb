@@ -600,7 +600,7 @@ Partial Public Class UL_AssetsLiablities_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day, for
             ' example 14:05:09.1234567.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRtnParam() As String
             ' The whole dataset, with these table and column names, is sent to FuncSetXMLString.
             ' Renaming a table or column changes what FnSetToDB receives. Element 1 of the result

@@ -12,7 +12,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' Stamps evDateTime as the date in Global_asax.DateFormat, two spaces, then the time
             ' of day. Controls must be copied into the dataset first, and the stamp comes after so
             ' that copy cannot replace it.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False) 'OM Integration
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'OM Integration
             'Call OM which will return an array of string after updation of data to DB
             Dim aryRtnVals As String()
             ' Element 0 of the reply is the result for the caller. Element 1 is XML that is parsed
@@ -36,7 +36,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Dim strReturn As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False) 'OM Integration
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'OM Integration
             Dim aryRtnVals As String()
             aryRtnVals = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride), String())
             objXmlMsg.FuncGetXMLString(aryRtnVals(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -55,7 +55,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
             ' Unlike the save and event paths, this does not copy control values first. It sends
             ' whatever dsFlds holds now.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False) 'OM Integration
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'OM Integration
             Dim aryRtnVals As String()
             aryRtnVals = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(aryRtnVals(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

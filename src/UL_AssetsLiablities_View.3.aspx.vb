@@ -58,7 +58,7 @@ Partial Public Class UL_AssetsLiablities_View
 
             ' Element 0 of the result must be "-1" for the page to proceed. Any other value is a
             ' denial, and element 1 holds the message to show.
-            strAllowDenyUrl = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strAllowDenyUrl = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             'Checks to see that the user is valid 
             If Not strAllowDenyUrl(0) = "-1" Then

@@ -400,7 +400,7 @@ Partial Public Class UL_AssetsLiablities_View
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' hh:mm:ss with fractional seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)
@@ -416,7 +416,7 @@ Partial Public Class UL_AssetsLiablities_View
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)
@@ -428,7 +428,7 @@ Partial Public Class UL_AssetsLiablities_View
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)
@@ -440,7 +440,7 @@ Partial Public Class UL_AssetsLiablities_View
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)
@@ -452,7 +452,7 @@ Partial Public Class UL_AssetsLiablities_View
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)
@@ -464,7 +464,7 @@ Partial Public Class UL_AssetsLiablities_View
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim FnValue() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return FnValue(0)

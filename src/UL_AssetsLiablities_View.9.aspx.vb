@@ -470,7 +470,7 @@ Partial Public Class UL_AssetsLiablities_View
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 1 of the reply is the XML loaded back into dsFlds. Element 0 is what the
             ' caller gets back.
             ReturnStringArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -488,7 +488,7 @@ Partial Public Class UL_AssetsLiablities_View
         Try
             Dim ReturnStringArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ReturnStringArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(ReturnStringArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = ReturnStringArray(0)
@@ -505,7 +505,7 @@ Partial Public Class UL_AssetsLiablities_View
         Try
             Dim ReturnStringArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ReturnStringArray = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(ReturnStringArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = ReturnStringArray(0)
@@ -522,7 +522,7 @@ Partial Public Class UL_AssetsLiablities_View
     Public Function FnPageInitFuncs() As String
         Try
             Dim ReturnStringArray() As String
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ReturnStringArray = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(ReturnStringArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = ReturnStringArray(0)

@@ -69,7 +69,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
             'Calls Function to check the Page Right of the user
             arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
-                                                   Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+                                                   FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             'Check whether Page is disabled or not
             If arrRetVal(0) <> "-1" Then
                 'If the page is already visited and came back again to the page then enables all button

@@ -390,7 +390,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
             ' The timestamp is set before the XML message is built, so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -587,7 +587,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             FnAssignToDataset()
             ' The timestamp is the date in Global_asax.DateFormat, then two spaces, then
             ' TimeOfDay.ToString, for example "...  14:05:09".
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             ' Element 1 of the result is XML that is loaded back into dsFlds. Element 0 is the
@@ -615,7 +615,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -638,7 +638,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))
@@ -652,7 +652,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))
@@ -666,7 +666,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))

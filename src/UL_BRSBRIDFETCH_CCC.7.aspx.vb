@@ -27,7 +27,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then TimeSpan.ToString
             ' of the time of day. For example, the time part reads "14:05:09.1234567" when there
             ' are fractional seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)   'Added string for DB synchronization
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
             '***Calling OM delete function***
             aryScrVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the reply is the XML that refills dsFlds. Element 0 is handed back to
@@ -561,7 +561,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Try
             Dim aryScrVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)   'Added string for DB synchronization
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
             objXmlMsg.FuncGetXMLString(aryScrVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             '***Returning the revert value to the UI through aspx page***
             FnExecuteValues = aryScrVal(0)
@@ -575,7 +575,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Try
             Dim aryScrVal() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)   'Added string for DB synchronization
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
             objXmlMsg.FuncGetXMLString(aryScrVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             '***Returning the revert value to the UI through aspx page***
             FnPrintValues = aryScrVal(0)
@@ -589,7 +589,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Try
             Dim aryScrVal(1) As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)   'Added string for DB synchronization
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
             ' The control and event names tell the business layer which UI event fired. The same
             ' send-and-reload order applies as for delete.
             aryScrVal = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
@@ -604,7 +604,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     Public Function FnPageInitFuncs() As String
         Try
             Dim aryScrVal(1) As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)   'Added string for DB synchronization
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
             ' Unlike the other calls, this one sends dsFlds without first copying from the
             ' controls. So dsFlds must already exist, built by FnInitDataset.
             aryScrVal = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -33,7 +33,7 @@ Partial Class UL_BillUpdate_Add
             Session("UNQID") = Session.SessionID
             ' Any first element other than "-1" means the menu right was refused, and the second
             ' element holds the message to show.
-            Dim arrMnuData As String() = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim arrMnuData As String() = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not arrMnuData(0) = "-1" Then
                 ' The first refusal shows the message and sets IsFromPostBack. A later request
                 ' that still fails goes up a level instead.

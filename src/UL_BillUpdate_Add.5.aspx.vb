@@ -287,7 +287,7 @@ Partial Public Class UL_BillUpdate_Add
             Else
                 strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 1)
             End If
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value(), 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value(), 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

@@ -357,7 +357,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrPrevVal As String = ""
             ' The timestamp is the date in Global_asax.DateFormat, two spaces, then the time of
             ' day, e.g. "…  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsList As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The previous selection is read before Clear, which would lose it.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -511,7 +511,7 @@ Partial Public Class UL_BillUpdate_Add
             ' request XML is built. Part 0 of the result is returned, and part 1 is parsed back
             ' into ColnEntVar and dsFlds before FnExecuteTask runs.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRsltArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRsltArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrRsltArr(0)
@@ -530,7 +530,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRsltArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrRsltArr(0)
@@ -548,7 +548,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same call and arguments as FnRetValues, so the fetch differs only by the values
             ' ColnEntVar and dsFlds already hold.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -568,7 +568,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; the history result depends only on the values
             ' already set.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -588,7 +588,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; the draft result depends only on the values
             ' already set.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -608,7 +608,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Follows the same steps as FnSaveValues, with FnDeleteFrmDB as the business-layer
             ' call.
             StrRsltArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

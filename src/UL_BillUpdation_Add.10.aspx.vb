@@ -437,7 +437,7 @@ Partial Public Class UL_BillUpdation_Add
             FnAssignToDataset()
             ' Stamps the event time as the date in Global_asax.DateFormat, two spaces, then the
             ' time of day, e.g. "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the result is returned to the caller. Element 1 is XML that is loaded
             ' back into dsFlds.
             strarry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -454,7 +454,7 @@ Partial Public Class UL_BillUpdation_Add
         Dim strarry() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strarry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strarry(0)
@@ -469,7 +469,7 @@ Partial Public Class UL_BillUpdation_Add
         Dim strarry() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strarry = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strarry(0)
@@ -487,7 +487,7 @@ Partial Public Class UL_BillUpdation_Add
     Public Function FnPageInitFuncs() As String
         Dim strarry() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strarry = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strarry(0)

@@ -583,7 +583,7 @@ Partial Public Class UL_BillUpdation_Add
 
             ' The first argument is built from user id, module id, current date, two spaces and
             ' time of day.
-            dsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now().Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMnID, Session("evJobRole"))
+            dsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMnID, Session("evJobRole"))
             dsChildMnu.DataSetName = "menubars"
 
             If dsChildMnu.Tables.Count > 0 Then

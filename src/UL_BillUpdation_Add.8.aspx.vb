@@ -293,7 +293,7 @@ Partial Public Class UL_BillUpdation_Add
         Dim k As Integer
         Dim dtList As DataTable
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 StrSelectText = ctrlName.SelectedItem.Text
@@ -428,7 +428,7 @@ Partial Public Class UL_BillUpdation_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "…  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             arrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -443,7 +443,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During View/Update
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             arrMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -458,7 +458,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Authorization
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. What comes back depends only on the values already in
             ' ColnEntVar and dsFlds.
@@ -475,7 +475,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During History
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. Only the values already set in ColnEntVar and dsFlds
             ' differ.
@@ -492,7 +492,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Draft
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. Only the values already set in ColnEntVar and dsFlds
             ' differ.
@@ -509,7 +509,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Delete
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same sequence as FnSaveValues, but the request goes to FnDeleteFrmDB.
             arrMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

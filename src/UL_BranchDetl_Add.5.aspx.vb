@@ -32,7 +32,7 @@ Partial Public Class UL_BranchDetl_Add
                 strUsrPrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            DsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strUsrPrcId, Session("evJobRole"))
+            DsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(DateFormat), StrToolTxt, Session("evUsrId"), strUsrPrcId, Session("evJobRole"))
 
             DsChildMnu.DataSetName = "menubars"
 

@@ -55,7 +55,7 @@ Partial Public Class UL_BuyingEntry_Add
             ''-
             Session("UNQID") = Session.SessionID
             'checking for validity of menu rights for the User id
-            Dim ArrData() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrData() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" stops normal loading, and ArrData(1) carries the
             ' message. The first time, the message is shown and IsFromPostBack is set. A later
             ' request that finds the flag already set goes up through ProcBtnUp instead of showing

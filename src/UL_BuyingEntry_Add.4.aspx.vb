@@ -321,7 +321,7 @@ Partial Public Class UL_BuyingEntry_Add
 
             ' The first argument joins the user id, the screen id, today's date in the application
             ' format, two spaces and the time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
 
             If dsMenu.Tables.Count > 0 Then

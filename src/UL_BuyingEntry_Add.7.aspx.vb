@@ -299,7 +299,7 @@ Partial Public Class UL_BuyingEntry_Add
             Dim TextVal As String = "<Select>"
             Dim ValueVal As String = ""
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dsDesc = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -398,7 +398,7 @@ Partial Public Class UL_BuyingEntry_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             Dim StrXmlString() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrXmlString(0)
@@ -413,7 +413,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrXmlString(0)
@@ -427,7 +427,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = StrXmlString(0)
@@ -441,7 +441,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = StrXmlString(0)
@@ -455,7 +455,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrXmlString(0)
@@ -469,7 +469,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = StrXmlString(0)

@@ -568,7 +568,7 @@ Partial Public Class UL_BuyingEntry_Add
             ' evDateTime is the date in Global_asax.DateFormat, then two spaces, then TimeOfDay in
             ' full. For example the time part reads "14:05:09.1234567", fractional seconds
             ' included.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Arr As String()
             '---Call the Class to Save the values background---
             Arr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -589,7 +589,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             '---Assign the UI values in to the Dataset---
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Arr As String()
             '---Call the Class to Save the values background---
             Arr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -607,7 +607,7 @@ Partial Public Class UL_BuyingEntry_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Arr As String()
             ' This works like FnExecuteValues, but also passes the control name and event name, so
             ' the back end can tell which UI event fired.
@@ -625,7 +625,7 @@ Partial Public Class UL_BuyingEntry_Add
     '******************************************************************************
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arr() As String
             ' FnAssignToDataset is not called here. The page-initialize call sends dsFlds as it
             ' currently stands, not the screen values.

@@ -359,7 +359,7 @@ Partial Public Class UL_BuyingEntry_View
             End If
             ' The first argument is the user id, the screen id, today's date, two spaces and
             ' the time of day, joined in that order.
-            objDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), StrMenuid, Session("evJobRole"))
+            objDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuid, Session("evJobRole"))
             objDS.DataSetName = "menubars"
             If objDS.Tables.Count > 0 Then
                 objDS.Tables(0).TableName = "menus"

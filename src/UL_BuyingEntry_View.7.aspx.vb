@@ -409,7 +409,7 @@ Partial Public Class UL_BuyingEntry_View
 
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -423,7 +423,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -443,7 +443,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -460,7 +460,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -477,7 +477,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -495,7 +495,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)

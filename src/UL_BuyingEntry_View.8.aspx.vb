@@ -423,7 +423,7 @@ Partial Public Class UL_BuyingEntry_View
             FnAssignToDataset()
             ' Stamps the request time. The date uses the application's DateFormat, followed by two
             ' spaces and TimeOfDay, so 2:05:09.1234567 PM gives a time part of "14:05:09.1234567".
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CStr(Now.TimeOfDay.ToString), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strAllValidationXML = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strAllValidationXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strAllValidationXML(0)
@@ -441,7 +441,7 @@ Partial Public Class UL_BuyingEntry_View
         Try
             Dim strAllValidationXML(1) As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CStr(Now.TimeOfDay.ToString), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strAllValidationXML = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strAllValidationXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strAllValidationXML(0)
@@ -461,7 +461,7 @@ Partial Public Class UL_BuyingEntry_View
         Try
             Dim strAllValidationXML(1) As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CStr(Now.TimeOfDay.ToString), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strAllValidationXML = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride), String())
             objXmlMsg.FuncGetXMLString(strAllValidationXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strAllValidationXML(0)
@@ -477,7 +477,7 @@ Partial Public Class UL_BuyingEntry_View
     Public Function FnPageInitFuncs() As String
         Try
             Dim strAllValidationXML(1) As String
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CStr(Now.TimeOfDay.ToString), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strAllValidationXML = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strAllValidationXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strAllValidationXML(0)

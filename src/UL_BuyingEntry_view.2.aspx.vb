@@ -63,7 +63,7 @@ Partial Public Class UL_BuyingEntry_View
             End If
 
             Session("UNQID") = Session.SessionID
-            StrResult = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrResult = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Only "-1" lets the load go on. On the first failure the message in StrResult(1) is
             ' shown and IsFromPostBack is set. The next pass through here, or btnHdnErrMsg, then
             ' returns to the parent with ProcBtnUp.

@@ -68,7 +68,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
             ' The timestamp is the date in the application format, two spaces, and the time of
             ' day, for example "<date>  14:05:09.1234567".
-            ArrRoleAuth = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            ArrRoleAuth = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' Any first element other than "-1" fails the menu check, and ArrRoleAuth(1) then
             ' carries the message to show. The first failure shows that message page and sets

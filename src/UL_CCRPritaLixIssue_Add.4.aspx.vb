@@ -389,7 +389,7 @@ Partial Class UL_CCRPritaLixIssue_Add
                 StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            transmnudset = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+            transmnudset = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 
 
             ' to generate relationship between menu and tools

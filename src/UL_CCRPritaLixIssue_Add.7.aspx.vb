@@ -334,7 +334,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
             strSelectedValue = ""
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' e.g. "14:05:09.5000000" for half past nine seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsListValues = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strControlVal = ctrlName.SelectedItem.Text
@@ -568,7 +568,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
     Public Function FnSaveValues() As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrMsg() As String
             StrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

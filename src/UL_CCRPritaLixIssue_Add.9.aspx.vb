@@ -384,7 +384,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             FnAssignToDataset()
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The order matters. The screen values go into the data set first, then the timestamp,
             ' then the XML round trip. strOut(1) is loaded back into dsFlds and strOut(0) is the
             ' result. FnExecuteTask must come last because it reads evTaskName from the returned
@@ -402,7 +402,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
         Try
             ' This function is only written for handheld devices
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOut() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strOut(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strOut(0)
@@ -416,7 +416,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
         Try
             ' This function is executed in App Layer
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same round trip as FnExecuteValues, but the control name and event name are passed
             ' so the handler for that event runs.
             Dim strOut() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -430,7 +430,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Unlike the other round trips, this one does not call FnAssignToDataset first. It
             ' sends dsFlds as it stands.
             Dim strOut() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -70,7 +70,7 @@ Partial Class UL_CDSCRecon
             Session("UNQID") = Session.SessionID()
             ' The menu rights check runs on every request, postbacks included, so rights are
             ' checked again each time.
-            ArrRtn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ArrRtn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Only "-1" in the first element lets the load go on; any other value stops it and
             ' shows ArrRtn(1) on the message page.
             If Not ArrRtn(0) = "-1" Then

@@ -30,7 +30,7 @@ Partial Public Class UL_CDSCRecon
                 PageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            dsXML = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format((Now()).Date, Global_asax.DateFormat) + "  " + (Now()).TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), PageId, Session("evJobRole"))
+            dsXML = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), PageId, Session("evJobRole"))
             dsXML.DataSetName = "menubars"
             If dsXML.Tables.Count > 0 Then
                 dsXML.Tables(0).TableName = "menus"

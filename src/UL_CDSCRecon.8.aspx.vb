@@ -33,7 +33,7 @@ Partial Public Class UL_CDSCRecon
             ' TimeSpan.ToString. With a DateFormat of dd/MM/yyyy at 14:05:09.5 this gives "…
             ' 14:05:09.5000000"; on an exact second the fraction is dropped ("14:05:09"), so the
             ' length varies.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' FuncSetXMLString serialises dsFlds with ColnEntVar. The returned array must hold at
             ' least two entries: index 0 goes back to the caller and index 1 is read on the next
@@ -58,7 +58,7 @@ Partial Public Class UL_CDSCRecon
             Dim StrReturn As String()
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -77,7 +77,7 @@ Partial Public Class UL_CDSCRecon
             Dim StrReturn As String()
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -95,7 +95,7 @@ Partial Public Class UL_CDSCRecon
         Try
             Dim StrReturn As String()
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrReturn(0)
@@ -114,7 +114,7 @@ Partial Public Class UL_CDSCRecon
             Dim StrReturn As String()
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' The same two-entry rule applies: index 0 is returned and index 1 is read next.
             StrReturn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

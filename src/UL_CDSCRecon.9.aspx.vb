@@ -497,7 +497,7 @@ Partial Public Class UL_CDSCRecon
 
             ' Stamps the event time as the date in Global_asax.DateFormat, two spaces, then the
             ' time of day, e.g. "  14:05:09.1234567" after the date.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ValArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             'Remove the dataset from Xml and Put it in dataset using function
             objXmlMsg.FuncGetXMLString(ValArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -516,7 +516,7 @@ Partial Public Class UL_CDSCRecon
             FnAssignToDataset()
             Dim ValArray() As String
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ValArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             'Remove the dataset from Xml and Put it in dataset using function
             objXmlMsg.FuncGetXMLString(ValArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -537,7 +537,7 @@ Partial Public Class UL_CDSCRecon
             FnAssignToDataset()
             Dim ValArray() As String
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ValArray = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             'Remove the dataset from Xml and Put it in dataset using function
             objXmlMsg.FuncGetXMLString(ValArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -555,7 +555,7 @@ Partial Public Class UL_CDSCRecon
     Public Function FnPageInitFuncs() As String
         Try
             Dim ValArray() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ValArray = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ''Remove the dataset from Xml and Put it in dataset using function
             objXmlMsg.FuncGetXMLString(ValArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

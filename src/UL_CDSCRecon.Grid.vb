@@ -47,7 +47,7 @@ Partial Public Class UL_CDSCRecon
     ''' <summary>Sends the event with the rows (StrRows) to the middle tier; its refusals are shown. Returns the third element.</summary>
     Private Function FnGridEvent(ByVal CtlName As String, ByVal EventName As String, ByVal StrRows As String) As String
         FnAssignToDataset()
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         Dim ValArray() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, StrRows, blnAllowOverride)
         objXmlMsg.FuncGetXMLString(ValArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
         If ValArray(0) <> "-1" Then

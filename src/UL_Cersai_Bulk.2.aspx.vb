@@ -59,7 +59,7 @@ Partial Public Class UL_Cersai_Bulk
             Session("UNQID") = Session.SessionID
             Dim Aryretval As String()
             Aryretval = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId") _
-            , FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            , FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" stops the load. The first time, the message from
             ' Aryretval(1) is shown and a ViewState flag is set. On a later postback with that
             ' flag set, ProcBtnUp runs instead of showing the message again.

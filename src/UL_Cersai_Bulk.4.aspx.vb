@@ -483,7 +483,7 @@ Partial Public Class UL_Cersai_Bulk
             Else
                 strMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            dsmenu = ObjOmMgr.FnGetChildMnuDetl(CType(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, String), StrToolTxt, CType(Session("evUsrId"), String), strMenuID, CType(Session("evJobRole"), String))
+            dsmenu = ObjOmMgr.FnGetChildMnuDetl(CType(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), String), StrToolTxt, CType(Session("evUsrId"), String), strMenuID, CType(Session("evJobRole"), String))
             dsmenu.DataSetName = "menubars"
 
             If dsmenu.Tables.Count > 0 Then

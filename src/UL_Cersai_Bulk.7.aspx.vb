@@ -349,7 +349,7 @@ Partial Public Class UL_Cersai_Bulk
 
             ' The request is timestamped before it is built: the date in Global_asax.DateFormat,
             ' two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dstemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -503,7 +503,7 @@ Partial Public Class UL_Cersai_Bulk
             ' the request.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call SetToDb
             ArrRetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -521,7 +521,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -543,7 +543,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -562,7 +562,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -580,7 +580,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

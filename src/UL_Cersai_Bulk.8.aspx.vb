@@ -23,7 +23,7 @@ Partial Public Class UL_Cersai_Bulk
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call Delete Procedure
             
@@ -480,7 +480,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Call Execute Procedure
             objXmlMsg.FuncGetXMLString(ReturnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             ReturnAsCustom = ReturnValue(0)
@@ -498,7 +498,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call Print Procedure
             
@@ -518,7 +518,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call UIEvent Procedure
             Dim ReturnValue() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
@@ -536,7 +536,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As String
         Try            
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call PageInit Procedure
             

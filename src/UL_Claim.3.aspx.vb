@@ -60,7 +60,7 @@ Partial Public Class UL_Claim
             Session("UNQID") = Session.SessionID
 
             'Security Check
-            Dim AryRole() As String = objSecurity.FuncisMnuValid("" & Session("UNQID") & "", "" & Session("evUsrId") & "", FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "" & Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString & "", "" & Session("evBrId") & "", "" & Session("evJobRole") & "", StrErrMsg)
+            Dim AryRole() As String = objSecurity.FuncisMnuValid("" & Session("UNQID") & "", "" & Session("evUsrId") & "", FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "" & FnDateTimeStamp(Global_asax.DateFormat) & "", "" & Session("evBrId") & "", "" & Session("evJobRole") & "", StrErrMsg)
             ' A result other than "-1" means the menu check failed. The first time, the message
             ' page is shown and IsFromPostBack is set. A later request that finds the flag already
             ' set goes up to the parent screen instead, so the message appears only once.

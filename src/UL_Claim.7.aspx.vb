@@ -308,7 +308,7 @@ Partial Public Class UL_Claim
             Dim dsItems As DataSet
             ' The timestamp is set before the field XML is built so the list request carries the
             ' current time.
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsItems = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The previous selection is captured before Clear so it can be reselected after the
             ' rebuild.
@@ -435,7 +435,7 @@ Partial Public Class UL_Claim
             ' is set before serialising, so the saved XML holds both.
             FnGridUpdate()
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             ' Element 0 is the status returned to the caller. Element 1 is the reply XML, which is
             ' loaded back into dsFlds on the next line.
@@ -457,7 +457,7 @@ Partial Public Class UL_Claim
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -493,7 +493,7 @@ Partial Public Class UL_Claim
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -521,7 +521,7 @@ Partial Public Class UL_Claim
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -535,7 +535,7 @@ Partial Public Class UL_Claim
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -550,7 +550,7 @@ Partial Public Class UL_Claim
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -486,7 +486,7 @@ Partial Public Class UL_Claim
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day.
             ' For example, the time part reads "09:30:15.5000000" when there are fractional
             ' seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the value returned to the caller. Element 1 is XML that
             ' FuncGetXMLString loads back into dsFlds and StrRtnErrMsg. The page values must be in
             ' dsFlds before this call, so FnAssignToDataset runs first.
@@ -511,7 +511,7 @@ Partial Public Class UL_Claim
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ResValue() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(ResValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -532,7 +532,7 @@ Partial Public Class UL_Claim
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim ResValue() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
 
@@ -549,7 +549,7 @@ Partial Public Class UL_Claim
     Function FnPageInitFuncs() As String
 
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Unlike the other calls, this does not copy controls into dsFlds first. It sends the
             ' dataset as it stands.

@@ -44,7 +44,7 @@ Partial Public Class UL_Claim_Excess
                 IsChildPage = Me.ViewState("IsChildPage")
             End If
             Session("UNQID") = Session.SessionID
-            strScript = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strScript = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Only "-1" lets loading continue. Any other result shows strScript(1) once. The flag
             ' set at 74 makes the next request go up through ProcBtnUp instead of showing the

@@ -294,7 +294,7 @@ Partial Public Class UL_Claim_Excess
 
             ' Stamps evDateTime before the list request is built: the date in
             ' Global_asax.DateFormat, two spaces, then the time of day such as "14:05:09.1234567".
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Result = objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             dsList = objTdll.FnXMLToDS(Result, "")
@@ -418,7 +418,7 @@ Partial Public Class UL_Claim_Excess
             ' Grid edits are pushed before the dataset is built, so the saved XML includes them.
             FnGridUpdate()
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             SavResArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the result is read back into ColnEntVar and dsFlds before tasks run.
             ' Element 0 is returned as the status.
@@ -489,7 +489,7 @@ Partial Public Class UL_Claim_Excess
             End If
 
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This fetch runs whether or not the claim process returned data, and its element 0 is
             ' what the method returns.
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -543,7 +543,7 @@ Partial Public Class UL_Claim_Excess
             ' value.
             Dim dsclaim As DataSet
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrExeBlk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -571,7 +571,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' History and draft make the same fetch call. What comes back depends only on the
             ' values in ColnEntVar and dsFlds.
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -588,7 +588,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrExeBlk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrExeBlk(0)
@@ -604,7 +604,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Deletion sends the same dataset XML as the other calls, and element 0 of the reply
             ' is returned as the status.
             StrExeBlk = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -58,7 +58,7 @@ Partial Public Class UL_Claim_Reject
             End If
             Session("UNQID") = Session.SessionID
             'To check menu validation
-            Dim StrValidate() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrValidate() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Element 0 of "-1" means the menu is allowed; element 1 holds the message otherwise.
             ' The first denial shows the message and sets IsFromPostBack, so the postback from
             ' that message goes up to the parent instead of showing it again.

@@ -279,7 +279,7 @@ Partial Public Class UL_Claim_Reject
             val = ""
             ' The time stamp is set in the collection before it is serialised for the list
             ' request.
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             resultSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             ' The current selection is captured before the list is cleared, so it can be
@@ -401,7 +401,7 @@ Partial Public Class UL_Claim_Reject
             ' request XML is built, so it reflects all three.
             Call FnGridUpdate()
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the status returned to the caller. Element 1 is XML that is parsed back
             ' into ColnEntVar and dsFlds.
             strValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -463,7 +463,7 @@ Partial Public Class UL_Claim_Reject
             ' This fetch runs whether or not the grid call above returned "-1". The date stamp is
             ' refreshed before it is sent.
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strValues(0)
@@ -504,7 +504,7 @@ Partial Public Class UL_Claim_Reject
         Try
 
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -531,7 +531,7 @@ Partial Public Class UL_Claim_Reject
         Dim strValues() As String  ' Returns the Event String which oms return 
         Try
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strValues(0)
@@ -544,7 +544,7 @@ Partial Public Class UL_Claim_Reject
         Dim strValues() As String  ' Returns the Event String which oms return 
         Try
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strValues(0)
@@ -557,7 +557,7 @@ Partial Public Class UL_Claim_Reject
         Dim strValues() As String  ' Returns the Event String which oms return 
         Try
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValues = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = strValues(0)

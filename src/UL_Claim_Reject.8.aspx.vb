@@ -471,7 +471,7 @@ Partial Public Class UL_Claim_Reject
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' TimeSpan text, e.g. "<date>  14:05:09.1234567". The fraction part appears only when
             ' it is non-zero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             sArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' sArr(0) goes back to the caller and sArr(1) is the reply parsed into ColnEntVar and
             ' dsFlds. A reply array with fewer than two elements throws IndexOutOfRangeException
@@ -490,7 +490,7 @@ Partial Public Class UL_Claim_Reject
         Try
             Dim sArr() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             sArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(sArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = sArr(0)
@@ -503,7 +503,7 @@ Partial Public Class UL_Claim_Reject
         Try
             Dim sArr() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Passes the control and event names along with the field values. The reply is handled
             ' as in FnExecuteValues.
             sArr = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -518,7 +518,7 @@ Partial Public Class UL_Claim_Reject
     Public Function FnPageInitFuncs() As String
         Try
             Dim sArr() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Unlike the other round trips, this one does not run FnAssignToDataset first. The
             ' business layer gets dsFlds as it stands, not the current control text.
             sArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

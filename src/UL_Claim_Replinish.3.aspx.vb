@@ -52,7 +52,7 @@ Partial Public Class UL_Claim_Replinish
             Session("UNQID") = Session.SessionID
             'Added for security
 
-            arrErrMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            arrErrMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' "-1" means the menu check passed. On the first failure the message is shown and
             ' IsFromPostBack is set. The next failing pass, and confirming the message in

@@ -336,7 +336,7 @@ Partial Public Class UL_Claim_Replinish
             Dim strValue As String = ""
             ' The current date and time are stamped into evDateTime before each business call, as
             ' the date in Global_asax.DateFormat, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ds As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before the list is cleared so it can be selected again
             ' after refilling. On a first fill the value is "", which matches the "<Select>" entry
@@ -491,7 +491,7 @@ Partial Public Class UL_Claim_Replinish
             FnGridUpdate()
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The business layer returns an array: slot 0 is the message to show and slot 1 is XML
             ' that is read back into dsFlds.
             strSavTyp = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -571,7 +571,7 @@ Partial Public Class UL_Claim_Replinish
             ' The ordinary fetch always runs after the claim process, whatever code it returned,
             ' and its reply replaces the field values in dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strFet = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strFet(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             StrMessage = strFet(0)
@@ -614,7 +614,7 @@ Partial Public Class UL_Claim_Replinish
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strFet() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strFet(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -651,7 +651,7 @@ Partial Public Class UL_Claim_Replinish
             Dim strFet() As String
             Dim StrMessage As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strFet = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strFet(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             StrMessage = strFet(0)
@@ -673,7 +673,7 @@ Partial Public Class UL_Claim_Replinish
             Dim StrMessage As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strFet = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strFet(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             StrMessage = strFet(0)
@@ -694,7 +694,7 @@ Partial Public Class UL_Claim_Replinish
             Dim strDelTyp() As String
             Dim StrMessage As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' As with save, slot 0 of the reply is the message and slot 1 is XML read back into
             ' dsFlds before the task step runs.
             strDelTyp = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -520,7 +520,7 @@ Partial Public Class UL_Claim_Replinish
             FnAssignToDataset()
             ' Date and time are joined with two spaces, e.g. "<date in Global_asax.DateFormat>
             ' 14:05:32.1234567". TimeOfDay prints fractional seconds whenever they are non-zero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) 'For PB's
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'For PB's
 
             ''The Query String Message will be passed.three objects should be passed to the Function FuncGetXMLString
             ''ColnEntVar: Not nessary to change
@@ -547,7 +547,7 @@ Partial Public Class UL_Claim_Replinish
         Try
             ' Assigning the Values from GUI to the Dataset
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) 'For PB's
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'For PB's
 
             ''The Query String Message will be passed.three objects should be passed to the Function FuncGetXMLString
             ''ColnEntVar: Not nessary to change
@@ -570,7 +570,7 @@ Partial Public Class UL_Claim_Replinish
         Try
             'Assigning the Values from GUI to the Dataset
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) 'For PB's
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'For PB's
 
             ''This Function for calling the business layer functions;
             ''The three objects:CtlName,EventName, blnAllowOverride
@@ -590,7 +590,7 @@ Partial Public Class UL_Claim_Replinish
     End Function
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) 'For PB's
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) 'For PB's
 
             ''This Function for calling the business layer functions;
             ''The three objects:CtlName,EventName, blnAllowOverride

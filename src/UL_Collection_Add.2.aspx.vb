@@ -72,7 +72,7 @@ Partial Public Class UL_Collection_Add
             ' UNQID must hold the session ID before the menu check and the audit call, which both
             ' pass it as the first argument.
             Session("UNQID") = Session.SessionID
-            aryKeysVals = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            aryKeysVals = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             'WIth this security check, the loading of child page directly from browser is prevented, when the launching menu is disabled
 
             'Security Check failure

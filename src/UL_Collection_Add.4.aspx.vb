@@ -493,7 +493,7 @@ Partial Public Class UL_Collection_Add
                 StrMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             Dt = Now()
-            Str = Now()
+            Str = Dt
             ddtime = Str.TimeOfDay
             ' The first argument joins the user id, screen segment, formatted date, two spaces and
             ' time of day. This gives a call-specific key.

@@ -460,7 +460,7 @@ Partial Public Class UL_Collection_Add
         Try
             Dim arrMessage(1) As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = arrMessage(0)
             FnExecuteTask()
@@ -473,7 +473,7 @@ Partial Public Class UL_Collection_Add
 
             Dim arrMessage(1) As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = arrMessage(0)
             FnExecuteTask()
@@ -487,7 +487,7 @@ Partial Public Class UL_Collection_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMessage() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = arrMessage(0)
@@ -499,7 +499,7 @@ Partial Public Class UL_Collection_Add
     Public Function FnPageInitFuncs() As String
         Try
 
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMessage() As String = (objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride))
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = arrMessage(0)

@@ -581,7 +581,7 @@ Partial Public Class UL_CrDetail_Add
 
             ' The first argument joins the user id, the view value, and the current date and time
             ' formatted with Global_asax.DateFormat.
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

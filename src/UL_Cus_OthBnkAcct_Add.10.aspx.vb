@@ -16,7 +16,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrInitXml As String()
             ' The entity collection is serialised with the fresh evDateTime. FnInitPage returns at
             ' least two parts: element 0 goes back to the caller and element 1 is XML that

@@ -50,7 +50,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             Session("UNQID") = Session.SessionID
             ' The time argument is the date in Global_asax.DateFormat, two spaces, then the time
             ' of day.
-            Dim aryStr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim aryStr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             ' Only "-1" lets the load go on. On the first failure the message in aryStr(1) is

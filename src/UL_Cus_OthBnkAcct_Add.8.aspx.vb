@@ -288,7 +288,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
             ' The list request is stamped with the current date and time like every other server
             ' call.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsCreditCard = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -435,7 +435,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             ' Form values are copied into the dataset and timestamped before serialising, so the
             ' request carries what is on screen.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 1 of the reply is XML that is read back into ColnEntVar and dsFlds. Element
             ' 0 is returned to the caller.
@@ -452,7 +452,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrTemp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The fetch, unauthorised, history and draft reads all use the same FnFetchFrmDB call
             ' and the same request/reply order as the save.
             ArrTemp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -466,7 +466,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrTemp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ArrTemp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrTemp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (ArrTemp(0))
@@ -479,7 +479,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrTemp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ArrTemp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrTemp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -493,7 +493,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrTemp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ArrTemp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrTemp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -508,7 +508,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrTemp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ArrTemp = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrTemp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

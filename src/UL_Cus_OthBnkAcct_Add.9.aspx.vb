@@ -642,7 +642,7 @@ Partial Class UL_Cus_OthBnkAcct_Add
 
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then TimeSpan text.
             ' For example, 14:05:09 plus fraction gives "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             '-----Calling ServerMethods for Generating Xml from Scratch and Xml Based On UITRansfers
             Dim strValueSplit() As String
@@ -668,7 +668,7 @@ Partial Class UL_Cus_OthBnkAcct_Add
             '-----Calling Function to assign Dataset
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             '-----Calling ServerMethods for Generating Xml from Scratch and Xml Based On UITRansfers
             Dim strValueSplit() As String
@@ -692,7 +692,7 @@ Partial Class UL_Cus_OthBnkAcct_Add
             '-----Calling Function to assign Dataset
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             '-----Calling ServerMethods for Generating Xml from Scratch and Xml Based On UITRansfers
             Dim strValueSplit() As String

@@ -44,7 +44,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             Session("UNQID") = Session.SessionID
             ' The menu check needs UNQID from the line above. A first element of "-1" lets the
             ' page load; any other value denies access.
-            Dim StrRtnMsg() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, (Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrRtnMsg() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp((Global_asax.DateFormat)), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrRtnMsg(0) <> "-1" Then
                 ' IsFromPostBack marks that the denial message was already shown. Later requests
                 ' then run ProcBtnUp instead of showing the message page again.

@@ -445,7 +445,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             FnAssignToDataset()
             ' The timestamp is the date in Global_asax.DateFormat, then two spaces, then TimeOfDay
             ' text such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 1 of the reply goes back through objXmlMsg together with ColnEntVar and
             ' dsFlds. Element 0 is the status returned to the caller.
             strSaveStatus = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -460,7 +460,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Try
             Dim RetStatus() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RetStatus = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetStatus(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return RetStatus(0)
@@ -473,7 +473,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Try
             Dim RetStatus() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This is the same FnFetchFrmDB request as FnRetValues, FnGetHistoryValues and
             ' FnGetDraftValues. Only what is already in dsFlds and ColnEntVar sets them apart.
             RetStatus = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -487,7 +487,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Try
             Dim RetStatus() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RetStatus = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetStatus(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return RetStatus(0)
@@ -501,7 +501,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Try
             Dim RetStatus() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RetStatus = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetStatus(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return RetStatus(0)
@@ -515,7 +515,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Try
             Dim RetStatus() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RetStatus = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(RetStatus(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

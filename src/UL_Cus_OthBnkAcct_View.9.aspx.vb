@@ -504,7 +504,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
             ' Stamps the request with the date in Global_asax.DateFormat, two spaces, then the
             ' time of day. A time of 14:05:09 with fractions gives "14:05:09.1234567".
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)))
 
             '//To pass form level control value to OM LookUp
 
@@ -538,7 +538,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)))
 
             '//To pass form level control value to OM Lookup
 
@@ -568,7 +568,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             '// Call to assign aspx page control values to XML
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)))
 
             Dim strOMRetScr As String() = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
 
@@ -592,7 +592,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     Function FnPageInitFuncs() As String
         Try
 
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)))
 
             Dim strOMRetScr As String() = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 

@@ -908,7 +908,7 @@ Partial Public Class UL_CustomerMaster_Add
             ' The timestamp is the date in Global_asax.DateFormat, then two spaces, then the time
             ' of day as TimeSpan text such as 14:07:09.1234567. The fraction appears only when it
             ' is nonzero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             Dim StrOMTask() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Loading the reply replaces values in dsFlds and fills StrRtnErrMsg. FnExecuteTask
             ' runs after it so that it sees the state left by the reply.
@@ -928,7 +928,7 @@ Partial Public Class UL_CustomerMaster_Add
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             Dim StrOMTask() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMTask(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = StrOMTask(0)
@@ -951,7 +951,7 @@ Partial Public Class UL_CustomerMaster_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             Dim StrOMTask() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMTask(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = StrOMTask(0)
@@ -970,7 +970,7 @@ Partial Public Class UL_CustomerMaster_Add
     Public Function FnPageInitFuncs() As String
         Try
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             Dim StrOMTask() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMTask(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = StrOMTask(0)

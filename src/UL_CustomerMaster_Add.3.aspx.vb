@@ -72,7 +72,7 @@ Partial Public Class UL_CustomerMaster_Add
             Session("UNQID") = Session.SessionID
             ' A first element of "-1" means the menu is allowed. Anything else carries the message
             ' text in the second element.
-            Dim strchk() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strchk() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strchk(0) <> "-1" Then
                 ' The first refusal shows the message and sets the flag. The next round trip finds
                 ' the flag and leaves through ProcBtnUp, so the message is shown only once.

@@ -123,7 +123,7 @@ Partial Public Class UL_CustomerMaster_Add
             ' The first argument joins the user id, hidden-field position 2, today's date in the
             ' global format, two spaces and the time of day down to fractions of a second, so it
             ' differs on every call.
-            dsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay().ToString, StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
+            dsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
             dsChildMnu.DataSetName = "menubars"
             If dsChildMnu.Tables.Count > 0 Then
                 dsChildMnu.Tables(0).TableName = "menus"

@@ -365,7 +365,7 @@ Partial Public Class UL_CustomerMaster_Add
             Dim objDs As DataSet
             Dim objDataTable As DataTable
             ' evDateTime is refreshed before the message is built for the lookup call.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objDs = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If objDs.Tables.Count > 0 Then
                 objDataTable = objDs.Tables(0)
@@ -401,7 +401,7 @@ Partial Public Class UL_CustomerMaster_Add
         Dim objDs As DataSet
         Dim objDataTable As DataTable
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objDs = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' Read the current selection before the items are cleared, so it can be put back after
             ' the list is refilled.

@@ -324,7 +324,7 @@ Partial Public Class UL_CustomerMaster_View
             ' The event timestamp is the date in Global_asax.DateFormat, two spaces, then
             ' TimeOfDay. For example, the time part prints as "14:05:09.1234567", because
             ' TimeSpan.ToString adds fractions when they are non-zero.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' strRes(0) is the value handed back to the caller and strRes(1) is the reply XML. The
             ' reply must have at least two elements, or the index below throws.
             strRes = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -342,7 +342,7 @@ Partial Public Class UL_CustomerMaster_View
         Try
             Dim strRes() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This is the same round trip as FnExecuteValues. Printing goes through FnSetToDB as
             ' well.
             strRes = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -358,7 +358,7 @@ Partial Public Class UL_CustomerMaster_View
         Try
             Dim strRes() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The control and event names are passed through to the business layer together with
             ' the current data.
             strRes = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -374,7 +374,7 @@ Partial Public Class UL_CustomerMaster_View
         Try
             Dim strRes() As String
             ' Page init sends the data as it stands. It does not call FnAssignToDataset first.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRes = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRes(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strRes(0)

@@ -376,7 +376,7 @@ Partial Public Class UL_CustomerMaster_View
             End If
             ' The first argument joins the user id, screen id, today's date, two spaces and the
             ' time of day, so it changes on every call.
-            dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strScrName, Session("evJobRole"))
+            dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strScrName, Session("evJobRole"))
             dsmenu.DataSetName = "menubars"
             If dsmenu.Tables.Count > 0 Then
                 dsmenu.Tables(0).TableName = "menus"

@@ -16,7 +16,7 @@ Partial Public Class UL_CustomerMaster_View
             FnAssignToDataset()
             ' Stamps the request time as the date in Global_asax.DateFormat, two spaces, then
             ' TimeOfDay. TimeOfDay prints like 14:05:09.1234567.
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Variable Declarations
             Dim StrSubDet() As String
@@ -45,7 +45,7 @@ Partial Public Class UL_CustomerMaster_View
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Variable Declarations
             Dim StrSubDet() As String
@@ -68,7 +68,7 @@ Partial Public Class UL_CustomerMaster_View
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Variable Declarations
             Dim StrSubDet() As String

@@ -317,7 +317,7 @@ Partial Public Class UL_CustomerMob_Upt
             End If
             ' The first argument joins the session user, the second hidden-value part, today's
             ' date, two spaces and the time of day.
-            dsChldMnu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, _
+            dsChldMnu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, _
                                   CStr(Session("evUsrId")), strMnuCd, CStr(Session("evJobRole")))
 
             dsChldMnu.DataSetName = "menubars"

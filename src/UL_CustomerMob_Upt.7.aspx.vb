@@ -523,7 +523,7 @@ Partial Public Class UL_CustomerMob_Upt
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of
             ' day, for example "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             strarry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strarry(0)
@@ -536,7 +536,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strarry() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             strarry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strarry(0)
@@ -554,7 +554,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strarry() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             strarry = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strarry(0)
@@ -571,7 +571,7 @@ Partial Public Class UL_CustomerMob_Upt
     Function FnPageInitFuncs() As String
         Try
             Dim strarry() As String
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             strarry = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strarry(0)

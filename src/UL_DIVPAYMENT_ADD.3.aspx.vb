@@ -123,7 +123,7 @@ Partial Public Class UL_DivPayment_Add
             ' The first argument joins the user id from session, field 2 of the hidden query
             ' value, today's date in the application's format, two spaces and the current time of
             ' day. Session "evUsrId" and "evJobRole" must be set before this page runs.
-            DsMenuData = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString()), StrToolTxt, CStr(Session("evUsrId")), StrMenuid, CStr(Session("evJobRole")))
+            DsMenuData = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, CStr(Session("evUsrId")), StrMenuid, CStr(Session("evJobRole")))
             DsMenuData.DataSetName = "menubars"
             If DsMenuData.Tables.Count > 0 Then
                 DsMenuData.Tables(0).TableName = "menus"

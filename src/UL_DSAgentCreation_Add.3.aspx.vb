@@ -373,7 +373,7 @@ Partial Public Class UL_DSAgentCreation_Add
             End If
             ' The first argument joins the user id, the screen id, today's date, two spaces and
             ' the time of day, so it differs on every call.
-            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now().Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), ToolTxtTmp, Session("evJobRole"))
+            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), ToolTxtTmp, Session("evJobRole"))
 
             objDs.DataSetName = "menubars"
             If (objDs.Tables.Count > 0) Then

@@ -351,7 +351,7 @@ Partial Public Class UL_DSAgentCreation_Add
             Dim StrRely As String
             ' The timestamp is set before the XML message is built, so each list request carries
             ' the current date and time.
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsGen = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             ' The current selection is read before Items.Clear so that it can be selected again
             ' after the list is rebuilt from the middle tier.
@@ -493,7 +493,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.SetToMethod(Parameter Values)
             arrData = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -510,7 +510,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -526,7 +526,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -542,7 +542,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -559,7 +559,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -575,7 +575,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.DeleteMethod(Parameter Values)
             arrData = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

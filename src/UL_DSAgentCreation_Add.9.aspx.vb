@@ -242,9 +242,9 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             FnAssignToDataset()
             ' The stamp is the current date in Global_asax.DateFormat, then two spaces, then
-            ' TimeOfDay.ToString, for example "<date>  14:05:09.1234567". Now is read twice, once
-            ' for the date and once for the time.
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString, False)
+            ' TimeOfDay.ToString, for example "<date>  14:05:09.1234567". Now is read once for
+            ' both.
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim strarr(1) As String
             ' The business layer returns two strings. Index 0 goes back to the caller, and index 1
             ' is the reply XML that FuncGetXMLString loads back into dsFlds. The array declared
@@ -264,7 +264,7 @@ Partial Public Class UL_DSAgentCreation_Add
     Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim strarr(1) As String
             strarr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -281,7 +281,7 @@ Partial Public Class UL_DSAgentCreation_Add
     Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim strarr(1) As String
             strarr = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
                                     CtlName, EventName, blnAllowOverride)
@@ -298,7 +298,7 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim strarr(1) As String
             strarr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strarr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

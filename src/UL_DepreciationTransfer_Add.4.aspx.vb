@@ -339,7 +339,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                 StrScreenCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + _
-                Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrScreenCode, Session("evJobRole"))
+                FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrScreenCode, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

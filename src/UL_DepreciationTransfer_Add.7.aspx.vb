@@ -219,8 +219,8 @@ Public Function FnClearDataset() As Object
        Try
        FnAssignToDataset()
        ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day, for
-       ' example "<date>  14:05:09.1234567". Date and time come from separate Now calls.
-       FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, False)
+       ' example "<date>  14:05:09.1234567". Date and time come from one read of Now.
+       FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
        Dim strRes() As String
        Dim strServerXMlMessage As String
        Dim strReturnValue As String
@@ -245,7 +245,7 @@ Public Function FnClearDataset() As Object
    Public Function FnPrintValues() As Object
        Try
        FnAssignToDataset()
-       FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, False)
+       FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
        Dim strRes() As String
        Dim strServerXMlMessage As String
        Dim strReturnValue As String
@@ -265,7 +265,7 @@ Public Function FnClearDataset() As Object
        Dim strRes() As String
        Try
        FnAssignToDataset()
-       FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, False)
+       FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
        strRes = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
        strReturnValue = objXmlMsg.FuncGetXMLString(strRes(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
        FnUIEventRtnFuncs = strRes(0)
@@ -285,7 +285,7 @@ Public Function FnClearDataset() As Object
        Dim strRes() As String
 
        Try
-       FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString, False)
+       FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
        strRes = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
        strReturnValue = objXmlMsg.FuncGetXMLString(strRes(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
        FnPageInitFuncs = strRes(0)

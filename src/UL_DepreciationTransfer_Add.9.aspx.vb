@@ -22,7 +22,7 @@ Partial Public Class UL_DepreciationTransfer_Add
 
             Session("UNQID") = Session.SessionID
 
-            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not ObjRtnMenu(0) = "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()

@@ -41,7 +41,7 @@ Partial Public Class UL_DirectorDetail_Add
             Session("UNQID") = Session.SessionID
             ''Checking wether the Menu is authorised or not to execute by the User''
             Dim StrMnuAuth() As String
-            StrMnuAuth = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrMnuAuth = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(FnDateTimeStamp(Global_asax.DateFormat)), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             ' "-1" means the menu is authorised. The first failure shows StrMnuAuth(1) and sets

@@ -317,7 +317,7 @@ Partial Public Class UL_DirectorDetail_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, then two spaces, then TimeOfDay,
             ' for example "...  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ' The request is built from ColnEntVar and dsFlds. The reply in ArrValue(1) is parsed
             ' back into the same dsFlds, so the page shows what the business layer returned.
@@ -333,7 +333,7 @@ Partial Public Class UL_DirectorDetail_Add
     Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ' The fetch, unauthorised, history and draft paths all make this same call. Which
             ' record comes back depends only on the column values set before it.
@@ -349,7 +349,7 @@ Partial Public Class UL_DirectorDetail_Add
     Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ArrValue = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(ArrValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -363,7 +363,7 @@ Partial Public Class UL_DirectorDetail_Add
     Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ArrValue = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(ArrValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -377,7 +377,7 @@ Partial Public Class UL_DirectorDetail_Add
     Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ArrValue = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(ArrValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -391,7 +391,7 @@ Partial Public Class UL_DirectorDetail_Add
     Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Date.Now.Date, Global_asax.DateFormat) & "  " & Date.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValue(1) As String
             ArrValue = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(ArrValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

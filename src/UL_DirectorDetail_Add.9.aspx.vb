@@ -760,7 +760,7 @@ Partial Public Class UL_DirectorDetail_Add
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then TimeSpan text such
             ' as "14:05:09.1234567". The final False is passed through unchanged to
             ' FnChangeColValues.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the result handed back to the caller. Element 1 is the reply XML, which
             ' is loaded back into dsFlds before FnExecuteTask runs, so tasks see the returned
             ' data.
@@ -793,7 +793,7 @@ Partial Public Class UL_DirectorDetail_Add
 
 #Region "Event Related..."
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same order as FnExecuteValues. CtlName and EventName tell the
             ' server side which control event to run instead of a save.
             Dim objVar() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName)
@@ -850,7 +850,7 @@ Partial Public Class UL_DirectorDetail_Add
 #End Region
 
 #Region "Operation Related..."
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Unlike the save and event paths, FnAssignToDataset is not called first. dsFlds is
             ' sent exactly as it stands.
             Dim objVar() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))

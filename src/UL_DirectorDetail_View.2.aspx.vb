@@ -36,7 +36,7 @@ Partial Public Class UL_DirectorDetail_View
             ' UNQID is reset to the session id on every request and is the key passed to both the
             ' menu check and the audit entry.
             Session("UNQID") = Session.SessionID
-            Dim arrRetKeyNValue() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            Dim arrRetKeyNValue() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' "-1" means menu access is valid. Any other value sends the first request to the
             ' message page with the text in element 1.
             If arrRetKeyNValue(0) <> "-1" Then

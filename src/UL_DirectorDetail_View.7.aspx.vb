@@ -115,7 +115,7 @@ Partial Public Class UL_DirectorDetail_View
 
         ' The timestamp is the date in Global_asax.DateFormat, then two spaces, then the time of
         ' day with fractional seconds, e.g. "<date>  14:05:09.1234567".
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlIn(), RtnVal As String
 
@@ -136,7 +136,7 @@ Partial Public Class UL_DirectorDetail_View
     Function FnRetValues() As String ' Retrieve Records
         FnAssignToDataset() ' Assign Form Control Values To Dataset For Posting To Org. Mgr.
 
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlOut() As String
         Dim StrRtnVal As String
@@ -157,7 +157,7 @@ Partial Public Class UL_DirectorDetail_View
     Function FnGetUnauthorised() As String ' Retrieve Unauthorised Records
         FnAssignToDataset() ' Assign Form Control Values To Dataset For Posting To Org. Mgr.
 
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlOut() As String
         Dim StrRtnVal As String
@@ -175,7 +175,7 @@ Partial Public Class UL_DirectorDetail_View
     Function FnGetHistoryValues() As String ' Retrieve History Records
         FnAssignToDataset() ' Assign Form Control Values To Dataset For Posting To Org. Mgr.
 
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlOut() As String
         Dim StrRtnVal As String
@@ -193,7 +193,7 @@ Partial Public Class UL_DirectorDetail_View
     Function FnGetDraftValues() As String ' Retrieve Correction Records
         FnAssignToDataset() ' Assign Form Control Values To Dataset For Posting To Org. Mgr.
 
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlOut() As String
         Dim StrRtnVal As String
@@ -211,7 +211,7 @@ Partial Public Class UL_DirectorDetail_View
     Function FnDeleteValues() As String ' Update Record Status To Delete Status
         FnAssignToDataset() ' Assign Form Control Values To Dataset For Posting To Org. Mgr.
 
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False) ' Meta Data Modified Date Time
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False) ' Meta Data Modified Date Time
 
         Dim StrXmlOut(), StrRtnVal As String
 

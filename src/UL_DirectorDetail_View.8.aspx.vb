@@ -227,7 +227,7 @@ Partial Class UL_DirectorDetail_View
             ' The control values must be copied into dsFlds before it is turned into XML, or the
             ' business layer receives stale data.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the result is the value returned to the caller. Element 1 is XML that
             ' is loaded back into dsFlds.
             Dim arrAry() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -245,7 +245,7 @@ Partial Class UL_DirectorDetail_View
     Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This is the same round trip as FnExecuteValues, but it also tells the business layer
             ' which control and event fired.
             Dim arrAry() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName)
@@ -260,7 +260,7 @@ Partial Class UL_DirectorDetail_View
 
     Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Nothing is copied from the controls here. dsFlds is sent exactly as it stands.
             Dim arrAry() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(arrAry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

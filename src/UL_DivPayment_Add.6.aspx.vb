@@ -430,7 +430,7 @@ Partial Class UL_DivPayment_Add
             FnAssignToDataset()
             ' evDateTime is the date in DateFormat, two spaces, then TimeOfDay.ToString, for
             ' example the date followed by "  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             strout = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
             blnAllowOverride)
@@ -451,7 +451,7 @@ Partial Class UL_DivPayment_Add
 
             Dim strout() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             strout = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
             blnAllowOverride)
@@ -473,7 +473,7 @@ Partial Class UL_DivPayment_Add
 
             Dim strout() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             strout = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, _
             dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -495,7 +495,7 @@ Partial Class UL_DivPayment_Add
 
 
             Dim strout() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             strout = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds _
             , StrErrMsg), blnAllowOverride)

@@ -28,7 +28,7 @@ Partial Public Class UL_DivPayment_Add
             End If
             Session("UNQID") = Session.SessionID
 
-            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrChkMenuErr(0) <> "-1" Then
                 If ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -675,7 +675,7 @@ Partial Public Class UL_DivPayment_Add
         Try
             Dim strSelCy As String = "<Select>"
             Dim StrSelCyID As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strSelCy = ctrlName.SelectedItem.Text
@@ -811,7 +811,7 @@ Partial Public Class UL_DivPayment_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrRtn() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrArrRtn(0)
@@ -826,7 +826,7 @@ Partial Public Class UL_DivPayment_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -848,7 +848,7 @@ Partial Public Class UL_DivPayment_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -870,7 +870,7 @@ Partial Public Class UL_DivPayment_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -892,7 +892,7 @@ Partial Public Class UL_DivPayment_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -914,7 +914,7 @@ Partial Public Class UL_DivPayment_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

@@ -287,7 +287,7 @@ Partial Public Class UL_DividendEntry_Add
             Else
                 strMnuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             End If
-            dsMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMnuId, Session("evJobRole"))
+            dsMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMnuId, Session("evJobRole"))
             dsMnu.DataSetName = "menubars"
             If dsMnu.Tables.Count > 0 Then
                 dsMnu.Tables(0).TableName = "menus"

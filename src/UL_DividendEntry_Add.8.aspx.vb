@@ -189,7 +189,7 @@ Partial Public Class UL_DividendEntry_Add
             ' evDateTime is the date in Global_asax.DateFormat, then two spaces, then the time of
             ' day, for example "<date>  14:05:09.1234567". The third argument is False in every
             ' call here.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmpArry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The reply in element 1 is parsed back into ColnEntVar and dsFlds. FnExecuteTask must
             ' run after this so it reads the evTaskName returned by the server, not the one that
@@ -209,7 +209,7 @@ Partial Public Class UL_DividendEntry_Add
         Try
             Dim strTmpArry(1) As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmpArry = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmpArry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strTmpArry(0)
@@ -222,7 +222,7 @@ Partial Public Class UL_DividendEntry_Add
         Try
             Dim strTmpArry(1) As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmpArry = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmpArry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strTmpArry(0)
@@ -238,7 +238,7 @@ Partial Public Class UL_DividendEntry_Add
     Public Function FnPageInitFuncs() As String '**Change the Function Name if it has been copied --- no change required
         Try
             Dim strTmpArry(1) As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmpArry = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmpArry(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strTmpArry(0)

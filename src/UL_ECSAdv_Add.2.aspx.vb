@@ -66,7 +66,7 @@ Partial Public Class UL_ECSAdv_Add
      End If
      ' The menu rights check on the next line reads this key, so it must be set first.
      Session("UNQID") = Session.SessionID
-     ArrRetArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+     ArrRetArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
      ' A first element of "-1" means access is allowed. On the first denial the message page is
      ' shown and a flag is set. A later request that still fails goes up through ProcBtnUp
      ' instead.

@@ -465,7 +465,7 @@ Partial Public Class UL_ECSAdv_Add
             End If
             ' The first argument joins the user id, the screen id, the date, two spaces and the
             ' time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString()), StrToolTxt, CStr(Session("evUsrId")), StrMenuId, CStr(Session("evJobRole")))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, CStr(Session("evUsrId")), StrMenuId, CStr(Session("evJobRole")))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then
                 dsMenu.Tables(0).TableName = "menus"

@@ -22,7 +22,7 @@ Partial Public Class UL_ECSAdv_Add
       Dim arrMsg() As String
 
       FnAssignToDataset()
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
       '***Set Values from form to Dataset
 
       '***Call Back End
@@ -475,7 +475,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       '***Check Messages
 
@@ -494,7 +494,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       '***Check Messages
 
@@ -513,7 +513,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       arrMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
                                        CtlName, EventName, blnAllowOverride, False)
@@ -533,7 +533,7 @@ Partial Public Class UL_ECSAdv_Add
     Dim arrMsg() As String
     Try
 
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       arrMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
                                                                              blnAllowOverride)

@@ -385,7 +385,7 @@ Partial Class UL_EmpLeave_Add
                 MainPanelID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             'To get the Child Menu details from the menu table for the detail Panel Type
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), MainPanelID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), MainPanelID, Session("evJobRole"))
 
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

@@ -206,7 +206,7 @@ Partial Public Class UL_EmpLeave_Add
         Try
             FnAssignToDataset()
             'Added during BETA-I making an issue
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Calling all the OManagers PageExecute function
             Dim strBuilder() As String
             ' The order is fixed. FnAssignToDataset copies the controls into dsFlds, evDateTime is
@@ -227,7 +227,7 @@ Partial Public Class UL_EmpLeave_Add
         Try
             FnAssignToDataset()
             'Added during BETA-I making an issue
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Calling all the OManagers PageExecute function
             Dim strBuilder() As String
             strBuilder = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -245,7 +245,7 @@ Partial Public Class UL_EmpLeave_Add
         Try
             FnAssignToDataset()
             'Added during BETA-I making an issue
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Calling all the OManagers PageExecute function
             Dim strBuilder() As String
             ' Same sequence as FnExecuteValues, but the manager is also told which control raised
@@ -264,7 +264,7 @@ Partial Public Class UL_EmpLeave_Add
         Try
             'Call the Manager from here to fill the task and message parameters
             'Added during BETA-I making an issue
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strBuilder() As String
             ' Unlike the execute paths, there is no FnAssignToDataset call here, so the manager
             ' receives dsFlds as it already stands.

@@ -289,7 +289,7 @@ Partial Public Class UL_EmpMst_Add
                 strRoleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            DsChild = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), strRoleId, Session("evJobRole"))
+            DsChild = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strRoleId, Session("evJobRole"))
 
             DsChild.DataSetName = "menubars"
             If DsChild.Tables.Count > 0 Then

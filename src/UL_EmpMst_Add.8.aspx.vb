@@ -503,10 +503,9 @@ Partial Public Class UL_EmpMst_Add : Inherits System.Web.UI.Page
             Dim FnRetArr() As String
             'Collect information for HEAD into Dataset 
             FnAssignToDataset()
-            ' Now is read twice, once for the date and once for the time. Near midnight the two
-            ' readings can fall on different days. The time part is TimeSpan text with two spaces
-            ' before it, for example "14:05:09.1234567" when the fractional ticks are nonzero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            ' Now is read once for the date and the time. The time part is TimeSpan text with two
+            ' spaces before it, for example "14:05:09.1234567" when the fractional ticks are nonzero.
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Function will pass the Key Value as an Arraylist and Empty Dataset which structure  
             'same as Main table for deleting the records
@@ -533,7 +532,7 @@ Partial Public Class UL_EmpMst_Add : Inherits System.Web.UI.Page
             Dim FnRetArr() As String
             'Collect information for HEAD into Dataset 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Function will pass the Key Value as an Arraylist and Empty Dataset which structure
             'same as Main table for deleting the records
@@ -562,7 +561,7 @@ Partial Public Class UL_EmpMst_Add : Inherits System.Web.UI.Page
             Dim FnRetArr() As String
             'Collect information for Condition Tbl into Dataset 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same flow as a save, but it goes through FnCallFrmUIEvent and also
             ' passes the control and event names the server should react to.
             FnRetArr = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -586,7 +585,7 @@ Partial Public Class UL_EmpMst_Add : Inherits System.Web.UI.Page
             Dim FnRetArr() As String
             ' There is no FnAssignToDataset here, so initialisation sends dsFlds as it stands
             ' rather than the current form values.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             FnRetArr = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(FnRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Execute  server trigger tasks coming from dataset

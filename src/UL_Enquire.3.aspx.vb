@@ -77,7 +77,7 @@ Inherits System.Web.UI.Page
             ' An element 0 of "-1" means the menu is allowed. Any other value marks a refusal, and
             ' element 1 then holds the message. The timestamp is the date in
             ' Global_asax.DateFormat, two spaces, and then the time of day.
-            StrIsMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrIsMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' On a refusal, the first request shows the message and sets IsFromPostBack. The next
             ' request that sees the flag moves up a level instead of showing the page.

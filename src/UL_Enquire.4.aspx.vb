@@ -310,7 +310,7 @@ Partial Public Class UL_Enquire
                 StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            dsFlds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMnuId, Session("evJobRole"))
+            dsFlds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMnuId, Session("evJobRole"))
             dsFlds.DataSetName = "menubars"
             If dsFlds.Tables.Count > 0 Then
                 dsFlds.Tables(0).TableName = "menus"

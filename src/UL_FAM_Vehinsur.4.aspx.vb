@@ -549,7 +549,7 @@ Partial Public Class UL_FAM_Vehinsur
 
             ' The first argument joins the user ID, screen ID, today's date in the application
             ' date format, two spaces and the time of day.
-            dsChildMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMnuID, Session("evJobRole"))
+            dsChildMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMnuID, Session("evJobRole"))
 
             dsChildMenu.DataSetName = "menubars"
             If dsChildMenu.Tables.Count > 0 Then

@@ -478,7 +478,7 @@ Partial Public Class UL_FAM_Vehinsur
             Dim strSelValue As String = ""
             Dim tbllistitem As DataTable
             ' Stamps the current date and time before the list request, so the request carries it.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsItems = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
 
             ' Remembers the current selection so it can be restored after the refill.

@@ -89,7 +89,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, then two spaces, then the time of
             ' day as TimeSpan text, e.g. 14:05:09.1234567.
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' retarray(0) becomes the method's return value. retarray(1) is the reply XML, which
             ' is parsed back into ColnEntVar and dsFlds before FnExecuteTask runs.
             retarray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -107,7 +107,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
         Dim retarray(1) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             retarray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = retarray(0)
@@ -125,7 +125,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
         Dim retarray(1) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             retarray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = retarray(0)
@@ -142,7 +142,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
         Dim retarray(1) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             retarray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = retarray(0)
@@ -159,7 +159,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
         Dim retarray(1) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             retarray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = retarray(0)
@@ -173,7 +173,7 @@ Partial Public Class UL_FAM_Vehinsur : Inherits System.Web.UI.Page
         Dim retarray(1) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(System.DateTime.Now.Date, Global_asax.DateFormat)) + "  " + System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             retarray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = retarray(0)

@@ -54,7 +54,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             Session("UNQID") = Session.SessionID
             ' The page id is field 1 of the hidden query-string value. The timestamp is the date
             ' in Global_asax.DateFormat, two spaces, then the time of day.
-            strMnuSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strMnuSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any result other than "-1" denies access. The first time, the text in element 1 is
             ' shown and IsFromPostBack is set, so confirming the message goes up. A later load
             ' with the flag set goes up straight away. Exiting here skips storing the entity

@@ -298,7 +298,7 @@ Partial Public Class UL_GOIInvestments_Add
             Else
                 StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, _
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), _
                                                 StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

@@ -421,7 +421,7 @@ Partial Public Class UL_GOIInvestments_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of
             ' day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             ' blnAllowOverride goes to FnSetToDB as text ("True" or "False"), while the fetch
             ' and delete calls pass the Boolean itself.
@@ -440,7 +440,7 @@ Partial Public Class UL_GOIInvestments_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             Response = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(Response(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -455,7 +455,7 @@ Partial Public Class UL_GOIInvestments_Add
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             ' The fetch, unauthorised, history and draft methods make the same FnFetchFrmDB
             ' call, so the component can tell them apart only by the values already in
@@ -473,7 +473,7 @@ Partial Public Class UL_GOIInvestments_Add
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             Response = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(Response(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -488,7 +488,7 @@ Partial Public Class UL_GOIInvestments_Add
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             Response = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(Response(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -504,7 +504,7 @@ Partial Public Class UL_GOIInvestments_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim Response() As String
             Response = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(Response(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -488,7 +488,7 @@ Partial Public Class UL_GOIInvestments_Add
             FnAssignToDataset()
             ' evDateTime is the date in Global_asax.DateFormat, then two spaces, then TimeSpan
             ' text such as 14:05:09.1234567.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The returned array is read by position. Element 0 is this function's result and
             ' element 1 is the XML that is loaded back into dsFlds and ColnEntVar.
             strRetValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -508,7 +508,7 @@ Partial Public Class UL_GOIInvestments_Add
         Try
             Dim strRetValue() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Print sends the data through the same FnSetToDB call as Execute. Only the caller's
             ' event differs.
             strRetValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -525,7 +525,7 @@ Partial Public Class UL_GOIInvestments_Add
         Try
             Dim strRetValue() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The control name and event name go with the data so the back end can tell which
             ' client event fired.
             strRetValue = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride), String())
@@ -543,7 +543,7 @@ Partial Public Class UL_GOIInvestments_Add
             Dim strRetValue() As String
             ' FnAssignToDataset is not called here, so the first request sends the dataset as it
             ' is and not the form contents.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetValue = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strRetValue(0)

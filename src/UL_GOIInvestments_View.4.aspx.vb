@@ -403,7 +403,7 @@ Partial Public Class UL_GOIInvestments_View
 
             ' The first argument is a string made of the user id, screen id, formatted date, two
             ' spaces and the current time of day.
-            ds = ObjOmMgr.FnGetChildMnuDetl(CType(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), String), StrToolTxt, CStr(Session("evUsrId")), strMenuId, CStr(Session("evJobRole")))
+            ds = ObjOmMgr.FnGetChildMnuDetl(CType(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), String), StrToolTxt, CStr(Session("evUsrId")), strMenuId, CStr(Session("evJobRole")))
             ds.DataSetName = "menubars"
 
             If ds.Tables.Count > 0 Then

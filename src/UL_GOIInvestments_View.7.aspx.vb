@@ -570,7 +570,7 @@ Partial Public Class UL_GOIInvestments_View
             ' receives what is on screen now.
             FnAssignToDataset()
             'Validations are present in the IT that is called
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the result is the status and element 1 is the returned XML. That XML is
             ' loaded back into ColnEntVar and dsFlds before FnExecuteTask, so the tasks see the
             ' stored values.
@@ -593,7 +593,7 @@ Partial Public Class UL_GOIInvestments_View
 
             FnAssignToDataset()
             'Validations are present in the IT that is called
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -615,7 +615,7 @@ Partial Public Class UL_GOIInvestments_View
 
             FnAssignToDataset()
             'Validations are present in the IT that is called
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The unauthorised, history, draft and plain fetch functions make identical calls.
             ' Nothing in these bodies distinguishes them; any difference must come from the values
             ' sent.
@@ -640,7 +640,7 @@ Partial Public Class UL_GOIInvestments_View
 
             FnAssignToDataset()
             'Validations are present in the IT that is called
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -661,7 +661,7 @@ Partial Public Class UL_GOIInvestments_View
 
             FnAssignToDataset()
             'Validations are present in the IT that is called
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -680,7 +680,7 @@ Partial Public Class UL_GOIInvestments_View
             Dim strArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format((Now.Date), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Delete follows the same order as save: collect values, stamp the time, call, reload
             ' the reply, then run tasks.
             strArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

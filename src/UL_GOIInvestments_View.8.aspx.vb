@@ -383,7 +383,7 @@ Partial Public Class UL_GOIInvestments_View
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then TimeSpan text. A
             ' time of 14:05:09.25 gives "14:05:09.2500000", and a whole second gives "14:05:09".
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' The order matters. FnAssignToDataset runs first so the XML built here carries the
             ' current page values. FuncGetXMLString then loads the returned XML back into dsFlds.
             ' FnExecuteTask comes last so it reads evTaskName from the refreshed data set.
@@ -405,7 +405,7 @@ Partial Public Class UL_GOIInvestments_View
         Dim SetInfo As String()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             SetInfo = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(SetInfo(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = SetInfo(0)
@@ -418,7 +418,7 @@ Partial Public Class UL_GOIInvestments_View
         Dim SetInfo As String()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' The control name and event name go to the business layer along with the data set, so
             ' it can tell which control raised the event.
             SetInfo = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -434,7 +434,7 @@ Partial Public Class UL_GOIInvestments_View
         Try
             ' Unlike save, print and UI events, page start sends dsFlds as it stands, without
             ' copying the page controls into it first.
-            FnChangeColValues("evDateTime", (Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", (FnDateTimeStamp(Global_asax.DateFormat)), False)
             SetInfo = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(SetInfo(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = SetInfo(0)

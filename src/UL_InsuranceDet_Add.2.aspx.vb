@@ -68,7 +68,7 @@ Partial Public Class UL_InsuranceDet_Add
       ' The timestamp is the formatted date, two spaces, then TimeOfDay, for example "<date>
       ' 14:05:09.1234567". The page id is part 1 of the hidden query value. Part 2 is the parent
       ' key prefix used elsewhere.
-      arrScrOMTask = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+      arrScrOMTask = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
       ' "-1" lets the page build normally. Any other result needs at least two elements, because
       ' element 1 is shown as the message.

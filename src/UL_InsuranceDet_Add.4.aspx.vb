@@ -491,7 +491,7 @@ Partial Class UL_InsuranceDet_Add
                 ' The first argument joins the user id, the page id from the hidden query value,
                 ' the formatted date, two spaces and the time of day.
                 DS = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) +
-                          Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"),
+                          FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"),
                           strModid, Session("evJobRole"))
 
             End With

@@ -15,7 +15,7 @@ Partial Public Class UL_InsuranceDet_Add
             FnAssignToDataset()
             ' The time stamp is the date in Global_asax.DateFormat, two spaces, then the time
             ' of day, such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 1 of the reply holds the XML that is read back into dsFlds. Element 0 is
             ' the message returned to the caller.
             arrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -40,7 +40,7 @@ Partial Public Class UL_InsuranceDet_Add
             Dim arrRtnMsg(2) As String
             Dim blnIsError, blnIsInfo, blnIsWarning As Boolean
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             arrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             RtnValue = objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = arrRtnMsg(0)
@@ -60,7 +60,7 @@ Partial Public Class UL_InsuranceDet_Add
             Dim arrRtnMsg(2) As String
             Dim blnIsError, blnIsInfo, blnIsWarning As Boolean
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' blnAllowOverride goes with every business-layer call on this page.
             arrRtnMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             RtnValue = objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -80,7 +80,7 @@ Partial Public Class UL_InsuranceDet_Add
         Try
             Dim arrRtnMsg(2) As String
             Dim blnIsError, blnIsInfo, blnIsWarning As Boolean
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             arrRtnMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The reply is loaded into the page data without keeping the returned string,
             ' because only the refreshed fields and evTaskName are used afterwards.

@@ -70,7 +70,7 @@ Partial Public Class UL_LFC_Add
             ' FuncisMnuValid returns "-1" in element 0 when the menu is allowed. Any other value
             ' means access failed, and element 1 holds the message text, which is read only in
             ' that case.
-            StrArrSecure = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrSecure = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not (StrArrSecure(0) = "-1") Then
                 ' The first failed check shows the message page and sets this flag. The next
                 ' failed request then goes straight up to the parent screen instead of showing the

@@ -525,7 +525,7 @@ Partial Public Class UL_LFC_Add
             End If
             ' The first argument joins the user id, screen id, current date and time of day, with
             ' two spaces before the time, so it differs on every call.
-            MenuDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            MenuDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             MenuDs.DataSetName = "menubars"
             If MenuDs.Tables.Count > 0 Then
                 MenuDs.Tables(0).TableName = "menus"

@@ -96,7 +96,7 @@ Partial Public Class UL_LFC_Add
             FnAssignToDataset()
             ' The timestamp is the date in the site date format, two spaces, then the time of day,
             ' e.g. "14:05:09.1234567".
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim retval() As String
             ' retval(0) is what this function returns; retval(1) is the XML reply.
             retval = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -125,7 +125,7 @@ Partial Public Class UL_LFC_Add
 
             ' Printing goes through the same save call as FnExecuteValues.
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim retval() As String
             retval = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -148,7 +148,7 @@ Partial Public Class UL_LFC_Add
         Try
 
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim retval() As String
 
             ' The control and event names are passed so the business layer can run the matching
@@ -171,7 +171,7 @@ Partial Public Class UL_LFC_Add
 
             ' No FnAssignToDataset here, so the first request is built only from values already
             ' held in the dataset.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim retval() As String
             retval = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

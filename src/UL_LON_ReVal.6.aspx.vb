@@ -443,7 +443,7 @@ Partial Public Class UL_LON_ReVal
             SAMSessMutex.WaitOne()
             FnAssignToDataset()
             'mandatory step for updation
-            FnChangeColValues("evDateTime", Strings.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'mandatory step for updation
             SAMSessMutex.ReleaseMutex()
             ' FnSetToDB replies with two strings. Index 1 is loaded back into ColnEntVar and
@@ -467,7 +467,7 @@ Partial Public Class UL_LON_ReVal
             SAMSessMutex.WaitOne()
             FnAssignToDataset()
             'mandatory step for updation
-            FnChangeColValues("evDateTime", Strings.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'mandatory step for updation
             SAMSessMutex.ReleaseMutex()
             Dim retarray() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -486,7 +486,7 @@ Partial Public Class UL_LON_ReVal
             SAMSessMutex.WaitOne()
             FnAssignToDataset()
             'mandatory step for updation
-            FnChangeColValues("evDateTime", Strings.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'mandatory step for updation
             SAMSessMutex.ReleaseMutex()
             ' CtlName and EventName go to the business layer with the dataset XML. The reply
@@ -505,7 +505,7 @@ Partial Public Class UL_LON_ReVal
         Try
             SAMSessMutex.WaitOne()
             'mandatory step for updation
-            FnChangeColValues("evDateTime", Strings.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'mandatory step for updation
             SAMSessMutex.ReleaseMutex()
             ' FnAssignToDataset is not called here, so page init sends dsFlds as it already

@@ -70,7 +70,7 @@ Partial Public Class UL_LON_ReVal_Data
 
             ' The first element is "-1" when menu access is allowed, and the second element
             ' carries the message otherwise.
-            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strMenuValid(0) <> "-1" Then
                 ' The first refusal shows the message page and sets IsFromPostBack. The next pass
                 ' through here, or the confirmation in btnHdnErrMsg, then goes up through

@@ -38,7 +38,7 @@ Partial Public Class UL_LON_ReVal
 
             ' The first element is "-1" when menu access is allowed, and the second element
             ' carries the message otherwise.
-            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strMenuValid(0) <> "-1" Then
                 ' The first refusal shows the message page and sets IsFromPostBack. The next pass
                 ' through here, or the confirmation in btnHdnErrMsg, then goes up through
@@ -684,7 +684,7 @@ Partial Public Class UL_LON_ReVal
         Dim intMaxRow, intMinRow As Integer
         strCurSelVal = ""
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             FillData = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear wipes it, so it can be selected
             ' again after the refill.
@@ -799,7 +799,7 @@ Partial Public Class UL_LON_ReVal
             ' Control values are copied into dsFlds before it is serialised, so the request
             ' carries what is on screen.
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 0 of the returned array is the message returned to the caller. Element 1 is
             ' XML loaded back into ColnEntVar and dsFlds.
@@ -820,7 +820,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -837,7 +837,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -856,7 +856,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -875,7 +875,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -894,7 +894,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -274,7 +274,7 @@ Partial Public Class UL_LON_ReVal_Data
         Dim intMaxRow, intMinRow As Integer
         strCurSelVal = ""
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             FillData = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear wipes it, so it can be selected
             ' again after the refill.
@@ -388,7 +388,7 @@ Partial Public Class UL_LON_ReVal_Data
             ' Control values are copied into dsFlds before it is serialised, so the request
             ' carries what is on screen.
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 0 of the returned array is the message returned to the caller. Element 1 is
             ' XML loaded back into ColnEntVar and dsFlds.
@@ -410,7 +410,7 @@ Partial Public Class UL_LON_ReVal_Data
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -426,7 +426,7 @@ Partial Public Class UL_LON_ReVal_Data
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -444,7 +444,7 @@ Partial Public Class UL_LON_ReVal_Data
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -463,7 +463,7 @@ Partial Public Class UL_LON_ReVal_Data
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -482,7 +482,7 @@ Partial Public Class UL_LON_ReVal_Data
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -71,7 +71,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Session("UNQID") = Session.SessionID
 
             ' The menu rights check runs on every request, postbacks included.
-            ArrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ArrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Any first element other than "-1" means menu access was refused, and the second
             ' element then holds the message. The first refusal only shows the message. If a later

@@ -437,7 +437,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
 
             ' The first argument joins user id, screen id, date, two spaces and time of day, so it
             ' differs from call to call.
-            objds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), ModId, Session("evJobRole"))
+            objds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), ModId, Session("evJobRole"))
 
             objds.DataSetName = "menubars"
             If objds.Tables.Count > 0 Then

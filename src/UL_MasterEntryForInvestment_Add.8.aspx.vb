@@ -622,7 +622,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Call FnAssignToDataset()
             ' The stamp is the formatted date, two spaces, then TimeOfDay. For example, 14:05:09.5
             ' gives "14:05:09.5000000".
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'DateFormat is set on global.asax
 
             arrList = CType(objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride)), String())
@@ -648,7 +648,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
 
 
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'DateFormat is set on global.asax
 
             arrList = CType(objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride)), String())
@@ -671,7 +671,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
             Call FnAssignToDataset()
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'DateFormat is set on global.asax
 
             arrList = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride), String())
@@ -695,7 +695,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Dim arrList() As String
         Try
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'DateFormat is set on global.asax
             'calls to the normal page initialisation
             arrList = CType(objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride), String())

@@ -37,7 +37,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             Dim str() As String
             str = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), _
             CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
-                CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+                CStr(FnDateTimeStamp(Global_asax.DateFormat)), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' The shown code treats "-1" in the first element as the only passing value. On first
             ' display the message is shown and IsFromPostBack is set, so the next request, or

@@ -525,7 +525,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             ' The timestamp must be set before FuncSetXMLString builds the request. It is the date
             ' in Global_asax.DateFormat, two spaces, then TimeSpan text such as
             ' "14:05:09.5000000".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             ' strResults(0) is returned to the caller, and strResults(1) is loaded back into
@@ -549,7 +549,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             strResults = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -572,7 +572,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             ' This is the same FnFetchFrmDB call as FnRetValues. Which records come back depends
@@ -596,7 +596,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             strResults = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -619,7 +619,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             strResults = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -642,7 +642,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             Dim strResults() As String
             strResults = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -633,7 +633,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             FnAssignToDataset()
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then TimeSpan text
             ' such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
 
             Dim strOutArr() As String
@@ -663,7 +663,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             ' This takes the same FnSetToDB round trip as FnExecuteValues, so it also sends the
             ' current values.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
 
             Dim strOutArr() As String
@@ -688,7 +688,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
 
             Dim strOutArr() As String
@@ -719,7 +719,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
 
         Try
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
 
             Dim strOutArr() As String

@@ -320,7 +320,7 @@ Partial Public Class UL_MedBenefit_Add
             ' The first argument is one string made of the user id, the screen name, today's
             ' date, two spaces and the time of day.
             dsOmTask = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + _
-            Format(Now().Date, Global_asax.DateFormat) + "  " + (Now().TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strPageName, Session("evJobRole"))
+            FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strPageName, Session("evJobRole"))
 
             dsOmTask.DataSetName = "menubars"
             If dsOmTask.Tables.Count > 0 Then

@@ -309,7 +309,7 @@ Partial Public Class UL_MonBenefit_Add
             End If
             ' The first argument is the user ID, then menu ID, then the date in
             ' Global_asax.DateFormat, then two spaces, then the time of day.
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strpagefromid, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strpagefromid, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

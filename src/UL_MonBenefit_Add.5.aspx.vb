@@ -40,7 +40,7 @@ Partial Public Class UL_MonBenefit_Add
             FnAssignToDataset()
             ' Stamps the request with the current date in Global_asax.DateFormat, two spaces, then
             ' the time of day, e.g. "  14:05:09.1234567" after the date part.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrRtnValue() As String
             ' The reply must have at least two elements: element 0 is this function's result, and
             ' element 1 is XML that is read back into ColnEntVar and dsFlds.
@@ -60,7 +60,7 @@ Partial Public Class UL_MonBenefit_Add
         ' Does exactly the same as FnExecuteValues, including the FnSetToDB save.
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrRtnValue() As String
             StrRtnValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -76,7 +76,7 @@ Partial Public Class UL_MonBenefit_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrRtnValue() As String
             ' Sends the control name and event name, so the business layer runs the rules for that
             ' control and event.
@@ -95,7 +95,7 @@ Partial Public Class UL_MonBenefit_Add
         Try
             ' Unlike the other calls, control values are not copied into dsFlds here, so only the
             ' values already held are sent.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrRtnValue() As String
             StrRtnValue = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

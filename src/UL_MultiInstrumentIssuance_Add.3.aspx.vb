@@ -511,7 +511,7 @@ Partial Class UL_MultiInstrumentIssuance_Add
             End If
             ' The first argument joins the user id, the task, the formatted current date, two
             ' spaces and the time of day, so it differs on every call.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now().Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then
                 dsMenu.Tables(0).TableName = "menus"

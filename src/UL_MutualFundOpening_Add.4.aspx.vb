@@ -394,7 +394,7 @@ Partial Public Class UL_MutualFundOpening_Add
             ' The first argument joins the user id, the page mode (field 2 of HdnPageQryStrVal),
             ' the date in Global_asax.DateFormat, two spaces and the time of day, so it changes on
             ' every call.
-            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrPageName, Session("evJobRole"))
+            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrPageName, Session("evJobRole"))
             DsXml.DataSetName = "menubars"
 
             If DsXml.Tables.Count > 0 Then

@@ -318,7 +318,7 @@ Partial Public Class UL_MutualFundOpening_Add
             Dim SubList As DataSet
             Dim I_Count As Integer
             Dim RNum As Integer
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             SubList = objTdll.FnXMLToDS((objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))), "")
             ' The current selection is saved before Clear so that it can be selected again in the
             ' refilled list.
@@ -534,7 +534,7 @@ Partial Public Class UL_MutualFundOpening_Add
             ' the current entries.
             FnAssignToDataset()
             Dim RSSet() As String = {}
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             RSSet = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 is the returned XML, which is read back into dsFlds; element 0 is the
             ' function's result.
@@ -550,7 +550,7 @@ Partial Public Class UL_MutualFundOpening_Add
         Try
             FnAssignToDataset()
             Dim RSFetch() As String = {}
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same sequence as saving: the time is stamped, the request is sent, the XML in
             ' element 1 is read back and element 0 is returned.
             RSFetch = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

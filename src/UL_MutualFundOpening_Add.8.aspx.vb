@@ -213,7 +213,7 @@ Partial Public Class UL_MutualFundOpening_Add
 
             ' The timestamp is the date in Global_asax.DateFormat, two spaces, then the time of
             ' day, for example "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 0 of the result is the return value and element 1 is the XML that is loaded
             ' back into dsFlds.
@@ -234,7 +234,7 @@ Partial Public Class UL_MutualFundOpening_Add
             ' Printing sends the same data to the same FnSetToDB call as saving.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim strSetXML() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
@@ -252,7 +252,7 @@ Partial Public Class UL_MutualFundOpening_Add
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The control and event names are passed so the business layer can pick the handler
             ' for this field event.
             Dim strSetXML() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString( _
@@ -272,7 +272,7 @@ Partial Public Class UL_MutualFundOpening_Add
         Try
             ' Unlike the other calls, start-up does not call FnAssignToDataset, so dsFlds is sent
             ' as it already stands.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & Space(2) & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strSetXML() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strSetXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = strSetXML(0)

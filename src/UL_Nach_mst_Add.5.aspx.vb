@@ -729,7 +729,7 @@ Partial Public Class UL_Nach_mst_Add
             Else
                 mstrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            my_xml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, _
+            my_xml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), _
                                                           StrToolTxt, Session("evUsrId"), mstrMenuId, Session("evJobRole"))
 
             'modify ds, TableName

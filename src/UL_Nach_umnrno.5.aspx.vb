@@ -32,7 +32,7 @@ Partial Public Class UL_Nach_umnrno
             ' screen, not the last reply.
             FnAssignToDataset()
             '-------------------------
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
             strRetVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -566,7 +566,7 @@ Partial Public Class UL_Nach_umnrno
             Dim strRetVal() As String
             FnAssignToDataset()
             '-------------------------
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strRetVal(0)
@@ -581,7 +581,7 @@ Partial Public Class UL_Nach_umnrno
             Dim strRetVal() As String
             FnAssignToDataset()
             '-------------------------
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strRetVal(0)
@@ -598,7 +598,7 @@ Partial Public Class UL_Nach_umnrno
             ' names.
             FnAssignToDataset()
             '-------------------------
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
             strRetVal = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -616,7 +616,7 @@ Partial Public Class UL_Nach_umnrno
 
             Dim strRetVal() As String
             '-------------------------
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
             strRetVal = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 

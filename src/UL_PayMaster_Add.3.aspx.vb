@@ -516,7 +516,7 @@ Partial Class UL_PayMaster_Add
                 StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             dtCurrentDate = Now
-            dtNowTime = Now
+            dtNowTime = dtCurrentDate
             dtNowTimeSpn = dtNowTime.TimeOfDay
             ' The first argument is a request key made of the user id, part 2 of
             ' HdnPageQryStrVal, today's date in DateFormat, two spaces and the time of day,

@@ -555,7 +555,7 @@ Partial Public Class UL_PerBenefit_Add
 
             ' The first argument joins the user id, entity id, today's date and the time of day,
             ' with two spaces before the time.
-            MenuDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strQueryId, Session("evJobRole"))
+            MenuDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strQueryId, Session("evJobRole"))
             MenuDS.DataSetName = "menubars"
             If MenuDS.Tables.Count > 0 Then
                 MenuDS.Tables(0).TableName = "menus"

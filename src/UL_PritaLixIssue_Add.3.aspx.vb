@@ -617,7 +617,7 @@ Partial Public Class UL_PritaLixIssue_Add
             ' The first argument joins the user id, the screen id from the hidden value, the
             ' formatted date, two spaces and the time of day. For user "U1" and screen "S9" it
             ' gives "U1S9<date>  10:15:30.1234567".
-            xDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) + Format(Date.Now.Date, Global_asax.DateFormat) + "  " + Date.Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            xDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             xDs.DataSetName = "menubars"
             If xDs.Tables.Count > 0 Then
                 xDs.Tables(0).TableName = "menus"

@@ -361,7 +361,7 @@ Partial Public Class UL_PritaLixIssue_Add
             ''---- First Save the Combo0 SelectedItem text and Value so as to verify while binding the Combo ----
             ''----Intially Empty So has to <Select> ----
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CDate(Now).TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsLstItm = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             If Not (IsNothing(ctrlName.SelectedItem)) Then
@@ -601,7 +601,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CDate(Now).TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim strXMLOUTPUTTEMP() As String
             strXMLOUTPUTTEMP = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -622,7 +622,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & CDate(Now).TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Then pass that string to BO module.
 
             Dim strXMLOUTPUTTEMP() As String

@@ -26,7 +26,7 @@ Partial Public Class UL_PritaLixIssue_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' TimeSpan text, e.g. 14:05:09.1234567. The fraction is left out when it is zero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArray As String()
             ' The dataset goes out with the current control values and the stamp. StrArray must
             ' hold at least two elements: StrArray(0) is returned to the caller and StrArray(1) is
@@ -53,7 +53,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArray As String()
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -74,7 +74,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArray As String()
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -96,7 +96,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArray As String()
             StrArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

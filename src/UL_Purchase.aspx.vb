@@ -35,7 +35,7 @@ Partial Public Class UL_Purchase_View
             '// Assign the present field values to the Dataset
             FnAssignToDataset()
             '// Add the Date  and Time Values to Dataset
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + CStr(Now().TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
 
             Dim ArrRetMsgs() As String
             ArrRetMsgs = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -63,7 +63,7 @@ Partial Public Class UL_Purchase_View
             '// Assign the present field values to the Dataset
             FnAssignToDataset()
             '// Add the Date  and Time Values to Dataset
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + CStr(Now().TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
 
             Dim ArrRetMsgs() As String
 
@@ -85,7 +85,7 @@ Partial Public Class UL_Purchase_View
             '// Assign the present field values to the Dataset
             FnAssignToDataset()
             '// Add the Date  and Time Values to Dataset
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + CStr(Now().TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             '// Call UIEvents from object layer
             Dim ArrRetMsgs() As String
 
@@ -112,7 +112,7 @@ Partial Public Class UL_Purchase_View
         Try
 
             '// Add the Date  and Time Values to Dataset
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + CStr(Now().TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim ArrRetMsgs() As String
 
             ArrRetMsgs = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -688,7 +688,7 @@ Partial Public Class UL_Purchase_Add
             End If
 
             'Fire the command object and fill data reader to dataset
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
             'Assign Name To Datset
             ds.DataSetName = "menubars"
 

@@ -466,7 +466,7 @@ Partial Public Class UL_Purchase_Add
             FnAssignToDataset()
             ' The stamp is the current date in Global_asax.DateFormat, two spaces, then TimeSpan
             ' text such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim RtnTaskMsg() As String
             ' Every exchange has the same order: copy the controls into dsFlds, stamp evDateTime,
@@ -487,7 +487,7 @@ Partial Public Class UL_Purchase_Add
     Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim RtnTaskMsg() As String
             ' Printing sends the data through FnSetToDB exactly as saving does, so a print also
@@ -507,7 +507,7 @@ Partial Public Class UL_Purchase_Add
     Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RtnTaskMsg() As String
             ' The control name and event name let the server react to one field. The returned
             ' dataset may change any field, not only that one.
@@ -524,7 +524,7 @@ Partial Public Class UL_Purchase_Add
 #Region "Page_Init functions"
     Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RtnTaskMsg() As String
             ' Page init sends dsFlds as it stands, without copying the controls in first. Unlike
             ' FnExecuteValues and FnPrintValues, the override flag is passed as a Boolean, not

@@ -356,7 +356,7 @@ Partial Public Class UL_Purchase_Add_1
             ' The first argument joins the user ID, the sub-module from part 2 of
             ' HdnPageQryStrVal, today's date in Global_asax.DateFormat, two spaces and the current
             ' time of day, so it changes on every call.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + fnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(CDate(Now()).Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), StrToolTxt, CStr(Session("evUsrId")), strMID, CStr(Session("evJobRole"))) 'Added Job Role
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + fnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, CStr(Session("evUsrId")), strMID, CStr(Session("evJobRole"))) 'Added Job Role
 
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

@@ -332,7 +332,7 @@ Partial Public Class UL_Purchase_Add_1
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "<date>  14:05:09.1234567". The stamp is set after FnAssignToDataset so
             ' form values cannot overwrite it.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the reply is returned to the caller and element 1 is the reply XML. The
             ' XML is read back into the same dsFlds and columns before FnExecuteTask looks for
             ' evTaskName.
@@ -353,7 +353,7 @@ Partial Public Class UL_Purchase_Add_1
         Try
 
             FnAssignToDataset()         'Assign Appl variable to Dataset
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This uses the same send, reload and run sequence as FnExecuteValues; only the name
             ' of the caller differs.
             strSerMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -376,7 +376,7 @@ Partial Public Class UL_Purchase_Add_1
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strSerMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strSerMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strSerMsg(0)
@@ -392,7 +392,7 @@ Partial Public Class UL_Purchase_Add_1
 
         Try
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' No FnAssignToDataset runs here, so the page-init request sends whatever dsFlds holds
             ' at that point, such as the blanks left by FnClearDataset.
             strSerMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))

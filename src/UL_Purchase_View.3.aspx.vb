@@ -570,7 +570,7 @@ Partial Public Class UL_Purchase_View
 
             ' The first argument joins user id, screen id, formatted date, two spaces and the time
             ' of day, so it differs on every call.
-            ds = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strModId, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), strModId, Session("evJobRole"))
             ds.DataSetName = "menubars"
 
             If ds.Tables.Count > 0 Then

@@ -341,7 +341,7 @@ Partial Public Class UL_Purchase_View
             strComboSelected = "<Select>"
             strValueSelected = ""
             'Call to fill the appropriate details into the event collection variable used in creating the data.
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             dsLookUp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             'Make call to function that builds the XML String. This function is used in the VB file and contains the details for the fields on the screen which needs  to be filled in to a list.
             If Not IsNothing(ctrlName.SelectedItem) Then ' Preserving the Combo Value
@@ -462,7 +462,7 @@ Partial Public Class UL_Purchase_View
             ' The control values are copied into the dataset before the XML request is built, or
             ' the server would receive stale values.
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' Element 0 of the server reply is returned to the caller. Element 1 is XML that is
             ' read back into ColnEntVar and dsFlds before the tasks run.
             strRtn = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -478,7 +478,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim strRtn() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' The fetch, unauthorised, history and draft methods make the same call. Which record
             ' comes back depends on the values already set in the field collection, such as
             ' evOprtnTag.
@@ -495,7 +495,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim strRtn() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             strRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = strRtn(0)
@@ -509,7 +509,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim strRtn() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             strRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strRtn(0)
@@ -523,7 +523,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim strRtn() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             strRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strRtn(0)
@@ -537,7 +537,7 @@ Partial Public Class UL_Purchase_View
         Try
             Dim strRtn() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", CStr(Format(Now().Date(), Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), False)
+            Me.FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             ' As with save and fetch, the reply's XML is loaded back into the fields before
             ' FnExecuteTask runs.
             strRtn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -29,7 +29,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
             ' Stamps the request time as the date in the application's date format, two spaces,
             ' then the time of day with fractions, e.g. "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", VB.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strResult = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The second reply element is XML that overwrites ColnEntVar and dsFlds. This includes
@@ -49,7 +49,7 @@ Partial Public Class UL_RefinanceAcCrtn
             Dim strResult() As String
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", VB.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strResult = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -69,7 +69,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
             ' Unlike save and screen events, first load does not copy screen values into the
             ' dataset before building the request.
-            FnChangeColValues("evDateTime", VB.Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strResult = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -29,7 +29,7 @@ Partial Public Class UL_RefinanceAcCrtn
                 IsChildPage = CBool(Me.ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrRtnVal(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -248,7 +248,7 @@ Partial Public Class UL_RefinanceAcCrtn
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Dim dsResult As DataSet
         Dim strValue As String = ctrlName.SelectedValue
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         dsResult = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
         ctrlName.Items.Clear()
         ctrlName.Items.Add(New ListItem("<Select>", ""))
@@ -268,7 +268,7 @@ Partial Public Class UL_RefinanceAcCrtn
     Private Function FnCallOM(ByVal FnOMCall As Func(Of String, Object, String())) As String
         Dim StrResult() As String
         FnAssignToDataset()
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         StrResult = FnOMCall(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
         objXmlMsg.FuncGetXMLString(StrResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
         FnExecuteTask(False)

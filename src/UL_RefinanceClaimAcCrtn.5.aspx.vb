@@ -363,7 +363,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             Dim intRowCntr As Integer
             ' evDateTime is stamped before the request XML is built, so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsResult = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current choice is captured before Items.Clear wipes it, so a refill keeps what
             ' the user picked.
@@ -486,7 +486,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String = objOMan.FnSetToDB(strOMReqXml, blnAllowOverride)
@@ -504,7 +504,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
         Try
             ' These are the same steps as FnSaveValues, but through FnFetchFrmDB.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -526,7 +526,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. What is fetched depends only on the values already in
             ' ColnEntVar and dsFlds, such as evOprtnTag.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -546,7 +546,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. The request differs only by the values already held
             ' in ColnEntVar and dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -566,7 +566,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. The request differs only by the values already held
             ' in ColnEntVar and dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             Dim strMyInfo() As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -586,7 +586,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
         Try
             ' These are the same steps as FnSaveValues, but through FnDeleteFrmDB.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             Dim strMyInfo() As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

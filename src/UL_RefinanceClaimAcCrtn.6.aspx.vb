@@ -29,7 +29,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 IsChildPage = CBool(Me.ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrRtnVal(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -421,7 +421,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 #Region "Calls to the Middle Tier"
 
     Public Function FnPageInitFuncs() As String
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         Dim StrResult() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
         objXmlMsg.FuncGetXMLString(StrResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
         FnExecuteTask()
@@ -430,7 +430,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         FnAssignToDataset()
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         Dim StrResult() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
         objXmlMsg.FuncGetXMLString(StrResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
         FnExecuteTask()

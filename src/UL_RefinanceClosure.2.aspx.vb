@@ -71,7 +71,7 @@ Partial Public Class UL_RefinanceClosure
             Session("UNQID") = Session.SessionID
 
             'Menu Validation Check..
-            Dim strArr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strArr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' FnisMnuValid returns "-1" in element 0 when the menu is allowed. Otherwise the first
             ' load shows the message from element 1 and sets IsFromPostBack. The next load with

@@ -282,7 +282,7 @@ Partial Public Class UL_RefinanceClosure
             ' The time stamp is set before the request XML is built from the collection. It looks
             ' like the date in Global_asax.DateFormat, two spaces, then a time such as
             ' 14:05:09.1234567.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             DS = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strSelVal = ctrlName.SelectedItem.Text
@@ -399,7 +399,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             Dim OutputParams() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)
@@ -418,7 +418,7 @@ Partial Public Class UL_RefinanceClosure
             FnAssignToDataset()
             ' This step runs after FnAssignToDataset and before the request XML is built.
             FnRetriveFromDs()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)
@@ -463,7 +463,7 @@ Partial Public Class UL_RefinanceClosure
             Dim dsDoc As DataSet
             Dim OutputParams() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)
@@ -477,7 +477,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             Dim OutputParams() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)
@@ -491,7 +491,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             Dim OutputParams() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)
@@ -506,7 +506,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             Dim OutputParams() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             OutputParams = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(OutputParams(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return OutputParams(0)

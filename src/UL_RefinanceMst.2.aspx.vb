@@ -92,7 +92,7 @@ Partial Public Class UL_RefinanceMst
             ' UNQID must be set before the menu check and the audit call, which both pass it as
             ' the first argument.
             Session("UNQID") = Session.SessionID
-            StrRtnVal = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' Element 0 of the result is "-1" when access is allowed; anything else means element
             ' 1 holds the message text.

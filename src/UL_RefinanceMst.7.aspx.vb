@@ -474,7 +474,7 @@ Partial Public Class UL_RefinanceMst
             FnAssignToDataset()
             ' Example stamp: the date in Global_asax.DateFormat, two spaces, then a TimeSpan such
             ' as 14:05:09.1234567. The fraction is left out when it is zero.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The business layer must return at least two strings. Element 1 is the reply XML and
             ' element 0 is the result; a shorter array throws.
             Dim retValues() As String = objOMan.FnSetToDB((objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), blnAllowOverride)
@@ -494,7 +494,7 @@ Partial Public Class UL_RefinanceMst
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This makes the same FnSetToDB round trip as FnExecuteValues.
             Dim retValues() As String = objOMan.FnSetToDB((objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -511,7 +511,7 @@ Partial Public Class UL_RefinanceMst
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The control and event names are passed with the XML, so the business layer can tell
             ' which UI event fired.
             Dim retValues() As String = objOMan.FnCallFrmUIEvent((objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), CtlName, EventName, blnAllowOverride)
@@ -529,7 +529,7 @@ Partial Public Class UL_RefinanceMst
         Try
             ' Unlike the other calls, this does not copy the screen into the dataset first; the
             ' page sends dsFlds as it stands.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim retValues() As String = objOMan.FnInitPage((objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = retValues(0)

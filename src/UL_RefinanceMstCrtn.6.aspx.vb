@@ -403,8 +403,7 @@ Partial Class UL_RefinanceMstCrtn
             FnAssignToDataset()
             'Prepare streproc input
             FnChangeColValues _
-            ("evDateTime", Microsoft.VisualBasic.Format(System.DateTime.Now.Date, DateFormat) & "  " & _
-            System.DateTime.Now.TimeOfDay.ToString(), False)
+            ("evDateTime", FnDateTimeStamp(DateFormat), False)
             arrStPrcMsgInput = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString( _
             ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrStPrcMsgInput(1), _
@@ -423,8 +422,7 @@ Partial Class UL_RefinanceMstCrtn
             FnAssignToDataset()
             'Prepare streproc input
             FnChangeColValues _
-            ("evDateTime", Microsoft.VisualBasic.Format(System.DateTime.Now.Date, DateFormat) & "  " & _
-            System.DateTime.Now.TimeOfDay.ToString(), False)
+            ("evDateTime", FnDateTimeStamp(DateFormat), False)
             arrStPrcMsgInput = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString( _
             ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrStPrcMsgInput(1), _
@@ -441,8 +439,7 @@ Partial Class UL_RefinanceMstCrtn
         Try
             FnAssignToDataset()
             FnChangeColValues _
-            ("evDateTime", Microsoft.VisualBasic.Format(System.DateTime.Now.Date, DateFormat) & "  " & _
-            System.DateTime.Now.TimeOfDay.ToString(), False)
+            ("evDateTime", FnDateTimeStamp(DateFormat), False)
             arrStPrcMsgInput = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString( _
             ColnEntVar, dsFlds, STRERRMSG), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrStPrcMsgInput(1), _
@@ -459,8 +456,7 @@ Partial Class UL_RefinanceMstCrtn
         Dim arrStPrcMsgInput() As String
         Try
             FnChangeColValues _
-            ("evDateTime", Microsoft.VisualBasic.Format(System.DateTime.Now.Date, DateFormat) & "  " & _
-            System.DateTime.Now.TimeOfDay.ToString(), False)
+            ("evDateTime", FnDateTimeStamp(DateFormat), False)
             arrStPrcMsgInput = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString( _
             ColnEntVar, dsFlds, STRERRMSG), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrStPrcMsgInput(1), _

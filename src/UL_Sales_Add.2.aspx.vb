@@ -38,7 +38,7 @@ Partial Public Class UL_Sales_Add
             End If
             'This is to capture Each Seeion Object ID
             Session("UNQID") = Session.SessionID
-            StrArrVldData = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrVldData = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" means the menu check failed, and element 1 holds
             ' the message to show. The first failure shows the message and sets IsFromPostBack. A
             ' later request that still has that flag goes up through ProcBtnUp instead.

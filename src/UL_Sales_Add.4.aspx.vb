@@ -275,8 +275,7 @@ Partial Public Class UL_Sales_Add
             End If
             ' The first argument joins the user id, the session part of the hidden value, today's
             ' date in Global_asax.DateFormat, two spaces and the time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) _
-                                                + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             ' These names become the root and row element names in the XML from GetXml.
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

@@ -349,7 +349,7 @@ Partial Public Class UL_Sales_Add
             Dim dsTemp As DataSet
             Dim StrCaption As String = "<Select>"
             Dim StrValue As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The current date and time are stamped into evDateTime before the list request is
             ' serialised.
             dsTemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -601,7 +601,7 @@ Partial Public Class UL_Sales_Add
             ' Element 0 of the reply is the status returned, and element 1 is XML read back into
             ' dsFlds before FnExecuteTask runs.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             StrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -623,7 +623,7 @@ Partial Public Class UL_Sales_Add
             ' Same order as FnSaveValues, so FnExecuteTask sees the fetched values.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             StrRtnMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrRtnMsg(0)

@@ -68,7 +68,7 @@ Partial Public Class UL_Sales_Add
             FnAssignToDataset()
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then TimeSpan text.
             ' For example, 14:05:09.1234567 gives "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The request XML is built from dsFlds as filled just above. Any control value not
             ' copied in FnAssignToDataset is not sent.
             Dim myReturnString As String() = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -91,7 +91,7 @@ Partial Public Class UL_Sales_Add
             ' Same sequence as FnGetUnauthorised, including the fresh timestamp and the parse of
             ' the reply into dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim myReturnString As String() = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Dim bRetValue As Boolean = objXmlMsg.FuncGetXMLString(myReturnString(1), ColnEntVar, dsFlds _
                                       , StrRtnErrMsg, StrDetXmlSchema)
@@ -106,7 +106,7 @@ Partial Public Class UL_Sales_Add
             ' Same sequence as FnGetUnauthorised, including the fresh timestamp and the parse of
             ' the reply into dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim myReturnString As String() = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Dim bRetValue As Boolean = objXmlMsg.FuncGetXMLString(myReturnString(1), ColnEntVar, dsFlds _
                                       , StrRtnErrMsg, StrDetXmlSchema)
@@ -123,7 +123,7 @@ Partial Public Class UL_Sales_Add
     Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same sequence as FnGetUnauthorised, but the request goes to FnDeleteFrmDB instead of
             ' FnFetchFrmDB.
             Dim myReturnString As String() = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -225,7 +225,7 @@ Partial Public Class UL_Sales_Add
 
             ' The value is the date in Global_asax.DateFormat, then two spaces, then the time of
             ' day, e.g. the formatted date followed by "  14:05:09.1234567".
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' ArrMessages(0) is the result returned to the caller and ArrMessages(1) is the reply
             ' XML. The server must return at least two elements, or the index below throws.
@@ -246,7 +246,7 @@ Partial Public Class UL_Sales_Add
         Try
             FnAssignToDataset()
             Dim ArrMessages() As String
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ArrMessages = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrMessages(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -265,7 +265,7 @@ Partial Public Class UL_Sales_Add
 
             Dim ArrMessages() As String
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' CtlName and EventName tell the server which control raised which event.
             ArrMessages = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -285,7 +285,7 @@ Partial Public Class UL_Sales_Add
     Function FnPageInitFuncs() As String
         Try
             'Blank Assign
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim ArrMessages() As String
 

@@ -54,7 +54,7 @@ Partial Public Class UL_Selling_Add
             ' first argument.
             Session("UNQID") = Session.SessionID
             'Security Check
-            Dim strRetVal() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, PageQryStrting.ScreenName), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strRetVal() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, PageQryStrting.ScreenName), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' An element 0 of "-1" means the menu check passed. On the first failure the message
             ' in element 1 is shown and IsFromPostBack is set, so the next pass through here goes
             ' up a level with ProcBtnUp.

@@ -374,7 +374,7 @@ Partial Public Class UL_Selling_Add
             ctrlCode = "<Select>"
             ctrlDesc = ""
             ' The request time is stamped into the entity before the list XML is built from it.
-            FnChangeColValues("evDateTime", Format((Now.Date()), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsTmp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 ctrlCode = ctrlName.SelectedItem.Text
@@ -606,7 +606,7 @@ Partial Public Class UL_Selling_Add
         Try
             FnAssignToDataset()
             Dim arrChk() As String
-            FnChangeColValues("evDateTime", Format((Now.Date()), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             arrChk = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrChk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = arrChk(0)
@@ -625,7 +625,7 @@ Partial Public Class UL_Selling_Add
         Try
             FnAssignToDataset()
             Dim arrChk() As String
-            FnChangeColValues("evDateTime", Format((Now.Date()), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             arrChk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrChk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = arrChk(0)

@@ -71,7 +71,7 @@ Partial Public Class UL_Servtax_mst_Add
             Session("UNQID") = Session.SessionID   'To check whether Page is accessed directly or from Next / Back 
 
             'Return Message to show access denied
-            Dim strMenuValidation() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString()), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            Dim strMenuValidation() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(FnDateTimeStamp(Global_asax.DateFormat)), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' FuncisMnuValid returns "-1" in element 0 when the menu is allowed, and element 1
             ' holds the denial message. The first denial shows the message and sets
             ' IsFromPostBack. A later load that still carries that flag goes up to the parent

@@ -418,7 +418,7 @@ Partial Public Class UL_Servtax_mst_Add
 
             ' The first argument joins the user id, the screen value, today's date and the time of
             ' day, separated by two spaces.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 
             ' The dataset name becomes the root element of the menu XML.
             dsMenu.DataSetName = "menubars"

@@ -335,7 +335,7 @@ Partial Public Class UL_Servtax_mst_Add
             Dim tempValue As String = ""
             ' The time stamp is set before the request message is built so it goes out with this
             ' lookup.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dstemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             ' The current selection is captured before Clear and reselected by value afterwards.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -460,7 +460,7 @@ Partial Public Class UL_Servtax_mst_Add
             ' and dsFlds, element 0 is returned, and the follow-up tasks run last on the reloaded
             ' values.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmp = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strTmp(0)
@@ -474,7 +474,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim strTmp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTmp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strTmp(0)
@@ -489,7 +489,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim strTmp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same call as FnRetValues; what comes back depends only on the values already in
             ' ColnEntVar and dsFlds.
             strTmp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -505,7 +505,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim strTmp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same call as FnRetValues; only the collection values can make the result differ.
             strTmp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -520,7 +520,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim strTmp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same call as FnRetValues; only the collection values can make the result differ.
             strTmp = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -535,7 +535,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim strTmp() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same sequence as FnSaveValues, sent to FnDeleteFrmDB.
             strTmp = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

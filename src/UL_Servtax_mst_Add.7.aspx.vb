@@ -174,7 +174,7 @@ Partial Public Class UL_Servtax_mst_Add
             FnAssignToDataset()
             ' evTimeDate is the date in Global_asax.DateFormat, then two spaces, then the time of
             ' day as TimeSpan text such as 14:07:09.1234567.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' FnSetToDB returns an array. Element 0 becomes this function's result and element 1
             ' is the XML loaded back into dsFlds and ColnEntVar.
             StrSetXml = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -195,7 +195,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
             Dim StrSetXml() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrSetXml = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrSetXml(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = StrSetXml(0)
@@ -213,7 +213,7 @@ Partial Public Class UL_Servtax_mst_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrSetXml() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrSetXml(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = StrSetXml(0)
@@ -230,7 +230,7 @@ Partial Public Class UL_Servtax_mst_Add
     Public Function FnPageInitFuncs() As String
         Try
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrSetXml() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg, StrDetXmlSchema), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrSetXml(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = StrSetXml(0)

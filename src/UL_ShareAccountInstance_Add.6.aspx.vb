@@ -400,7 +400,7 @@ Partial Public Class UL_ShareAccountInstance_Add
 
             ' The request is stamped with the current date in Global_asax.DateFormat, two spaces,
             ' then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsCombo = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             ' The current selection is read before Clear, which would discard it, so it can be
@@ -589,7 +589,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             ' Page values must be in the dataset before it is serialised into the request.
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the message returned to the caller. Element 1 is XML read back into
             ' ColnEntVar and dsFlds before FnExecuteTask runs.
             StrRtnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -616,7 +616,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrRtnVal(0)
@@ -641,7 +641,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The unauthorised, history, draft and retrieve functions build the same request and
             ' make the same call. Which view is read depends on values already in ColnEntVar, such
             ' as evOprtnTag.
@@ -669,7 +669,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = StrRtnVal(0)
@@ -694,7 +694,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrRtnVal(0)
@@ -719,7 +719,7 @@ Partial Public Class UL_ShareAccountInstance_Add
         Try
             FnAssignToDataset()
             Dim StrRtnVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same order as FnSaveValues, with only the business-layer call
             ' changed.
             StrRtnVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

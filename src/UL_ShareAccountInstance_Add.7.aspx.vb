@@ -31,7 +31,7 @@ Partial Class UL_ShareAccountInstance_Add
             ' This is set before the XML is built so that the business object receives the
             ' current time, e.g. the date in Global_asax.DateFormat, two spaces, then
             ' "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
 
             ' FnInitPage receives the page's entity variables and fields as XML and must

@@ -504,7 +504,7 @@ Partial Public Class UL_ShareClosure_Add
 
             ' The first argument joins the user id, task id, current date and time of day, so it
             ' changes on every call.
-            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, CType(Session("evUsrId"), String), GroupName, CType(Session("evJobRole"), String))
+            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, CType(Session("evUsrId"), String), GroupName, CType(Session("evJobRole"), String))
 
             Dsmenu.DataSetName = "menubars"
 

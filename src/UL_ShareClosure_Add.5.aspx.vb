@@ -28,7 +28,7 @@ Partial Public Class UL_ShareClosure_Add
             End If
             Session("UNQID") = Session.SessionID
 
-            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrChkMenuErr(0) <> "-1" Then
                 If ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -1005,7 +1005,7 @@ Partial Public Class UL_ShareClosure_Add
         Try
             Dim strSelCy As String = "<Select>"
             Dim StrSelCyID As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strSelCy = ctrlName.SelectedItem.Text
@@ -1141,7 +1141,7 @@ Partial Public Class UL_ShareClosure_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrRtn() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArrRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrArrRtn(0)
@@ -1156,7 +1156,7 @@ Partial Public Class UL_ShareClosure_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -1178,7 +1178,7 @@ Partial Public Class UL_ShareClosure_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -1200,7 +1200,7 @@ Partial Public Class UL_ShareClosure_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -1222,7 +1222,7 @@ Partial Public Class UL_ShareClosure_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -1244,7 +1244,7 @@ Partial Public Class UL_ShareClosure_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

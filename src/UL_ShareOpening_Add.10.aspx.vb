@@ -12,7 +12,7 @@ Partial Public Class UL_ShareOpening_Add
             ' business layer holds what is on screen.
             FnAssignToDataset()
             ' Stamps the event time as the formatted date, two spaces, then the time of day.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The business layer returns an array: element 0 is the result code this function
             ' returns, element 1 is XML that is read back into ColnEntVar and dsFlds.
             strOMPropertyValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -30,7 +30,7 @@ Partial Public Class UL_ShareOpening_Add
         Try
             Dim strOMPropertyValue() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strOMPropertyValue = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strOMPropertyValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strOMPropertyValue(0)
@@ -42,7 +42,7 @@ Partial Public Class UL_ShareOpening_Add
     Public Function FnPageInitFuncs() As String
         Try
             Dim strOMPropertyValue() As String
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Unlike the other two calls, this does not copy control values into the dataset
             ' first, so it sends only what the dataset already holds.
             strOMPropertyValue = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

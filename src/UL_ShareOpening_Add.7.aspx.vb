@@ -330,7 +330,7 @@ Partial Public Class UL_ShareOpening_Add
             Dim StrOldValue As String = ""
             Dim ds As DataSet
             ' This is set before FuncSetXMLString builds the request below.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 StrOldText = ctrlName.SelectedItem.Text

@@ -475,7 +475,7 @@ Partial Public Class UL_ShareOpening_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' a TimeSpan string, for example "...  14:30:05.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strTmp() As String
             strTmp = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -47,7 +47,7 @@ Partial Public Class UL_ShareOpening_Add
             Session("UNQID") = Session.SessionID
 
             '''Checking for Menu Option.
-            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any value other than "-1" in the first element means the menu option is not valid,
             ' and the second element holds the message.
             If StrChkMenuErr(0) <> "-1" Then

@@ -41,7 +41,7 @@ Partial Public Class UL_SharePurchase_Add
             '------------------------------------------------------------------------
             '   Add General Entry & other values into Column Entry Variables.
             '------------------------------------------------------------------------
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -79,7 +79,7 @@ Partial Public Class UL_SharePurchase_Add
             '------------------------------------------------------------------------
             '   Add General Entry & other values into Column Entry Variables.
             '------------------------------------------------------------------------
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -112,7 +112,7 @@ Partial Public Class UL_SharePurchase_Add
             '------------------------------------------------------------------------
             '   Add General Entry & other values into Column Entry Variables.
             '------------------------------------------------------------------------
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -145,7 +145,7 @@ Partial Public Class UL_SharePurchase_Add
             '------------------------------------------------------------------------
             '   Add General Entry & other values into Column Entry Variables.
             '------------------------------------------------------------------------
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -178,7 +178,7 @@ Partial Public Class UL_SharePurchase_Add
             '------------------------------------------------------------------------
             '   Add General Entry & other values into Column Entry Variables.
             '------------------------------------------------------------------------
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

@@ -347,7 +347,7 @@ Partial Public Class UL_SharePurchase_Add
         Try
             FnAssignToDataset()
             'To replace with the current Date time
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             IsErrReq = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             ' Element 0 of the reply is this function's result, and element 1 is the XML merged
             ' back into dsFlds.
@@ -373,7 +373,7 @@ Partial Public Class UL_SharePurchase_Add
         Try
             FnAssignToDataset()
             'To replace with the current Date time
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             IsErrReq = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             arrInputPrms = objOMan.FnSetToDB(IsErrReq, blnAllowOverride)
             'Function to append XML values into DataSet object

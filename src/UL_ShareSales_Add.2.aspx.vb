@@ -440,7 +440,7 @@ Partial Public Class UL_ShareSales_Add
                 StrMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             'StrMID comes from the PageQueryString Hidden variable.First value.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString,
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + CStr(FnDateTimeStamp(Global_asax.DateFormat)),
                                                 StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

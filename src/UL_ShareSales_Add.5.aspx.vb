@@ -277,7 +277,7 @@ Partial Public Class UL_ShareSales_Add
         Try
             Dim strSelCy As String = "<Select>"
             Dim StrSelCyID As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' evDateTime is stamped just before the request XML is built, so the list request
             ' carries the current time.
             Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -480,7 +480,7 @@ Partial Public Class UL_ShareSales_Add
         Try
             ' Control values must be in the dataset before they are serialised for the save.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrRtn() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the save result is parsed back into the page's collections. Element 0
             ' is returned to the caller.

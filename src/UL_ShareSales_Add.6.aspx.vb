@@ -28,7 +28,7 @@ Partial Public Class UL_ShareSales_Add
             End If
             Session("UNQID") = Session.SessionID
 
-            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrChkMenuErr(0) <> "-1" Then
                 If ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -775,7 +775,7 @@ Partial Public Class UL_ShareSales_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -797,7 +797,7 @@ Partial Public Class UL_ShareSales_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -819,7 +819,7 @@ Partial Public Class UL_ShareSales_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -841,7 +841,7 @@ Partial Public Class UL_ShareSales_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -863,7 +863,7 @@ Partial Public Class UL_ShareSales_Add
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(System.DateTime.Now.Date, DateFormat) & "  " & System.DateTime.Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
 
             Dim objXmlStr, objOutDs() As String
             objXmlStr = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

@@ -281,7 +281,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             DDCode = ""
             ' The timestamp is written as the formatted date, two spaces, then TimeOfDay, for
             ' example "...  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ld1 = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before the list is cleared so it can be reselected by
             ' value afterwards.
@@ -403,7 +403,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ' Order matters: controls go into the dataset, the timestamp is set, and then the
             ' request is serialized. Element 0 of the reply is the result returned to the caller.
             ' Element 1 is XML merged back into ColnEntVar and dsFlds, so FnExecuteTask sees the
@@ -422,7 +422,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = ArrFnRtn(0)
@@ -435,7 +435,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ' Pending, history and draft use the same fetch call. What comes back depends only on
             ' the values already placed in the collection and dataset.
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -450,7 +450,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = ArrFnRtn(0)
@@ -463,7 +463,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = ArrFnRtn(0)
@@ -476,7 +476,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = ArrFnRtn(0)

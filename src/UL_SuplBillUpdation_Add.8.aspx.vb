@@ -427,7 +427,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             FnAssignToDataset()
 			' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day.
 			' For example the time part may read "14:05:30.1234567".
-			FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+			FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrXMLRtnMsg(1) As String
             StrXMLRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXMLRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -443,7 +443,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-			FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+			FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrXMLRtnMsg(1) As String
             StrXMLRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXMLRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -457,7 +457,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-			FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+			FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrXMLRtnMsg(1) As String
             ' The event reply is cast to a string array and read the same way: message in element
             ' 0, XML in element 1.
@@ -476,7 +476,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     ''' </summary>
     Public Function FnPageInitFuncs() As String
         Try
-			FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+			FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrXMLRtnMsg(1) As String
             StrXMLRtnMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXMLRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -555,7 +555,7 @@ Partial Public Class UL_SuplBillUpdation_Add
 
             ' The first argument joins user id, page id, today's date, two spaces and the time of
             ' day, so each call passes a different string.
-            DsDataSetObj = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strTagid, Session("evJobRole"))
+            DsDataSetObj = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strTagid, Session("evJobRole"))
 
             DsDataSetObj.DataSetName = "menubars"
             If DsDataSetObj.Tables.Count > 0 Then

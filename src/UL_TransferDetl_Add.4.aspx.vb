@@ -624,7 +624,7 @@ Partial Public Class UL_TransferDetl_Add
             ' Global_asax.DateFormat, two spaces and the time of day. It therefore differs on
             ' every call.
             dsMain = ObjOmMgr.FnGetChildMnuDetl( _
-                                            Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, _
+                                            Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), _
                                             StrToolTxt, _
                                             Session("evUsrId"), _
                                             strMenuID, _

@@ -439,7 +439,7 @@ Partial Public Class UL_TransferDetl_Add
             strSelectedValue = ""
             ' The timestamp is set before the request is serialised so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsLst = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear, which would otherwise lose it. It
             ' is restored by value after the list is rebuilt.
@@ -605,7 +605,7 @@ Partial Public Class UL_TransferDetl_Add
             ' Control values must reach the dataset before the timestamp is set and the message is
             ' serialised, or stale values would be sent.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the reply is returned to the caller. Element 1 is XML that is parsed
             ' back into ColnEntVar and dsFlds, so the page state afterwards reflects the business
             ' layer's answer.
@@ -630,7 +630,7 @@ Partial Public Class UL_TransferDetl_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArr() As String
             ' The fetch functions in this file all make the same FnFetchFrmDB call. Any difference
             ' between them comes only from the entity values set before the call.
@@ -652,7 +652,7 @@ Partial Public Class UL_TransferDetl_Add
 
             Dim StrArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -670,7 +670,7 @@ Partial Public Class UL_TransferDetl_Add
         Try
             Dim StrArray() As String   'Rearranged Fnsavevalues,fngetvalues,fnretvalues,fngetAuthvalues,fngetUnAuthvales,fngetUnAuthvalues,fngetHistValues logic
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -688,7 +688,7 @@ Partial Public Class UL_TransferDetl_Add
         Try
             Dim StrArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -712,7 +712,7 @@ Partial Public Class UL_TransferDetl_Add
 
             Dim StrArr() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same order as the save: controls to dataset, timestamp, serialise,
             ' then parse the reply back into the page structures.
             StrArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

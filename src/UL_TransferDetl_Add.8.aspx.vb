@@ -143,7 +143,7 @@ Partial Public Class UL_TransferDetl_Add
             FnAssignToDataset()          'It is in uiclassen.dl this i called This Will assign data into DataSet 
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then the time of day
             ' as TimeSpan text, such as 14:05:09.1234567.
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim StrXMLValues As String = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             With objOMan
                 StrMsg = .FnSetToDB(CStr(StrXMLValues), blnAllowOverride)
@@ -164,7 +164,7 @@ Partial Public Class UL_TransferDetl_Add
         Try
             Dim StrMsg() As String
             FnAssignToDataset()          'It is in uiclassen.dl this i called This Will assign data into DataSet 
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim StrXMLValues As String = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             With objOMan
                 StrMsg = .FnSetToDB(CStr(StrXMLValues), blnAllowOverride)
@@ -184,7 +184,7 @@ Partial Public Class UL_TransferDetl_Add
     Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim StrXMLString() As String
             Dim StrXMLValues As String = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             With objOMan
@@ -203,7 +203,7 @@ Partial Public Class UL_TransferDetl_Add
     ''' </summary>
     Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), False)
+            FnChangeColValues("evDateTime", CStr(FnDateTimeStamp(Global_asax.DateFormat)), False)
             Dim StrXMLString() As String
             Dim StrXMLValues As String = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             With objOMan

@@ -285,7 +285,7 @@ Partial Public Class UL_Transfer_Add
             End If
             ' The first argument is a request key built from user id, page id, today's date, two
             ' spaces and the time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strModId, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), strModId, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then
                 dsMenu.Tables(0).TableName = "menus"

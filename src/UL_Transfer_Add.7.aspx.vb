@@ -437,7 +437,7 @@ Partial Class UL_Transfer_Add
             Dim strSlectedVal As String = ""
             ' The request timestamp is refreshed before the entity is serialized for the list
             ' request.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is captured before Items.Clear so it can be reselected after
             ' the reload.
@@ -697,7 +697,7 @@ Partial Class UL_Transfer_Add
             ' Control values are copied into dsFlds before it is serialized. Skipping this would
             ' send stale values.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRslt() As String        'Holds the return value from the Set method of OM.
             ' Result element 0 is the status returned to the caller. Element 1 is XML read back
             ' into dsFlds, so at least two elements must come back.
@@ -719,7 +719,7 @@ Partial Class UL_Transfer_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRslt() As String        'Holds the return value from the Fetch method of OM.
             ' Same sequence as the save: dataset refresh, timestamp, then fetch. The fetched XML
             ' replaces dsFlds before tasks run.

@@ -205,7 +205,7 @@ Partial Public Class UL_Transfer_Add
             FnAssignToDataset()
             ' Stamps evDateTime as the date in Global_asax.DateFormat, two spaces, then the time
             ' of day, e.g. "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strFuncSet As String
             Dim strFuncGet() As String
             ' The page values are copied into dsFlds first, so the XML sent here reflects the
@@ -228,7 +228,7 @@ Partial Public Class UL_Transfer_Add
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim strFuncSet As String
             Dim strFuncGet() As String
@@ -248,7 +248,7 @@ Partial Public Class UL_Transfer_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strFuncSet As String
             Dim strFuncGet() As String
             strFuncSet = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -268,7 +268,7 @@ Partial Public Class UL_Transfer_Add
         Try
             ' Unlike the other calls, the form is not copied into dsFlds first; the dataset is
             ' sent as it stands.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strFuncSet As String
             Dim strFuncGet() As String
             strFuncSet = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

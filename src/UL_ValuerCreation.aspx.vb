@@ -374,7 +374,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             ' The stamp is the formatted date, two spaces, then TimeOfDay, e.g. "<date>
             ' 14:05:09.1234567". It is set before the request XML is built so it travels with it.
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             tblCboItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -498,7 +498,7 @@ Partial Public Class UL_ValuerCreation_Add
             ' Element 1 of the reply is loaded back into ColnEntVar and dsFlds, element 0 is
             ' returned, and FnExecuteTask runs only after the reply is loaded.
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
             strDetActval = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(strDetActval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strDetActval(0)
@@ -513,7 +513,7 @@ Partial Public Class UL_ValuerCreation_Add
             Dim strDetActval() As String
 
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
             strDetActval = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(strDetActval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -531,7 +531,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             Call FnAssignToDataset()
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
 
             ' Same request as FnRetValues; any difference comes only from entity values already
             ' set, such as evOprtnTag.
@@ -555,7 +555,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             Call FnAssignToDataset()
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
 
             ' Same request as FnRetValues; any difference comes only from entity values already
             ' set.
@@ -579,7 +579,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             Call FnAssignToDataset()
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
 
             ' Same request as FnRetValues; any difference comes only from entity values already
             ' set.
@@ -603,7 +603,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             Call FnAssignToDataset()
 
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), True)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), True)
 
             ' Same order as FnSaveValues, but the reply comes from FnDeleteFrmDB.
             strDetActval = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -669,7 +669,7 @@ Partial Public Class UL_ValuerCreation_Add
 
             ' The first argument is built from the user id, the screen id, the formatted date, two
             ' spaces and the time of day, in that order.
-            dsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), StrMId, Session("evJobRole")) 'Calling to xml class
+            dsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMId, Session("evJobRole")) 'Calling to xml class
             ' DataSetName becomes the root element of the XML, and table 0 ("menus") gives the
             ' element name for its rows.
             dsXml.DataSetName = "menubars" '(First Table Name)

@@ -343,7 +343,7 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
             SelectedItems = FnGetFromChkLst(ctrlName)
             ' evDateTime is refreshed before the request XML is built. It holds the date in
             ' Global_asax.DateFormat, two spaces, then the time of day.
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dsData = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             Dim DtTable As DataTable
@@ -380,7 +380,7 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
         Dim SelectedItems As String = ""
         Try
 
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dsData = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             Dim DtTable As DataTable
@@ -546,7 +546,7 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
             ' save sends the current screen.
             Me.FnAssignToDataset()
 
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 0 of the reply is the return value. Element 1 is XML that is loaded back
             ' into ColnEntVar and dsFlds.

@@ -13,4 +13,11 @@ Public Module ShellGlobals
         End Get
     End Property
 
+    ''' <summary>The date and time a page stamps on a request: the date in the given format, two spaces, then the
+    ''' time of day as TimeSpan text (e.g. "17/12/2026  14:07:09.1234567"), both from one read of the clock.</summary>
+    Public Function FnDateTimeStamp(ByVal StrDateFormat As String) As String
+        Dim dtNow As DateTime = Now
+        Return Format(dtNow.Date, StrDateFormat) & "  " & dtNow.TimeOfDay.ToString
+    End Function
+
 End Module

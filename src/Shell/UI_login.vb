@@ -30,8 +30,9 @@ Public Class UI_login
 
     'A new sign-in starts a new session state: the keys of the user's row, the sign-in date and time.
     Private Sub ProcSetSession(ByVal DrUsr As DataRow)
-        Dim StrLogDt As String = Format(Now.Date, Global_asax.DateFormat)
-        Dim StrLogTime As String = Now.TimeOfDay.ToString
+        Dim dtNow As DateTime = Now
+        Dim StrLogDt As String = Format(dtNow.Date, Global_asax.DateFormat)
+        Dim StrLogTime As String = dtNow.TimeOfDay.ToString
         Session.Clear()
         Session("evUsrId") = DrUsr("UsrId")
         Session("evJobRole") = DrUsr("JobRole")
