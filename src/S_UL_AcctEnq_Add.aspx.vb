@@ -29,6 +29,7 @@ Partial Public Class UL_AcctEnq_Add
                 ' values.
                 strScriptLogin = "<SCRIPT language='javascript'>FnLinkUp('" & "/UI_login.aspx" & "')</SCRIPT>"
                 Me.RegisterStartupScript("Login", strScriptLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -61,6 +62,7 @@ Partial Public Class UL_AcctEnq_Add
                 StrRtnErrMsg = BSesstionErr(1)
                 'New Code Added to Display Err msg on Parent Page
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'End of Security Coding
@@ -197,6 +199,12 @@ Partial Public Class UL_AcctEnq_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -62,6 +62,7 @@ Partial Public Class UL_CustomerMaster_View
                         Me.ViewState("IsFromPostBack") = "True"
                         StrRtnErrMsg = strRtnValues(1)
                         FnShowMsgPage("PB", False)
+                        blnSkipPostBackEvents = True
                     End If
                     Exit Sub
                 End If
@@ -206,6 +207,7 @@ Partial Public Class UL_CustomerMaster_View
                 ' The redirect is done by client script rather than Response.Redirect.
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript) 'Sets Redirection path to UI_login.aspx
+                blnSkipPostBackEvents = True
             End If
         Catch ex As Exception
             ' Every handler uses the same pattern: publish the exception, keep its text in session
@@ -215,6 +217,12 @@ Partial Public Class UL_CustomerMaster_View
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

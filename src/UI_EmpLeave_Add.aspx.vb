@@ -38,6 +38,7 @@ Partial Public Class UL_EmpLeave_Add
             If Session("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -76,6 +77,7 @@ Partial Public Class UL_EmpLeave_Add
                     StrRtnErrMsg = arrRetVal(1)
 
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 ' Both branches stop here, so nothing on the screen is loaded when the menu check
                 ' fails.
@@ -282,6 +284,12 @@ Partial Public Class UL_EmpLeave_Add
             ' The error text goes through session because the redirect starts a new request.
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #Region "Page Events in the sequence of execution"

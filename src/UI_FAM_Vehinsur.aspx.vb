@@ -92,6 +92,7 @@ Partial Public Class UL_FAM_Vehinsur
             If Session("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</" + "SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -120,6 +121,7 @@ Partial Public Class UL_FAM_Vehinsur
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrRtnMsgArr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -255,6 +257,12 @@ Partial Public Class UL_FAM_Vehinsur
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

@@ -50,6 +50,7 @@ Partial Public Class UL_GOIInvestments_View
             If Session("evUsrId") = "" Then
                 StrLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' IsChildPage is worked out only on the first load. Postbacks must read it back from
@@ -75,6 +76,7 @@ Partial Public Class UL_GOIInvestments_View
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrMnuValid(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' evScrType is used once. It is moved into ViewState and cleared from session, so a
@@ -184,6 +186,12 @@ Partial Public Class UL_GOIInvestments_View
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

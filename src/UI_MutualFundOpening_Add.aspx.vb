@@ -27,6 +27,7 @@ Partial Class UL_MutualFundOpening_Add
             If Session.Item("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -55,6 +56,7 @@ Partial Class UL_MutualFundOpening_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrExpMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -205,6 +207,12 @@ Partial Class UL_MutualFundOpening_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

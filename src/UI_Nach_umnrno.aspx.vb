@@ -66,6 +66,7 @@ Partial Public Class UL_Nach_umnrno
                 Dim strScript As String
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -98,6 +99,7 @@ Partial Public Class UL_Nach_umnrno
                     StrRtnErrMsg = StrSecurity(1)
 
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -245,6 +247,12 @@ Partial Public Class UL_Nach_umnrno
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     'This event is raised before the page is rendered

@@ -81,6 +81,7 @@ Partial Public Class UL_RefinanceMstCrtn
             If Session("evUsrId") = "" Then
                 lclsname = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", lclsname)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -127,6 +128,7 @@ Partial Public Class UL_RefinanceMstCrtn
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrArrRtnMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
 
@@ -316,6 +318,12 @@ Partial Public Class UL_RefinanceMstCrtn
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -40,6 +40,7 @@ Partial Public Class UL_Transfer_Add
                 ' the method.
                 Dim ObjWELNONOLgn As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", ObjWELNONOLgn)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -73,6 +74,7 @@ Partial Public Class UL_Transfer_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ObjRtnMenu(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -267,6 +269,12 @@ Partial Public Class UL_Transfer_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region

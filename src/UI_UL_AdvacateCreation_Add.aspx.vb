@@ -45,6 +45,7 @@ Partial Public Class UL_AdvacateCreation_Add
             If Session("evUsrId") = "" Then
                 Dim strRedirScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strRedirScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -74,6 +75,7 @@ Partial Public Class UL_AdvacateCreation_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = arrvalid(1)
                     FnShowMsgPage("PB", False) ''POST BACK CALL
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -200,6 +202,12 @@ Partial Public Class UL_AdvacateCreation_Add
             Response.Redirect("/Includes/TTErrPage.aspx") 'Common Error Page 
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     ''' <summary>

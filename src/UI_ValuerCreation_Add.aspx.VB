@@ -100,6 +100,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             If Session.Item("evUsrId") = "" Then
                 Dim StrUrlProc As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrUrlProc)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not Page.IsPostBack Then
@@ -117,6 +118,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ArrMnuAcs(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -214,6 +216,12 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     ''' <summary>

@@ -64,6 +64,7 @@ Partial Public Class UL_PritaLixIssue_Add
             If Session("evUsrId") = "" Then
                 Dim StrStrtUpScripts As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrStrtUpScripts)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -90,6 +91,7 @@ Partial Public Class UL_PritaLixIssue_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strarr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -237,6 +239,12 @@ Partial Public Class UL_PritaLixIssue_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

@@ -45,6 +45,7 @@ Partial Public Class UL_Asset_Add
             If Session("evUsrId") = "" Then
                 LoginScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", LoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -72,6 +73,7 @@ Partial Public Class UL_Asset_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ScrTypeArr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -213,6 +215,12 @@ Partial Public Class UL_Asset_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, exp)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

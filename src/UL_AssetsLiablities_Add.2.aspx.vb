@@ -70,6 +70,7 @@ Partial Public Class UL_AssetsLiablities_Add
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrMnuValid(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' The screen type is moved into ViewState and the hidden field, then cleared from
@@ -189,6 +190,12 @@ Partial Public Class UL_AssetsLiablities_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

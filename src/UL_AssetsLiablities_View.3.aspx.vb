@@ -39,6 +39,7 @@ Partial Public Class UL_AssetsLiablities_View
                 ' at the end.
                 StrLnkText = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLnkText)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -70,6 +71,7 @@ Partial Public Class UL_AssetsLiablities_View
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strAllowDenyUrl(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -241,6 +243,12 @@ Partial Public Class UL_AssetsLiablities_View
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -45,6 +45,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             If Session("evUsrId") = "" Then
                 strLoginScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", strLoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -81,6 +82,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = arrRetVal(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -259,6 +261,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

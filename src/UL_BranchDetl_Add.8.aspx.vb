@@ -33,6 +33,7 @@ Partial Public Class UL_BranchDetl_Add
             If Session("evUsrId") = "" Then
                 strScriptLogout = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScriptLogout)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -57,6 +58,7 @@ Partial Public Class UL_BranchDetl_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = Retarr(1)
                     FnShowMsgPage("PB")
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -183,6 +185,12 @@ Partial Public Class UL_BranchDetl_Add
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Function FnInitScrSessions()

@@ -40,6 +40,7 @@ Partial Public Class UL_BuyingEntry_Add
                 Dim StrLogin As String
                 StrLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -70,6 +71,7 @@ Partial Public Class UL_BuyingEntry_Add
 
                 StrRtnErrMsg = ArrData(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' evScrType is used once. It is copied into ViewState and the hidden field, then
@@ -230,6 +232,12 @@ Partial Public Class UL_BuyingEntry_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Dim StrScriptName As String

@@ -49,6 +49,7 @@ Partial Public Class UL_BuyingEntry_View
                 SCRIPT_LOGIN = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 'to go to login screen if the user not logged in
                 RegisterStartupScript("Login", SCRIPT_LOGIN)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -76,6 +77,7 @@ Partial Public Class UL_BuyingEntry_View
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrResult(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -249,6 +251,12 @@ Partial Public Class UL_BuyingEntry_View
 
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region

@@ -47,6 +47,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             If Session("evUsrId") = "" Then
                 strJvScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strJvScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -85,6 +86,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
                 StrRtnErrMsg = ArrRoleAuth(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
 
             End If
@@ -271,6 +273,12 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -52,6 +52,7 @@ Partial Class UL_CDSCRecon
                 Page.RegisterStartupScript("Login", StrLogin)
                 ' With no user in the session, only the login script is registered and the rest of
                 ' the load is skipped.
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'This Code has to be included in All Pages
@@ -83,6 +84,7 @@ Partial Class UL_CDSCRecon
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = ArrRtn(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             '-------------------------------
@@ -243,6 +245,12 @@ Partial Class UL_CDSCRecon
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -42,6 +42,7 @@ Partial Public Class UL_Cersai_Bulk
             If Session("evUsrId") = "" Then
                 strLogin = ("<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
                 RegisterStartupScript("Login", strLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -70,6 +71,7 @@ Partial Public Class UL_Cersai_Bulk
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = Aryretval(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -194,6 +196,12 @@ Partial Public Class UL_Cersai_Bulk
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

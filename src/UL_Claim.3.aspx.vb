@@ -43,6 +43,7 @@ Partial Public Class UL_Claim
             If (Session("evUsrId") = "") Then
                 Dim StrLoginScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", StrLoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -72,6 +73,7 @@ Partial Public Class UL_Claim
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = AryRole(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -253,6 +255,12 @@ Partial Public Class UL_Claim
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

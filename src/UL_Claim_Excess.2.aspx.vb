@@ -35,6 +35,7 @@ Partial Public Class UL_Claim_Excess
             If Session("evUsrId") = "" Then
                 strScrpt = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScrpt)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Me.IsPostBack = False Then
@@ -57,6 +58,7 @@ Partial Public Class UL_Claim_Excess
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strScript(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -185,6 +187,12 @@ Partial Public Class UL_Claim_Excess
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

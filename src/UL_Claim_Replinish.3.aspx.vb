@@ -37,6 +37,7 @@ Partial Public Class UL_Claim_Replinish
             If Session("evUsrId") = "" Then
                 sScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", sScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -68,6 +69,7 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 StrRtnErrMsg = arrErrMsg(1)
                 Call FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -218,6 +220,12 @@ Partial Public Class UL_Claim_Replinish
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

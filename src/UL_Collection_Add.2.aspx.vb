@@ -56,6 +56,7 @@ Partial Public Class UL_Collection_Add
                 ' nothing else on the page loads.
                 strCmd = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strCmd)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -89,6 +90,7 @@ Partial Public Class UL_Collection_Add
 
                 StrRtnErrMsg = aryKeysVals(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -270,6 +272,12 @@ Partial Public Class UL_Collection_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

@@ -34,6 +34,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             If Session("evUsrId") = "" Then
                 Dim strScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -64,6 +65,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = aryStr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -261,6 +263,12 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region

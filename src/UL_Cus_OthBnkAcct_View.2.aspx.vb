@@ -31,6 +31,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             If Session("evUsrId") = "" Then
                 ClientScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", ClientScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'Code Added to Capture Child page info into View State
@@ -55,6 +56,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     Me.ViewState.Item("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrRtnMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -190,6 +192,12 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 End Class

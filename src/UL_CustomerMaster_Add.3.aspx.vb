@@ -58,6 +58,7 @@ Partial Public Class UL_CustomerMaster_Add
             If Session("evUsrId") = "" Then
                 strBtnUpScript = "<SCRIPT language='javascript'>" & "FnLinkUp('/UI_login.aspx')" & "</SCRIPT>"
                 RegisterStartupScript("Login", strBtnUpScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' IsChildPage is worked out once on the first load and kept in ViewState, because page
@@ -83,6 +84,7 @@ Partial Public Class UL_CustomerMaster_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strchk(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -267,6 +269,12 @@ Partial Public Class UL_CustomerMaster_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, objException)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

@@ -10,6 +10,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             If Session("evUsrId") = "" Then
                 Dim ObjWELNONOLgn As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", ObjWELNONOLgn)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -31,6 +32,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ObjRtnMenu(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -146,6 +148,12 @@ Partial Public Class UL_DepreciationTransfer_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

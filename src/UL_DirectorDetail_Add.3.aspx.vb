@@ -26,6 +26,7 @@ Partial Public Class UL_DirectorDetail_Add
             If Session("evUsrId") = "" Then
                 Dim StrLoginJavaScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLoginJavaScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If IsPostBack = False Then
@@ -54,6 +55,7 @@ Partial Public Class UL_DirectorDetail_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrMnuAuth(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
 
                 End If
@@ -203,6 +205,12 @@ Partial Public Class UL_DirectorDetail_Add
         End Try
 
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try

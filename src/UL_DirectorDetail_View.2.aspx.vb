@@ -23,6 +23,7 @@ Partial Public Class UL_DirectorDetail_View
             If Session("evUsrId") = "" Then
                 Dim strScr As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScr)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If   
             If Not IsPostBack Then
@@ -50,6 +51,7 @@ Partial Public Class UL_DirectorDetail_View
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = arrRetKeyNValue(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' The screen type is taken from the session once and cleared, so it applies only to
@@ -182,5 +184,11 @@ Partial Public Class UL_DirectorDetail_View
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 End Class

@@ -8,6 +8,7 @@ Partial Public Class UL_DividendEntry_Add
         Try
             If Session("evUsrId") = "" Then
                 RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -28,6 +29,7 @@ Partial Public Class UL_DividendEntry_Add
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrChkMenuErr(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -122,6 +124,12 @@ Partial Public Class UL_DividendEntry_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

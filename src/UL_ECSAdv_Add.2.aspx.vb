@@ -54,6 +54,7 @@ Partial Public Class UL_ECSAdv_Add
      If Session("evUsrId") = "" Then
        StrRegStartupScript = "<SCRIPT language='javascript'>FnLinkUp('" & "/UI_login.aspx" & "')</SCRIPT>"
        RegisterStartupScript("Login", StrRegStartupScript)
+       blnSkipPostBackEvents = True
        Exit Sub
      End If
 
@@ -75,6 +76,7 @@ Partial Public Class UL_ECSAdv_Add
        ViewState("IsFromPostBack") = "True"
        StrRtnErrMsg = ArrRetArr(1)
        FnShowMsgPage("PB", False)
+       blnSkipPostBackEvents = True
        Exit Sub
      End If
 
@@ -210,6 +212,12 @@ Partial Public Class UL_ECSAdv_Add
      Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
      Response.Redirect("/Includes/TTErrPage.aspx")
    End Try
+ End Sub
+
+ Private blnSkipPostBackEvents As Boolean = False
+ Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+   If blnSkipPostBackEvents Then Exit Sub
+   MyBase.RaisePostBackEvent(sourceControl, eventArgument)
  End Sub
 
  Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

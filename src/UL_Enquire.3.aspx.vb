@@ -55,6 +55,7 @@ Inherits System.Web.UI.Page
                 Dim jsLogin As String
                 jsLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", jsLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -89,6 +90,7 @@ Inherits System.Web.UI.Page
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrIsMnuValid(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -249,6 +251,12 @@ Inherits System.Web.UI.Page
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region

@@ -38,6 +38,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                 Dim StrSessionExp As String
                 StrSessionExp = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrSessionExp)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -66,6 +67,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMnuSecurity(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -202,6 +204,12 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             '***********************************--- End of Code for Global ErrorHandling ---***********************************
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

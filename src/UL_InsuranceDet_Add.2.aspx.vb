@@ -44,6 +44,7 @@ Partial Public Class UL_InsuranceDet_Add
         ' check.
         StrScrptRunAtClnt = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
         RegisterStartupScript("Login", StrScrptRunAtClnt)
+        blnSkipPostBackEvents = True
         Exit Sub
       End If
 
@@ -83,6 +84,7 @@ Partial Public Class UL_InsuranceDet_Add
           Me.ViewState("IsFromPostBack") = "True"
           StrRtnErrMsg = arrScrOMTask(1)
           FnShowMsgPage("PB", False)
+          blnSkipPostBackEvents = True
           Exit Sub
         End If
       End If
@@ -262,6 +264,13 @@ Partial Public Class UL_InsuranceDet_Add
       Response.Redirect("/Includes/TTErrPage.aspx")
     End Try
   End Sub
+
+  Private blnSkipPostBackEvents As Boolean = False
+  Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+    If blnSkipPostBackEvents Then Exit Sub
+    MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+  End Sub
+
   Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
     Try
       Dim strOnProceedEnd As String

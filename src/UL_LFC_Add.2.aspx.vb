@@ -49,6 +49,7 @@ Partial Public Class UL_LFC_Add
                 Dim strScript As String
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -82,6 +83,7 @@ Partial Public Class UL_LFC_Add
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrArrSecure(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -273,6 +275,12 @@ Partial Public Class UL_LFC_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Dim strQryVal As String

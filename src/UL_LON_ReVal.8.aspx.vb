@@ -23,6 +23,7 @@ Partial Public Class UL_LON_ReVal
                 strSessExp = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strSessExp)
 
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -50,6 +51,7 @@ Partial Public Class UL_LON_ReVal
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMenuValid(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
 
@@ -188,6 +190,12 @@ Partial Public Class UL_LON_ReVal
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -55,6 +55,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             If Session("evUsrId") = "" Then
                 strRegScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strRegScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -85,6 +86,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 End If
                 StrRtnErrMsg = ArrRetVal(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -256,6 +258,12 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
  
 

@@ -22,6 +22,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 ' authorization and the session writes.
                 Dim strscript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", strscript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then  'Check for the PostBack 
@@ -49,6 +50,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = str(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -231,6 +233,12 @@ Partial Public Class UL_MasterEntryForInvestment_View
         End Try
 
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     'Implementation of Page PreRender event

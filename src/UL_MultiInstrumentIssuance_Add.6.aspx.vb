@@ -18,6 +18,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             RegisterStartupScript("SessionExp", "<script language=javascript> window.setTimeout('FnSessionEnded()'," & Session.Timeout * 60 * 1000 & ")</script>")
             If Session.Item("evUsrId") = "" Then
                 RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not Page.IsPostBack Then
@@ -35,6 +36,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ArrMnuAcs(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -126,6 +128,12 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

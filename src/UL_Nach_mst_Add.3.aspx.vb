@@ -48,6 +48,7 @@ Partial Public Class UL_Nach_mst_Add
             If Session("evUsrId") = "" Then
                 strScriptLogout = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScriptLogout)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -72,6 +73,7 @@ Partial Public Class UL_Nach_mst_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = Retarr(1)
                     FnShowMsgPage("PB")
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -206,6 +208,12 @@ Partial Public Class UL_Nach_mst_Add
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -55,6 +55,7 @@ Partial Public Class UL_RefinanceClosure
                 Dim LogInPageUrl As String = "/UI_login.aspx"
                 Dim strlogin As String = "<SCRIPT language='javascript'>FnLinkUp('" & LogInPageUrl & "')</SCRIPT>"
                 Page.RegisterStartupScript("Login", strlogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -85,6 +86,7 @@ Partial Public Class UL_RefinanceClosure
                 End If
                 StrRtnErrMsg = strArr(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
 
             Else
@@ -241,6 +243,12 @@ Partial Public Class UL_RefinanceClosure
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region

@@ -77,6 +77,7 @@ Partial Public Class UL_RefinanceMst
             If Session("evUsrId") = "" Then
                 StrLoginScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -107,6 +108,7 @@ Partial Public Class UL_RefinanceMst
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrRtnVal(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -228,6 +230,12 @@ Partial Public Class UL_RefinanceMst
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     '-----------------------------------------------------------------------------

@@ -39,6 +39,7 @@ Partial Public Class UL_Selling_Add
                 ' handler.
                 StrLgout = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLgout)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -66,6 +67,7 @@ Partial Public Class UL_Selling_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strRetVal(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -212,6 +214,12 @@ Partial Public Class UL_Selling_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 #Region "Page_PreRender event"

@@ -51,6 +51,7 @@ Partial Public Class UL_Servtax_mst_Add
             If Session("evUsrId") = "" Then
                 Dim strScr As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScr)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -84,6 +85,7 @@ Partial Public Class UL_Servtax_mst_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMenuValidation(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -255,6 +257,12 @@ Partial Public Class UL_Servtax_mst_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number(), Err.Description(), strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

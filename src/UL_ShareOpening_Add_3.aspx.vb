@@ -31,6 +31,7 @@ Partial Public Class UL_ShareOpening_Add
                 Dim strIsLogin As String
                 strIsLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strIsLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -63,6 +64,7 @@ Partial Public Class UL_ShareOpening_Add
                 Me.ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrChkMenuErr(1)
                 FnShowMsgPage("PB", False)          '''Showing Error Msgs from Function which checks Menu Option(Like Conversion Error, Audit trial Error & Session Verification)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -193,6 +195,12 @@ Partial Public Class UL_ShareOpening_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -21,6 +21,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             If Session("evUsrId") = "" Then
                 Dim strLogin As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -41,6 +42,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = arrMnuData(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -139,6 +141,12 @@ Partial Public Class UL_SuplBillUpdation_Add
             Session("TTErrMsg") = objErr.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
