@@ -153,8 +153,8 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 auditTrail.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOAgentStatus, "DSAStatus")
                 FnFillcombo(CBOResidential, "DSAResiPrf")
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDExpiryDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpiryDate.Text) Then TTDExpiryDate.Text = Format(CDate(TTDExpiryDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()            'special case
                 End If
