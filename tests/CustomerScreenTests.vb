@@ -197,6 +197,15 @@ Public Class CustomerScreenTests
     End Sub
 
     <Fact>
+    Public Sub AssetConfirmWithoutSignInLeadsToSignIn()
+        Dim objSession As WebSession = objApp.NewSession()
+        objSession.Get("/UL_AssetsLiablities_Add.aspx?ACR=ALW_NEW&MID=CU109&SCR=CUSAST&MPT=Customers/CustomerMaster/AssetsLiabilities")
+        objSession.Toolbar("C", "btnToolHidden", "TXTBrID", "C1B", "TXTCusID", "GL1", "TXTAssetID", "GAS1")
+        Assert.DoesNotContain("/Includes/TTErrPage.aspx", objSession.Url)
+        Assert.Contains("FnLinkUp('/UI_login.aspx')", objSession.Html)
+    End Sub
+
+    <Fact>
     Public Sub ReconciliationListsTheBranchCustomersAndSavesTheirFlags()
         Customer("C1R1", "Usha Menon")
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CDSCRecon")

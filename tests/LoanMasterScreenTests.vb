@@ -126,6 +126,15 @@ Public Class LoanMasterScreenTests
         Assert.Matches("<input[^>]*value=""Satara""[^>]*disabled", objMaker.Html)
     End Sub
 
+    <Fact>
+    Public Sub OutsourceAgentConfirmWithoutSignInLeadsToSignIn()
+        Dim objSession As WebSession = objApp.NewSession()
+        objSession.Get("/UL_DSAgentCreation_Add.aspx?ACR=ALW_NEW&MID=LN203&SCR=DSACRT&MPT=Loans/OutsourceAgent")
+        objSession.Toolbar("C", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "GD1", "TXTAgentName", "Gita Rao")
+        Assert.DoesNotContain("/Includes/TTErrPage.aspx", objSession.Url)
+        Assert.Contains("FnLinkUp('/UI_login.aspx')", objSession.Html)
+    End Sub
+
     ''' <summary>The maker adds the record of the key (field, value, ...) with the fields typed, and the checker approves it.</summary>
     Private Sub AddApproved(page As String, keys() As String, ParamArray fields() As String)
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", page)
