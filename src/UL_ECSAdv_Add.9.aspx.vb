@@ -38,7 +38,7 @@ Partial Public Class UL_ECSAdv_Add
                 If (Fil_ECS1.HasFile) Then
 
                     Dim filename As String = System.IO.Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                    Dim fileextension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                    Dim fileextension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                     If fileextension <> ".xls" AndAlso fileextension <> ".xlsx" Then
                         Dim ScriptExt As String
                         ScriptExt = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"

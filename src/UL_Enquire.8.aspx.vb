@@ -89,7 +89,7 @@ Partial Public Class UL_Enquire
                 RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Enter Valid purpose');</SCRIPT>")
             ElseIf Fil_ECS1.HasFile Then
                 Dim filename As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                 If extension <> ".xls" AndAlso extension <> ".xlsx" Then
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub

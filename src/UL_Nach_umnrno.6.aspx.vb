@@ -118,7 +118,7 @@ Partial Public Class UL_Nach_umnrno
             If Fil_ECS1.HasFile Then
 
                 Dim fileName As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim FileExtension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim FileExtension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                 Dim strExlsavePath() As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")
                 Dim ExlsavePath As String = (strExlsavePath(0))
                 fileLocation = (Server.MapPath(ExlsavePath & fileName))
