@@ -48,7 +48,7 @@ Partial Public Class UL_AcctEnq_Add
 
                 Dim excelSheets As String = dt.Rows(0)("Table_Name").ToString()
                 ' Query excel data
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & excelSheets & "]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 da.SelectCommand = cmd
                 da.Fill(dtExcelRecords)
                 da.Fill(ds)

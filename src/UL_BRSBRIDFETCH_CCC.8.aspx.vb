@@ -50,7 +50,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 data.Open()
                 dt = data.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
                 Dim sheetName As String = dt.Rows(0)("Table_Name").ToString()
-                cmd.CommandText = "Select  [Transaction Date],[Value Date],[Cheque No.],[Description],[Transaction Branch Code],[Debit],[Credit],[Balance] from [Sheet1$]  where  [Transaction Date]<>Null OR [Transaction Branch Code]<>Null OR[Balance]<>Null"
+                cmd.CommandText = "Select  [Transaction Date],[Value Date],[Cheque No.],[Description],[Transaction Branch Code],[Debit],[Credit],[Balance] from [" & sheetName & "]  where  [Transaction Date]<>Null OR [Transaction Branch Code]<>Null OR[Balance]<>Null"
                 ht.SelectCommand = cmd
                 ht.Fill(dtExcelRecords)
                 ht.Fill(ds)
@@ -137,7 +137,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         Dim dt As DataTable
                         dt = data.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
                         Dim sheetName As String = dt.Rows(0)("Table_Name").ToString()
-                        cmd.CommandText = "Select [TransactionDate],[ValueDate],[ChequeNo],[Credit],[BranchCode],[Debit],[Balance],[Description] from [Sheet1$]  where  [ChequeNo]<>Null OR [Credit]<>Null"
+                        cmd.CommandText = "Select [TransactionDate],[ValueDate],[ChequeNo],[Credit],[BranchCode],[Debit],[Balance],[Description] from [" & sheetName & "]  where  [ChequeNo]<>Null OR [Credit]<>Null"
                         ht.SelectCommand = cmd
                         ht.Fill(dtExcelRecords)
                         ht.Fill(ds)

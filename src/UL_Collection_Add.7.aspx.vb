@@ -638,7 +638,7 @@ Partial Public Class UL_Collection_Add
 
                 Dim dt As DataTable = conn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                 Dim SheetName As String = dt.Rows(0).Item("Table_Name").ToString()
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>" & "Null" & " OR [FromDt]<>" & "Null" & " OR [ToDt]<>" & "Null" & ""
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & SheetName & "]  where   [AcctID]<>" & "Null" & " OR [FromDt]<>" & "Null" & " OR [ToDt]<>" & "Null" & ""
                 da.SelectCommand = cmd
 
                 da.Fill(dtExcelRecords)

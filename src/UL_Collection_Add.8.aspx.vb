@@ -68,7 +68,7 @@ Partial Public Class UL_Collection_Add
                     Dim strFilePath As String = DCBOPurpose.Text
                     Dim dtGetExcelName As DataTable = con.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                     Dim StrTable As String = dtGetExcelName.Rows(0)("Table_Name").ToString()
-                    cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$] where  [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
+                    cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & StrTable & "] where  [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
 
                     da.SelectCommand = cmd
                     da.Fill(dtExcelRecords)

@@ -675,7 +675,7 @@ Partial Public Class UL_ECSAdv_Add
 
           '--Quires for validations
 
-          cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [Sheet1$]  where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
+          cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [" & excelSheet & "]  where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
 
           excelAdapter.SelectCommand = cmd
           excelAdapter.Fill(dtExcelRecords)

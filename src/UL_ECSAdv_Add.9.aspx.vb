@@ -81,7 +81,7 @@ Partial Public Class UL_ECSAdv_Add
                         Dim sTableName As String
                         sTableName = dt.Rows(0)("Table_Name").ToString()
                         ''-- code to read the data from excel file--------------------------- 
-                        cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [Sheet1$] where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
+                        cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [" & sTableName & "] where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
                         da.SelectCommand = cmd
                         da.Fill(dtExcelRecords)
 

@@ -41,7 +41,7 @@ Partial Public Class UL_Enquire
                 objConnection.Open()
                 Dim objDataTable As DataTable = objConnection.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                 Dim currentSheet As String = objDataTable.Rows(0).Item("Table_Name").ToString()
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & currentSheet & "]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 objDataAdapter.SelectCommand = cmd
                 objDataAdapter.Fill(dtExcelRecords)
                 objDataAdapter.Fill(ds)

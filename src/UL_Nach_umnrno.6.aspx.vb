@@ -67,7 +67,7 @@ Partial Public Class UL_Nach_umnrno
 
             Dim dbSchema As DataTable = MyConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
             Dim tableName As String = dbSchema.Rows(0)("Table_Name").ToString
-            cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [Sheet1$] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
+            cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [" & tableName & "] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
 
             MyCommand.SelectCommand = cmd
             MyCommand.Fill(dtExcelRecords)
@@ -151,7 +151,7 @@ Partial Public Class UL_Nach_umnrno
                     Dim DCBOPurporeT As String = DCBOPurpose.Text
                     Dim dbSchema As DataTable = MyConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                     Dim tableName As String = dbSchema.Rows(0)("Table_Name").ToString
-                    cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [Sheet1$] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
+                    cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [" & tableName & "] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
 
                     MyCommand.SelectCommand = cmd
                     MyCommand.Fill(dtExcelRecords)
