@@ -139,6 +139,15 @@ Public Class UploadScreenTests
     End Sub
 
     <Fact>
+    Public Sub BulkRegistrationUploadTakesAWorkbookWhoseExtensionIsInUpperCase()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_Cersai_Bulk")
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "E1APP.XLSX", UploadRuleTests.FnWorkbook({"AcctID", "SecID", "PropID"}, {"E1A1", "S1", "P1"}, {"E1A2", "S2", "P2"}))
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "REG"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+        Assert.Contains("The file has been uploaded.", objMaker.Html)
+        Assert.Equal({"Processed", "Processed"}, objApp.Query("SELECT Status FROM OM_UPLOAD WHERE FileName = 'E1APP.XLSX'").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Status"))))
+    End Sub
+
+    <Fact>
     Public Sub UmrnDifferenceIsApprovedAndTheUploadAsksForThePurpose()
         Dim objMaker As WebSession = OpenWithWorkbook("UL_Nach_umnrno", "u8umr.xlsx")
         objMaker.Toolbar("N", "btnToolHidden", "CBOPurpose", "CAN")
