@@ -109,8 +109,12 @@ Partial Public Class UL_AcctEnq_Add
                 Session("filelocation") = fileLocation
                 DCBOPurpose.Text = fileLocation
             End If
-        Catch ex As Exception
+        Catch ex As IOException
             RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>")
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
     End Sub
 

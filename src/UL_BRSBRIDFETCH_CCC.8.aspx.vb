@@ -185,11 +185,15 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                 End If
             End If
-        Catch ex As Exception
+        Catch ex As IO.IOException
             Dim message As String
             message = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
 
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
 
             If fileflag = "1" Then

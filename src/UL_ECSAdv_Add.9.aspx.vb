@@ -131,12 +131,16 @@ Partial Public Class UL_ECSAdv_Add
                 End If
             End If
 
-        Catch ex As Exception
+        Catch ex As IOException
 
             Dim Script As String
             Script = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
 
             RegisterStartupScript("CloseMenu", Script)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
             If fileflag = "1" Then
 

@@ -198,9 +198,13 @@ Partial Public Class UL_Nach_umnrno
                 End Try
 
             End If
-        Catch exx As Exception
+        Catch exx As IOException
             Dim message As String = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
 
             If fileflag = "1" Then
