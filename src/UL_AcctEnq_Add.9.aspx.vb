@@ -24,18 +24,18 @@ Partial Public Class UL_AcctEnq_Add
             Dim xcn As OleDbConnection
             Dim da As OleDbDataAdapter
 
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
-            Dim filename As String = DCBOPurpose.Text
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
+            Dim filename As String = Convert.ToString(Session("filelocation"))
             Dim remfilename As String = CType(Session("filename"), String)
             flag = CType(Session("flag"), String)
             CycleId = CBOPurpose.SelectedItem.Value.ToString()
             valuedt = TTDValuedt.Text
             If flag = "1" Then
                 'Connection for files with Extension .xls
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", filename, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
                 'Connection for files with Extension .xlsx
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", filename, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             xcn = New OleDbConnection(connectionString)
@@ -88,8 +88,8 @@ Partial Public Class UL_AcctEnq_Add
     End Sub
 
     ''' <summary>
-    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (DCBOPurpose), name and kind (flag "1"
-    ''' for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
+    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (Session "filelocation", shown in
+    ''' DCBOPurpose), name and kind (flag "1" for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
     ''' </summary>
     Private Sub BTNBtnSubmit_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnSubmit.ServerClick
         Try

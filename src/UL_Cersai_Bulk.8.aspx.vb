@@ -648,17 +648,17 @@ Partial Public Class UL_Cersai_Bulk
             RegisterStartupScript("CloseMenu", ResourcestrMessage)
             BTNBtnGen.Disabled = False
         Else
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
             Dim filename, targetFolder As String
-            targetFolder = DCBOPurpose.Text
+            targetFolder = Convert.ToString(Session("filelocation"))
             filename = Session("filename")
             flag = Session("flag")
             CycleId = CBOPurpose.SelectedItem.Value.ToString
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", targetFolder, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.8.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.8.0", targetFolder, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             oleExcelConnection = New OleDbConnection(connectionString)

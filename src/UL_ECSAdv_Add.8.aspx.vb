@@ -637,10 +637,10 @@ Partial Public Class UL_ECSAdv_Add
           Exit Sub
       End If
     
-      connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Trim(DCBOPurpose.Text), "Excel 12.0;HDR=Yes;IMEX=2")
+      connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
                 Dim CycleId As String
                 Dim valuedt As String
-      ExcelFilePath = DCBOPurpose.Text
+      ExcelFilePath = Convert.ToString(Session("filelocation"))
       strFileName = Session("filename")
       flag = Session("flag")
       CycleId = CBOPurpose.SelectedItem.Value.ToString
@@ -650,11 +650,11 @@ Partial Public Class UL_ECSAdv_Add
 
       If (flag = "1") Then
 
-          connectionString = FnExcelConnString("Microsoft.Jet.OLEDB.4.0", Trim(DCBOPurpose.Text), "Excel 8.0;HDR=Yes;IMEX=2")
+          connectionString = FnExcelConnString("Microsoft.Jet.OLEDB.4.0", ExcelFilePath, "Excel 8.0;HDR=Yes;IMEX=2")
 
       ElseIf (flag = "-1") Then
 
-          connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Trim(DCBOPurpose.Text), "Excel 12.0;HDR=Yes;IMEX=2")
+          connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", ExcelFilePath, "Excel 12.0;HDR=Yes;IMEX=2")
 
           flag1 = flag
       End If

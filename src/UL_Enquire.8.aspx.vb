@@ -18,18 +18,18 @@ Partial Public Class UL_Enquire
             BTNBtnGen.Disabled = False
         Else
 
-            connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
             Dim filepath As String
-            filepath = DCBOPurpose.Text
+            filepath = Convert.ToString(Session("filelocation"))
             Dim filename As String
             filename = CType(Session("filename"), String)
             flag = CType(Session("flag"), String)
             CycleId = CBOPurpose.SelectedItem.Value.ToString()
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnBuildExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnBuildExcelConnectionString("Microsoft.Jet.OLEDB.4.0", filepath, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", filepath, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
 
@@ -51,7 +51,7 @@ Partial Public Class UL_Enquire
                 'Call Business object method to insert data into data base 
                 strXmlmsg = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", CType(blnAllowOverride, String)), String())
                 Dim strError() As String
-                strError = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CycleId, flag, filename)
+                strError = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), filepath, flag, filename)
                 If strError(0) = -1 Then
                     StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                     FnShowMsgPage("N", False)
@@ -80,8 +80,8 @@ Partial Public Class UL_Enquire
     End Sub
 
     ''' <summary>
-    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (DCBOPurpose), name and kind (flag "1"
-    ''' for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
+    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (Session "filelocation", shown in
+    ''' DCBOPurpose), name and kind (flag "1" for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
     ''' </summary>
     Private Sub BTNBtnSubmit_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnSubmit.ServerClick
         Try

@@ -241,7 +241,7 @@ Public Class UploadRuleTests
         Assert.Equal("The sheet has no column Amount", New WELNONO.DAL_CustInfo.DAL_ECSAvd().FnInsertData(FnRequest(""), StrNoColumn, "-1", "u8col.xlsx")(1))
         Assert.Equal(0, FnQuery("SELECT * FROM OM_UPLOAD WHERE FileName <> 'u8ok.xlsx'").Rows.Count)
 
-        ' The enquiry screen passes its cycle id; the workbook is the one its request names.
+        ' Given a cycle id, which names no file, the workbook is the one its request names.
         StrResult = New WELNONO.DAL_CustInfo.DAL_Enquire().FnInsertData(FnRequest(StrComplete), "BAL", "-1", "u8enq.xlsx")
         Assert.Equal("-1", StrResult(0))
         Assert.Equal("0", New WELNONO.DAL_CustInfo.DAL_Enquire().FnInsertData(FnRequest(""), "BAL", "-1", "u8enq.xlsx")(0))

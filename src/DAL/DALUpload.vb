@@ -15,7 +15,7 @@ Namespace OMCore
             StrReqCols = ReqCols
         End Sub
 
-        ''' <summary>StrFilePath: the saved workbook; a value that names no file (the enquiry screen passes its
+        ''' <summary>StrFilePath: the saved workbook; a value that names no file (such as a
         ''' cycle id) leaves the workbook to the request's DPurpose, where the page keeps the saved path.</summary>
         Public Function FnInsertData(ByVal StrXml As String, ByVal StrFilePath As String, ByVal StrFlag As String, ByVal StrFileName As String) As String()
             Try
