@@ -119,6 +119,11 @@ Partial Public Class UL_Nach_umnrno
 
                 Dim fileName As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
                 Dim FileExtension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
+                If FileExtension <> ".xls" AndAlso FileExtension <> ".xlsx" Then
+                    Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
+                    RegisterStartupScript("CloseMenu", message)
+                    Exit Sub
+                End If
                 Dim strExlsavePath() As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")
                 Dim ExlsavePath As String = (strExlsavePath(0))
                 fileLocation = (Server.MapPath(ExlsavePath & fileName))
