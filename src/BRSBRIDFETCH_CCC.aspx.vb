@@ -640,7 +640,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim BL_TabCaption As String
+        Dim BL_TabCaption As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim index As Integer
@@ -692,7 +692,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             End If
 
             'Om call
-            mDataSet = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Position.SCREEN_NAME) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
+            mDataSet = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Position.SCREEN_NAME) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
             mDataSet.DataSetName = ("menubars")
 
 

@@ -51,8 +51,8 @@ Partial Public Class UL_CustomerMob_Upt
             FnAssignToDataset()
             ' The stamp is the formatted date, two spaces, then TimeSpan.ToString of the time
             ' of day, which keeps fractional seconds, e.g. "<date>  14:07:09.1234567". Now is
-            ' read once for the date and again for the time.
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            ' read once and used for both the date and the time.
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' FuncSetXMLString reads ColnEntVar and dsFlds at this point, so any value set
             ' after this line is not sent with the request.
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -80,7 +80,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -98,7 +98,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -116,7 +116,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strRetArray(InquiryTransfrtn.PackageHdr - 1)
@@ -134,7 +134,7 @@ Partial Public Class UL_CustomerMob_Upt
         Try
             Dim strRetArray() As String
             FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & (Now()).TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strRetArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strRetArray(NetworkTransfrtn.PackageDtls - 1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

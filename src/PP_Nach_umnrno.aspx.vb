@@ -456,7 +456,7 @@ Partial Public Class UL_Nach_umnrno
     '--- Input Param 2:        DView - DataView holding the control names and their Captions
     '--- Output:               Returns Nothing
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim ctlIdPfx As String
+        Dim ctlIdPfx As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRowCtr As Integer
             Dim PgXmlList As XmlNodeList
@@ -494,7 +494,7 @@ Partial Public Class UL_Nach_umnrno
             Else
                 strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            ChildMnuds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + CStr(Now.TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
+            ChildMnuds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             ChildMnuds.DataSetName = "menubars"
             If ChildMnuds.Tables.Count > 0 Then
                 ChildMnuds.Tables(0).TableName = "menus"

@@ -29,6 +29,7 @@ Partial Public Class UL_AcctEnq_Add
                 ' values.
                 strScriptLogin = "<SCRIPT language='javascript'>FnLinkUp('" & "/UI_login.aspx" & "')</SCRIPT>"
                 Me.RegisterStartupScript("Login", strScriptLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -47,7 +48,7 @@ Partial Public Class UL_AcctEnq_Add
             ' This runs on every request, postbacks included, so menu rights are checked each
             ' time. Element 0 is "-1" when the menu is allowed; otherwise element 1 holds the
             ' message that is shown.
-            BSesstionErr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            BSesstionErr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If BSesstionErr(0) <> "-1" Then
 
                 ' This flag makes a rights failure a two-step process. The first failing request
@@ -61,6 +62,7 @@ Partial Public Class UL_AcctEnq_Add
                 StrRtnErrMsg = BSesstionErr(1)
                 'New Code Added to Display Err msg on Parent Page
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'End of Security Coding
@@ -199,6 +201,12 @@ Partial Public Class UL_AcctEnq_Add
         End Try
     End Sub
 
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+    End Sub
+
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim strScript As String
@@ -330,7 +338,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim BSessionExpire As Boolean
             BSessionExpire = False
             StrTmp = HdnErrMsgvalue.Value
-            If StrTmp = "Y" And Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrTmp = "Y" And Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 ' The override lasts only for this request, since page fields are reset on each
                 ' one.
                 blnAllowOverride = True
@@ -370,7 +378,7 @@ Partial Public Class UL_AcctEnq_Add
                     'Code for Cancel Button Click to close the Window on clicking Yes , No Match Found in the Error Page when
                     'invoked on Cancel Button Click of the Page
                     If ToolTxt.Value = "C" Then
-                        If Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrTmp = "N" Then
                                 ' Answering "N" to a process message on Cancel ends the screen
                                 ' through the cancel action, with previous action "Z".

@@ -50,7 +50,7 @@ Partial Public Class UL_CustomerMaster_View
 
                 ' UNQID must be set before the rights check below, which passes it in.
                 Session("UNQID") = Session.SessionID 'Assigning unique id to session variable
-                strRtnValues = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) & "  " & (Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+                strRtnValues = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
                 ' Any first value other than "-1" means menu rights were refused. The page then
                 ' exits before any storage is written.
                 If strRtnValues(0) <> "-1" Then 'check for rights
@@ -62,6 +62,7 @@ Partial Public Class UL_CustomerMaster_View
                         Me.ViewState("IsFromPostBack") = "True"
                         StrRtnErrMsg = strRtnValues(1)
                         FnShowMsgPage("PB", False)
+                        blnSkipPostBackEvents = True
                     End If
                     Exit Sub
                 End If
@@ -206,6 +207,7 @@ Partial Public Class UL_CustomerMaster_View
                 ' The redirect is done by client script rather than Response.Redirect.
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript) 'Sets Redirection path to UI_login.aspx
+                blnSkipPostBackEvents = True
             End If
         Catch ex As Exception
             ' Every handler uses the same pattern: publish the exception, keep its text in session
@@ -215,6 +217,12 @@ Partial Public Class UL_CustomerMaster_View
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 
@@ -393,7 +401,7 @@ Partial Public Class UL_CustomerMaster_View
 
             ' An override applies only when the user answered "Y" and the stored messages include
             ' BRExceptions. The pending toolbar action is then replayed with blnAllowOverride set.
-            If strRtnPreTBAction = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strRtnPreTBAction = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -432,7 +440,7 @@ Partial Public Class UL_CustomerMaster_View
                     ' when a child page exists, the operation tag is kept in OprtnTagTemp and "M"
                     ' becomes the pending action.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strRtnPreTBAction = "N" Then
                                 blnIsWarningExists = True
                             Else
@@ -518,10 +526,12 @@ Partial Public Class UL_CustomerMaster_View
         Try
             Dim strShowModalScript As String
             HDNAddressHdn.Value = FnChangeAttrib(HDNAddressHdn.Value)
-            ' Modes "V", "U" and "H" open the address dialog read-only. This handler only ever
-            ' sets the flag and never clears it.
+            ' Modes "V", "U" and "H" open the address dialog read-only. Other modes clear the
+            ' flag.
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddressRdOnly.Value = "Y"
+            Else
+                HDNAddressRdOnly.Value = ""
             End If
 
             ' The dialog receives the read-only flag and the current address value. Its returned

@@ -23,6 +23,7 @@ Partial Public Class UL_DSAgentCreation_Add
     Protected WithEvents CBOGSTApplic As System.Web.UI.WebControls.DropDownList
     Protected WithEvents TTDBuilder As System.Web.UI.WebControls.DropDownList
     Protected WithEvents TXTResid As System.Web.UI.WebControls.CheckBox
+    Private blnSkipPostBackEvents As Boolean = False
 
 #End Region
 
@@ -61,6 +62,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 Dim strNewScript As String
                 strNewScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strNewScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -80,7 +82,7 @@ Partial Public Class UL_DSAgentCreation_Add
             ' Element 0 is "-1" when the menu is valid; otherwise element 1 holds the message.
             ' The timestamp is the date in Global_asax.DateFormat, two spaces, then the time
             ' of day.
-            MnuValidReturn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            MnuValidReturn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             '-- Page validity check 
             If MnuValidReturn(0) <> "-1" Then
@@ -97,6 +99,9 @@ Partial Public Class UL_DSAgentCreation_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = MnuValidReturn(1)
                     FnShowMsgPage("PB", False)
+                    ' The posted action is not run. The answer to this message posts
+                    ' btnHdnErrMsg, whose handler still runs and clears the page's stored state.
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
 
@@ -168,8 +173,8 @@ Partial Public Class UL_DSAgentCreation_Add
                 FnFillcombo(Me.CBOGSTApplic, "DSAGST")
 
                 'Fix for the mantis-chg#154
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
 
                 '----------- Call Page Specific View Mode Action -------------
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
@@ -274,6 +279,13 @@ Partial Public Class UL_DSAgentCreation_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then
+            Exit Sub
+        End If
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -446,7 +458,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
             ' "Y" on a business-rule exception means the user accepted the override, so the
             ' previous toolbar action runs again with override allowed.
-            If ErrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If ErrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CType(Me.ViewState("PreTBAction"), String), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -497,7 +509,7 @@ Partial Public Class UL_DSAgentCreation_Add
                         ' For a Process message on "C", "N" cancels. Otherwise, on a page with
                         ' child pages, the operation tag is saved and the previous action
                         ' becomes "M".
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If ErrVal = "N" Then
                                 blnIsBREXP = True
                             Else

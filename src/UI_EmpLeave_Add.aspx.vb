@@ -38,6 +38,7 @@ Partial Public Class UL_EmpLeave_Add
             If Session("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -59,7 +60,7 @@ Partial Public Class UL_EmpLeave_Add
 
             ' A result of "-1" in element 0 means access was granted. Any other value carries the
             ' message text in element 1.
-            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            arrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             'The IF condition is added to check whether error occurs in the above function or not.
             If arrRetVal(0) <> "-1" Then
@@ -76,6 +77,7 @@ Partial Public Class UL_EmpLeave_Add
                     StrRtnErrMsg = arrRetVal(1)
 
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 ' Both branches stop here, so nothing on the screen is loaded when the menu check
                 ' fails.
@@ -152,15 +154,15 @@ Partial Public Class UL_EmpLeave_Add
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
                 FnFillcombo(CBOLevTyp, "LevTyp")
-                Format(TTDBalDt.Text, Global_asax.DateFormat)
-                Format(TTDFrmDt.Text, Global_asax.DateFormat)
-                Format(TTDToDt.Text, Global_asax.DateFormat)
-                Format(TTDAppliDt.Text, Global_asax.DateFormat)
-                Format(TTDSancDt.Text, Global_asax.DateFormat)
-                Format(TTDEncshDt.Text, Global_asax.DateFormat)
-                Format(TTDLFCDt.Text, Global_asax.DateFormat)
-                Format(TTDSLCrdtDt.Text, Global_asax.DateFormat)
-                Format(TTDSLCrdtEndDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDBalDt.Text) Then TTDBalDt.Text = Format(CDate(TTDBalDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDFrmDt.Text) Then TTDFrmDt.Text = Format(CDate(TTDFrmDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDToDt.Text) Then TTDToDt.Text = Format(CDate(TTDToDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDAppliDt.Text) Then TTDAppliDt.Text = Format(CDate(TTDAppliDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDSancDt.Text) Then TTDSancDt.Text = Format(CDate(TTDSancDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDEncshDt.Text) Then TTDEncshDt.Text = Format(CDate(TTDEncshDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDLFCDt.Text) Then TTDLFCDt.Text = Format(CDate(TTDLFCDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDSLCrdtDt.Text) Then TTDSLCrdtDt.Text = Format(CDate(TTDSLCrdtDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDSLCrdtEndDt.Text) Then TTDSLCrdtEndDt.Text = Format(CDate(TTDSLCrdtEndDt.Text), Global_asax.DateFormat)
                 FnFillcombo(CBOPayTyp, "NaturPay")
                 FnFillcombo(CBOPrefix, "WheRep")
                 FnFillcombo(CBOSufix, "WheRep")
@@ -282,6 +284,12 @@ Partial Public Class UL_EmpLeave_Add
             ' The error text goes through session because the redirect starts a new request.
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #Region "Page Events in the sequence of execution"
@@ -464,7 +472,7 @@ Partial Public Class UL_EmpLeave_Add
             StrErrMsgVal = HdnErrMsgvalue.Value
             ' Answering "Y" to a business-rule exception re-runs the previous action with
             ' overriding allowed.
-            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -517,7 +525,7 @@ Partial Public Class UL_EmpLeave_Add
             If ViewState("IsFromEvent") <> "True" Then
                 ' New checks are included below for completing the BR tasks in Z Action
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' For a "Process" message on "C", answering "N" cancels. On a screen with
                         ' child pages, the operation tag is kept and editing continues in "M".
                         If StrErrMsgVal = "N" Then

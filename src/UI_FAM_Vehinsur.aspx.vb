@@ -92,6 +92,7 @@ Partial Public Class UL_FAM_Vehinsur
             If Session("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</" + "SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -110,7 +111,7 @@ Partial Public Class UL_FAM_Vehinsur
             ' The menu-rights check runs on every request, first load and postback alike. Any
             ' first element other than "-1" stops the request before the storage save at the end
             ' of this method.
-            StrRtnMsgArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnMsgArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not StrRtnMsgArr(0) = "-1" Then
                 ' The first rejected request shows the returned message and sets the flag. Any
                 ' later rejected request with the flag set goes to ProcBtnUp instead.
@@ -120,6 +121,7 @@ Partial Public Class UL_FAM_Vehinsur
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrRtnMsgArr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -173,8 +175,8 @@ Partial Public Class UL_FAM_Vehinsur
                 ' The second argument is the element id of the combo entries.
                 FnFillcombo(CBOTypeofvechi, "Typeofvec") 'Comboname and Combo Element Id 
 
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
@@ -255,6 +257,12 @@ Partial Public Class UL_FAM_Vehinsur
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

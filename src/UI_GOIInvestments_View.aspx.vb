@@ -50,6 +50,7 @@ Partial Public Class UL_GOIInvestments_View
             If Session("evUsrId") = "" Then
                 StrLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' IsChildPage is worked out only on the first load. Postbacks must read it back from
@@ -63,7 +64,7 @@ Partial Public Class UL_GOIInvestments_View
             ' The session id becomes UNQID, which the menu check and the audit entry below both
             ' send.
             Session("UNQID") = Session.SessionID
-            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' An element 0 other than "-1" means the menu check failed, and element 1 then holds
             ' the message. The first failure sets IsFromPostBack and shows the message. If the
             ' flag is already set, the page goes up instead of showing it again.
@@ -75,6 +76,7 @@ Partial Public Class UL_GOIInvestments_View
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrMnuValid(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' evScrType is used once. It is moved into ViewState and cleared from session, so a
@@ -184,6 +186,12 @@ Partial Public Class UL_GOIInvestments_View
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -311,7 +319,7 @@ Partial Public Class UL_GOIInvestments_View
             StrValue = HdnErrMsgvalue.Value
             ' "Y" on a BRExceptions message allows the override and repeats the pending toolbar
             ' action. The hidden value is cleared so the confirmation is not applied again.
-            If StrValue = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrValue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -347,7 +355,7 @@ Partial Public Class UL_GOIInvestments_View
                     ' child page, the current operation tag is kept and the previous action
                     ' becomes "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrValue = "N" Then
                                 blnCancel = True
                             ElseIf blnHasChildPage Then

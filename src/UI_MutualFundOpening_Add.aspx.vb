@@ -27,6 +27,7 @@ Partial Class UL_MutualFundOpening_Add
             If Session.Item("evUsrId") = "" Then
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -42,7 +43,7 @@ Partial Class UL_MutualFundOpening_Add
             ' UNQID must be set before the menu check and the audit entry, because both use it.
             Session("UNQID") = Session.SessionID
 
-            StrExpMsg = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session.Item("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session.Item("evBrId")), CStr(Session.Item("evJobRole")), StrErrMsg)
+            StrExpMsg = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session.Item("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session.Item("evBrId")), CStr(Session.Item("evJobRole")), StrErrMsg)
 
             ' Any first element other than "-1" means the menu check failed, and element 1 holds
             ' the message. The first failure shows the message and sets IsFromPostBack. A later
@@ -55,6 +56,7 @@ Partial Class UL_MutualFundOpening_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrExpMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -205,6 +207,12 @@ Partial Class UL_MutualFundOpening_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -369,7 +377,7 @@ Partial Class UL_MutualFundOpening_Add
 
             ' Answer "Y" to a BRExceptions message allows the override and reruns the previous
             ' toolbar action.
-            If StrMsgValue = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrMsgValue = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -413,7 +421,7 @@ Partial Class UL_MutualFundOpening_Add
                     ' answer on a screen with a child page keeps the operation tag and sets
                     ' PreTBAction to "M".
                     If ToolTxt.Value = "C" Then
-                        If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrMsgValue = "N" Then
                                 blnIsProcessMsg = True
                             ElseIf blnHasChildPage Then

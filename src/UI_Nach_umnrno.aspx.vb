@@ -66,6 +66,7 @@ Partial Public Class UL_Nach_umnrno
                 Dim strScript As String
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -84,7 +85,7 @@ Partial Public Class UL_Nach_umnrno
             ' The session id is stored as UNQID on every load because the menu check and the audit
             ' call both use it as their key.
             Session("UNQID") = Session.SessionID
-            Dim StrSecurity() As String = objSecurity.FuncisMnuValid(Session("UNQID"), CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrSecurity() As String = objSecurity.FuncisMnuValid(Session("UNQID"), CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Any first element other than "-1" keeps the user out of the screen. The first time,
             ' a message page is shown with StrSecurity(1). Once IsFromPostBack is set, later
@@ -98,6 +99,7 @@ Partial Public Class UL_Nach_umnrno
                     StrRtnErrMsg = StrSecurity(1)
 
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -245,6 +247,12 @@ Partial Public Class UL_Nach_umnrno
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     'This event is raised before the page is rendered

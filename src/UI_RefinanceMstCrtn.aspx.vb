@@ -81,6 +81,7 @@ Partial Public Class UL_RefinanceMstCrtn
             If Session("evUsrId") = "" Then
                 lclsname = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", lclsname)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -107,7 +108,7 @@ Partial Public Class UL_RefinanceMstCrtn
             ' Element 0 is "-1" when access is valid; otherwise element 1 carries the message
             ' text. The access time is sent as the formatted date, two spaces, then the time of
             ' day.
-            StrArrRtnMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrRtnMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             '''The data in the Hidden variables should get clear during the btn Up or Btn Close
@@ -127,6 +128,7 @@ Partial Public Class UL_RefinanceMstCrtn
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrArrRtnMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
 
@@ -316,6 +318,12 @@ Partial Public Class UL_RefinanceMstCrtn
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -564,7 +572,7 @@ Partial Public Class UL_RefinanceMstCrtn
                     'assinging the Toolbar status - 
                     'Toolbar status will be used for refreshing the page
                     'when in postback condition 
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
 
                         If blnHasChildPage Then

@@ -40,6 +40,7 @@ Partial Public Class UL_Transfer_Add
                 ' the method.
                 Dim ObjWELNONOLgn As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", ObjWELNONOLgn)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -60,7 +61,7 @@ Partial Public Class UL_Transfer_Add
             Session("UNQID") = Session.SessionID
 
             ''Validating the Menu
-            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" is a menu failure, and element 1 holds its
             ' message. The first failure shows the message and sets IsFromPostBack. A later
             ' pass with that flag set goes up a page instead.
@@ -73,6 +74,7 @@ Partial Public Class UL_Transfer_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ObjRtnMenu(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -267,6 +269,12 @@ Partial Public Class UL_Transfer_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region
@@ -468,7 +476,7 @@ Partial Public Class UL_Transfer_Add
             strErrMsgCmd = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows an override. It restores the
             ' previous action and runs it again.
-            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -506,7 +514,7 @@ Partial Public Class UL_Transfer_Add
             ' to the recovery below.
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' On Cancel with a Process message, "N" goes ahead with the cancel.
                         ' Any other answer on a page with a child page keeps the tag and falls
                         ' back to "M".

@@ -45,6 +45,7 @@ Partial Public Class UL_AdvacateCreation_Add
             If Session("evUsrId") = "" Then
                 Dim strRedirScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strRedirScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -62,7 +63,7 @@ Partial Public Class UL_AdvacateCreation_Add
             ' The menu check returns "-1" in the first element when the page is allowed for this
             ' user, branch and role; any other value is an error, with its text in the second
             ' element.
-            Dim arrvalid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim arrvalid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' The first failure sets the ViewState flag and shows the message page. A later
             ' postback that fails again goes to ProcBtnUp instead of showing the message a second
             ' time.
@@ -74,6 +75,7 @@ Partial Public Class UL_AdvacateCreation_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = arrvalid(1)
                     FnShowMsgPage("PB", False) ''POST BACK CALL
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -117,8 +119,8 @@ Partial Public Class UL_AdvacateCreation_Add
 
                 FnFillcombo(CBOAgentStatus, "DSAStatus")
                 FnFillcombo(CBOResidential, "DSAResiPrf")
-                Format(Me.TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(Me.TTDExpiryDate.Text, Global_asax.DateFormat)
+                If IsDate(Me.TTDJoinDate.Text) Then Me.TTDJoinDate.Text = Format(CDate(Me.TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(Me.TTDExpiryDate.Text) Then Me.TTDExpiryDate.Text = Format(CDate(Me.TTDExpiryDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
@@ -200,6 +202,12 @@ Partial Public Class UL_AdvacateCreation_Add
             Response.Redirect("/Includes/TTErrPage.aspx") 'Common Error Page 
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     ''' <summary>

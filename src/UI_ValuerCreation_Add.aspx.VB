@@ -100,6 +100,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             If Session.Item("evUsrId") = "" Then
                 Dim StrUrlProc As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrUrlProc)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not Page.IsPostBack Then
@@ -109,7 +110,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 IsChildPage = CBool(ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If ArrMnuAcs(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -117,6 +118,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ArrMnuAcs(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -151,8 +153,8 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 auditTrail.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOAgentStatus, "DSAStatus")
                 FnFillcombo(CBOResidential, "DSAResiPrf")
-                Format(TTDJoinDate.Text, Global_asax.DateFormat)
-                Format(TTDExpiryDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpiryDate.Text) Then TTDExpiryDate.Text = Format(CDate(TTDExpiryDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()            'special case
                 End If
@@ -214,6 +216,12 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     ''' <summary>

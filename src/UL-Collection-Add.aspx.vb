@@ -434,7 +434,7 @@ Partial Public Class UL_Collection_Add
             strVal = ""
             ' Stamped before the request XML is built, so the list request carries the current
             ' time: the date, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             objListDs = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -462,10 +462,10 @@ Partial Public Class UL_Collection_Add
                 End If
                 Listdt = Nothing
             End If
-            ' The earlier value must exist in the reloaded list, or FindByValue returns Nothing
-            ' and setting Selected throws. With no earlier selection the value is "" and the
+            ' The earlier value is selected again only when it is still in the reloaded list;
+            ' FindByValue returns Nothing otherwise. With no earlier selection the value is "" and the
             ' placeholder is selected.
-            ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strVal, "String")).Selected = True
 
         Catch
             Throw
@@ -522,16 +522,19 @@ Partial Public Class UL_Collection_Add
             For i = 3 To strKeyValues.Length - 1
                 Select Case i
                     Case 3
-                        ' The stored purpose must already be one of CBOPurpose's items, or
-                        ' FindByValue returns Nothing and this throws.
-                        CBOPurpose.Items.FindByValue(strKeyValues(3).ToString).Selected = True
+                        ' The stored purpose is selected only when it is one of CBOPurpose's items.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(strKeyValues(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = strKeyValues(4).ToString
 
                 End Select
             Next
 
-            If strKeyValues.Length > 1 Then
+            If strKeyValues.Length > 2 Then
                 Select Case strKeyValues(2)
 
                     ' Mode "C" is shown as "C" but runs as action "M".
@@ -548,7 +551,7 @@ Partial Public Class UL_Collection_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' KeyWords without the separator leaves mode "Z" and runs no action.
+                ' KeyWords with fewer than three parts leaves mode "Z" and runs no action.
                 ToolTxt.Value = "Z"
             End If
         Catch
@@ -619,7 +622,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Save passes the override flag as text ("True" or "False"); the fetch and delete
             ' calls pass the Boolean itself.
             strTempArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -639,7 +642,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strTempArray(0)
@@ -656,7 +659,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; these requests differ only by what ColnEntVar
             ' and dsFlds already hold.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -676,7 +679,7 @@ Partial Public Class UL_Collection_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Same fetch call as FnRetValues and FnGetUnauthorised.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -695,7 +698,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same fetch call as FnRetValues and FnGetUnauthorised.
             strTempArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -714,7 +717,7 @@ Partial Public Class UL_Collection_Add
         Dim strTempArray() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strTempArray = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strTempArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = strTempArray(0)

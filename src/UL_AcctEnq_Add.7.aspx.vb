@@ -346,7 +346,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim strFVAlue As String = "" ' Stores the generated String
             ' The value is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "<date>  14:05:09.1234567".
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             dsmsg = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear, which would otherwise discard it,
             ' so it can be selected again after the reload.
@@ -372,10 +372,10 @@ Partial Public Class UL_AcctEnq_Add
                     End If
                 End With
             End If
-            ' If the earlier value is not in the new list, FindByValue returns Nothing and setting
-            ' Selected throws. With no earlier selection the value is "", which matches the
+            ' If the earlier value is not in the new list, FindByValue returns Nothing and no entry
+            ' is selected again. With no earlier selection the value is "", which matches the
             ' "<Select>" entry.
-            ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strFVAlue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -427,16 +427,19 @@ Partial Public Class UL_AcctEnq_Add
             For i = 3 To j
                 Select Case i
                     Case 3
-                        ' The restored value must exist in CBOPurpose by now. Otherwise
-                        ' FindByValue returns Nothing and this line throws.
-                        CBOPurpose.Items.FindByValue(arrKeyWords(3).ToString).Selected = True
+                        ' The restored value is selected only when it exists in CBOPurpose by now.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(arrKeyWords(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = arrKeyWords(4).ToString
                 End Select
             Next
-            ' When the split gives exactly two parts, reading part 2 throws. With one part,
+            ' With fewer than three parts,
             ' ToolTxt becomes "Z" and no toolbar action runs.
-            If arrKeyWords.Length > 1 Then
+            If arrKeyWords.Length > 2 Then
                 operator_ = arrKeyWords(2)
                 Select Case operator_
                     ' "C" is stored in ToolTxt as it is, but the toolbar runs action "M".
@@ -511,7 +514,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The override flag is sent as the text "True" or "False". The fetch methods pass it
             ' as a Boolean.
             StrReturn = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -533,7 +536,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The pending, history and draft methods make this same call. The requests differ only
             ' in what ColnEntVar and dsFlds hold at call time.
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), (blnAllowOverride))
@@ -553,7 +556,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), (blnAllowOverride))
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)
@@ -571,7 +574,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)
@@ -589,7 +592,7 @@ Partial Public Class UL_AcctEnq_Add
         Dim StrReturn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues(("evDateTime"), Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
             StrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrReturn(0)

@@ -24,18 +24,18 @@ Partial Public Class UL_AcctEnq_Add
             Dim xcn As OleDbConnection
             Dim da As OleDbDataAdapter
 
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
-            Dim filename As String = DCBOPurpose.Text
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
+            Dim filename As String = Convert.ToString(Session("filelocation"))
             Dim remfilename As String = CType(Session("filename"), String)
             flag = CType(Session("flag"), String)
             CycleId = CBOPurpose.SelectedItem.Value.ToString()
             valuedt = TTDValuedt.Text
             If flag = "1" Then
                 'Connection for files with Extension .xls
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", filename, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
                 'Connection for files with Extension .xlsx
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", filename, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             xcn = New OleDbConnection(connectionString)
@@ -48,7 +48,7 @@ Partial Public Class UL_AcctEnq_Add
 
                 Dim excelSheets As String = dt.Rows(0)("Table_Name").ToString()
                 ' Query excel data
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & excelSheets & "]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 da.SelectCommand = cmd
                 da.Fill(dtExcelRecords)
                 da.Fill(ds)
@@ -75,6 +75,7 @@ Partial Public Class UL_AcctEnq_Add
 
 
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 xcn.Close()
                 Dim stralert1 As String
                 stralert1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -87,8 +88,8 @@ Partial Public Class UL_AcctEnq_Add
     End Sub
 
     ''' <summary>
-    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (DCBOPurpose), name and kind (flag "1"
-    ''' for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
+    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (Session "filelocation", shown in
+    ''' DCBOPurpose), name and kind (flag "1" for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
     ''' </summary>
     Private Sub BTNBtnSubmit_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnSubmit.ServerClick
         Try
@@ -96,7 +97,7 @@ Partial Public Class UL_AcctEnq_Add
                 RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Enter Valid purpose');</SCRIPT>")
             ElseIf Fil_ECS1.HasFile Then
                 Dim filename As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                 If extension <> ".xls" AndAlso extension <> ".xlsx" Then
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub
@@ -108,8 +109,12 @@ Partial Public Class UL_AcctEnq_Add
                 Session("filelocation") = fileLocation
                 DCBOPurpose.Text = fileLocation
             End If
-        Catch ex As Exception
+        Catch ex As IOException
             RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>")
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
     End Sub
 

@@ -45,6 +45,7 @@ Partial Public Class UL_Asset_Add
             If Session("evUsrId") = "" Then
                 LoginScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", LoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -59,7 +60,7 @@ Partial Public Class UL_Asset_Add
             ' UNQID must be set before the menu check and the audit call, which both pass it
             ' as the unique id.
             Session("UNQID") = Session.SessionID
-            ScrTypeArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ScrTypeArr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Element 0 equal to "-1" means the menu is valid; any other value denies access,
             ' and element 1 holds the message to show.
             If ScrTypeArr(0) <> "-1" Then
@@ -72,6 +73,7 @@ Partial Public Class UL_Asset_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ScrTypeArr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -213,6 +215,12 @@ Partial Public Class UL_Asset_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, exp)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

@@ -581,6 +581,7 @@ Partial Public Class UL_Asset_Add
             Dim i As Integer
             Dim strLbl As String
             Dim strTmp As String
+            strLbl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
                 ' Only the first PageCtlCaption under a matching PageCtlName is overwritten; names
                 ' with no matching node are skipped without error.
@@ -618,7 +619,7 @@ Partial Public Class UL_Asset_Add
             End If
             ' The first argument joins user id, field 2 of the hidden value, today's date in
             ' Global_asax.DateFormat, two spaces and the time of day, so it differs on every call.
-            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), strMainTB, Session("evJobRole"))
+            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMainTB, Session("evJobRole"))
 
             dsMenuBars.DataSetName = "menubars"
             If dsMenuBars.Tables.Count > 0 Then

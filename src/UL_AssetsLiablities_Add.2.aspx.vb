@@ -58,7 +58,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' audit entry.
             Session("UNQID") = Session.SessionID
             ' The timestamp passed is the formatted date, two spaces, then the time of day.
-            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' Any result other than "-1" fails the menu check. The first failure shows
             ' StrMnuValid(1) as a prompt. If the check fails again once IsFromPostBack is set, the
             ' page moves up directly.
@@ -70,6 +70,7 @@ Partial Public Class UL_AssetsLiablities_Add
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrMnuValid(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' The screen type is moved into ViewState and the hidden field, then cleared from
@@ -111,10 +112,10 @@ Partial Public Class UL_AssetsLiablities_Add
                 objAudTrl.FnCallFrmUIInsertAudit(CStr(Session("UNQID")), "Screen", CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOTypes, "ALT")
                 FnFillcombo(CBOAssetType, "AstLiab")
-                Format(TTDvaluedDt.Text, Global_asax.DateFormat)
-                Format(TTDAcquiredOn.Text, Global_asax.DateFormat)
-                Format(TTDValidFrom.Text, Global_asax.DateFormat)
-                Format(TTDValidTo.Text, Global_asax.DateFormat)
+                If IsDate(TTDvaluedDt.Text) Then TTDvaluedDt.Text = Format(CDate(TTDvaluedDt.Text), Global_asax.DateFormat)
+                If IsDate(TTDAcquiredOn.Text) Then TTDAcquiredOn.Text = Format(CDate(TTDAcquiredOn.Text), Global_asax.DateFormat)
+                If IsDate(TTDValidFrom.Text) Then TTDValidFrom.Text = Format(CDate(TTDValidFrom.Text), Global_asax.DateFormat)
+                If IsDate(TTDValidTo.Text) Then TTDValidTo.Text = Format(CDate(TTDValidTo.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then ProcViewPgOpenAction()
                 ' BtnTriggered is set by the parent and prompt handlers before navigating. It is
                 ' read on the next first load and removed before acting, so it fires only once.
@@ -191,9 +192,16 @@ Partial Public Class UL_AssetsLiablities_Add
         End Try
     End Sub
 
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+    End Sub
+
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript, StrPageId As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             StrPageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' Load has already read the page-keyed parent toolbar action and CALLED entries,
@@ -218,6 +226,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnToolHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             FnToolbarActions(ToolTxt.Value.Trim(), False)
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -230,6 +239,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Dim ObjRtnVal As Object
         Dim StrScript As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
             ObjRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" shows a prompt. The event is recorded with the control
@@ -255,6 +265,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnGHUHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ' "1" resets both current and previous toolbar values to "Z" before the
             ' previous-action view is restored.
             If HdnErrMsgvalue.Value = "1" Then
@@ -273,6 +284,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub BtnParent_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ProcBtnUp()
             Session("BtnTriggered") = "BtnParent"
         Catch ex As Exception
@@ -284,6 +296,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub BtnClose_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             ProcBtnClose()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -294,6 +307,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Sub btnGetIt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             FnGetIt()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -306,6 +320,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Dim StrErrMsgVal As String
         Dim StrEventParts() As String
         Try
+            If Session("evUsrId") = "" Then Exit Sub
             StrErrMsgVal = HdnErrMsgvalue.Value
             ' "Y" accepts the override. The previous toolbar action is restored as the operation
             ' tag and the action runs again. The hidden value is then cleared so the override is
@@ -346,7 +361,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     If ToolTxt.Value = "C" Then
                         ' For a "C" action whose message holds "Process" on a page with children,
                         ' the current tag is saved and "M" becomes the action to restore.
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

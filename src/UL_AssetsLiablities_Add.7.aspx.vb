@@ -319,7 +319,7 @@ Partial Public Class UL_AssetsLiablities_Add
             Dim RowCnt As Integer
             ' The timestamp is set before the request XML is built, so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsListTypes = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             ' Reads the current selection before Items.Clear, because clearing would discard it.
@@ -351,8 +351,9 @@ Partial Public Class UL_AssetsLiablities_Add
 
             ' The empty value always matches the "<Select>" entry added above, so a first fill,
             ' with nothing selected yet, lands on the placeholder. Otherwise the earlier choice is
-            ' selected again in the refreshed list.
-            ctrlName.Items.FindByValue(FnChkDBNull(strListValue, "String")).Selected = True
+            ' selected again in the refreshed list when it is still present.
+            Dim selItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strListValue, "String"))
+            If Not IsNothing(selItem) Then selItem.Selected = True
         Catch
             Throw
         End Try
@@ -376,7 +377,7 @@ Partial Public Class UL_AssetsLiablities_Add
                 End Select
 
             Next
-            If ar.Length > 1 Then
+            If ar.Length > 2 Then
                 ' A copy ("C") keeps "C" in ToolTxt but runs the toolbar as a modify. An empty
                 ' action falls back to "Z".
                 Select Case ar(2)
@@ -479,7 +480,7 @@ Partial Public Class UL_AssetsLiablities_Add
             ' the request XML built from them carries both.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim strArrOutput() As String
             strArrOutput = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -498,7 +499,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrInputs() As String
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -514,7 +515,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrInputs() As String
 
             ' Same steps as FnRetValues. Which records come back depends only on values already in
@@ -532,7 +533,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrInputs() As String
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -548,7 +549,7 @@ Partial Public Class UL_AssetsLiablities_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrInputs() As String
 
             StrArrInputs = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -563,7 +564,7 @@ Partial Public Class UL_AssetsLiablities_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim strArrOutput() As String
             strArrOutput = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

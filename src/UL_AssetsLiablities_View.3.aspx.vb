@@ -39,6 +39,7 @@ Partial Public Class UL_AssetsLiablities_View
                 ' at the end.
                 StrLnkText = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLnkText)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -58,7 +59,7 @@ Partial Public Class UL_AssetsLiablities_View
 
             ' Element 0 of the result must be "-1" for the page to proceed. Any other value is a
             ' denial, and element 1 holds the message to show.
-            strAllowDenyUrl = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strAllowDenyUrl = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             'Checks to see that the user is valid 
             If Not strAllowDenyUrl(0) = "-1" Then
@@ -70,6 +71,7 @@ Partial Public Class UL_AssetsLiablities_View
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strAllowDenyUrl(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -241,6 +243,12 @@ Partial Public Class UL_AssetsLiablities_View
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -416,7 +424,7 @@ Partial Public Class UL_AssetsLiablities_View
 
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If Me.ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             'ONLY IF CONFIRMATION MESSAGE EXIST THEN SET THE FOLLOWING
                             If blnHasChildPage Then
                                 'storing the original operation tag value

@@ -390,7 +390,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
             ' The timestamp is set before the XML message is built, so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -422,8 +422,8 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 End With
             End If
 
-            ' The value selected before the refill must exist in the rebuilt list.
-            ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String")).Selected = True
+            ' The value selected before the refill is selected again if it is in the rebuilt list.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strItemVal, "String")).Selected = True
         Catch Exp As Exception
             Throw
         End Try
@@ -481,13 +481,17 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     Case 3
                         ' CBOPurpose must already be filled, because FindByValue looks up the
                         ' value in the existing items.
-                        CBOPurpose.Items.FindByValue(KeyWordValArr(3).ToString).Selected = True
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(KeyWordValArr(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = KeyWordValArr(4).ToString()
                 End Select
             Next
 
-            If KeyWordValArr.Length > 1 Then
+            If KeyWordValArr.Length > 2 Then
                 Select Case KeyWordValArr(2)
                     ' Mode "C" is shown as "C" on the toolbar, but the toolbar action run is "M".
                     Case "C"
@@ -583,7 +587,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             FnAssignToDataset()
             ' The timestamp is the date in Global_asax.DateFormat, then two spaces, then
             ' TimeOfDay.ToString, for example "...  14:05:09".
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             ' Element 1 of the result is XML that is loaded back into dsFlds. Element 0 is the
@@ -611,7 +615,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -634,7 +638,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))
@@ -648,7 +652,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))
@@ -662,7 +666,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim StrAryValues() As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrAryValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrAryValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return (StrAryValues(0))

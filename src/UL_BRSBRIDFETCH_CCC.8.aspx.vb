@@ -50,7 +50,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 data.Open()
                 dt = data.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
                 Dim sheetName As String = dt.Rows(0)("Table_Name").ToString()
-                cmd.CommandText = "Select  [Transaction Date],[Value Date],[Cheque No.],[Description],[Transaction Branch Code],[Debit],[Credit],[Balance] from [Sheet1$]  where  [Transaction Date]<>Null OR [Transaction Branch Code]<>Null OR[Balance]<>Null"
+                cmd.CommandText = "Select  [Transaction Date],[Value Date],[Cheque No.],[Description],[Transaction Branch Code],[Debit],[Credit],[Balance] from [" & sheetName & "]  where  [Transaction Date]<>Null OR [Transaction Branch Code]<>Null OR[Balance]<>Null"
                 ht.SelectCommand = cmd
                 ht.Fill(dtExcelRecords)
                 ht.Fill(ds)
@@ -96,9 +96,15 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Else
                 If Fil_ECS1.HasFile Then
                     Dim FileName As String = IO.Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                    Dim Extension As String = IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                    Dim Extension As String = IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
+                    If Extension <> ".xls" AndAlso Extension <> ".xlsx" Then
+                        Dim strscript As String
+                        strscript = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
+                        RegisterStartupScript("CloseMenu", strscript)
+                        Exit Sub
+                    End If
                     Dim FolderPath As String = System.Configuration.ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                    fileLocation = Server.MapPath(FolderPath & FileName)
+                    fileLocation = Server.MapPath(FolderPath & Guid.NewGuid().ToString("N") & Extension)
                     Fil_ECS1.SaveAs(fileLocation)
 
 
@@ -131,7 +137,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         Dim dt As DataTable
                         dt = data.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
                         Dim sheetName As String = dt.Rows(0)("Table_Name").ToString()
-                        cmd.CommandText = "Select [TransactionDate],[ValueDate],[ChequeNo],[Credit],[BranchCode],[Debit],[Balance],[Description] from [Sheet1$]  where  [ChequeNo]<>Null OR [Credit]<>Null"
+                        cmd.CommandText = "Select [TransactionDate],[ValueDate],[ChequeNo],[Credit],[BranchCode],[Debit],[Balance],[Description] from [" & sheetName & "]  where  [ChequeNo]<>Null OR [Credit]<>Null"
                         ht.SelectCommand = cmd
                         ht.Fill(dtExcelRecords)
                         ht.Fill(ds)
@@ -179,11 +185,15 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                 End If
             End If
-        Catch ex As Exception
+        Catch ex As IO.IOException
             Dim message As String
             message = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
 
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
 
             If fileflag = "1" Then

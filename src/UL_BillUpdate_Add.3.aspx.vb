@@ -18,6 +18,7 @@ Partial Class UL_BillUpdate_Add
             If Session("evUsrId") = "" Then
                 Dim strLogin As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -33,7 +34,7 @@ Partial Class UL_BillUpdate_Add
             Session("UNQID") = Session.SessionID
             ' Any first element other than "-1" means the menu right was refused, and the second
             ' element holds the message to show.
-            Dim arrMnuData As String() = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim arrMnuData As String() = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not arrMnuData(0) = "-1" Then
                 ' The first refusal shows the message and sets IsFromPostBack. A later request
                 ' that still fails goes up a level instead.
@@ -44,6 +45,7 @@ Partial Class UL_BillUpdate_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = arrMnuData(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -168,6 +170,12 @@ Partial Class UL_BillUpdate_Add
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -305,7 +313,7 @@ Partial Class UL_BillUpdate_Add
             ' Override is allowed only when the user answered "Y" and the stored message includes
             ' the BRExceptions type. The previous action is then run again with blnAllowOverride
             ' set.
-            If strErrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -346,7 +354,7 @@ Partial Class UL_BillUpdate_Add
                     ' with child pages keeps the operation tag and switches the previous action to
                     ' "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strErrVal = "N" Then
                                 blnVal = True
                             ElseIf blnHasChildPage Then

@@ -357,7 +357,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrPrevVal As String = ""
             ' The timestamp is the date in Global_asax.DateFormat, two spaces, then the time of
             ' day, e.g. "…  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsList As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The previous selection is read before Clear, which would lose it.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -392,7 +392,7 @@ Partial Public Class UL_BillUpdate_Add
                 End If
                 dtList = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrPrevVal, "String")).Selected = True
 
         Catch
             Throw
@@ -419,12 +419,16 @@ Partial Public Class UL_BillUpdate_Add
                         CType(TXTYear, TextBox).Text = StrArray(5).ToString
                     Case 6
                         ' Selects by value, so the month list must already hold this value.
-                        CBOMonth.Items.FindByValue(StrArray(6).ToString).Selected = True
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(StrArray(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         CType(TXTDesig, TextBox).Text = StrArray(7).ToString
                 End Select
             Next
-            If StrArray.Length > 1 Then
+            If StrArray.Length > 2 Then
                 StrCurFuncality = StrArray(2)
                 Select Case StrCurFuncality
                     ' Code "C" is shown in ToolTxt as "C" but runs the toolbar action "M".
@@ -443,7 +447,7 @@ Partial Public Class UL_BillUpdate_Add
 
                 End Select
             Else
-                ' With a single part, ToolTxt becomes "Z" without FnToolbarActions being called.
+                ' With fewer than three parts, ToolTxt becomes "Z" without FnToolbarActions being called.
                 ToolTxt.Value = "Z"
             End If
 
@@ -507,7 +511,7 @@ Partial Public Class UL_BillUpdate_Add
             ' request XML is built. Part 0 of the result is returned, and part 1 is parsed back
             ' into ColnEntVar and dsFlds before FnExecuteTask runs.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRsltArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRsltArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrRsltArr(0)
@@ -526,7 +530,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRsltArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrRsltArr(0)
@@ -544,7 +548,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same call and arguments as FnRetValues, so the fetch differs only by the values
             ' ColnEntVar and dsFlds already hold.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -564,7 +568,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; the history result depends only on the values
             ' already set.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -584,7 +588,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same FnFetchFrmDB call as FnRetValues; the draft result depends only on the values
             ' already set.
             StrRsltArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -604,7 +608,7 @@ Partial Public Class UL_BillUpdate_Add
             Dim StrRsltArr() As String
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Follows the same steps as FnSaveValues, with FnDeleteFrmDB as the business-layer
             ' call.
             StrRsltArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -293,7 +293,7 @@ Partial Public Class UL_BillUpdation_Add
         Dim k As Integer
         Dim dtList As DataTable
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 StrSelectText = ctrlName.SelectedItem.Text
@@ -319,9 +319,9 @@ Partial Public Class UL_BillUpdation_Add
             End If
 
             ' Reselects the earlier value after the reload. If that value is no longer listed,
-            ' FindByValue returns Nothing and the assignment throws. An empty earlier selection
+            ' FindByValue returns Nothing and nothing is reselected. An empty earlier selection
             ' always matches the "<Select>" item.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSelectValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -341,15 +341,18 @@ Partial Public Class UL_BillUpdation_Add
                     Case 5
                         TXTYear.Text = arrStr(5).ToString
                     Case 6
-                        ' The month must already be in CBOMonth, or FindByValue returns Nothing
-                        ' and setting Selected throws.
-                        CBOMonth.Items.FindByValue(arrStr(6).ToString).Selected = True
+                        ' The month is selected only when CBOMonth already holds it.
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(arrStr(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         TXTDesig.Text = arrStr(7).ToString
 
                 End Select
             Next
-            If arrStr.Length > 1 Then
+            If arrStr.Length > 2 Then
                 ' Position 2 holds the toolbar action. "C" is kept in ToolTxt but handled as "M",
                 ' and an empty action becomes "Z".
                 Select Case arrStr(2)
@@ -364,7 +367,7 @@ Partial Public Class UL_BillUpdation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A key string with no separator sets "Z" without running any toolbar action.
+                ' A key string with fewer than two separators sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch
@@ -425,7 +428,7 @@ Partial Public Class UL_BillUpdation_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "…  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             arrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -440,7 +443,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During View/Update
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             arrMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -455,7 +458,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Authorization
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. What comes back depends only on the values already in
             ' ColnEntVar and dsFlds.
@@ -472,7 +475,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During History
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. Only the values already set in ColnEntVar and dsFlds
             ' differ.
@@ -489,7 +492,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Draft
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same call as FnRetValues. Only the values already set in ColnEntVar and dsFlds
             ' differ.
@@ -506,7 +509,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             'Used During Delete
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMsg As String()
             ' Same sequence as FnSaveValues, but the request goes to FnDeleteFrmDB.
             arrMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -33,6 +33,7 @@ Partial Public Class UL_BranchDetl_Add
             If Session("evUsrId") = "" Then
                 strScriptLogout = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScriptLogout)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -49,7 +50,7 @@ Partial Public Class UL_BranchDetl_Add
             ' message. The first denial sets IsFromPostBack and shows the message page. A later
             ' postback with that flag set runs ProcBtnUp instead. Both paths exit before any
             ' dataset or caption setup.
-            Retarr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Retarr = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Retarr(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -57,6 +58,7 @@ Partial Public Class UL_BranchDetl_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = Retarr(1)
                     FnShowMsgPage("PB")
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -183,6 +185,12 @@ Partial Public Class UL_BranchDetl_Add
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Function FnInitScrSessions()
@@ -389,7 +397,7 @@ Partial Public Class UL_BranchDetl_Add
             ' carries stale fields. The reply (element 1) is loaded back before FnExecuteTask, so
             ' the tasks see the returned data. Element 0 is returned.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValueArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValueArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strValueArr(0)
@@ -403,7 +411,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim strValueArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValueArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValueArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strValueArr(0)
@@ -417,7 +425,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim strValueArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This is the same FnFetchFrmDB call as FnRetValues and the history and draft fetches.
             ' Nothing in this method itself selects the record kind.
             strValueArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -433,7 +441,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim strValueArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValueArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValueArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = strValueArr(0)
@@ -447,7 +455,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim strValueArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValueArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValueArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = strValueArr(0)
@@ -461,7 +469,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim strValueArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strValueArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strValueArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = strValueArr(0)
@@ -510,7 +518,7 @@ Partial Public Class UL_BranchDetl_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' e.g. "<date>  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim SaveXml() As String
             ' FnAssignToDataset must run first so the serialised XML holds the current control
             ' values. SaveXml(0) is the value returned to the caller and SaveXml(1) is the dataset
@@ -531,7 +539,7 @@ Partial Public Class UL_BranchDetl_Add
     Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim SaveXml() As String
             ' This is the same round trip as FnExecuteValues, so printing also sends the entries
             ' through FnSetToDB.
@@ -549,7 +557,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim SaveXml() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' CtlName and EventName go to the business layer with the data so it can apply the
             ' change handling for that field.
             SaveXml = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -568,7 +576,7 @@ Partial Public Class UL_BranchDetl_Add
             ' Page initialisation builds the dataset with FnInitDataset rather than
             ' FnAssignToDataset, so no control values are read.
             FnInitDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             SaveXml = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(SaveXml(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -637,7 +645,7 @@ Partial Public Class UL_BranchDetl_Add
                         TXTBrID.Text = StrKeyWords(3).ToString
                 End Select
             Next
-            If StrKeyWords.Length > 1 Then
+            If StrKeyWords.Length > 2 Then
                 Dim StrTempVal As String = StrKeyWords(2)
                 Select Case StrTempVal
                     ' Action "C" is shown on the toolbar as "C", but the toolbar action performed
@@ -653,7 +661,7 @@ Partial Public Class UL_BranchDetl_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single segment sets "Z" without calling FnToolbarActions.
+                ' Fewer than three segments set "Z" without calling FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -40,6 +40,7 @@ Partial Public Class UL_BuyingEntry_Add
                 Dim StrLogin As String
                 StrLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -55,7 +56,7 @@ Partial Public Class UL_BuyingEntry_Add
             ''-
             Session("UNQID") = Session.SessionID
             'checking for validity of menu rights for the User id
-            Dim ArrData() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrData() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" stops normal loading, and ArrData(1) carries the
             ' message. The first time, the message is shown and IsFromPostBack is set. A later
             ' request that finds the flag already set goes up through ProcBtnUp instead of showing
@@ -70,6 +71,7 @@ Partial Public Class UL_BuyingEntry_Add
 
                 StrRtnErrMsg = ArrData(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' evScrType is used once. It is copied into ViewState and the hidden field, then
@@ -127,8 +129,8 @@ Partial Public Class UL_BuyingEntry_Add
                 FnFillcombo(CBOInvestmentType, "INVEST") 'To Fill the Investment type from MiscCode table
 
 
-                Format(TTDBuyDate.Text, Global_asax.DateFormat)
-                Format(TTDVoucherDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDBuyDate.Text) Then TTDBuyDate.Text = Format(CDate(TTDBuyDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDVoucherDate.Text) Then TTDVoucherDate.Text = Format(CDate(TTDVoucherDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
@@ -230,6 +232,12 @@ Partial Public Class UL_BuyingEntry_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Dim StrScriptName As String
@@ -379,7 +387,7 @@ Partial Public Class UL_BuyingEntry_Add
             strMsgValue = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows the override and reruns the previous
             ' toolbar action.
-            If strMsgValue = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMsgValue = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -428,7 +436,7 @@ Partial Public Class UL_BuyingEntry_Add
                     If ToolTxt.Value = "C" Then
                         'To Check whether there exists any exception in process
                         'if so set the variable as check
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" to a Process message cancels the action. Otherwise, with a child
                             ' page present, the tag is saved and the previous action becomes "M".
                             If strMsgValue = "N" Then

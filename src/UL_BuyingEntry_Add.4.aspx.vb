@@ -284,7 +284,7 @@ Partial Public Class UL_BuyingEntry_Add
     ''' matches the row Name. Rows without a matching node are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRow As Integer
             Dim xmlNodes As XmlNodeList
@@ -321,7 +321,7 @@ Partial Public Class UL_BuyingEntry_Add
 
             ' The first argument joins the user id, the screen id, today's date in the application
             ' format, two spaces and the time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
 
             If dsMenu.Tables.Count > 0 Then

@@ -299,7 +299,7 @@ Partial Public Class UL_BuyingEntry_Add
             Dim TextVal As String = "<Select>"
             Dim ValueVal As String = ""
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dsDesc = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -321,7 +321,8 @@ Partial Public Class UL_BuyingEntry_Add
                 End If
                 tblCurTable = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(ValueVal, "String")).Selected = True
+            Dim liSelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(ValueVal, "String"))
+            If liSelItem IsNot Nothing Then liSelItem.Selected = True
         Catch ex As Exception
             Throw
         End Try
@@ -340,7 +341,7 @@ Partial Public Class UL_BuyingEntry_Add
                         CType(TXTAcctID, TextBox).Text = strKeyFlds(3).ToString
                 End Select
             Next
-            If strKeyFlds.Length > 1 Then
+            If strKeyFlds.Length > 2 Then
                 Select Case strKeyFlds(2)
                     Case "C"
                         ToolTxt.Value = strKeyFlds(2)
@@ -397,7 +398,7 @@ Partial Public Class UL_BuyingEntry_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             Dim StrXmlString() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrXmlString(0)
@@ -412,7 +413,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrXmlString(0)
@@ -426,7 +427,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = StrXmlString(0)
@@ -440,7 +441,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = StrXmlString(0)
@@ -454,7 +455,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrXmlString(0)
@@ -468,7 +469,7 @@ Partial Public Class UL_BuyingEntry_Add
         Try
             Dim StrXmlString() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, "yyyy-MM-dd") & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp("yyyy-MM-dd"), False)
             StrXmlString = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrXmlString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = StrXmlString(0)

@@ -332,7 +332,8 @@ Partial Public Class UL_BuyingEntry_View
             For ctr = 3 To strArrKeys.Length - 1
             Next
             If strArrKeys.Length > 1 Then '' To handle the MODIFY state when it comes from query function from Browse.
-                Dim strTlbrValue As String = strArrKeys(2)
+                Dim strTlbrValue As String = ""
+                If strArrKeys.Length > 2 Then strTlbrValue = strArrKeys(2)
                 If strTlbrValue = "C" Then
                     ToolTxt.Value = strArrKeys(2)
                     FnToolbarActions("M", True)
@@ -408,7 +409,7 @@ Partial Public Class UL_BuyingEntry_View
 
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -422,7 +423,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -442,7 +443,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -459,7 +460,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -476,7 +477,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)
@@ -494,7 +495,7 @@ Partial Public Class UL_BuyingEntry_View
             Dim strArrRetProcValues() As String
             FnAssignToDataset()
             '-- Set the EVDATETIME
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strArrRetProcValues = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrRetProcValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return strArrRetProcValues(0)

@@ -49,6 +49,7 @@ Partial Public Class UL_BuyingEntry_View
                 SCRIPT_LOGIN = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 'to go to login screen if the user not logged in
                 RegisterStartupScript("Login", SCRIPT_LOGIN)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -63,7 +64,7 @@ Partial Public Class UL_BuyingEntry_View
             End If
 
             Session("UNQID") = Session.SessionID
-            StrResult = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrResult = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Only "-1" lets the load go on. On the first failure the message in StrResult(1) is
             ' shown and IsFromPostBack is set. The next pass through here, or btnHdnErrMsg, then
             ' returns to the parent with ProcBtnUp.
@@ -76,6 +77,7 @@ Partial Public Class UL_BuyingEntry_View
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrResult(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -131,7 +133,7 @@ Partial Public Class UL_BuyingEntry_View
                 ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
-                Format(TTDBuyDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDBuyDate.Text) Then TTDBuyDate.Text = Format(CDate(TTDBuyDate.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
@@ -249,6 +251,12 @@ Partial Public Class UL_BuyingEntry_View
 
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region
@@ -407,7 +415,7 @@ Partial Public Class UL_BuyingEntry_View
 
             ' "Y" with a BRExceptions message allows an override. The earlier toolbar action is
             ' run again with blnAllowOverride set.
-            If strPageStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strPageStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
 
                 Me.blnAllowOverride = True
 
@@ -452,7 +460,7 @@ Partial Public Class UL_BuyingEntry_View
                     ' After "C" with a Process message, "N" cancels the page. Otherwise a page
                     ' with child pages keeps its operation tag and goes back to "M".
                     If Me.ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strPageStatus = "N" Then
                                 blnRelBasedCallback = True
                             ElseIf blnHasChildPage Then

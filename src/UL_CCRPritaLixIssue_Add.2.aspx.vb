@@ -47,6 +47,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             If Session("evUsrId") = "" Then
                 strJvScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strJvScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -68,7 +69,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
             ' The timestamp is the date in the application format, two spaces, and the time of
             ' day, for example "<date>  14:05:09.1234567".
-            ArrRoleAuth = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            ArrRoleAuth = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' Any first element other than "-1" fails the menu check, and ArrRoleAuth(1) then
             ' carries the message to show. The first failure shows that message page and sets
@@ -85,6 +86,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
                 StrRtnErrMsg = ArrRoleAuth(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
 
             End If
@@ -148,7 +150,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
                 strDateFormat = Global_asax.DateFormat
 
-                Format(TTDInstrDt.Text, strDateFormat)
+                If IsDate(TTDInstrDt.Text) Then TTDInstrDt.Text = Format(CDate(TTDInstrDt.Text), strDateFormat)
 
                 TTBIntAcctTxn.Language = CStr(Session("evUsrBrwLang"))
 
@@ -271,6 +273,12 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -463,7 +471,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             ' Overriding applies only when the user answered "Y" and the returned message is of
             ' the BRExceptions type. The previous operation tag is restored and the toolbar action
             ' is run again with blnAllowOverride set.
-            If StrPBTaskStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrPBTaskStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False) 'Operation tag
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -515,7 +523,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             If Not ViewState("IsFromEvent") = "True" Then
 
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         ' With the cancel toolbar action and a Process-type message, "N" cancels
                         ' the action. Otherwise, on a page that has child pages, the operation tag
                         ' is kept and the previous action becomes "M".

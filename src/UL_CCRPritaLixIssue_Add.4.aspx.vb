@@ -343,7 +343,7 @@ Partial Class UL_CCRPritaLixIssue_Add
             Dim xmlNdLstCaptn As XmlNodeList
             Dim xmlNdCaptn As XmlNode
             Dim strXmlCtlName As String
-            Dim xmlCtlNameLen As String
+            Dim xmlCtlNameLen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intViewCounter = 0 To DView.Count - 1
                 ' Each row's Name has a prefix cut off before it is matched against PageCtlName.
                 ' Rows with no matching node in the document are skipped.
@@ -389,7 +389,7 @@ Partial Class UL_CCRPritaLixIssue_Add
                 StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            transmnudset = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+            transmnudset = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 
 
             ' to generate relationship between menu and tools

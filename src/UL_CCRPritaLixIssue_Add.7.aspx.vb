@@ -334,7 +334,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
             strSelectedValue = ""
             ' evDateTime is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' e.g. "14:05:09.5000000" for half past nine seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsListValues = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strControlVal = ctrlName.SelectedItem.Text
@@ -358,9 +358,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                     End If
                 End With
             End If
-            ' The earlier value must still be among the new items, since FindByValue returns
-            ' Nothing otherwise.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
+            ' The earlier value is selected again only when it is still among the new items, since
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -483,7 +483,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                         TTNInsGrpID.Text = StrKeyValue(7).ToString
                 End Select
             Next
-            If StrKeyValue.Length > 1 Then
+            If StrKeyValue.Length > 2 Then
                 Dim StrToolTxtValue As String
                 StrToolTxtValue = StrKeyValue(2)
                 ' "C" is shown as "M" and an empty mode as "Z"; any other code is used as it
@@ -568,7 +568,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
     Public Function FnSaveValues() As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrMsg() As String
             StrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -52,6 +52,7 @@ Partial Class UL_CDSCRecon
                 Page.RegisterStartupScript("Login", StrLogin)
                 ' With no user in the session, only the login script is registered and the rest of
                 ' the load is skipped.
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'This Code has to be included in All Pages
@@ -70,7 +71,7 @@ Partial Class UL_CDSCRecon
             Session("UNQID") = Session.SessionID()
             ' The menu rights check runs on every request, postbacks included, so rights are
             ' checked again each time.
-            ArrRtn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ArrRtn = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Only "-1" in the first element lets the load go on; any other value stops it and
             ' shows ArrRtn(1) on the message page.
             If Not ArrRtn(0) = "-1" Then
@@ -83,6 +84,7 @@ Partial Class UL_CDSCRecon
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = ArrRtn(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             '-------------------------------
@@ -243,6 +245,12 @@ Partial Class UL_CDSCRecon
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -42,6 +42,7 @@ Partial Public Class UL_Cersai_Bulk
             If Session("evUsrId") = "" Then
                 strLogin = ("<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
                 RegisterStartupScript("Login", strLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -59,7 +60,7 @@ Partial Public Class UL_Cersai_Bulk
             Session("UNQID") = Session.SessionID
             Dim Aryretval As String()
             Aryretval = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId") _
-            , FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            , FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" stops the load. The first time, the message from
             ' Aryretval(1) is shown and a ViewState flag is set. On a later postback with that
             ' flag set, ProcBtnUp runs instead of showing the message again.
@@ -70,6 +71,7 @@ Partial Public Class UL_Cersai_Bulk
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = Aryretval(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -194,6 +196,12 @@ Partial Public Class UL_Cersai_Bulk
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 

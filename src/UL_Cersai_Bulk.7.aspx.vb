@@ -349,7 +349,7 @@ Partial Public Class UL_Cersai_Bulk
 
             ' The request is timestamped before it is built: the date in Global_asax.DateFormat,
             ' two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             dstemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
@@ -379,7 +379,9 @@ Partial Public Class UL_Cersai_Bulk
                 End If
                 dtbTmpList = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            If Not ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")) Is Nothing Then
+                ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -422,12 +424,16 @@ Partial Public Class UL_Cersai_Bulk
             For IntCnt = 3 To IntKeysCnt
                 Select Case IntCnt
                     Case 3
-                        CBOPurpose.Items.FindByValue(StrValsSplit(3).ToString).Selected = True
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrValsSplit(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrValsSplit(4).ToString
                 End Select
             Next
-            If StrValsSplit.Length > 1 Then
+            If StrValsSplit.Length > 2 Then
                 ' Field 2 holds the toolbar mode. "C" keeps ToolTxt as "C" but draws the toolbar
                 ' as "M". An empty mode becomes "Z".
                 Select Case StrValsSplit(2)
@@ -442,7 +448,7 @@ Partial Public Class UL_Cersai_Bulk
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single field, ToolTxt is set to "Z" but FnToolbarActions is not called.
+                ' With fewer than three fields, ToolTxt is set to "Z" but FnToolbarActions is not called.
                 ToolTxt.Value = "Z"
             End If
         Catch
@@ -497,7 +503,7 @@ Partial Public Class UL_Cersai_Bulk
             ' the request.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call SetToDb
             ArrRetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -515,7 +521,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -537,7 +543,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -556,7 +562,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -574,7 +580,7 @@ Partial Public Class UL_Cersai_Bulk
 
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             'Call FetchFromDb
             ArrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -23,7 +23,7 @@ Partial Public Class UL_Cersai_Bulk
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call Delete Procedure
             
@@ -480,7 +480,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Call Execute Procedure
             objXmlMsg.FuncGetXMLString(ReturnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             ReturnAsCustom = ReturnValue(0)
@@ -498,7 +498,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As Object
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call Print Procedure
             
@@ -518,7 +518,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call UIEvent Procedure
             Dim ReturnValue() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
@@ -536,7 +536,7 @@ Partial Public Class UL_Cersai_Bulk
         Dim ReturnAsCustom As String
         Try            
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call PageInit Procedure
             
@@ -648,17 +648,17 @@ Partial Public Class UL_Cersai_Bulk
             RegisterStartupScript("CloseMenu", ResourcestrMessage)
             BTNBtnGen.Disabled = False
         Else
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
             Dim filename, targetFolder As String
-            targetFolder = DCBOPurpose.Text
+            targetFolder = Convert.ToString(Session("filelocation"))
             filename = Session("filename")
             flag = Session("flag")
             CycleId = CBOPurpose.SelectedItem.Value.ToString
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", targetFolder, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.8.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.8.0", targetFolder, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             oleExcelConnection = New OleDbConnection(connectionString)
@@ -671,7 +671,7 @@ Partial Public Class UL_Cersai_Bulk
                 ' Fills  the Dataset from the Excelsheet
                 Dim dtSheet As DataTable = oleExcelConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                 Dim sheet1 As String = dtSheet.Rows(0)("Table_Name").ToString
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where" + _
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & sheet1 & "]  where" + _
                        "   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 dataAdapter.SelectCommand = cmd
 

@@ -43,6 +43,7 @@ Partial Public Class UL_Claim
             If (Session("evUsrId") = "") Then
                 Dim StrLoginScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", StrLoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -60,7 +61,7 @@ Partial Public Class UL_Claim
             Session("UNQID") = Session.SessionID
 
             'Security Check
-            Dim AryRole() As String = objSecurity.FuncisMnuValid("" & Session("UNQID") & "", "" & Session("evUsrId") & "", FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "" & Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString & "", "" & Session("evBrId") & "", "" & Session("evJobRole") & "", StrErrMsg)
+            Dim AryRole() As String = objSecurity.FuncisMnuValid("" & Session("UNQID") & "", "" & Session("evUsrId") & "", FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "" & FnDateTimeStamp(Global_asax.DateFormat) & "", "" & Session("evBrId") & "", "" & Session("evJobRole") & "", StrErrMsg)
             ' A result other than "-1" means the menu check failed. The first time, the message
             ' page is shown and IsFromPostBack is set. A later request that finds the flag already
             ' set goes up to the parent screen instead, so the message appears only once.
@@ -72,6 +73,7 @@ Partial Public Class UL_Claim
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = AryRole(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -253,6 +255,12 @@ Partial Public Class UL_Claim
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

@@ -308,7 +308,7 @@ Partial Public Class UL_Claim
             Dim dsItems As DataSet
             ' The timestamp is set before the field XML is built so the list request carries the
             ' current time.
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsItems = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The previous selection is captured before Clear so it can be reselected after the
             ' rebuild.
@@ -339,7 +339,10 @@ Partial Public Class UL_Claim
                 dt = Nothing
             End If
             ' An empty earlier value matches the "<Select>" entry added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectVal, "String")).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectVal, "String"))
+            If Not IsNothing(SelItem) Then
+                SelItem.Selected = True
+            End If
         Catch Err As Exception
             Throw
         End Try
@@ -365,7 +368,7 @@ Partial Public Class UL_Claim
                     Case Else
                 End Select
             Next
-            If Strin.Length > 1 Then
+            If Strin.Length > 2 Then
                 Dim strTmpStr As String
                 strTmpStr = Strin(2)
                 Select Case strTmpStr
@@ -381,7 +384,7 @@ Partial Public Class UL_Claim
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in the keywords, only ToolTxt is set to "Z" and no toolbar
+                ' With fewer than two separators in the keywords, only ToolTxt is set to "Z" and no toolbar
                 ' action runs.
                 ToolTxt.Value = "Z"
             End If
@@ -432,7 +435,7 @@ Partial Public Class UL_Claim
             ' is set before serialising, so the saved XML holds both.
             FnGridUpdate()
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             ' Element 0 is the status returned to the caller. Element 1 is the reply XML, which is
             ' loaded back into dsFlds on the next line.
@@ -454,7 +457,7 @@ Partial Public Class UL_Claim
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -490,7 +493,7 @@ Partial Public Class UL_Claim
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -518,7 +521,7 @@ Partial Public Class UL_Claim
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -532,7 +535,7 @@ Partial Public Class UL_Claim
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -547,7 +550,7 @@ Partial Public Class UL_Claim
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now().Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strArrReturn() As String
             strArrReturn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArrReturn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

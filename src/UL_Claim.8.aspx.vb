@@ -243,7 +243,7 @@ Partial Public Class UL_Claim
     Function FnFocusToFirstCtl()
 
         Try
-            SetFocus("TXTRefiId")
+            SetFocus("TXTRefiAc")
         Catch
             Throw
         End Try
@@ -391,6 +391,8 @@ Partial Public Class UL_Claim
                 .Item("ClaimNo") = ""
                 .Item("ClaimAmt") = ""
                 .Item("EligiId") = ""
+                .Item("TXTClaimAmt") = ""
+                .Item("Totamt") = ""
             End With
 
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
@@ -455,7 +457,7 @@ Partial Public Class UL_Claim
             FnEnableSubKeyCtls(Not ShwNonKeyflds)
 
             If IsSetFocus Then
-                ' Focus goes to TXTRefiId when non-key fields are shown; otherwise it goes to
+                ' Focus goes to TXTRefiAc when non-key fields are shown; otherwise it goes to
                 ' FnFocusToFirstKCtl.
                 If ShwNonKeyflds Then
                     FnFocusToFirstCtl()
@@ -484,7 +486,7 @@ Partial Public Class UL_Claim
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day.
             ' For example, the time part reads "09:30:15.5000000" when there are fractional
             ' seconds.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 is the value returned to the caller. Element 1 is XML that
             ' FuncGetXMLString loads back into dsFlds and StrRtnErrMsg. The page values must be in
             ' dsFlds before this call, so FnAssignToDataset runs first.
@@ -509,7 +511,7 @@ Partial Public Class UL_Claim
         Try
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ResValue() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(ResValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -530,7 +532,7 @@ Partial Public Class UL_Claim
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim ResValue() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
 
@@ -547,7 +549,7 @@ Partial Public Class UL_Claim
     Function FnPageInitFuncs() As String
 
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Unlike the other calls, this does not copy controls into dsFlds first. It sends the
             ' dataset as it stands.
@@ -651,19 +653,19 @@ Partial Public Class UL_Claim
                     "  </Table>" & _
                   " <Table>" & _
                   "    <PageCtlName>ClaimNo</PageCtlName>" & _
-                  "    <PageCtlCaption>Sanction Amount</PageCtlCaption>" & _
+                  "    <PageCtlCaption>Claim No</PageCtlCaption>" & _
                   "  </Table>" & _
                    "<Table>" & _
                 "    <PageCtlName>ClaimAmt</PageCtlName>" & _
-                "    <PageCtlCaption>Loan Amount</PageCtlCaption>" & _
+                "    <PageCtlCaption>Claim Amount</PageCtlCaption>" & _
                 "  </Table>" & _
                 "<Table>" & _
                 "    <PageCtlName>RevClaimAmt</PageCtlName>" & _
-                "    <PageCtlCaption>Revised Loan Amount</PageCtlCaption>" & _
+                "    <PageCtlCaption>Revised Claim Amount</PageCtlCaption>" & _
                 "  </Table>" & _
                 "<Table>" & _
                 "    <PageCtlName>ContPersn</PageCtlName>" & _
-                "    <PageCtlCaption>Revised EMI</PageCtlCaption>" & _
+                "    <PageCtlCaption>Contact Person</PageCtlCaption>" & _
                 "  </Table>" & _
                   "<Table>" & _
                    "    <PageCtlName>RevTenr</PageCtlName>" & _
@@ -671,11 +673,11 @@ Partial Public Class UL_Claim
                    "  </Table>" & _
                     " <Table>" & _
                     "    <PageCtlName>Email</PageCtlName>" & _
-                    "    <PageCtlCaption>Revised Mbl</PageCtlCaption>" & _
+                    "    <PageCtlCaption>Email</PageCtlCaption>" & _
                     "  </Table>" & _
                     " <Table>" & _
                      "    <PageCtlName>ExROI</PageCtlName>" & _
-                     "    <PageCtlCaption>Existing Mbl</PageCtlCaption>" & _
+                     "    <PageCtlCaption>Existing ROI</PageCtlCaption>" & _
                      "  </Table>" & _
                       " <Table>" & _
                     "    <PageCtlName>ExTenr</PageCtlName>" & _
@@ -727,6 +729,7 @@ Partial Public Class UL_Claim
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             End If
         Catch
+            Throw
         End Try
 
     End Sub
@@ -747,8 +750,6 @@ Partial Public Class UL_Claim
             gridclaim.DataBind()
         End If
 
-        gridclaim.DataBind()
-
     End Sub
 
     Protected Sub datagrid_claim_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles datagrid_claim.SelectedIndexChanged
@@ -765,9 +766,11 @@ Partial Public Class UL_Claim
         'add the new Row to the DataTable 
 
         tbl.Rows.Add(row)
-        'make the Grid Source as the DataTable 
+        'make the Grid Source as the claim rows kept in btnHidden 
 
-        datagrid_claim.DataSource = tbl
+        Dim dsSel As New DataSet()
+        dsSel.ReadXml(New System.IO.StringReader(btnHidden.Value))
+        datagrid_claim.DataSource = dsSel
         'DataBind 
         datagrid_claim.DataBind()
 

@@ -35,6 +35,7 @@ Partial Public Class UL_Claim_Excess
             If Session("evUsrId") = "" Then
                 strScrpt = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScrpt)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Me.IsPostBack = False Then
@@ -44,7 +45,7 @@ Partial Public Class UL_Claim_Excess
                 IsChildPage = Me.ViewState("IsChildPage")
             End If
             Session("UNQID") = Session.SessionID
-            strScript = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strScript = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Only "-1" lets loading continue. Any other result shows strScript(1) once. The flag
             ' set at 74 makes the next request go up through ProcBtnUp instead of showing the
@@ -57,6 +58,7 @@ Partial Public Class UL_Claim_Excess
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strScript(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -101,7 +103,7 @@ Partial Public Class UL_Claim_Excess
 
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
-                Format(TTDAsonDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDAsonDate.Text) Then TTDAsonDate.Text = Format(CDate(TTDAsonDate.Text), Global_asax.DateFormat)
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
@@ -185,6 +187,12 @@ Partial Public Class UL_Claim_Excess
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -349,7 +357,7 @@ Partial Public Class UL_Claim_Excess
                     ' On "C" with a Process message and child pages, the current tag is kept in
                     ' OprtnTagTemp. PreTBAction is forced to "M" before reverting.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

@@ -294,7 +294,7 @@ Partial Public Class UL_Claim_Excess
 
             ' Stamps evDateTime before the list request is built: the date in
             ' Global_asax.DateFormat, two spaces, then the time of day such as "14:05:09.1234567".
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Result = objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             dsList = objTdll.FnXMLToDS(Result, "")
@@ -324,7 +324,7 @@ Partial Public Class UL_Claim_Excess
             End If
             ' Reselects the value chosen before the rebuild. With no earlier selection Catid is ""
             ' and the "<Select>" placeholder is chosen.
-            ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")).Selected = True
+            If ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")) IsNot Nothing Then ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -351,7 +351,7 @@ Partial Public Class UL_Claim_Excess
                         CType(TXTRefiAc, System.Web.UI.WebControls.TextBox).Text = StrFields(5).ToString()
                 End Select
             Next
-            If StrFields.Length > 1 Then
+            If StrFields.Length > 2 Then
                 ' Action "C" keeps "C" in ToolTxt but runs the "M" toolbar path. An empty action
                 ' becomes "Z".
                 Select Case StrFields(2)
@@ -418,7 +418,7 @@ Partial Public Class UL_Claim_Excess
             ' Grid edits are pushed before the dataset is built, so the saved XML includes them.
             FnGridUpdate()
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             SavResArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the result is read back into ColnEntVar and dsFlds before tasks run.
             ' Element 0 is returned as the status.
@@ -489,7 +489,7 @@ Partial Public Class UL_Claim_Excess
             End If
 
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This fetch runs whether or not the claim process returned data, and its element 0 is
             ' what the method returns.
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -510,8 +510,8 @@ Partial Public Class UL_Claim_Excess
             Dim xmlHeader As String
             Dim strDynmString As String
             Dim xmlDet As String
-            xmlDet = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - Len(strDynmString) - 2)
             strDynmString = Mid(strXMLString, 1, InStr(strXMLString, "<TBLCONTROL>") + 15)
+            xmlDet = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - InStr(strXMLString, "<SAM_tClaim>") + Len("</SAM_tClaim>"))
             strXMLHeader1 = xmlDet
         Catch Ex As Exception
             Throw
@@ -543,7 +543,7 @@ Partial Public Class UL_Claim_Excess
             ' value.
             Dim dsclaim As DataSet
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrExeBlk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
@@ -571,7 +571,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' History and draft make the same fetch call. What comes back depends only on the
             ' values in ColnEntVar and dsFlds.
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -588,7 +588,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrExeBlk = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrExeBlk(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrExeBlk(0)
@@ -604,7 +604,7 @@ Partial Public Class UL_Claim_Excess
         Try
             Dim StrExeBlk() As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Deletion sends the same dataset XML as the other calls, and element 0 of the reply
             ' is returned as the status.
             StrExeBlk = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

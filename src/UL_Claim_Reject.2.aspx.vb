@@ -46,6 +46,7 @@ Partial Public Class UL_Claim_Reject
             If Session("evUsrId") = "" Then
                 Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", StrScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -58,7 +59,7 @@ Partial Public Class UL_Claim_Reject
             End If
             Session("UNQID") = Session.SessionID
             'To check menu validation
-            Dim StrValidate() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrValidate() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Element 0 of "-1" means the menu is allowed; element 1 holds the message otherwise.
             ' The first denial shows the message and sets IsFromPostBack, so the postback from
             ' that message goes up to the parent instead of showing it again.
@@ -70,6 +71,7 @@ Partial Public Class UL_Claim_Reject
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrValidate(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' The screen type is consumed once: copied into ViewState and the hidden field, then
@@ -194,6 +196,12 @@ Partial Public Class UL_Claim_Reject
             Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -363,7 +371,7 @@ Partial Public Class UL_Claim_Reject
                             ' After a Process-type message on "C" with a child page, the previous
                             ' action becomes "M" and the current operation tag is kept in
                             ' OprtnTagTemp.
-                            If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                            If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                                 If blnHasChildPage Then
                                     ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                     ViewState("PreTBAction") = "M"

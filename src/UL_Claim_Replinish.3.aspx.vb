@@ -37,6 +37,7 @@ Partial Public Class UL_Claim_Replinish
             If Session("evUsrId") = "" Then
                 sScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", sScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -52,7 +53,7 @@ Partial Public Class UL_Claim_Replinish
             Session("UNQID") = Session.SessionID
             'Added for security
 
-            arrErrMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            arrErrMsg = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' "-1" means the menu check passed. On the first failure the message is shown and
             ' IsFromPostBack is set. The next failing pass, and confirming the message in
@@ -68,6 +69,7 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 StrRtnErrMsg = arrErrMsg(1)
                 Call FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -120,7 +122,7 @@ Partial Public Class UL_Claim_Replinish
 
 
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "PageLoad")
-                Format(TTDAsonDate.Text, Global_asax.DateFormat)
+                If IsDate(TTDAsonDate.Text) Then TTDAsonDate.Text = Format(CDate(TTDAsonDate.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     Call ProcViewPgOpenAction()
@@ -218,6 +220,12 @@ Partial Public Class UL_Claim_Replinish
             Response.Redirect("/Includes/TTErrPage.aspx")
 
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
@@ -408,7 +416,7 @@ Partial Public Class UL_Claim_Replinish
                     ' After a Process-type message on a page with a child page, the current
                     ' operation tag is kept and the previous action is forced to "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage = True Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

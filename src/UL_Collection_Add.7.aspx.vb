@@ -460,7 +460,7 @@ Partial Public Class UL_Collection_Add
         Try
             Dim arrMessage(1) As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = arrMessage(0)
             FnExecuteTask()
@@ -473,7 +473,7 @@ Partial Public Class UL_Collection_Add
 
             Dim arrMessage(1) As String
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = arrMessage(0)
             FnExecuteTask()
@@ -487,7 +487,7 @@ Partial Public Class UL_Collection_Add
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMessage() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride, False)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = arrMessage(0)
@@ -499,7 +499,7 @@ Partial Public Class UL_Collection_Add
     Public Function FnPageInitFuncs() As String
         Try
 
-            Me.FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim arrMessage() As String = (objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride))
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = arrMessage(0)
@@ -613,9 +613,9 @@ Partial Public Class UL_Collection_Add
         Else
 
 
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
 
-            Dim PSourcePath As String = DCBOPurpose.Text
+            Dim PSourcePath As String = Convert.ToString(Session("filelocation"))
 
 
             Dim PDestinationFilePath As String = Session("filename")
@@ -623,9 +623,9 @@ Partial Public Class UL_Collection_Add
             CycleId = CBOPurpose.SelectedItem.Value.ToString
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", PSourcePath, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", PSourcePath, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
             Dim conn As OleDbConnection = New OleDbConnection(connectionString)
@@ -638,7 +638,7 @@ Partial Public Class UL_Collection_Add
 
                 Dim dt As DataTable = conn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                 Dim SheetName As String = dt.Rows(0).Item("Table_Name").ToString()
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>" & "Null" & " OR [FromDt]<>" & "Null" & " OR [ToDt]<>" & "Null" & ""
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & SheetName & "]  where   [AcctID]<>" & "Null" & " OR [FromDt]<>" & "Null" & " OR [ToDt]<>" & "Null" & ""
                 da.SelectCommand = cmd
 
                 da.Fill(dtExcelRecords)
@@ -668,6 +668,7 @@ Partial Public Class UL_Collection_Add
 
             Catch ex As Exception
                 conn.Close()
+                FileToDelete = Session("filelocation")
 
                 Dim lscript As String
                 lscript = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"

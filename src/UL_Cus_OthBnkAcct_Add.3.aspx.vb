@@ -34,6 +34,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             If Session("evUsrId") = "" Then
                 Dim strScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -50,7 +51,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             Session("UNQID") = Session.SessionID
             ' The time argument is the date in Global_asax.DateFormat, two spaces, then the time
             ' of day.
-            Dim aryStr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim aryStr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             ' Only "-1" lets the load go on. On the first failure the message in aryStr(1) is
@@ -64,6 +65,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = aryStr(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -261,6 +263,12 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region
@@ -467,7 +475,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         ' After a create that returned a Process-type message on a page with
                         ' children, the operation tag is kept and the previous action becomes
                         ' amend ("M").
-                        If Me.FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

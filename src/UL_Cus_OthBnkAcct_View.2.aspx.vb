@@ -31,6 +31,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             If Session("evUsrId") = "" Then
                 ClientScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", ClientScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             'Code Added to Capture Child page info into View State
@@ -44,7 +45,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             Session("UNQID") = Session.SessionID
             ' The menu check needs UNQID from the line above. A first element of "-1" lets the
             ' page load; any other value denies access.
-            Dim StrRtnMsg() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, (Global_asax.DateFormat)) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrRtnMsg() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp((Global_asax.DateFormat)), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrRtnMsg(0) <> "-1" Then
                 ' IsFromPostBack marks that the denial message was already shown. Later requests
                 ' then run ProcBtnUp instead of showing the message page again.
@@ -55,6 +56,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     Me.ViewState.Item("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrRtnMsg(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -190,6 +192,12 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 End Class

@@ -58,6 +58,7 @@ Partial Public Class UL_CustomerMaster_Add
             If Session("evUsrId") = "" Then
                 strBtnUpScript = "<SCRIPT language='javascript'>" & "FnLinkUp('/UI_login.aspx')" & "</SCRIPT>"
                 RegisterStartupScript("Login", strBtnUpScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             ' IsChildPage is worked out once on the first load and kept in ViewState, because page
@@ -72,7 +73,7 @@ Partial Public Class UL_CustomerMaster_Add
             Session("UNQID") = Session.SessionID
             ' A first element of "-1" means the menu is allowed. Anything else carries the message
             ' text in the second element.
-            Dim strchk() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strchk() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strchk(0) <> "-1" Then
                 ' The first refusal shows the message and sets the flag. The next round trip finds
                 ' the flag and leaves through ProcBtnUp, so the message is shown only once.
@@ -83,6 +84,7 @@ Partial Public Class UL_CustomerMaster_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strchk(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -128,15 +130,15 @@ Partial Public Class UL_CustomerMaster_Add
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOTitleShrtDescr, "TSD")
-                Format(TTDDOB.Text, Global_asax.DateFormat)
-                Format(TTDExpemFr.Text, Global_asax.DateFormat)
-                Format(TTDExpemto.Text, Global_asax.DateFormat)
+                If IsDate(TTDDOB.Text) Then TTDDOB.Text = Format(CDate(TTDDOB.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpemFr.Text) Then TTDExpemFr.Text = Format(CDate(TTDExpemFr.Text), Global_asax.DateFormat)
+                If IsDate(TTDExpemto.Text) Then TTDExpemto.Text = Format(CDate(TTDExpemto.Text), Global_asax.DateFormat)
                 FnFillcombo(CBOGender, "Gendr")
                 FnFillcombo(CBOGradeLevel, "CUSGRdLVL")
                 FnFillcombo(CBOCustomerType, "CUSTYPE")
                 FnFillcombo(CBOWhetherRepatriate, "com")
-                Format(TTDDtOfLeaving.Text, Global_asax.DateFormat)
-                Format(TTDDtOfLandingIndia.Text, Global_asax.DateFormat)
+                If IsDate(TTDDtOfLeaving.Text) Then TTDDtOfLeaving.Text = Format(CDate(TTDDtOfLeaving.Text), Global_asax.DateFormat)
+                If IsDate(TTDDtOfLandingIndia.Text) Then TTDDtOfLandingIndia.Text = Format(CDate(TTDDtOfLandingIndia.Text), Global_asax.DateFormat)
                 FnFillcombo(CBOAcctCyID, "CY")
                 FnFillChkList(CKLChargeId, "LCharge", HDNAcctCharge)
                 FnFillcombo(CBOIncTaxReq, "ITREQ")
@@ -153,7 +155,7 @@ Partial Public Class UL_CustomerMaster_Add
                 FnFillcombo(CBOTitle, "TSD")
                 FnFillcombo(CBODepndReln, "RelTy")
 
-                Format(TTDDepndDOB.Text, Global_asax.DateFormat)
+                If IsDate(TTDDepndDOB.Text) Then TTDDepndDOB.Text = Format(CDate(TTDDepndDOB.Text), Global_asax.DateFormat)
                 ' These controls post back as soon as they change, so dependent values can be
                 ' filled on the server.
                 TXTConstCode.AutoPostBack = True
@@ -267,6 +269,12 @@ Partial Public Class UL_CustomerMaster_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, objException)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender

@@ -65,7 +65,7 @@ Partial Public Class UL_CustomerMaster_Add
             Dim StrMsgReturned As String
             Dim strOvrRdVlFrmCntrl As String
             strOvrRdVlFrmCntrl = HdnErrMsgvalue.Value
-            If strOvrRdVlFrmCntrl = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strOvrRdVlFrmCntrl = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 '''' RESET THE OPRTN TAG
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -99,7 +99,7 @@ Partial Public Class UL_CustomerMaster_Add
                     End If
                     If ViewState("IsFromEvent") <> "True" Then
                         If ToolTxt.Value = "C" Then
-                            If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                            If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                                 If strOvrRdVlFrmCntrl = "N" Then
                                     blnCancel = True
                                 ElseIf blnHasChildPage Then
@@ -176,6 +176,8 @@ Partial Public Class UL_CustomerMaster_Add
             HDNAddressHdn.Value = FnChangeAttrib(HDNAddressHdn.Value)
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddressRdOnly.Value = "Y"
+            Else
+                HDNAddressRdOnly.Value = ""
             End If
             Dim StrScript As String
             StrScript = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNAddressRdOnly').value; argobject.str=document.getElementById('HDNAddressHdn').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNAddressHdn').value=objAdd.str;document.getElementById('ADDAddress').focus();</script>"

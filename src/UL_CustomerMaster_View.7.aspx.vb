@@ -330,7 +330,7 @@ Partial Public Class UL_CustomerMaster_View
             ' list.
             StrGetList = FnGetFromChkLst(ctrlName)
             ' Stamp is the formatted date, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If dsList.Tables.Count > 0 Then
                 With dsList.Tables(0)
@@ -439,9 +439,9 @@ Partial Public Class UL_CustomerMaster_View
                 End Select
             Next
 
-            ' With a single part only ToolTxt is set to "Z" and the toolbar actions are not run;
-            ' more than one part requires at least three.
-            If strKeyVal.Length > 1 Then
+            ' With fewer than three parts only ToolTxt is set to "Z" and the toolbar actions are
+            ' not run.
+            If strKeyVal.Length > 2 Then
                 ' Mode "C" is kept in ToolTxt but the toolbar is driven as "M"; an empty mode
                 ' becomes "Z".
                 Select Case strKeyVal(2)
@@ -506,7 +506,7 @@ Partial Public Class UL_CustomerMaster_View
         Try
             ' Field values go into the dataset before the XML request is built from it.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrResArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The second element of the reply is parsed back into ColnEntVar and dsFlds before
             ' FnExecuteTask, so tasks act on the returned values.
@@ -521,7 +521,7 @@ Partial Public Class UL_CustomerMaster_View
         Dim StrResArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrResArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrResArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrResArr(0)
@@ -534,7 +534,7 @@ Partial Public Class UL_CustomerMaster_View
         Dim StrResArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrResArr = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrResArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = StrResArr(0)

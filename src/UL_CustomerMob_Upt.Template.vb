@@ -27,6 +27,7 @@ Partial Public Class UL_CustomerMob_Upt
             RegisterStartupScript("SessionExp", StrSession)
             If Session("evUsrId") = "" Then
                 RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -42,7 +43,7 @@ Partial Public Class UL_CustomerMob_Upt
                 IsChildPage = ViewState("IsChildPage")
             End If
             Session("UNQID") = Session.SessionID
-            Dim ArrRtn() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrRtn() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If ArrRtn(0) <> "-1" Then
                 If ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -50,6 +51,7 @@ Partial Public Class UL_CustomerMob_Upt
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ArrRtn(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -95,6 +97,12 @@ Partial Public Class UL_CustomerMob_Upt
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -165,7 +173,7 @@ Partial Public Class UL_CustomerMob_Upt
                 Exit Sub
             End If
             FnRetriveFromDs()
-            If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then FnShowMsgPage(ToolTxt.Value.Trim(), False)
+            If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then FnShowMsgPage(ToolTxt.Value.Trim(), False)
             If FnRtnColValue("evOMSplValue") <> "" Then RegisterStartupScript(CtlName, FnRtnColValue("evOMSplValue"))
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -228,7 +236,7 @@ Partial Public Class UL_CustomerMob_Upt
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
-            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -262,7 +270,7 @@ Partial Public Class UL_CustomerMob_Upt
         Dim StrResArr() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrResArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrResArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = StrResArr(0)

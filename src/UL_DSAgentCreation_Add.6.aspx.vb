@@ -351,7 +351,7 @@ Partial Public Class UL_DSAgentCreation_Add
             Dim StrRely As String
             ' The timestamp is set before the XML message is built, so each list request carries
             ' the current date and time.
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsGen = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             ' The current selection is read before Items.Clear so that it can be selected again
             ' after the list is rebuilt from the middle tier.
@@ -379,9 +379,9 @@ Partial Public Class UL_DSAgentCreation_Add
                 End With
             End If
             ' FindByValue returns Nothing when the earlier value is not in the refreshed list, so
-            ' a selection that the new list lacks raises an exception here, which is rethrown. An
+            ' a selection that the new list lacks is not selected again. An
             ' empty earlier value always matches the "<Select>" item added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strComboValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -412,7 +412,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 End Select
             Next
 
-            If StrDetKeyValue.Length > 1 Then
+            If StrDetKeyValue.Length > 2 Then
                 Dim StrData As String
                 StrData = StrDetKeyValue(2)
                 Select Case StrData
@@ -429,7 +429,7 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single element the toolbar is not redrawn, and only ToolTxt is set to
+                ' With fewer than three elements the toolbar is not redrawn, and only ToolTxt is set to
                 ' "Z".
                 ToolTxt.Value = "Z"
             End If
@@ -493,7 +493,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.SetToMethod(Parameter Values)
             arrData = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -510,7 +510,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -526,7 +526,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -542,7 +542,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -559,7 +559,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.FetchFromMethod(Parameter Values)
             arrData = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -575,7 +575,7 @@ Partial Public Class UL_DSAgentCreation_Add
         Try
             Dim arrData(1) As String
             Call FnAssignToDataset()
-            Call FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ''Call Object.DeleteMethod(Parameter Values)
             arrData = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

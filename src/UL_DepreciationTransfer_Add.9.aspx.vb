@@ -10,6 +10,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             If Session("evUsrId") = "" Then
                 Dim ObjWELNONOLgn As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", ObjWELNONOLgn)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -22,7 +23,7 @@ Partial Public Class UL_DepreciationTransfer_Add
 
             Session("UNQID") = Session.SessionID
 
-            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ObjRtnMenu = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not ObjRtnMenu(0) = "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -31,6 +32,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ObjRtnMenu(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -146,6 +148,12 @@ Partial Public Class UL_DepreciationTransfer_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -275,7 +283,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strRtnValChkEvent() As String
 
             strErrMsgCmd = HdnErrMsgvalue.Value
-            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgCmd = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -306,7 +314,7 @@ Partial Public Class UL_DepreciationTransfer_Add
 
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strErrMsgCmd = "N" Then
                             blnFrmOk = True
                         Else

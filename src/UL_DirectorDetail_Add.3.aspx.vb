@@ -26,6 +26,7 @@ Partial Public Class UL_DirectorDetail_Add
             If Session("evUsrId") = "" Then
                 Dim StrLoginJavaScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLoginJavaScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If IsPostBack = False Then
@@ -41,7 +42,7 @@ Partial Public Class UL_DirectorDetail_Add
             Session("UNQID") = Session.SessionID
             ''Checking wether the Menu is authorised or not to execute by the User''
             Dim StrMnuAuth() As String
-            StrMnuAuth = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrMnuAuth = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(FnDateTimeStamp(Global_asax.DateFormat)), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
 
             ' "-1" means the menu is authorised. The first failure shows StrMnuAuth(1) and sets
@@ -54,6 +55,7 @@ Partial Public Class UL_DirectorDetail_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrMnuAuth(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
 
                 End If
@@ -203,6 +205,12 @@ Partial Public Class UL_DirectorDetail_Add
         End Try
 
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
@@ -400,7 +408,7 @@ Partial Public Class UL_DirectorDetail_Add
                     If ToolTxt.Value = "C" Then
                         ' With toolbar "C", a "Process" message type and child pages, the current
                         ' tag is kept in OprtnTagTemp and the previous action becomes "M".
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

@@ -399,7 +399,7 @@ Partial Public Class UL_DividendEntry_Add
         Dim strGrp As String = "<Select>"
         Dim strGrpDg As String = ""
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay().ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsTia As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The selection must be read before Items.Clear, which discards it.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -427,8 +427,8 @@ Partial Public Class UL_DividendEntry_Add
             End If
             ' The earlier selection is restored by value. With no earlier selection, strGrpDg is
             ' "" and matches the "<Select>" item. A value no longer in the list makes FindByValue
-            ' return Nothing, and setting Selected then throws.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String"))).Selected = True
+            ' return Nothing, and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String"))).Selected = True
         Catch
             Throw
         End Try
@@ -543,7 +543,7 @@ Partial Public Class UL_DividendEntry_Add
                 End Select
             Next
 
-            If strSesValues.Length > 1 Then
+            If strSesValues.Length > 2 Then
                 Dim StrParentAction As String = strSesValues(2)
                 ' Parent action "C" becomes "M" and an empty action becomes "Z"; any other action
                 ' is used as it is.
@@ -632,7 +632,7 @@ Partial Public Class UL_DividendEntry_Add
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' hh:mm:ss.fffffff.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay().ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRes() As String
             strRes = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRes(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -651,7 +651,7 @@ Partial Public Class UL_DividendEntry_Add
 
             ' Same order as FnSaveValues, but the record is fetched instead of saved.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay().ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRes() As String
             strRes = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRes(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -427,7 +427,7 @@ Partial Public Class UL_ECSAdv_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrefix As String
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRowCnt As Integer = DView.Count - 1
             Dim intCnt As Integer
@@ -465,7 +465,7 @@ Partial Public Class UL_ECSAdv_Add
             End If
             ' The first argument joins the user id, the screen id, the date, two spaces and the
             ' time of day.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString()), StrToolTxt, CStr(Session("evUsrId")), StrMenuId, CStr(Session("evJobRole")))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(CStr(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, CStr(Session("evUsrId")), StrMenuId, CStr(Session("evJobRole")))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then
                 dsMenu.Tables(0).TableName = "menus"

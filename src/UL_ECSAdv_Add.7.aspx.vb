@@ -324,7 +324,7 @@ Partial Public Class UL_ECSAdv_Add
             Dim StrValue As String = ""
             Dim objDlit As System.Data.DataSet
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The list is fetched before Items.Clear, so a failing fetch leaves the current items
             ' untouched. evDateTime is stamped first so the request message carries it.
             objDlit = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -352,9 +352,9 @@ Partial Public Class UL_ECSAdv_Add
                 End If
                 objDTab = Nothing
             End If
-            ' The earlier selection is restored after the refill, so its value must exist in the
+            ' The earlier selection is restored after the refill when its value exists in the
             ' new list. The empty "<Select>" value always does.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -399,14 +399,18 @@ Partial Public Class UL_ECSAdv_Add
             For intIndx = 3 To intIndxUB
                 Select Case intIndx
                     Case 3
-                        ' FindByValue returns Nothing when the value is not in the list, so the
-                        ' purpose must already be loaded with this value or this line throws.
-                        CBOPurpose.Items.FindByValue(StrTmpAry(3).ToString()).Selected = True
+                        ' FindByValue returns Nothing when the value is not in the list, and the
+                        ' purpose is then left as it is.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrTmpAry(3).ToString())
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrTmpAry(4).ToString()
                 End Select
             Next
-            If StrTmpAry.Length > 1 Then
+            If StrTmpAry.Length > 2 Then
                 Select Case StrTmpAry(2)
                     Case "C"
                         'FOR COPY
@@ -420,7 +424,7 @@ Partial Public Class UL_ECSAdv_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-segment key sets "Z" without running any toolbar action.
+                ' A key of fewer than three segments sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch
@@ -481,7 +485,7 @@ Partial Public Class UL_ECSAdv_Add
             FnAssignToDataset()
             ' Date in Global_asax.DateFormat, two spaces, then TimeOfDay.ToString, e.g.
             ' "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValues() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg),
                                                             blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -495,7 +499,7 @@ Partial Public Class UL_ECSAdv_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValues() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = ArrValues(0)
@@ -512,7 +516,7 @@ Partial Public Class UL_ECSAdv_Add
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValues() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = ArrValues(0)
@@ -528,7 +532,7 @@ Partial Public Class UL_ECSAdv_Add
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValues() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = ArrValues(0)
@@ -544,7 +548,7 @@ Partial Public Class UL_ECSAdv_Add
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim ArrValues() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrValues(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = ArrValues(0)

@@ -22,7 +22,7 @@ Partial Public Class UL_ECSAdv_Add
       Dim arrMsg() As String
 
       FnAssignToDataset()
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
       '***Set Values from form to Dataset
 
       '***Call Back End
@@ -475,7 +475,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       '***Check Messages
 
@@ -494,7 +494,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       '***Check Messages
 
@@ -513,7 +513,7 @@ Partial Public Class UL_ECSAdv_Add
 
     Try
       FnAssignToDataset() '*Set Values from form to Dataset
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       arrMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
                                        CtlName, EventName, blnAllowOverride, False)
@@ -533,7 +533,7 @@ Partial Public Class UL_ECSAdv_Add
     Dim arrMsg() As String
     Try
 
-      FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+      FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
       arrMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), _
                                                                              blnAllowOverride)
@@ -637,10 +637,10 @@ Partial Public Class UL_ECSAdv_Add
           Exit Sub
       End If
     
-      connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Trim(DCBOPurpose.Text), "Excel 12.0;HDR=Yes;IMEX=2")
+      connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
                 Dim CycleId As String
                 Dim valuedt As String
-      ExcelFilePath = DCBOPurpose.Text
+      ExcelFilePath = Convert.ToString(Session("filelocation"))
       strFileName = Session("filename")
       flag = Session("flag")
       CycleId = CBOPurpose.SelectedItem.Value.ToString
@@ -650,11 +650,11 @@ Partial Public Class UL_ECSAdv_Add
 
       If (flag = "1") Then
 
-          connectionString = FnExcelConnString("Microsoft.Jet.OLEDB.4.0", Trim(DCBOPurpose.Text), "Excel 8.0;HDR=Yes;IMEX=2")
+          connectionString = FnExcelConnString("Microsoft.Jet.OLEDB.4.0", ExcelFilePath, "Excel 8.0;HDR=Yes;IMEX=2")
 
       ElseIf (flag = "-1") Then
 
-          connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", Trim(DCBOPurpose.Text), "Excel 12.0;HDR=Yes;IMEX=2")
+          connectionString = FnExcelConnString("Microsoft.ACE.OLEDB.12.0", ExcelFilePath, "Excel 12.0;HDR=Yes;IMEX=2")
 
           flag1 = flag
       End If
@@ -675,7 +675,7 @@ Partial Public Class UL_ECSAdv_Add
 
           '--Quires for validations
 
-          cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [Sheet1$]  where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
+          cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [" & excelSheet & "]  where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
 
           excelAdapter.SelectCommand = cmd
           excelAdapter.Fill(dtExcelRecords)

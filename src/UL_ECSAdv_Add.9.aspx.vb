@@ -38,7 +38,7 @@ Partial Public Class UL_ECSAdv_Add
                 If (Fil_ECS1.HasFile) Then
 
                     Dim filename As String = System.IO.Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                    Dim fileextension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                    Dim fileextension As String = System.IO.Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                     If fileextension <> ".xls" AndAlso fileextension <> ".xlsx" Then
                         Dim ScriptExt As String
                         ScriptExt = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -81,7 +81,7 @@ Partial Public Class UL_ECSAdv_Add
                         Dim sTableName As String
                         sTableName = dt.Rows(0)("Table_Name").ToString()
                         ''-- code to read the data from excel file--------------------------- 
-                        cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [Sheet1$] where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
+                        cmd.CommandText = "Select [Consumercode],[Branch],[CustomerName],[Amount] from [" & sTableName & "] where [Amount]<>Null OR  [Consumercode]<>Null OR [Branch]<>Null OR [CustomerName]<>Null"
                         da.SelectCommand = cmd
                         da.Fill(dtExcelRecords)
 
@@ -131,12 +131,16 @@ Partial Public Class UL_ECSAdv_Add
                 End If
             End If
 
-        Catch ex As Exception
+        Catch ex As IOException
 
             Dim Script As String
             Script = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
 
             RegisterStartupScript("CloseMenu", Script)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
             If fileflag = "1" Then
 

@@ -55,6 +55,7 @@ Inherits System.Web.UI.Page
                 Dim jsLogin As String
                 jsLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", jsLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -77,7 +78,7 @@ Inherits System.Web.UI.Page
             ' An element 0 of "-1" means the menu is allowed. Any other value marks a refusal, and
             ' element 1 then holds the message. The timestamp is the date in
             ' Global_asax.DateFormat, two spaces, and then the time of day.
-            StrIsMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrIsMnuValid = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' On a refusal, the first request shows the message and sets IsFromPostBack. The next
             ' request that sees the flag moves up a level instead of showing the page.
@@ -89,6 +90,7 @@ Inherits System.Web.UI.Page
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrIsMnuValid(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -249,6 +251,12 @@ Inherits System.Web.UI.Page
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region
@@ -432,7 +440,7 @@ Inherits System.Web.UI.Page
 
             ' A Yes to a BRExceptions message allows an override and replays the previous toolbar
             ' action under the old operation tag.
-            If strMessageType = "Y" And Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strMessageType = "Y" And Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -488,7 +496,7 @@ Inherits System.Web.UI.Page
                 ' on a page with a child keeps the current tag and sets the previous action to
                 ' "M".
                 If ToolTxt.Value = "C" Then
-                    If Me.FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If Me.FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strMessageType = "N" Then
                             blnResult = True
                         Else

@@ -335,7 +335,7 @@ Partial Public Class UL_Enquire
             Dim StrSelText As String = "<Select>"
             Dim StrSelValue As String = ""
             ' The date and time are joined by two spaces.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             Dim dtList As DataTable
             ' The current selection is captured before Items.Clear, so it can be selected again
@@ -363,9 +363,9 @@ Partial Public Class UL_Enquire
                 End If
                 dtList = Nothing
             End If
-            ' The previous value must still be in the rebuilt list, or FindByValue returns Nothing
-            ' and setting Selected throws.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String"))).Selected = True
+            ' The previous value is selected again only when it is still in the rebuilt list;
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrSelValue, "String"))).Selected = True
         Catch ex As Exception
             Throw
         End Try
@@ -404,13 +404,17 @@ Partial Public Class UL_Enquire
             For intCnt = 3 To intUBound
                 Select Case intCnt
                     Case 3
-                        ' The purpose value must already be in the list, or this throws.
-                        CBOPurpose.Items.FindByValue(StrKeyVals(3).ToString()).Selected = True
+                        ' The purpose value is selected only when it is in the list.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(StrKeyVals(3).ToString())
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = StrKeyVals(4).ToString()
                 End Select
             Next
-            If StrKeyVals.Length > 1 Then
+            If StrKeyVals.Length > 2 Then
                 Select Case StrKeyVals(2)
                     ' Action "C" keeps "C" in ToolTxt but runs the toolbar as "M". An empty code
                     ' becomes "Z".
@@ -425,7 +429,7 @@ Partial Public Class UL_Enquire
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single-part key string sets "Z" without running any toolbar action.
+                ' A key string of fewer than three parts sets "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch ex As Exception
@@ -479,7 +483,7 @@ Partial Public Class UL_Enquire
             ' follow-up task runs.
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Save sends the override flag as the text "True" or "False". The fetch and delete
             ' calls pass it as a Boolean.
             StrRetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CStr(blnAllowOverride))
@@ -497,7 +501,7 @@ Partial Public Class UL_Enquire
         Try
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The fetch variants all call FnFetchFrmDB with arguments built the same way, so they
             ' differ only in what the collections hold at call time.
             StrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -513,7 +517,7 @@ Partial Public Class UL_Enquire
         Try
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = StrRetVal(0)
@@ -527,7 +531,7 @@ Partial Public Class UL_Enquire
         Try
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = StrRetVal(0)
@@ -541,7 +545,7 @@ Partial Public Class UL_Enquire
         Try
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrRetVal(0)
@@ -555,7 +559,7 @@ Partial Public Class UL_Enquire
         Try
             FnAssignToDataset()
             Dim StrRetVal() As String
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrRetVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = StrRetVal(0)

@@ -18,18 +18,18 @@ Partial Public Class UL_Enquire
             BTNBtnGen.Disabled = False
         Else
 
-            connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+            connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", Convert.ToString(Session("filelocation")), "Excel 12.0;HDR=Yes;IMEX=2")
             Dim filepath As String
-            filepath = DCBOPurpose.Text
+            filepath = Convert.ToString(Session("filelocation"))
             Dim filename As String
             filename = CType(Session("filename"), String)
             flag = CType(Session("flag"), String)
             CycleId = CBOPurpose.SelectedItem.Value.ToString()
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnBuildExcelConnectionString("Microsoft.Jet.OLEDB.4.0", DCBOPurpose.Text, "Excel 8.0;HDR=Yes;IMEX=2")
+                connectionString = FnBuildExcelConnectionString("Microsoft.Jet.OLEDB.4.0", filepath, "Excel 8.0;HDR=Yes;IMEX=2")
             ElseIf flag = "-1" Then
-                connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
+                connectionString = FnBuildExcelConnectionString("Microsoft.ACE.OLEDB.12.0", filepath, "Excel 12.0;HDR=Yes;IMEX=2")
                 flag1 = "-1"
             End If
 
@@ -41,7 +41,7 @@ Partial Public Class UL_Enquire
                 objConnection.Open()
                 Dim objDataTable As DataTable = objConnection.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                 Dim currentSheet As String = objDataTable.Rows(0).Item("Table_Name").ToString()
-                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [Sheet1$]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
+                cmd.CommandText = "Select [AcctID],[FromDt],[ToDt] from [" & currentSheet & "]  where   [AcctID]<>Null OR [FromDt]<>Null OR [ToDt]<>Null"
                 objDataAdapter.SelectCommand = cmd
                 objDataAdapter.Fill(dtExcelRecords)
                 objDataAdapter.Fill(ds)
@@ -51,7 +51,7 @@ Partial Public Class UL_Enquire
                 'Call Business object method to insert data into data base 
                 strXmlmsg = CType(objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", CType(blnAllowOverride, String)), String())
                 Dim strError() As String
-                strError = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CycleId, flag, filename)
+                strError = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), filepath, flag, filename)
                 If strError(0) = -1 Then
                     StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                     FnShowMsgPage("N", False)
@@ -80,8 +80,8 @@ Partial Public Class UL_Enquire
     End Sub
 
     ''' <summary>
-    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (DCBOPurpose), name and kind (flag "1"
-    ''' for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
+    ''' Saves the chosen workbook under ExcelSavePath and keeps its path (Session "filelocation", shown in
+    ''' DCBOPurpose), name and kind (flag "1" for .xls, "-1" for .xlsx) for BTNBtnGen, which reads it.
     ''' </summary>
     Private Sub BTNBtnSubmit_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNBtnSubmit.ServerClick
         Try
@@ -89,7 +89,7 @@ Partial Public Class UL_Enquire
                 RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Enter Valid purpose');</SCRIPT>")
             ElseIf Fil_ECS1.HasFile Then
                 Dim filename As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim extension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
                 If extension <> ".xls" AndAlso extension <> ".xlsx" Then
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub
@@ -101,8 +101,12 @@ Partial Public Class UL_Enquire
                 Session("filelocation") = fileLocation
                 DCBOPurpose.Text = fileLocation
             End If
-        Catch ex As Exception
+        Catch ex As IOException
             RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>")
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
     End Sub
 

@@ -509,7 +509,7 @@ Partial Public Class UL_FAM_Vehinsur
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
-            Dim strCtlPrefix As String
+            Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strPath As String
             Dim xmlNodeColl As System.Xml.XmlNodeList
             Dim xmlNode As System.Xml.XmlNode
@@ -549,7 +549,7 @@ Partial Public Class UL_FAM_Vehinsur
 
             ' The first argument joins the user ID, screen ID, today's date in the application
             ' date format, two spaces and the time of day.
-            dsChildMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMnuID, Session("evJobRole"))
+            dsChildMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMnuID, Session("evJobRole"))
 
             dsChildMenu.DataSetName = "menubars"
             If dsChildMenu.Tables.Count > 0 Then

@@ -37,7 +37,7 @@ Partial Public Class UL_FAM_Vehinsur
                     Case "C", "A", "E"
                         ' On create, amend or edit, a BRExceptions message gets Yes/No buttons,
                         ' with the P038 text added after the existing message.
-                        blnYesOrNo = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnYesOrNo = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnYesOrNo = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             yesOption = "yesno"
@@ -69,7 +69,7 @@ Partial Public Class UL_FAM_Vehinsur
             Else
                 ' The message is escaped because it goes into a single-quoted JavaScript literal.
                 Dim strScript As String = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & yesOption & "', 'Alert',true,'" & NoOption & "','" & CnclOption & "','" & HttpUtility.JavaScriptStringEncode(strButtons) & "');"
-                Dim blnProcessMsg As Boolean = AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))
+                Dim blnProcessMsg As Boolean = AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
 
                 If blnProcessMsg Then 'This is done because CloseMsgBox is not executed when it is a Process Message.
                     ' Without a stored ScrType, the mode is "Y" when this page has child pages and
@@ -86,7 +86,7 @@ Partial Public Class UL_FAM_Vehinsur
                     HdnScrType.Value = Trim(strScrMode)
                     strScript = strScript + "FnAfterTBaction('" + Trim(strScrMode) + "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ' A validation failure puts back the toolbar action from before this
                         ' attempt and rebuilds the toolbar in that mode.
                         ToolTxt.Value = ViewState("PreTBAction")
@@ -478,7 +478,7 @@ Partial Public Class UL_FAM_Vehinsur
             Dim strSelValue As String = ""
             Dim tbllistitem As DataTable
             ' Stamps the current date and time before the list request, so the request carries it.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsItems = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
 
             ' Remembers the current selection so it can be restored after the refill.
@@ -504,9 +504,9 @@ Partial Public Class UL_FAM_Vehinsur
                 End If
                 tbllistitem = Nothing
             End If
-            ' The earlier value must exist in the new list. The empty value always does, because
-            ' of the placeholder.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String")).Selected = True
+            ' The earlier value is selected again when it exists in the new list. The empty value
+            ' always does, because of the placeholder.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String")).Selected = True
 
         Catch ex As Exception
             Throw
@@ -533,7 +533,7 @@ Partial Public Class UL_FAM_Vehinsur
                 End Select
             Next
 
-            If StrKeyWords.Length > 1 Then
+            If StrKeyWords.Length > 2 Then
                 strToolbarAction = StrKeyWords(2)
                 Select Case strToolbarAction
                     ' ToolTxt keeps "C", but the toolbar runs action "M". An empty action becomes
@@ -549,7 +549,7 @@ Partial Public Class UL_FAM_Vehinsur
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single key part sets ToolTxt to "Z" without running any toolbar action.
+                ' Fewer than three key parts set ToolTxt to "Z" without running any toolbar action.
                 ToolTxt.Value = "Z"
             End If
         Catch ex As Exception

@@ -38,6 +38,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                 Dim StrSessionExp As String
                 StrSessionExp = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrSessionExp)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -54,7 +55,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             Session("UNQID") = Session.SessionID
             ' The page id is field 1 of the hidden query-string value. The timestamp is the date
             ' in Global_asax.DateFormat, two spaces, then the time of day.
-            strMnuSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            strMnuSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any result other than "-1" denies access. The first time, the text in element 1 is
             ' shown and IsFromPostBack is set, so confirming the message goes up. A later load
             ' with the flag set goes up straight away. Exiting here skips storing the entity
@@ -66,6 +67,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMnuSecurity(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -202,6 +204,12 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             '***********************************--- End of Code for Global ErrorHandling ---***********************************
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -361,7 +369,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             strHdnStatus = HdnErrMsgvalue.Value
             ' Answering "Y" to a BRExceptions message allows the override and reruns the action
             ' that was pending before the message, taken from PreTBAction.
-            If strHdnStatus = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase(CStr("BRExceptions"))) Then
+            If strHdnStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase(CStr("BRExceptions"))) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -405,7 +413,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                 ' next message is not taken for one.
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase(CStr("Process"))) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase(CStr("Process"))) Then
                             ' After a commit that returned a Process message, "N" cancels.
                             ' Otherwise a page with children keeps its operation tag and returns
                             ' to modify mode ("M").

@@ -44,6 +44,7 @@ Partial Public Class UL_InsuranceDet_Add
         ' check.
         StrScrptRunAtClnt = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
         RegisterStartupScript("Login", StrScrptRunAtClnt)
+        blnSkipPostBackEvents = True
         Exit Sub
       End If
 
@@ -68,7 +69,7 @@ Partial Public Class UL_InsuranceDet_Add
       ' The timestamp is the formatted date, two spaces, then TimeOfDay, for example "<date>
       ' 14:05:09.1234567". The page id is part 1 of the hidden query value. Part 2 is the parent
       ' key prefix used elsewhere.
-      arrScrOMTask = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+      arrScrOMTask = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
       ' "-1" lets the page build normally. Any other result needs at least two elements, because
       ' element 1 is shown as the message.
@@ -83,6 +84,7 @@ Partial Public Class UL_InsuranceDet_Add
           Me.ViewState("IsFromPostBack") = "True"
           StrRtnErrMsg = arrScrOMTask(1)
           FnShowMsgPage("PB", False)
+          blnSkipPostBackEvents = True
           Exit Sub
         End If
       End If
@@ -262,6 +264,13 @@ Partial Public Class UL_InsuranceDet_Add
       Response.Redirect("/Includes/TTErrPage.aspx")
     End Try
   End Sub
+
+  Private blnSkipPostBackEvents As Boolean = False
+  Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+    If blnSkipPostBackEvents Then Exit Sub
+    MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+  End Sub
+
   Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
     Try
       Dim strOnProceedEnd As String

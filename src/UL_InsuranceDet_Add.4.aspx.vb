@@ -444,7 +444,7 @@ Partial Class UL_InsuranceDet_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal DView As DataView)
-        Dim strDtlObjNm As String = Nothing
+        Dim strDtlObjNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nRowCount As Integer = DView.Count - 1
             Dim nRow As Integer
@@ -491,7 +491,7 @@ Partial Class UL_InsuranceDet_Add
                 ' The first argument joins the user id, the page id from the hidden query value,
                 ' the formatted date, two spaces and the time of day.
                 DS = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) +
-                          Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"),
+                          FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"),
                           strModid, Session("evJobRole"))
 
             End With

@@ -49,6 +49,7 @@ Partial Public Class UL_LFC_Add
                 Dim strScript As String
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -70,7 +71,7 @@ Partial Public Class UL_LFC_Add
             ' FuncisMnuValid returns "-1" in element 0 when the menu is allowed. Any other value
             ' means access failed, and element 1 holds the message text, which is read only in
             ' that case.
-            StrArrSecure = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrSecure = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If Not (StrArrSecure(0) = "-1") Then
                 ' The first failed check shows the message page and sets this flag. The next
                 ' failed request then goes straight up to the parent screen instead of showing the
@@ -82,6 +83,7 @@ Partial Public Class UL_LFC_Add
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrArrSecure(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -144,31 +146,31 @@ Partial Public Class UL_LFC_Add
 
                 'Create and Select the DropDown list
                 FnFillcombo(CBOLFCTyp, "LFCTyp")
-                Format(TTDLFCSancDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCSancDt.Text) Then TTDLFCSancDt.Text = Format(CDate(TTDLFCSancDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCBlk, "LFCBlk")
-                Format(TTDLFCBlkStDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCBlkStDt.Text) Then TTDLFCBlkStDt.Text = Format(CDate(TTDLFCBlkStDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCBlkEndDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCBlkEndDt.Text) Then TTDLFCBlkEndDt.Text = Format(CDate(TTDLFCBlkEndDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCWthFam, "WthFamily")
 
                 FnFillcombo(CBOLFCDomicPla, "WheRep")
 
 
-                Format(TTDLFCFrmDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCFrmDt.Text) Then TTDLFCFrmDt.Text = Format(CDate(TTDLFCFrmDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCToDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCToDt.Text) Then TTDLFCToDt.Text = Format(CDate(TTDLFCToDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCSurrDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCSurrDt.Text) Then TTDLFCSurrDt.Text = Format(CDate(TTDLFCSurrDt.Text), Global_asax.DateFormat)
 
                 FnFillcombo(CBOLFCSurrLEvTyp, "LFCLvTyp")
 
-                Format(TTDLFCLevFrmDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCLevFrmDt.Text) Then TTDLFCLevFrmDt.Text = Format(CDate(TTDLFCLevFrmDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCLevToDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCLevToDt.Text) Then TTDLFCLevToDt.Text = Format(CDate(TTDLFCLevToDt.Text), Global_asax.DateFormat)
 
-                Format(TTDLFCCarryDt.Text, Global_asax.DateFormat)
+                If IsDate(TTDLFCCarryDt.Text) Then TTDLFCCarryDt.Text = Format(CDate(TTDLFCCarryDt.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     'Assigning Field Access information to the controls
@@ -273,6 +275,12 @@ Partial Public Class UL_LFC_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Dim strQryVal As String

@@ -382,7 +382,7 @@ Partial Public Class UL_LFC_Add
 
             ' The time stamp must be in place before the request XML is built on the next line.
             ' Date and time are joined by two spaces.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsTemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -406,7 +406,7 @@ Partial Public Class UL_LFC_Add
                     End If
                 End With
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrListValue, "String")).Selected = True
 
         Catch
             Throw
@@ -441,7 +441,7 @@ Partial Public Class UL_LFC_Add
                         CType(TXTBenefitID, TTtext.FRW.TTtext).Text = StrSplitValues(5).ToString
                 End Select
             Next
-            If StrSplitValues.Length > 1 Then                           ' When Menu  is clicked
+            If StrSplitValues.Length > 2 Then                           ' When Menu  is clicked
                 Select Case StrSplitValues(2)
                     ' ToolTxt keeps "C" while the toolbar is configured as for "M".
                     Case "C"
@@ -518,7 +518,7 @@ Partial Public Class UL_LFC_Add
         Try
 
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -532,7 +532,7 @@ Partial Public Class UL_LFC_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -550,7 +550,7 @@ Partial Public Class UL_LFC_Add
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -564,7 +564,7 @@ Partial Public Class UL_LFC_Add
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -578,7 +578,7 @@ Partial Public Class UL_LFC_Add
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -592,7 +592,7 @@ Partial Public Class UL_LFC_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrOMOutput() As String
             StrOMOutput = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrOMOutput(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

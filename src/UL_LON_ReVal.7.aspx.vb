@@ -55,6 +55,7 @@ Partial Public Class UL_LON_ReVal_Data
                 strSessExp = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strSessExp)
 
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -70,7 +71,7 @@ Partial Public Class UL_LON_ReVal_Data
 
             ' The first element is "-1" when menu access is allowed, and the second element
             ' carries the message otherwise.
-            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strMenuValid(0) <> "-1" Then
                 ' The first refusal shows the message page and sets IsFromPostBack. The next pass
                 ' through here, or the confirmation in btnHdnErrMsg, then goes up through
@@ -82,6 +83,7 @@ Partial Public Class UL_LON_ReVal_Data
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMenuValid(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
 
@@ -221,6 +223,12 @@ Partial Public Class UL_LON_ReVal_Data
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -394,7 +402,7 @@ Partial Public Class UL_LON_ReVal_Data
                         ' When a Process-type message appears for action "C" on a page with a
                         ' child, the operation tag is kept and the action to return to becomes
                         ' "M".
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

@@ -23,6 +23,7 @@ Partial Public Class UL_LON_ReVal
                 strSessExp = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strSessExp)
 
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -38,7 +39,7 @@ Partial Public Class UL_LON_ReVal
 
             ' The first element is "-1" when menu access is allowed, and the second element
             ' carries the message otherwise.
-            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strMenuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If strMenuValid(0) <> "-1" Then
                 ' The first refusal shows the message page and sets IsFromPostBack. The next pass
                 ' through here, or the confirmation in btnHdnErrMsg, then goes up through
@@ -50,6 +51,7 @@ Partial Public Class UL_LON_ReVal
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMenuValid(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
 
@@ -188,6 +190,12 @@ Partial Public Class UL_LON_ReVal
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -364,7 +372,7 @@ Partial Public Class UL_LON_ReVal
                         ' When a Process-type message appears for action "C" on a page with a
                         ' child, the operation tag is kept and the action to return to becomes
                         ' "M".
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"
@@ -684,7 +692,7 @@ Partial Public Class UL_LON_ReVal
         Dim intMaxRow, intMinRow As Integer
         strCurSelVal = ""
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             FillData = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear wipes it, so it can be selected
             ' again after the refill.
@@ -711,7 +719,7 @@ Partial Public Class UL_LON_ReVal
             End If
             ' The earlier selection is restored by value. With nothing selected before, the empty
             ' value picks the "<Select>" item added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strCurSelVal, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -736,7 +744,7 @@ Partial Public Class UL_LON_ReVal
 
             '---getting toolbar action and fire it
 
-            If strarr.Length > 1 Then
+            If strarr.Length > 2 Then
                 ' Index 2 is the toolbar action. "C" is kept in ToolTxt but fired as "M", and an
                 ' empty action becomes "Z".
                 Select Case strarr(2)
@@ -751,7 +759,7 @@ Partial Public Class UL_LON_ReVal
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With one field or fewer, ToolTxt is set to "Z" but no toolbar action is fired.
+                ' With two fields or fewer, ToolTxt is set to "Z" but no toolbar action is fired.
                 ToolTxt.Value = "Z"
             End If
 
@@ -799,7 +807,7 @@ Partial Public Class UL_LON_ReVal
             ' Control values are copied into dsFlds before it is serialised, so the request
             ' carries what is on screen.
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' Element 0 of the returned array is the message returned to the caller. Element 1 is
             ' XML loaded back into ColnEntVar and dsFlds.
@@ -820,7 +828,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -837,7 +845,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -856,7 +864,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -875,7 +883,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             ' This is the same fetch call as FnRetValues. The request differs only by the values
             ' already held in ColnEntVar and dsFlds.
@@ -894,7 +902,7 @@ Partial Public Class UL_LON_ReVal
         Try
 
             Call FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             arrRtnMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             Call objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -1315,7 +1323,7 @@ Partial Public Class UL_LON_ReVal
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim strXpath As String
             Dim intCount As Integer

@@ -55,6 +55,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             If Session("evUsrId") = "" Then
                 strRegScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strRegScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -71,7 +72,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Session("UNQID") = Session.SessionID
 
             ' The menu rights check runs on every request, postbacks included.
-            ArrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            ArrRetVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' Any first element other than "-1" means menu access was refused, and the second
             ' element then holds the message. The first refusal only shows the message. If a later
@@ -85,6 +86,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 End If
                 StrRtnErrMsg = ArrRetVal(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -153,10 +155,10 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 ' The audit entry is written only on the first load, never on postbacks.
                 objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
-                Format(TTDDateOfIssue.Text, Global_asax.DateFormat)
-                Format(TTDDateOfPurchase.Text, Global_asax.DateFormat)
-                Format(TTDTxnDate.Text, Global_asax.DateFormat)
-                Format(TTDDateOfMaturity.Text, Global_asax.DateFormat)
+                If IsDate(TTDDateOfIssue.Text) Then TTDDateOfIssue.Text = Format(CDate(TTDDateOfIssue.Text), Global_asax.DateFormat)
+                If IsDate(TTDDateOfPurchase.Text) Then TTDDateOfPurchase.Text = Format(CDate(TTDDateOfPurchase.Text), Global_asax.DateFormat)
+                If IsDate(TTDTxnDate.Text) Then TTDTxnDate.Text = Format(CDate(TTDTxnDate.Text), Global_asax.DateFormat)
+                If IsDate(TTDDateOfMaturity.Text) Then TTDDateOfMaturity.Text = Format(CDate(TTDDateOfMaturity.Text), Global_asax.DateFormat)
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
@@ -256,6 +258,12 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
  
 
@@ -406,7 +414,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             strErrType = HdnErrMsgvalue.Value
             ' A "Y" reply to a business-rule exception allows an override and reruns the previous
             ' toolbar action.
-            If strErrType = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrType = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
@@ -444,7 +452,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                     ' For a process message on "C", "N" cancels. Otherwise a page with child pages
                     ' keeps its operation tag and switches to "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strErrType = "N" Then
                                 blnAction = True
                             Else

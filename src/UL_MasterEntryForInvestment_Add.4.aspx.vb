@@ -397,7 +397,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
             Dim i As Integer
-            Dim ctlname As String
+            Dim ctlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xmlNode As XmlNode
             Dim SearchString As String
             Dim XmlList As XmlNodeList
@@ -437,7 +437,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
 
             ' The first argument joins user id, screen id, date, two spaces and time of day, so it
             ' differs from call to call.
-            objds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), ModId, Session("evJobRole"))
+            objds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), ModId, Session("evJobRole"))
 
             objds.DataSetName = "menubars"
             If objds.Tables.Count > 0 Then

@@ -22,6 +22,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 ' authorization and the session writes.
                 Dim strscript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 Page.RegisterStartupScript("Login", strscript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then  'Check for the PostBack 
@@ -37,7 +38,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             Dim str() As String
             str = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), _
             CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
-                CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+                CStr(FnDateTimeStamp(Global_asax.DateFormat)), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' The shown code treats "-1" in the first element as the only passing value. On first
             ' display the message is shown and IsFromPostBack is set, so the next request, or
@@ -49,6 +50,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = str(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -233,6 +235,12 @@ Partial Public Class UL_MasterEntryForInvestment_View
 
     End Sub
 
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+    End Sub
+
     'Implementation of Page PreRender event
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
 
@@ -414,7 +422,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             ' "Y" on a business-rule exception means the user chose to override, so the previous
             ' toolbar action is rerun with blnAllowOverride set. The flag is a page field, so it
             ' holds only for this request.
-            If strErrMsgValue = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strErrMsgValue = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -461,7 +469,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                     ' On save ("C") with a Process message, "N" cancels the record. Any other
                     ' answer, when the page has a child page, keeps the operation tag and makes
                     ' "M" the action to return to.
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strErrMsgValue = "N" Then
                             blnIsCancel = True
                         Else
@@ -539,10 +547,12 @@ Partial Public Class UL_MasterEntryForInvestment_View
     Private Sub ADDAddress_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ADDAddress.ServerClick
         Try
             HDNAddHdn.Value = FnChangeAttrib(HDNAddHdn.Value)
-            ' View and the "U" and "H" modes open the address dialog read-only. Other modes leave
-            ' HDNAddRdOnly as posted.
+            ' View and the "U" and "H" modes open the address dialog read-only. Other modes clear
+            ' HDNAddRdOnly.
             If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then
                 HDNAddRdOnly.Value = "Y"
+            Else
+                HDNAddRdOnly.Value = ""
             End If
             ' The str value returned by the dialog is written back into HDNAddHdn.
             Dim strscript As String = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNAddRdOnly').value; argobject.str=document.getElementById('HDNAddHdn').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNAddHdn').value=objAdd.str;document.getElementById('ADDAddress').focus();</script>"

@@ -280,7 +280,7 @@ Partial Public Class UL_MedBenefit_Add
 #Region " Ouput Xml Generation Block "
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrgCode As String
+        Dim StrPrgCode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim xmlNodes As XmlNodeList
             Dim xmlNode As XmlNode
@@ -320,7 +320,7 @@ Partial Public Class UL_MedBenefit_Add
             ' The first argument is one string made of the user id, the screen name, today's
             ' date, two spaces and the time of day.
             dsOmTask = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + _
-            Format(Now().Date, Global_asax.DateFormat) + "  " + (Now().TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strPageName, Session("evJobRole"))
+            FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strPageName, Session("evJobRole"))
 
             dsOmTask.DataSetName = "menubars"
             If dsOmTask.Tables.Count > 0 Then

@@ -468,7 +468,7 @@ Partial Class UL_MultiInstrumentIssuance_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim iCou As Integer
             Dim xmlTmpNode As XmlNode
@@ -511,7 +511,7 @@ Partial Class UL_MultiInstrumentIssuance_Add
             End If
             ' The first argument joins the user id, the task, the formatted current date, two
             ' spaces and the time of day, so it differs on every call.
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now().Date, Global_asax.DateFormat) + "  " + Now().TimeOfDay.ToString), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), strMID, Session("evJobRole"))
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then
                 dsMenu.Tables(0).TableName = "menus"

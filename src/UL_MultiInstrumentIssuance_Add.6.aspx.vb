@@ -18,6 +18,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             RegisterStartupScript("SessionExp", "<script language=javascript> window.setTimeout('FnSessionEnded()'," & Session.Timeout * 60 * 1000 & ")</script>")
             If Session.Item("evUsrId") = "" Then
                 RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not Page.IsPostBack Then
@@ -27,7 +28,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 IsChildPage = CBool(ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim ArrMnuAcs() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If ArrMnuAcs(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -35,6 +36,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = ArrMnuAcs(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                 End If
                 Exit Sub
             End If
@@ -126,6 +128,12 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -378,7 +386,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Try
             Dim tblCboItem As DataSet
             Dim StrOldValue As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             tblCboItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then StrOldValue = ctrlName.SelectedItem.Value
             ctrlName.Items.Clear()
@@ -394,7 +402,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                     Next
                 End With
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String"))).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOldValue, "String"))).Selected = True
         Catch
             Throw
         End Try
@@ -412,7 +420,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         TXTInsgrpID.Text = strKeyVal(4).ToString
                 End Select
             Next
-            If strKeyVal.Length > 1 Then
+            If strKeyVal.Length > 2 Then
                 Select Case strKeyVal(2)
                     Case "C"
                         ToolTxt.Value = strKeyVal(2)
@@ -453,7 +461,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Public Function FnSaveValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strDetActval() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strDetActval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnSaveValues = strDetActval(0)
@@ -467,7 +475,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strDetActval() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strDetActval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = strDetActval(0)
@@ -492,7 +500,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strDetActval() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strDetActval(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = strDetActval(0)

@@ -353,7 +353,7 @@ Partial Public Class UL_MutualFundOpening_Add
             Dim strXPath As String
             Dim node As System.Xml.XmlNode
             Dim nodelist As System.Xml.XmlNodeList
-            Dim strPreFix As String
+            Dim strPreFix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             introwcount = DView.Count - 1
             For intCount = 0 To introwcount
                 strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intCount)("Name"), strPreFix.Length + 2) & "']/PageCtlName" 'Prefix removed 
@@ -394,7 +394,7 @@ Partial Public Class UL_MutualFundOpening_Add
             ' The first argument joins the user id, the page mode (field 2 of HdnPageQryStrVal),
             ' the date in Global_asax.DateFormat, two spaces and the time of day, so it changes on
             ' every call.
-            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrPageName, Session("evJobRole"))
+            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrPageName, Session("evJobRole"))
             DsXml.DataSetName = "menubars"
 
             If DsXml.Tables.Count > 0 Then

@@ -329,7 +329,7 @@ Partial Public Class UL_Nach_umnrno
             Dim SelText As String = ""
 
             ' The request is stamped as the formatted date, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             Dim objTbl As System.Data.DataTable
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -359,8 +359,8 @@ Partial Public Class UL_Nach_umnrno
             End If
             ' Reselects by the old value. On first fill SelText stays "" and the "<Select>"
             ' placeholder is picked. A previous value missing from the refreshed list makes
-            ' FindByValue return Nothing, and setting Selected then throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String")).Selected = True
+            ' FindByValue return Nothing, and nothing is selected again.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(SelText, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -401,15 +401,19 @@ Partial Public Class UL_Nach_umnrno
             For i = 3 To ListVal.Length - 1
                 Select Case i
                     Case 3
-                        ' Field 3 must be a value already present in CBOPurpose. Otherwise
-                        ' FindByValue returns Nothing and the exception is rethrown.
-                        CBOPurpose.Items.FindByValue(ListVal(3).ToString).Selected = True
+                        ' Field 3 is selected only when CBOPurpose already holds it; otherwise
+                        ' FindByValue returns Nothing and the list is left as it is.
+                        Dim PurposeItem As ListItem = CBOPurpose.Items.FindByValue(ListVal(3).ToString)
+                        If Not IsNothing(PurposeItem) Then
+                            CBOPurpose.ClearSelection()
+                            PurposeItem.Selected = True
+                        End If
                     Case 4
                         FILFilePath.Value = ListVal(4).ToString
                 End Select
             Next
             Dim ToolAction As String
-            If ListVal.Length > 1 Then
+            If ListVal.Length > 2 Then
                 ToolAction = ListVal(2)
                 ' Field 2 is the toolbar action. "C" is shown in ToolTxt but run as "M", and an
                 ' empty action becomes "Z". Fields after 4 are ignored.
@@ -473,7 +477,7 @@ Partial Public Class UL_Nach_umnrno
             ' result and RetVal(1) the reply XML, which is read back into ColnEntVar and dsFlds
             ' before tasks run.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RetVal() As String
             RetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -487,7 +491,7 @@ Partial Public Class UL_Nach_umnrno
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RetVal() As String
             RetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -500,7 +504,7 @@ Partial Public Class UL_Nach_umnrno
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RetVal() As String
             RetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -513,7 +517,7 @@ Partial Public Class UL_Nach_umnrno
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RetVal() As String
             ' The four fetch methods send an identical request. Whatever selects current,
             ' unauthorised, history or draft records must already be in ColnEntVar or dsFlds when
@@ -530,7 +534,7 @@ Partial Public Class UL_Nach_umnrno
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim RetVal() As String
             RetVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(RetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

@@ -67,7 +67,7 @@ Partial Public Class UL_Nach_umnrno
 
             Dim dbSchema As DataTable = MyConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
             Dim tableName As String = dbSchema.Rows(0)("Table_Name").ToString
-            cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [Sheet1$] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
+            cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [" & tableName & "] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
 
             MyCommand.SelectCommand = cmd
             MyCommand.Fill(dtExcelRecords)
@@ -118,7 +118,12 @@ Partial Public Class UL_Nach_umnrno
             If Fil_ECS1.HasFile Then
 
                 Dim fileName As String = Path.GetFileName(Fil_ECS1.PostedFile.FileName)
-                Dim FileExtension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName)
+                Dim FileExtension As String = Path.GetExtension(Fil_ECS1.PostedFile.FileName).ToLowerInvariant()
+                If FileExtension <> ".xls" AndAlso FileExtension <> ".xlsx" Then
+                    Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
+                    RegisterStartupScript("CloseMenu", message)
+                    Exit Sub
+                End If
                 Dim strExlsavePath() As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")
                 Dim ExlsavePath As String = (strExlsavePath(0))
                 fileLocation = (Server.MapPath(ExlsavePath & fileName))
@@ -151,7 +156,7 @@ Partial Public Class UL_Nach_umnrno
                     Dim DCBOPurporeT As String = DCBOPurpose.Text
                     Dim dbSchema As DataTable = MyConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                     Dim tableName As String = dbSchema.Rows(0)("Table_Name").ToString
-                    cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [Sheet1$] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
+                    cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [" & tableName & "] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
 
                     MyCommand.SelectCommand = cmd
                     MyCommand.Fill(dtExcelRecords)
@@ -198,9 +203,13 @@ Partial Public Class UL_Nach_umnrno
                 End Try
 
             End If
-        Catch exx As Exception
+        Catch exx As IOException
             Dim message As String = "<SCRIPT language='javascript'>alert('This File is already in Use');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
         Finally
 
             If fileflag = "1" Then

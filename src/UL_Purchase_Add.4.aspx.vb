@@ -645,6 +645,7 @@ Partial Public Class UL_Purchase_Add
         Dim xNode As XmlNode
         Dim XMLANodelist As XmlNodeList
         Try
+            StrXnode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ''Total No OF records in XML FILE
             For intCount = 0 To DView.Count - 1
                 xFldName = Mid(DView(intCount)("Name"), (StrXnode.Length + 2))
@@ -687,7 +688,7 @@ Partial Public Class UL_Purchase_Add
             End If
 
             'Fire the command object and fill data reader to dataset
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
             'Assign Name To Datset
             ds.DataSetName = "menubars"
 

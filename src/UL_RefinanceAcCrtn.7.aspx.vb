@@ -20,6 +20,7 @@ Partial Public Class UL_RefinanceAcCrtn
             RegisterStartupScript("SessionExp", "<script language=javascript> window.setTimeout('FnSessionEnded()'," & CStr(Session.Timeout * 60 * 1000) & ")</script>")
             If Session("evUsrId") = "" Then
                 RegisterStartupScript("Login", "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>")
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -29,7 +30,7 @@ Partial Public Class UL_RefinanceAcCrtn
                 IsChildPage = CBool(Me.ViewState("IsChildPage"))
             End If
             Session("UNQID") = Session.SessionID
-            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             If StrRtnVal(0) <> "-1" Then
                 If Me.ViewState("IsFromPostBack") = "True" Then
                     ProcBtnUp()
@@ -38,6 +39,7 @@ Partial Public Class UL_RefinanceAcCrtn
                 Me.ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrRtnVal(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Session("evScrType") <> Nothing And Trim(Session("evScrType")) <> "" Then
@@ -108,6 +110,12 @@ Partial Public Class UL_RefinanceAcCrtn
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, Ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -248,7 +256,7 @@ Partial Public Class UL_RefinanceAcCrtn
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Dim dsResult As DataSet
         Dim strValue As String = ctrlName.SelectedValue
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         dsResult = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
         ctrlName.Items.Clear()
         ctrlName.Items.Add(New ListItem("<Select>", ""))
@@ -268,7 +276,7 @@ Partial Public Class UL_RefinanceAcCrtn
     Private Function FnCallOM(ByVal FnOMCall As Func(Of String, Object, String())) As String
         Dim StrResult() As String
         FnAssignToDataset()
-        FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+        FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
         StrResult = FnOMCall(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
         objXmlMsg.FuncGetXMLString(StrResult(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
         FnExecuteTask(False)

@@ -363,7 +363,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             Dim intRowCntr As Integer
             ' evDateTime is stamped before the request XML is built, so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsResult = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current choice is captured before Items.Clear wipes it, so a refill keeps what
             ' the user picked.
@@ -389,10 +389,10 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 End With
             End If
 
-            ' The earlier selection must still exist in the refreshed list. FindByValue returns
-            ' Nothing for a missing value, and setting Selected then throws. With nothing selected
+            ' The earlier selection is restored when it still exists in the refreshed list. FindByValue
+            ' returns Nothing for a missing value, and nothing is selected again. With nothing selected
             ' before, the value is "" and matches the blank entry.
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -415,9 +415,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
                 End Select
             Next
-            If strSessionValues.Length > 1 Then
+            If strSessionValues.Length > 2 Then
                 ' Field 2 is the toolbar action. "C" keeps "C" in ToolTxt but runs the toolbar as
-                ' "M", and an empty action becomes "Z". A string with no separator also sets "Z"
+                ' "M", and an empty action becomes "Z". A string with fewer than two separators also sets "Z"
                 ' but runs no toolbar action.
                 Select Case strSessionValues(2)
                     Case "C" : ToolTxt.Value = strSessionValues(2)
@@ -486,7 +486,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             FnAssignToDataset()
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' such as "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String = objOMan.FnSetToDB(strOMReqXml, blnAllowOverride)
@@ -504,7 +504,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
         Try
             ' These are the same steps as FnSaveValues, but through FnFetchFrmDB.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -526,7 +526,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. What is fetched depends only on the values already in
             ' ColnEntVar and dsFlds, such as evOprtnTag.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -546,7 +546,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. The request differs only by the values already held
             ' in ColnEntVar and dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim strMyInfo() As String
@@ -566,7 +566,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ' This body matches FnRetValues. The request differs only by the values already held
             ' in ColnEntVar and dsFlds.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             Dim strMyInfo() As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
@@ -586,7 +586,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
         Try
             ' These are the same steps as FnSaveValues, but through FnDeleteFrmDB.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strOMReqXml As String
             Dim strMyInfo() As String
             strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)

@@ -55,6 +55,7 @@ Partial Public Class UL_RefinanceClosure
                 Dim LogInPageUrl As String = "/UI_login.aspx"
                 Dim strlogin As String = "<SCRIPT language='javascript'>FnLinkUp('" & LogInPageUrl & "')</SCRIPT>"
                 Page.RegisterStartupScript("Login", strlogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -71,7 +72,7 @@ Partial Public Class UL_RefinanceClosure
             Session("UNQID") = Session.SessionID
 
             'Menu Validation Check..
-            Dim strArr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strArr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
 
             ' FnisMnuValid returns "-1" in element 0 when the menu is allowed. Otherwise the first
             ' load shows the message from element 1 and sets IsFromPostBack. The next load with
@@ -85,6 +86,7 @@ Partial Public Class UL_RefinanceClosure
                 End If
                 StrRtnErrMsg = strArr(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
 
             Else
@@ -241,6 +243,12 @@ Partial Public Class UL_RefinanceClosure
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
 #End Region
@@ -445,7 +453,7 @@ Partial Public Class UL_RefinanceClosure
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     'The Message hides the full page while user presses on any of the toolbar tasks.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(Strings.UCase(ViewState("StrRtnErrMsg")), Strings.UCase(("Process"))) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), Strings.UCase(("Process"))) Then
                             If blnHasChildPage Then
                                 me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 me.ViewState("PreTBAction") = "M"

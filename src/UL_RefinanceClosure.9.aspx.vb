@@ -12,7 +12,7 @@ Partial Public Class UL_RefinanceClosure
 
     Function FnXMLforCaption() As String
         Try
-            Return "<DETAIL>  <Table>    <PageCtlName>RefiAc</PageCtlName>    <PageCtlCaption>Account ID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>BrID</PageCtlName>    <PageCtlCaption>Branch ID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Purpose</PageCtlName>    <PageCtlCaption>Purpose</PageCtlCaption>  </Table>  <Table>    <PageCtlName>OprBrID</PageCtlName>    <PageCtlCaption>OprBrID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>PGCaption</PageCtlName>    <PageCtlCaption>Post Dated Cheque Details</PageCtlCaption>  </Table>  <Table>    <PageCtlName>RefiId</PageCtlName>    <PageCtlCaption>Product ID</PageCtlCaption>  </Table> <Table>    <PageCtlName>ClaimNo</PageCtlName>    <PageCtlCaption>Sanction Amount</PageCtlCaption>  </Table><Table>    <PageCtlName>ClaimAmt</PageCtlName>    <PageCtlCaption>Loan Amount</PageCtlCaption>  </Table><Table>    <PageCtlName>RevClaimAmt</PageCtlName>    <PageCtlCaption>Revised Loan Amount</PageCtlCaption>  </Table><Table>    <PageCtlName>ContPersn</PageCtlName>    <PageCtlCaption>Revised EMI</PageCtlCaption>  </Table><Table>    <PageCtlName>RevTenr</PageCtlName>    <PageCtlCaption>Revised Tenure</PageCtlCaption>  </Table> <Table>    <PageCtlName>Email</PageCtlName>    <PageCtlCaption>Revised Mbl</PageCtlCaption>  </Table> <Table>    <PageCtlName>ExROI</PageCtlName>    <PageCtlCaption>Existing Mbl</PageCtlCaption>  </Table> <Table>    <PageCtlName>ExTenr</PageCtlName>    <PageCtlCaption>Existing Tenure</PageCtlCaption>  </Table><Table>    <PageCtlName>ExEMI</PageCtlName>    <PageCtlCaption>Existing EMI</PageCtlCaption>  </Table> </DETAIL>"
+            Return "<DETAIL>  <Table>    <PageCtlName>RefiAc</PageCtlName>    <PageCtlCaption>Account ID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>BrID</PageCtlName>    <PageCtlCaption>Branch ID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>Purpose</PageCtlName>    <PageCtlCaption>Purpose</PageCtlCaption>  </Table>  <Table>    <PageCtlName>OprBrID</PageCtlName>    <PageCtlCaption>OprBrID</PageCtlCaption>  </Table>  <Table>    <PageCtlName>PGCaption</PageCtlName>    <PageCtlCaption>Post Dated Cheque Details</PageCtlCaption>  </Table>  <Table>    <PageCtlName>RefiId</PageCtlName>    <PageCtlCaption>Product ID</PageCtlCaption>  </Table> <Table>    <PageCtlName>ClaimNo</PageCtlName>    <PageCtlCaption>Claim No</PageCtlCaption>  </Table><Table>    <PageCtlName>ClaimAmt</PageCtlName>    <PageCtlCaption>Claim Amount</PageCtlCaption>  </Table><Table>    <PageCtlName>RevClaimAmt</PageCtlName>    <PageCtlCaption>Revised Claim Amount</PageCtlCaption>  </Table><Table>    <PageCtlName>ContPersn</PageCtlName>    <PageCtlCaption>Contact Person</PageCtlCaption>  </Table><Table>    <PageCtlName>RevTenr</PageCtlName>    <PageCtlCaption>Revised Tenure</PageCtlCaption>  </Table> <Table>    <PageCtlName>Email</PageCtlName>    <PageCtlCaption>Email</PageCtlCaption>  </Table> <Table>    <PageCtlName>ExROI</PageCtlName>    <PageCtlCaption>Existing ROI</PageCtlCaption>  </Table> <Table>    <PageCtlName>ExTenr</PageCtlName>    <PageCtlCaption>Existing Tenure</PageCtlCaption>  </Table><Table>    <PageCtlName>ExEMI</PageCtlName>    <PageCtlCaption>Existing EMI</PageCtlCaption>  </Table> </DETAIL>"
         Catch
             Throw
         End Try
@@ -40,6 +40,7 @@ Partial Public Class UL_RefinanceClosure
 
             End If
         Catch
+            Throw
         End Try
     End Sub
     Protected Sub gridclaim_PageIndexChanging(ByVal sender As Object, ByVal e As GridViewPageEventArgs)
@@ -54,7 +55,6 @@ Partial Public Class UL_RefinanceClosure
             gridclaim.DataSource = dsclaim
             gridclaim.DataBind()
         End If
-        gridclaim.DataBind()
     End Sub
     Function FnGridUpdate()
         Try

@@ -77,6 +77,7 @@ Partial Public Class UL_RefinanceMst
             If Session("evUsrId") = "" Then
                 StrLoginScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLoginScript)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -92,7 +93,7 @@ Partial Public Class UL_RefinanceMst
             ' UNQID must be set before the menu check and the audit call, which both pass it as
             ' the first argument.
             Session("UNQID") = Session.SessionID
-            StrRtnVal = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
 
             ' Element 0 of the result is "-1" when access is allowed; anything else means element
             ' 1 holds the message text.
@@ -107,6 +108,7 @@ Partial Public Class UL_RefinanceMst
                 ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrRtnVal(1)
                 FnShowMsgPage("PB", False)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -228,6 +230,12 @@ Partial Public Class UL_RefinanceMst
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     '-----------------------------------------------------------------------------
@@ -416,7 +424,7 @@ Partial Public Class UL_RefinanceMst
                     ' After a "Process" message on "C" from a page with a child page, the current
                     ' operation tag is kept and the previous action becomes "M".
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"

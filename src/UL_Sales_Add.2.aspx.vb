@@ -26,6 +26,7 @@ Partial Public Class UL_Sales_Add
             If Session("evUsrId") = "" Then
                 StrLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
             If Not IsPostBack Then
@@ -38,7 +39,7 @@ Partial Public Class UL_Sales_Add
             End If
             'This is to capture Each Seeion Object ID
             Session("UNQID") = Session.SessionID
-            StrArrVldData = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrArrVldData = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any first element other than "-1" means the menu check failed, and element 1 holds
             ' the message to show. The first failure shows the message and sets IsFromPostBack. A
             ' later request that still has that flag goes up through ProcBtnUp instead.
@@ -51,6 +52,7 @@ Partial Public Class UL_Sales_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = StrArrVldData(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -187,6 +189,12 @@ Partial Public Class UL_Sales_Add
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
 
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
@@ -354,7 +362,7 @@ Partial Public Class UL_Sales_Add
             Dim StrMsg() As String
             ' A "Y" answer on a BRExceptions message allows the override. The toolbar action is
             ' then replayed under the operation tag saved before the message.
-            If StrVal = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
 
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
@@ -404,7 +412,7 @@ Partial Public Class UL_Sales_Add
                     ' becomes the action to restore.
                     If ToolTxt.Value = "C" Then 'clicked delete then process btn is triggered and then error msg is clicked and modify is clicked then Old toobar action is activated and also in viewmode process button will be visible.
 
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                             If StrVal = "N" Then
 

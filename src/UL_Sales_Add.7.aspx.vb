@@ -349,7 +349,7 @@ Partial Public Class UL_Sales_Add
             Dim dsTemp As DataSet
             Dim StrCaption As String = "<Select>"
             Dim StrValue As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The current date and time are stamped into evDateTime before the list request is
             ' serialised.
             dsTemp = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -377,9 +377,9 @@ Partial Public Class UL_Sales_Add
                 End If
                 dtTemp = Nothing
             End If
-            ' The previous value must still be in the refreshed list; FindByValue returns Nothing
-            ' otherwise.
-            ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
+            ' The previous value is selected again only when it is still in the refreshed list;
+            ' FindByValue returns Nothing otherwise.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrValue, "String")).Selected = True
         Catch ex As Exception
             Throw ex
         End Try
@@ -505,7 +505,7 @@ Partial Public Class UL_Sales_Add
             ' To facilitate Multiple Modify from LV
             ' HDNQryVUAcronym()- Column to store query and Record view unique acronym
             ' While calling multiple modify session value is used to bring the Unique acronym 
-            If Arr.Length > 1 Then
+            If Arr.Length > 2 Then
                 CtlID = Arr(2)
 
                 ' "C" opens in modify mode "M" and an empty mode gives "Z". Any other value is
@@ -536,7 +536,7 @@ Partial Public Class UL_Sales_Add
                 ' one load only.
                 Session("PRIMARYKEY") = Nothing
             Else
-                ' A single-part key string gives mode "Z".
+                ' A key string of fewer than three parts gives mode "Z".
                 ToolTxt.Value = "Z"
             End If
 
@@ -601,7 +601,7 @@ Partial Public Class UL_Sales_Add
             ' Element 0 of the reply is the status returned, and element 1 is XML read back into
             ' dsFlds before FnExecuteTask runs.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
 
             StrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -623,7 +623,7 @@ Partial Public Class UL_Sales_Add
             ' Same order as FnSaveValues, so FnExecuteTask sees the fetched values.
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat))
             StrRtnMsg = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrRtnMsg(0)

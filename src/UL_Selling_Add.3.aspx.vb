@@ -39,6 +39,7 @@ Partial Public Class UL_Selling_Add
                 ' handler.
                 StrLgout = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", StrLgout)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -54,7 +55,7 @@ Partial Public Class UL_Selling_Add
             ' first argument.
             Session("UNQID") = Session.SessionID
             'Security Check
-            Dim strRetVal() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, PageQryStrting.ScreenName), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim strRetVal() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, PageQryStrting.ScreenName), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' An element 0 of "-1" means the menu check passed. On the first failure the message
             ' in element 1 is shown and IsFromPostBack is set, so the next pass through here goes
             ' up a level with ProcBtnUp.
@@ -66,6 +67,7 @@ Partial Public Class UL_Selling_Add
                     Me.ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strRetVal(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -212,6 +214,12 @@ Partial Public Class UL_Selling_Add
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 #End Region
 #Region "Page_PreRender event"
@@ -374,7 +382,7 @@ Partial Public Class UL_Selling_Add
             Dim StrQryStr As String
             ' "Y" on a BRExceptions message allows an override. The toolbar action from before the
             ' message is re-run with the tag restored.
-            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -406,7 +414,7 @@ Partial Public Class UL_Selling_Add
                 End If
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" on a Process message after a "C" action marks the page for the
                             ' cancel path below. A page with children instead keeps the current
                             ' tag and switches the previous action to "M".

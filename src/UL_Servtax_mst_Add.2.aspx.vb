@@ -51,6 +51,7 @@ Partial Public Class UL_Servtax_mst_Add
             If Session("evUsrId") = "" Then
                 Dim strScr As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strScr)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -71,7 +72,7 @@ Partial Public Class UL_Servtax_mst_Add
             Session("UNQID") = Session.SessionID   'To check whether Page is accessed directly or from Next / Back 
 
             'Return Message to show access denied
-            Dim strMenuValidation() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString()), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
+            Dim strMenuValidation() As String = objSecurity.FuncisMnuValid(CStr(Session("UNQID")), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(FnDateTimeStamp(Global_asax.DateFormat)), CStr(Session("evBrId")), CStr(Session("evJobRole")), StrErrMsg)
             ' FuncisMnuValid returns "-1" in element 0 when the menu is allowed, and element 1
             ' holds the denial message. The first denial shows the message and sets
             ' IsFromPostBack. A later load that still carries that flag goes up to the parent
@@ -84,6 +85,7 @@ Partial Public Class UL_Servtax_mst_Add
                     ViewState("IsFromPostBack") = "True"
                     StrRtnErrMsg = strMenuValidation(1)
                     FnShowMsgPage("PB", False)
+                    blnSkipPostBackEvents = True
                     Exit Sub
                 End If
             End If
@@ -257,6 +259,12 @@ Partial Public Class UL_Servtax_mst_Add
         End Try
     End Sub
 
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
+    End Sub
+
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim strPrntpage As String
@@ -410,7 +418,7 @@ Partial Public Class UL_Servtax_mst_Add
             'In case the Hidden Field for the UI Error Message is "N" it means, the user presses Cancel. 
             'In case the Hidden Field for the UI Error Message is "C" it means, the user just closed the MessageBox.
             'Before doing this check that the ErrorMessage in the ViewState is of Type BRException.
-            If RetMsg = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If RetMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -453,7 +461,7 @@ Partial Public Class UL_Servtax_mst_Add
 
 
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' "N" on a process message after toolbar action "C" means the user
                             ' declined, so the record is cancelled to the "Z" state.
                             If RetMsg = "N" Then

@@ -465,7 +465,7 @@ Partial Public Class UL_ShareClosure_Add
             Dim xpathXML As String
             Dim xNodeList As XmlNodeList
             Dim i As Integer
-            Dim strID As String
+            Dim strID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xNode As XmlNode
             For i = 0 To DView.Count - 1
                 xpathXML = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(i).Item("Name"), String), strID.Length + 2) + "']/PageCtlName"
@@ -504,7 +504,7 @@ Partial Public Class UL_ShareClosure_Add
 
             ' The first argument joins the user id, task id, current date and time of day, so it
             ' changes on every call.
-            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, CType(Session("evUsrId"), String), GroupName, CType(Session("evJobRole"), String))
+            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, CType(Session("evUsrId"), String), GroupName, CType(Session("evJobRole"), String))
 
             Dsmenu.DataSetName = "menubars"
 

@@ -322,7 +322,7 @@ Partial Public Class UL_ShareOpening_Add
     ''' <summary>
     ''' Reloads the list and keeps the previous selection by value. The "&lt;Select&gt;" entry with
     ''' value "" is added first, so an empty earlier selection lands on it. If the earlier value is
-    ''' not in the new list, FindByValue returns Nothing and setting Selected raises an exception.
+    ''' not in the new list, FindByValue returns Nothing and nothing is selected again.
     ''' </summary>
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
@@ -330,7 +330,7 @@ Partial Public Class UL_ShareOpening_Add
             Dim StrOldValue As String = ""
             Dim ds As DataSet
             ' This is set before FuncSetXMLString builds the request below.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
                 StrOldText = ctrlName.SelectedItem.Text
@@ -353,7 +353,7 @@ Partial Public Class UL_ShareOpening_Add
                 End If
                 dt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrOldValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -464,7 +464,7 @@ Partial Public Class UL_ShareOpening_Add
                         TTNInsGrpID.Text = strTmp(7).ToString
                 End Select
             Next
-            If strTmp.Length > 1 Then
+            If strTmp.Length > 2 Then
                 ' "C" is shown as "M", and an empty mode as "Z".
                 Select Case strTmp(2)
                     Case "C"

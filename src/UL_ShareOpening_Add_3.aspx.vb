@@ -31,6 +31,7 @@ Partial Public Class UL_ShareOpening_Add
                 Dim strIsLogin As String
                 strIsLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
                 RegisterStartupScript("Login", strIsLogin)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -47,7 +48,7 @@ Partial Public Class UL_ShareOpening_Add
             Session("UNQID") = Session.SessionID
 
             '''Checking for Menu Option.
-            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            Dim StrChkMenuErr() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), FnDateTimeStamp(Global_asax.DateFormat), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' Any value other than "-1" in the first element means the menu option is not valid,
             ' and the second element holds the message.
             If StrChkMenuErr(0) <> "-1" Then
@@ -63,6 +64,7 @@ Partial Public Class UL_ShareOpening_Add
                 Me.ViewState("IsFromPostBack") = "True"
                 StrRtnErrMsg = StrChkMenuErr(1)
                 FnShowMsgPage("PB", False)          '''Showing Error Msgs from Function which checks Menu Option(Like Conversion Error, Audit trial Error & Session Verification)
+                blnSkipPostBackEvents = True
                 Exit Sub
             End If
 
@@ -193,6 +195,12 @@ Partial Public Class UL_ShareOpening_Add
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
             Response.Redirect("/Includes/TTErrPage.aspx")
         End Try
+    End Sub
+
+    Private blnSkipPostBackEvents As Boolean = False
+    Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
+        If blnSkipPostBackEvents Then Exit Sub
+        MyBase.RaisePostBackEvent(sourceControl, eventArgument)
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender

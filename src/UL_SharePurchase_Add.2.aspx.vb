@@ -663,7 +663,7 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
         Dim nodeList As XmlNodeList
         Dim node As XmlNode
         Dim strPath As String
-        Dim strCtrlName As String
+        Dim strCtrlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             For i = 0 To (DView.Count - 1)
                 ' Each view row's Name minus its prefix and one separator character is matched
@@ -723,7 +723,7 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
 
             'Calling the function to fetch the Menu Items and Stores it in the dataset "dsMenu"
 
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMID, Session("evJobRole"))
 
             dsMenu.DataSetName = "menubars"
 

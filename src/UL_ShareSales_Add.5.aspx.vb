@@ -277,7 +277,7 @@ Partial Public Class UL_ShareSales_Add
         Try
             Dim strSelCy As String = "<Select>"
             Dim StrSelCyID As String = ""
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' evDateTime is stamped just before the request XML is built, so the list request
             ' carries the current time.
             Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -306,7 +306,7 @@ Partial Public Class UL_ShareSales_Add
                 End If
                 DTbl = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(StrSelCyID, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -406,7 +406,7 @@ Partial Public Class UL_ShareSales_Add
                     Case 7 : TTNInsGrpID.Text = arrValues(7).ToString
                 End Select
             Next
-            If arrValues.Length > 1 Then
+            If arrValues.Length > 2 Then
                 ' Slot 2 is the mode: "C" maps to "M", an empty value to "Z", and any other value
                 ' is used as is.
                 Select Case arrValues(2)
@@ -480,7 +480,7 @@ Partial Public Class UL_ShareSales_Add
         Try
             ' Control values must be in the dataset before they are serialised for the save.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArrRtn() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Element 1 of the save result is parsed back into the page's collections. Element 0
             ' is returned to the caller.

@@ -281,7 +281,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             DDCode = ""
             ' The timestamp is written as the formatted date, two spaces, then TimeOfDay, for
             ' example "...  14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ld1 = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before the list is cleared so it can be reselected by
             ' value afterwards.
@@ -309,7 +309,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                 End If
                 dtTab = Nothing
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String"))).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(DDCode, "String"))).Selected = True
         Catch
             Throw
         End Try
@@ -332,12 +332,16 @@ Partial Public Class UL_SuplBillUpdation_Add
                     Case 5
                         TXTYear.Text = strArr(5).ToString
                     Case 6
-                        CBOMonth.Items.FindByValue(strArr(6).ToString).Selected = True
+                        Dim MonthItem As ListItem = CBOMonth.Items.FindByValue(strArr(6).ToString)
+                        If Not IsNothing(MonthItem) Then
+                            CBOMonth.ClearSelection()
+                            MonthItem.Selected = True
+                        End If
                     Case 7
                         TXTDesig.Text = strArr(7).ToString
                 End Select
             Next
-            If strArr.Length > 1 Then
+            If strArr.Length > 2 Then
                 axn = strArr(2)
                 ' Action "C" runs the "M" toolbar action while the tag still shows "C". An empty
                 ' action becomes "Z".
@@ -353,7 +357,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With only one part the tag is set to "Z" and no toolbar action runs.
+                ' With fewer than three parts the tag is set to "Z" and no toolbar action runs.
                 ToolTxt.Value = "Z"
             End If
         Catch
@@ -399,7 +403,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ' Order matters: controls go into the dataset, the timestamp is set, and then the
             ' request is serialized. Element 0 of the reply is the result returned to the caller.
             ' Element 1 is XML merged back into ColnEntVar and dsFlds, so FnExecuteTask sees the
@@ -418,7 +422,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = ArrFnRtn(0)
@@ -431,7 +435,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ' Pending, history and draft use the same fetch call. What comes back depends only on
             ' the values already placed in the collection and dataset.
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -446,7 +450,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = ArrFnRtn(0)
@@ -459,7 +463,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = ArrFnRtn(0)
@@ -472,7 +476,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim ArrFnRtn() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             ArrFnRtn = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ArrFnRtn(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = ArrFnRtn(0)

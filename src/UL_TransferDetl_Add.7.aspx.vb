@@ -439,7 +439,7 @@ Partial Public Class UL_TransferDetl_Add
             strSelectedValue = ""
             ' The timestamp is set before the request is serialised so the list request carries
             ' the current time.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             dsLst = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear, which would otherwise lose it. It
             ' is restored by value after the list is rebuilt.
@@ -467,10 +467,10 @@ Partial Public Class UL_TransferDetl_Add
                     End If
                 End With
             End If
-            ' The previously selected value must be present in the refilled list, because
-            ' FindByValue is used directly. An empty previous value matches the "<Select>" entry
+            ' The previously selected value is selected again when it is present in the refilled
+            ' list. An empty previous value matches the "<Select>" entry
             ' added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSelectedValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -502,7 +502,7 @@ Partial Public Class UL_TransferDetl_Add
                 End If
 
             Next
-            If StrSecondArr.Length > 1 Then
+            If StrSecondArr.Length > 2 Then
                 ' Element 2 is the toolbar action. "C" stays in ToolTxt but runs the toolbar as
                 ' "M". An empty action becomes "Z". For example, parts (a, b, "C", "1001") give
                 ' employee number "1001", ToolTxt "C" and toolbar actions for "M".
@@ -518,7 +518,7 @@ Partial Public Class UL_TransferDetl_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two parts, ToolTxt is set to "Z" but FnToolbarActions is not
+                ' With fewer than three parts, ToolTxt is set to "Z" but FnToolbarActions is not
                 ' called.
                 ToolTxt.Value = "Z"
             End If
@@ -605,7 +605,7 @@ Partial Public Class UL_TransferDetl_Add
             ' Control values must reach the dataset before the timestamp is set and the message is
             ' serialised, or stale values would be sent.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Element 0 of the reply is returned to the caller. Element 1 is XML that is parsed
             ' back into ColnEntVar and dsFlds, so the page state afterwards reflects the business
             ' layer's answer.
@@ -630,7 +630,7 @@ Partial Public Class UL_TransferDetl_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim StrArr() As String
             ' The fetch functions in this file all make the same FnFetchFrmDB call. Any difference
             ' between them comes only from the entity values set before the call.
@@ -652,7 +652,7 @@ Partial Public Class UL_TransferDetl_Add
 
             Dim StrArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -670,7 +670,7 @@ Partial Public Class UL_TransferDetl_Add
         Try
             Dim StrArray() As String   'Rearranged Fnsavevalues,fngetvalues,fnretvalues,fngetAuthvalues,fngetUnAuthvales,fngetUnAuthvalues,fngetHistValues logic
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -688,7 +688,7 @@ Partial Public Class UL_TransferDetl_Add
         Try
             Dim StrArray() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             StrArray = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(StrArray(1%), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             Return StrArray(0%)
@@ -712,7 +712,7 @@ Partial Public Class UL_TransferDetl_Add
 
             Dim StrArr() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString(), False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This follows the same order as the save: controls to dataset, timestamp, serialise,
             ' then parse the reply back into the page structures.
             StrArr = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)

@@ -437,7 +437,7 @@ Partial Class UL_Transfer_Add
             Dim strSlectedVal As String = ""
             ' The request timestamp is refreshed before the entity is serialized for the list
             ' request.
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Ds = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is captured before Items.Clear so it can be reselected after
             ' the reload.
@@ -466,9 +466,9 @@ Partial Class UL_Transfer_Add
                 End If
                 ctrlTable = Nothing
             End If
-            ' The previous value, or "" for the placeholder, must exist in the reloaded list.
-            ' Otherwise FindByValue returns Nothing and setting Selected throws.
-            ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String")).Selected = True
+            ' The previous value, or "" for the placeholder, is selected again when it exists in
+            ' the reloaded list; otherwise FindByValue returns Nothing and nothing is selected.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strSlectedVal, "String")).Selected = True
 
         Catch
             Throw
@@ -611,10 +611,10 @@ Partial Class UL_Transfer_Add
                         TTNInsGrpID.Text = rVal(7).ToString
                 End Select
             Next
-            If rVal.Length > 1 Then
+            If rVal.Length > 2 Then
                 RtrnValue = rVal(2)
                 ' Returned action "C" becomes "M", an empty one becomes "Z", and anything else is
-                ' used as is. A key list with one part also gives "Z".
+                ' used as is. A key list of fewer than three parts also gives "Z".
                 If RtrnValue = "C" Then
                     ToolTxt.Value = "M"                    '"FIND"
                 ElseIf RtrnValue = "" Then
@@ -697,7 +697,7 @@ Partial Class UL_Transfer_Add
             ' Control values are copied into dsFlds before it is serialized. Skipping this would
             ' send stale values.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRslt() As String        'Holds the return value from the Set method of OM.
             ' Result element 0 is the status returned to the caller. Element 1 is XML read back
             ' into dsFlds, so at least two elements must come back.
@@ -719,7 +719,7 @@ Partial Class UL_Transfer_Add
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim strRslt() As String        'Holds the return value from the Fetch method of OM.
             ' Same sequence as the save: dataset refresh, timestamp, then fetch. The fetched XML
             ' replaces dsFlds before tasks run.

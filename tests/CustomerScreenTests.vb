@@ -97,6 +97,16 @@ Public Class CustomerScreenTests
         Assert.Contains("Constitution code Q not found", objMaker.Html)
     End Sub
 
+    ''' <summary>A refusal that repeats a typed value holding an ampersand is shown on the screen, not the error page.</summary>
+    <Fact>
+    Public Sub ConstitutionCodeWithAnAmpersandIsRefusedOnTheScreen()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_CustomerMaster_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTBrId", "D1B", "TXTCusID", "D1K1")
+        Field(objMaker, "TXTConstCode", "D&B")
+        Assert.Contains("/UL_CustomerMaster_Add.aspx", objMaker.Url)
+        Assert.Contains("Constitution code D&amp;B not found", objMaker.Html)
+    End Sub
+
     <Fact>
     Public Sub OtherBankAccountOpensFromTheCustomerChildMenuWithItsKey()
         Customer("C1O1", "Leela Iyer")
@@ -184,6 +194,15 @@ Public Class CustomerScreenTests
     <Fact>
     Public Sub AssetsViewOpensFromItsAddPageAndLeadsBack()
         ViewLeadsBack("UL_AssetsLiablities_Add", "UL_AssetsLiablities_View", "TXTBrID", "TXTCusID", "C1L2", "TXTAssetID", "VLBAssetID")
+    End Sub
+
+    <Fact>
+    Public Sub AssetConfirmWithoutSignInLeadsToSignIn()
+        Dim objSession As WebSession = objApp.NewSession()
+        objSession.Get("/UL_AssetsLiablities_Add.aspx?ACR=ALW_NEW&MID=CU109&SCR=CUSAST&MPT=Customers/CustomerMaster/AssetsLiabilities")
+        objSession.Toolbar("C", "btnToolHidden", "TXTBrID", "C1B", "TXTCusID", "GL1", "TXTAssetID", "GAS1")
+        Assert.DoesNotContain("/Includes/TTErrPage.aspx", objSession.Url)
+        Assert.Contains("FnLinkUp('/UI_login.aspx')", objSession.Html)
     End Sub
 
     <Fact>
