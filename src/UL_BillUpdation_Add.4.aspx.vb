@@ -538,7 +538,7 @@ Partial Public Class UL_BillUpdation_Add
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         '*** Assigning the caption's
-        Dim strFxCtrl As String
+        Dim strFxCtrl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCntr As Integer
             Dim strXPath As String
@@ -546,9 +546,8 @@ Partial Public Class UL_BillUpdation_Add
             Dim xmlNodeList As XmlNodeList
             Dim xmlElement As XmlNode
             For intCntr = 0 To DView.Count - 1
-                ' Mid skips Len(strFxCtrl)+1 characters of Name. strFxCtrl is never assigned here,
-                ' so only the first character is dropped, and "_Amount" matches PageCtlName
-                ' "Amount".
+                ' Mid skips the menu id and the "_" after it, so "<menu id>_Amount" matches
+                ' PageCtlName "Amount".
                 strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCntr)("Name"), Len(strFxCtrl) + 2) & "']/PageCtlName"
                 xmlElement = xmlDoc.SelectSingleNode(strXPath)
                 If Not IsNothing(xmlElement) Then

@@ -571,7 +571,7 @@ Partial Public Class UL_Claim
     ''' <param name="xmlDoc"></param>
     ''' <remarks></remarks>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim strFormMode As String
+        Dim strFormMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim nodeList As XmlNodeList

@@ -242,7 +242,7 @@ Partial Public Class UL_Transfer_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrModuleId As String
+        Dim StrModuleId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim StrNodeName As String
             Dim intRowsCount As Integer = CType((CType((DView.Count), Integer) - 1), Integer)
