@@ -93,9 +93,9 @@ Partial Class UL_DivPayment_Add
             TXTDistTo.Enabled = Enabled : TTBShrSales.Enabled = Enabled
             TXTDivRate.Enabled = Enabled : TXTDinAmt.Enabled = Enabled
 
-            ' The year fields take the opposite state to the rest, so they are locked whenever the
+            ' The year fields take the same state as the rest, so they are open whenever the
             ' entry fields are open.
-            TXTFromYr.Enabled = Not Enabled : TXTToYr.Enabled = Not Enabled
+            TXTFromYr.Enabled = Enabled : TXTToYr.Enabled = Enabled
             TXTBRSPrdId.Enabled = Enabled : TXTBRSAcctID.Enabled = Enabled
             TXTProdID.Enabled = Enabled
             ' In tool modes U, H and V the grid stays enabled whatever Enabled says.
