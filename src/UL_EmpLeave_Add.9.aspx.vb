@@ -445,7 +445,7 @@ Partial Public Class UL_EmpLeave_Add
     ''' <summary>
     ''' Reads the employee, leave type and balance date the same way as the balance date handler.
     ''' </summary>
-    Private Sub CBOLevTyp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CBOLevTyp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBOLevTyp.SelectedIndexChanged
         Dim dsLvCheck As DataSet
         Dim EmpNo As String
         Dim LevTyp As String
@@ -458,6 +458,7 @@ Partial Public Class UL_EmpLeave_Add
             EmpNo = CType(Me.TXTEmpNo, TextBox).Text.ToString
             LevTyp = Me.CBOLevTyp.SelectedItem().Value.ToString()
             BalDt = Me.TTDBalDt.Text.ToString
+            strBuilder = objOMan.FnLvCalculation(EmpNo, LevTyp, BalDt)
             dsRateAnnlLv = objTdll.FnXMLToDS(strBuilder(1), "")
             If dsRateAnnlLv.Tables.Count > 0 Then
                 CType(Me.TXTBalDays, TextBox).Text = dsRateAnnlLv.Tables(0).Rows(0)(0)
@@ -466,6 +467,7 @@ Partial Public Class UL_EmpLeave_Add
                 SetFocus("TTDfrmDt_TEXT")
             End If
             Dim Strflg As String
+            strBuilder = objOMan.FnLvCheck(EmpNo, LevTyp, BalDt)
             dsRateAnnlLv = objTdll.FnXMLToDS(strBuilder(1), "")
             If dsRateAnnlLv.Tables(0).Rows(0)(0) = "Y" Then
                 Strflg = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
