@@ -304,7 +304,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
                         ReDim strVarValArr(2)
                         strVarValArr = FnSplit(strSessArr(intCounter), "|")
                         'strVarValArr(0)='VarName',strVarValArr(1)='VarValue'
-                        If Not strVarValArr(0) = "" Then Session(strVarValArr(0)) = strVarValArr(1)
+                        If Not strVarValArr(0) = "" AndAlso strVarValArr.Length > 1 Then Session(strVarValArr(0)) = strVarValArr(1)
                     End If
                 Next
             End If
