@@ -274,6 +274,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             CType(TXTROI, TextBox).Text = ""
             CType(TXTDateOfMaturity, TextBox).Text = ""
             HDNintparameters.Value = ""
+            HDNAddHdn.Value = ""
             ' ** Clear the HDU hidden fields
             HDN_HDU_PK_ID.Value = ""
             HDN_URL.Value = ""
