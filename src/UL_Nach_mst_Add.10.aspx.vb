@@ -373,11 +373,11 @@ Partial Public Class UL_Nach_mst_Add
             ' cannot take focus. SetFocus takes a client id string.
             If IsChildPage = True Then
                 If TXTNACAcct.Enabled = True Then
-                    SetFocus("TXTAcct")
+                    SetFocus(TXTNACAcct.ClientID)
                 End If
             Else
                 If TXTNACAcct.Enabled = True Then
-                    SetFocus("TXTAcct")
+                    SetFocus(TXTNACAcct.ClientID)
                 End If
             End If
 
