@@ -175,11 +175,11 @@ Partial Public Class UL_Nach_mst_Add
                 If TXTBrID.Enabled Then SetFocus("TXTBrID")
             End If
             If IsChildPage = True Then
-                ' Page.SetFocus keeps only the last call, so when TXTNACAcct is enabled focus
-                ' lands on TXTAcct, not TXTBrID.
-                If TXTNACAcct.Enabled Then SetFocus("TXTAcct")
+                ' SetFocus keeps only the first call in a response, so TXTNACAcct takes focus
+                ' only when TXTBrID is not enabled.
+                If TXTNACAcct.Enabled Then SetFocus(TXTNACAcct.ClientID)
             Else
-                If TXTNACAcct.Enabled Then SetFocus("TXTAcct")
+                If TXTNACAcct.Enabled Then SetFocus(TXTNACAcct.ClientID)
             End If
         Catch
             Throw
