@@ -650,7 +650,7 @@ Partial Public Class UL_PerBenefit_Add
             LCBOPaidBy.Text = FnAsgnCaptn(xmlDoc, "Paid By", "PaidBy", objTdll.FNReadResource(strModuleId & "_PaidBy", strlang, "CAPTION"))
             LTTDPaidDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Paid Date", "PaidDt", objTdll.FNReadResource(strModuleId & "_PaidDt", strlang, "CAPTION"))
             LCBOCertiObtain.Text = FnAsgnCaptn(xmlDoc, "Whether Certification Obtained", "CertiObtain", objTdll.FNReadResource(strModuleId & "_CertiObtain", strlang, "CAPTION"))
-            LTTDSanctionDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Sanction Date", "SanctionDt", objTdll.FNReadResource(strModuleId & "_PaidDt", strlang, "CAPTION"))
+            LTTDSanctionDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Sanction Date", "SanctionDt", objTdll.FNReadResource(strModuleId & "_SanctionDt", strlang, "CAPTION"))
             LTXTPerBenefitId.Text = FnAsgnCaptn(xmlDoc, "PerBenefitId", "PerBenefitId", objTdll.FNReadResource(strModuleId & "_PerBenefitId", strlang, "CAPTION"))
             LTXTGN_NotableContribution.Text = FnAsgnCaptn(xmlDoc, "NotableContribution", "NotableContribution", objTdll.FNReadResource(strModuleId & "_NotableContribution", strlang, "CAPTION"))
             LTXTGN_TrainingCourse.Text = FnAsgnCaptn(xmlDoc, "TrainingCourse", "TrainingCourse", objTdll.FNReadResource(strModuleId & "_TrainingCourse", strlang, "CAPTION"))
