@@ -70,6 +70,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 FileToDelete = (Session("filelocation"))
                 data.Close()
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 data.Close()
                 Dim message As String
 
@@ -166,6 +167,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     Catch ex As Exception
                         data.Close()
                         fileflag = "1"
+                        If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                         Dim message As String
 
                         message = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"

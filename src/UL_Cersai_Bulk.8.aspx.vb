@@ -701,6 +701,7 @@ Partial Public Class UL_Cersai_Bulk
 
                 oleExcelConnection.Close()
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 oleExcelConnection.Close()
                 Dim Alert As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                 RegisterStartupScript("CloseMenu", Alert)

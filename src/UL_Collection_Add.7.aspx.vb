@@ -667,6 +667,7 @@ Partial Public Class UL_Collection_Add
                 conn.Close()
 
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 conn.Close()
                 FileToDelete = Session("filelocation")
 

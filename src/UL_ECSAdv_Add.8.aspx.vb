@@ -715,6 +715,7 @@ Partial Public Class UL_ECSAdv_Add
 
           
       Catch ex As Exception
+          ExceptionManager.Publish(ex)
           OleExcelConn.Close()
 
           Dim StrJavaScript As String

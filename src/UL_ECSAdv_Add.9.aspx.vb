@@ -113,6 +113,7 @@ Partial Public Class UL_ECSAdv_Add
 
                         objeconnxl.Close()
                         fileflag = "1"
+                        If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                         Dim Script1 As String
                         Script1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                         RegisterStartupScript("CloseMenu", Script1)

@@ -66,6 +66,7 @@ Partial Public Class UL_Enquire
                 FileToDelete = CType(Session("filelocation"), String)
                 objConnection.Close()
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 objConnection.Close()
                 Dim strMsg1 As String
                 strMsg1 = "<SCRIPT language='javascript'>" & "alert('Excel is not in Correct Format');" & "</SCRIPT>"

@@ -90,6 +90,7 @@ Partial Public Class UL_Nach_umnrno
             FileToDelete = Session("filelocation")
             MyConnection.Close()
         Catch ex As Exception
+            ExceptionManager.Publish(ex)
             MyConnection.Close()
             Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
@@ -188,6 +189,7 @@ Partial Public Class UL_Nach_umnrno
                 Catch ex As Exception
                     MyConnection.Close()
                     fileflag = "1"
+                    If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                     Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                     RegisterStartupScript("CloseMenu", message)
                 Finally
