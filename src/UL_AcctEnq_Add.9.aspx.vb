@@ -77,6 +77,7 @@ Partial Public Class UL_AcctEnq_Add
             Catch ex As Exception
                 ExceptionManager.Publish(ex)
                 xcn.Close()
+                FileToDelete = CStr(Session("filelocation"))
                 Dim stralert1 As String
                 stralert1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                 Page.RegisterStartupScript("CloseMenu", stralert1)

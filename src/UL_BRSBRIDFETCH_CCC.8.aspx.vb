@@ -72,6 +72,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Catch ex As Exception
                 ExceptionManager.Publish(ex)
                 data.Close()
+                FileToDelete = (Session("filelocation"))
                 Dim message As String
 
                 message = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"

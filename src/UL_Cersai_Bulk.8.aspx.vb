@@ -703,6 +703,7 @@ Partial Public Class UL_Cersai_Bulk
             Catch ex As Exception
                 ExceptionManager.Publish(ex)
                 oleExcelConnection.Close()
+                FileToDelete = Session("filelocation")
                 Dim Alert As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                 RegisterStartupScript("CloseMenu", Alert)
             End Try

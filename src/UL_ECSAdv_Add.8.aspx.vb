@@ -717,12 +717,12 @@ Partial Public Class UL_ECSAdv_Add
       Catch ex As Exception
           ExceptionManager.Publish(ex)
           OleExcelConn.Close()
+          FileToDelete = Session("filelocation")
 
           Dim StrJavaScript As String
           StrJavaScript = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
           RegisterStartupScript("CloseMenu", StrJavaScript)
 
-          Exit Sub
       End Try
      
 

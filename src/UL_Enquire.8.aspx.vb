@@ -68,6 +68,7 @@ Partial Public Class UL_Enquire
             Catch ex As Exception
                 ExceptionManager.Publish(ex)
                 objConnection.Close()
+                FileToDelete = CType(Session("filelocation"), String)
                 Dim strMsg1 As String
                 strMsg1 = "<SCRIPT language='javascript'>" & "alert('Excel is not in Correct Format');" & "</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strMsg1)

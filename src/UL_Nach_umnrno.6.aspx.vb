@@ -92,6 +92,7 @@ Partial Public Class UL_Nach_umnrno
         Catch ex As Exception
             ExceptionManager.Publish(ex)
             MyConnection.Close()
+            FileToDelete = Session("filelocation")
             Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
         End Try
