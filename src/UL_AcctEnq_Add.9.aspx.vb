@@ -103,7 +103,7 @@ Partial Public Class UL_AcctEnq_Add
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub
                 End If
-                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & filename)
+                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & Guid.NewGuid().ToString("N") & extension)
                 Fil_ECS1.SaveAs(fileLocation)
                 Session("flag") = IIf(extension = ".xls", "1", "-1")
                 Session("filename") = filename

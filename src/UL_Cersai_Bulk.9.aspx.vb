@@ -37,7 +37,7 @@ Partial Public Class UL_Cersai_Bulk
 
                 Dim excelLocation As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
 
-                fileLocation = Server.MapPath(excelLocation & filename)
+                fileLocation = Server.MapPath(excelLocation & Guid.NewGuid().ToString("N") & extension)
                 Fil_ECS1.SaveAs(fileLocation)
 
                 If extension = ".xls" Then

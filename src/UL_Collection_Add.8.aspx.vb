@@ -37,7 +37,7 @@ Partial Public Class UL_Collection_Add
                 End If
 
                 Dim filepathsave As String = System.Configuration.ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                Me.fileLocation = Me.Server.MapPath(filepathsave & FileName)
+                Me.fileLocation = Me.Server.MapPath(filepathsave & Guid.NewGuid().ToString("N") & Extension)
 
                 Fil_ECS1.SaveAs(fileLocation)
 

@@ -46,7 +46,7 @@ Partial Public Class UL_ECSAdv_Add
                         Exit Sub
                     End If
                     Dim SaveExcelLocation As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                    fileLocation = Server.MapPath(SaveExcelLocation & filename)
+                    fileLocation = Server.MapPath(SaveExcelLocation & Guid.NewGuid().ToString("N") & fileextension)
                     Fil_ECS1.SaveAs(fileLocation)
                     If (fileextension = ".xls") Then
                         connectionString = ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fileLocation & ";Extended Properties=""Excel 8.0;HDR=Yes;IMEX=2""")

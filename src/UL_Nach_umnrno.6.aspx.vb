@@ -128,7 +128,7 @@ Partial Public Class UL_Nach_umnrno
                 End If
                 Dim strExlsavePath() As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")
                 Dim ExlsavePath As String = (strExlsavePath(0))
-                fileLocation = (Server.MapPath(ExlsavePath & fileName))
+                fileLocation = (Server.MapPath(ExlsavePath & Guid.NewGuid().ToString("N") & FileExtension))
                 Fil_ECS1.SaveAs(fileLocation)
                 If FileExtension = ".xls" Then
                     connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", fileLocation, "Excel 8.0;HDR=Yes;IMEX=2")

@@ -170,18 +170,39 @@ Public Class UploadScreenTests
         Assert.Contains("alert('Enter Valid purpose')", objMaker.Html)
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
         Dim StrSaved As String = WebUtility.HtmlDecode(Regex.Match(objMaker.Html, "value=""([^""]*)"" name=""DCBOPurpose""").Groups(1).Value)
-        Assert.EndsWith(Path.Combine("App_Data", "Excel", "u8enq.xlsx"), StrSaved)
+        Assert.EndsWith(Path.Combine("App_Data", "Excel"), Path.GetDirectoryName(StrSaved))
+        Assert.Equal(".xlsx", Path.GetExtension(StrSaved))
         Assert.True(File.Exists(StrSaved))
 
         objMaker.Attach = Tuple.Create("Fil_ECS1", "u8enq.csv", New Byte() {65})
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
         Assert.Contains("alert('Excel is not in Correct Format')", objMaker.Html)
-        Assert.False(File.Exists(Path.ChangeExtension(StrSaved, ".csv")))
+        Assert.Empty(Directory.GetFiles(Path.GetDirectoryName(StrSaved), "*.csv"))
 
         objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"TTDValuedt$TEXT", "15/01/2026"}, {"__EVENTTARGET", "BTNBtnGen"}})
         Assert.Contains("The file has been uploaded.", objMaker.Html)
         Assert.Equal(2, objApp.Query("SELECT * FROM OM_UPLOAD WHERE Family = 'DAL_AcctEnq' AND FileName = 'u8enq.xlsx'").Rows.Count)
         Assert.False(File.Exists(StrSaved))
+    End Sub
+
+    ''' <summary>Two users upload a workbook of the same name before either generates: each one's Generate stores
+    ''' the rows of the workbook that user uploaded.</summary>
+    <Fact>
+    Public Sub AccountEnquiryUploadsOfOneFileNameByTwoUsersKeepEachUsersRows()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_AcctEnq_Add")
+        objMaker.Attach = Tuple.Create("Fil_ECS1", "a1same.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"A1ACC1", "01/01/2026", "31/01/2026"}))
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+        Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_AcctEnq_Add")
+        objChecker.Attach = Tuple.Create("Fil_ECS1", "a1same.xlsx", UploadRuleTests.FnWorkbook({"AcctID", "FromDt", "ToDt"}, {"A1ACC2", "01/02/2026", "28/02/2026"}))
+        objChecker.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"__EVENTTARGET", "BTNBtnSubmit"}})
+
+        For Each objUser In {Tuple.Create(objMaker, "MAKER", "A1ACC1"), Tuple.Create(objChecker, "CHECKER", "A1ACC2")}
+            objUser.Item1.PostBack(New Dictionary(Of String, String) From {{"CBOPurpose", "INT"}, {"TTDValuedt$TEXT", "15/01/2026"}, {"__EVENTTARGET", "BTNBtnGen"}})
+            Assert.Contains("The file has been uploaded.", objUser.Item1.Html)
+            Dim TblRows As DataTable = objApp.Query("SELECT RowXml FROM OM_UPLOAD WHERE FileName = 'a1same.xlsx' AND UsrId = @p0", objUser.Item2)
+            Assert.Equal(1, TblRows.Rows.Count)
+            Assert.Contains("<AcctID>" & objUser.Item3 & "</AcctID>", CStr(TblRows.Rows(0)("RowXml")))
+        Next
     End Sub
 
     ''' <summary>Opens the screen with a workbook chosen in its upload box, which these screens key their records on.</summary>
