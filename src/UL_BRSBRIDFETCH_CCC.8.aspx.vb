@@ -226,8 +226,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             dg.DataSource = dt
             dg.DataBind()
 
-            file = file.Replace("xlsx", "csv")
-            file = file.Replace("xls", "csv")
+            file = IO.Path.ChangeExtension(file, "csv")
             dg.RenderControl(htmlWrite)
             Response.Clear()
             Response.Buffer = True

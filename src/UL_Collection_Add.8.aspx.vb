@@ -154,8 +154,7 @@ Partial Public Class UL_Collection_Add
             dtgrdExportToExcel.DataBind()
 
 
-            FileName = FileName.Replace("xlsx", "csv")
-            FileName = FileName.Replace("xls", "csv")
+            FileName = Path.ChangeExtension(FileName, "csv")
 
             dtgrdExportToExcel.RenderControl(htmlTextWriter)
 

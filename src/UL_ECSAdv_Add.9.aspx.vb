@@ -177,8 +177,7 @@ Partial Public Class UL_ECSAdv_Add
             Dim Gridview1 As New DataGrid
             Gridview1.DataSource = dt
             Gridview1.DataBind()
-            FilepathName = FilepathName.Replace("xlsx", "csv")
-            FilepathName = FilepathName.Replace("xls", "csv")
+            FilepathName = Path.ChangeExtension(FilepathName, "csv")
             Gridview1.RenderControl(hw)
             Response.Clear()
             Response.Buffer = True

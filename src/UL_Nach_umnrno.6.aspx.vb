@@ -261,8 +261,7 @@ Partial Public Class UL_Nach_umnrno
 
             dgGrid.DataSource = dtOutput
             dgGrid.DataBind()
-            FileName = FileName.Replace("xlsx", "csv")
-            FileName = FileName.Replace("xls", "csv")
+            FileName = Path.ChangeExtension(FileName, "csv")
             dgGrid.RenderControl(hw)
             Response.Clear()
             Response.Buffer = True
