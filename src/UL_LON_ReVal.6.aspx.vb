@@ -441,11 +441,14 @@ Partial Public Class UL_LON_ReVal
         Try
             'Prereq table update, mandatory step
             SAMSessMutex.WaitOne()
-            FnAssignToDataset()
-            'mandatory step for updation
-            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            'mandatory step for updation
-            SAMSessMutex.ReleaseMutex()
+            Try
+                FnAssignToDataset()
+                'mandatory step for updation
+                FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+                'mandatory step for updation
+            Finally
+                SAMSessMutex.ReleaseMutex()
+            End Try
             ' FnSetToDB replies with two strings. Index 1 is loaded back into ColnEntVar and
             ' dsFlds by FuncGetXMLString, and index 0 becomes the return value. The reply must
             ' therefore hold at least two elements, or this line throws IndexOutOfRangeException.
@@ -465,11 +468,14 @@ Partial Public Class UL_LON_ReVal
         Try
             'Prereq table update, mandatory step
             SAMSessMutex.WaitOne()
-            FnAssignToDataset()
-            'mandatory step for updation
-            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            'mandatory step for updation
-            SAMSessMutex.ReleaseMutex()
+            Try
+                FnAssignToDataset()
+                'mandatory step for updation
+                FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+                'mandatory step for updation
+            Finally
+                SAMSessMutex.ReleaseMutex()
+            End Try
             Dim retarray() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(retarray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Prereq table update, mandatory step
@@ -484,11 +490,14 @@ Partial Public Class UL_LON_ReVal
         Try
             'Prereq table update, mandatory step
             SAMSessMutex.WaitOne()
-            FnAssignToDataset()
-            'mandatory step for updation
-            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            'mandatory step for updation
-            SAMSessMutex.ReleaseMutex()
+            Try
+                FnAssignToDataset()
+                'mandatory step for updation
+                FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+                'mandatory step for updation
+            Finally
+                SAMSessMutex.ReleaseMutex()
+            End Try
             ' CtlName and EventName go to the business layer with the dataset XML. The reply
             ' follows the same two-element layout as FnSetToDB.
             Dim UIEventRtnFuncs() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
@@ -504,10 +513,13 @@ Partial Public Class UL_LON_ReVal
     Public Function FnPageInitFuncs() As String
         Try
             SAMSessMutex.WaitOne()
-            'mandatory step for updation
-            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            'mandatory step for updation
-            SAMSessMutex.ReleaseMutex()
+            Try
+                'mandatory step for updation
+                FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+                'mandatory step for updation
+            Finally
+                SAMSessMutex.ReleaseMutex()
+            End Try
             ' FnAssignToDataset is not called here, so page init sends dsFlds as it already
             ' stands, not the current form values.
             Dim PageInitFuncs() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
