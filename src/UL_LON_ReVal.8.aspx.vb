@@ -642,7 +642,7 @@ Partial Public Class UL_LON_ReVal
                     FnFillcombo(CBOSATIS, "IntVar")
 
                 Case "CBOcersai"
-                    FnFillcombo(CBOSATIS, "Cersai")
+                    FnFillcombo(CBOCersai, "Cersai")
                 Case "CBOProperty"
                     FnFillcombo(CBOProperty, "Property")
 

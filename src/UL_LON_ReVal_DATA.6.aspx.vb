@@ -224,7 +224,7 @@ Partial Public Class UL_LON_ReVal_Data
                     FnFillcombo(CBOSATIS, "IntVar")
 
                 Case "CBOcersai"
-                    FnFillcombo(CBOSATIS, "Cersai")
+                    FnFillcombo(CBOCersai, "Cersai")
                 Case "CBOProperty"
                     FnFillcombo(CBOProperty, "Property")
 
