@@ -421,7 +421,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             ' Element 0 of the result is returned to the caller and element 1 is parsed back into
             ' ColnEntVar and dsFlds before FnExecuteTask runs.
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strBrMsg = objOMan.FnSetToDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds,
                                             StrErrMsg)), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strBrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -437,7 +437,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
             Dim strBrMsg() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             strBrMsg = objOMan.FnFetchFrmDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds,
                                                                            StrErrMsg)), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strBrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -452,7 +452,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
             Dim strBrMsg() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same fetch call as FnRetValues; any difference in the request comes only from
             ' collection values set before this point.
             strBrMsg = objOMan.FnFetchFrmDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds,
@@ -469,7 +469,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
             Dim strBrMsg() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same fetch call as FnRetValues; any difference in the request comes only from
             ' collection values set before this point.
             strBrMsg = objOMan.FnFetchFrmDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds,
@@ -485,7 +485,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Try
             Dim strBrMsg() As String
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Same fetch call as FnRetValues; any difference in the request comes only from
             ' collection values set before this point.
             strBrMsg = objOMan.FnFetchFrmDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds,
@@ -503,7 +503,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Dim strBrMsg() As String
             FnAssignToDataset()
 
-            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.Date.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' Follows the same order as FnSaveValues: stamp, serialise, call, then parse element 1
             ' back into the collections.
             strBrMsg = objOMan.FnDeleteFrmDB(CStr(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), blnAllowOverride)
