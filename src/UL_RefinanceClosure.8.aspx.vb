@@ -508,7 +508,7 @@ Partial Public Class UL_RefinanceClosure
         Try
             FnAssignToDataset()
             ' The stamp is the date in DateFormat, two spaces, then the time of day.
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat))
             Dim aryTmp(1) As String
             ' The returned array replaces aryTmp. Element 0 is the caller's result and element 1
             ' is the reply XML.
@@ -526,7 +526,7 @@ Partial Public Class UL_RefinanceClosure
     Public Function FnPrintValues()
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat))
             Dim aryTmp(1) As String
             aryTmp = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(aryTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
@@ -539,7 +539,7 @@ Partial Public Class UL_RefinanceClosure
     Public Function FnUIEventRtnFuncs(ByVal CtlName As String, ByVal EventName As String) As String
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat))
             Dim aryTmp(1) As String
             ' The control and event names go to the back end with the message so it can react to
             ' one UI event.
@@ -557,7 +557,7 @@ Partial Public Class UL_RefinanceClosure
     ''' </summary>
     Public Function FnPageInitFuncs() As String
         Try
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & TimeOfDay.ToString())
+            FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat))
             Dim aryTmp(1) As String
             aryTmp = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(aryTmp(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
