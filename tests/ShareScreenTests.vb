@@ -194,6 +194,19 @@ Public Class ShareScreenTests
     End Sub
 
     <Fact>
+    Public Sub DividendPaymentYearsAreTypedOnEntryAndLockedOnView()
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_DivPayment_Add")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTOprID", "S2DYR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTAcctID", "S2DA1", "TXTDinAmt", "40", "CBOCyID", "INR", "TXTFromYr", "2025", "TXTToYr", "2026")
+        Approve("UL_DivPayment_Add", "TXTOprID", "S2DYR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        Assert.Contains("<FromYr>2025</FromYr>", CStr(Stored("OM_DivPayLdgr", "001|S2DYR|14/12/2026|18|N")("DataXml")))
+
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_DivPayment_Add")
+        objMaker.Toolbar("V", "btnToolHidden", "TXTOprID", "S2DYR", "LBLBusnDt", "14/12/2026", "TTNInsGrpID", "18")
+        Assert.Matches("<input[^>]*value=""2026""[^>]*name=""TXTToYr""[^>]*disabled=", objMaker.Html)
+    End Sub
+
+    <Fact>
     Public Sub ImageWindowKeepsAnImageForItsAccountAndRefusesText()
         AddInstance("S2C22", "S2A22")
         AddInstance("S2C23", "S2A23")
