@@ -117,6 +117,18 @@ Public Class StaffScreenTests
     End Sub
 
     <Fact>
+    Public Sub ChangedLeaveTypeShowsItsOwnBalance()
+        AddEmployee("E5D1", "Meera Nair", "01/01/2026")
+        AddLeave("E5D1", "E5DV1", "CL", "02/12/2026", "03/12/2026")
+        Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_EmpLeave_Add")
+        objMaker.Toolbar("N", "btnToolHidden", LeaveKeys("E5D1", "E5DV2", "EL", "05/12/2026"))
+        Assert.Equal("30", Field(objMaker, "TXTBalDays"))
+        objMaker.Toolbar("Z", "btnToolHidden")
+        objMaker.Toolbar("N", "btnToolHidden", "TXTLeaveID", "E5DV2", "CBOLevTyp", "CL")
+        Assert.Equal("28", Field(objMaker, "TXTBalDays"))
+    End Sub
+
+    <Fact>
     Public Sub LeaveOfAnEmployeeNotApprovedIsRefused()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_EmpMst_Add")
         objMaker.Toolbar("N", "btnToolHidden", "CBOEmpType", "P", "TXTEmpNo", "E5E5")
