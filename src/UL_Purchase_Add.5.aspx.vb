@@ -35,7 +35,7 @@ Partial Public Class UL_Purchase_Add
     ''' <param name="xmlDoc">XmlDocument object</param>
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         ' Each call passes the XML document, an English caption, the XML key, and the resource
-        ' text read under the page name, "_" and a suffix. In most calls the suffix equals the
+        ' text read under the page name, "_" and a suffix. The suffix equals the
         ' XML key. A new label should be added with the same four arguments.
         Try
             ' The value taken from the hidden field prefixes every resource key below. For a
@@ -83,7 +83,7 @@ Partial Public Class UL_Purchase_Add
             Me.LTXTSellerCode.Text = FnAsgnCaptn(xmlDoc, "Seller Code", "SellerCode", objTdll.FNReadResource(strPageName & "_SellerCode", strlang, "CAPTION"))
             Me.LTXTAccountID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AccountID", objTdll.FNReadResource(strPageName & "_AccountID", strlang, "CAPTION"))
             Me.LTXTGN_AssetDetails.Text = FnAsgnCaptn(xmlDoc, "AssetDetails", "AssetDetails", objTdll.FNReadResource(strPageName & "_AssetDetails", strlang, "CAPTION"))
-            Me.LTXTAssetSubCategory.Text = FnAsgnCaptn(xmlDoc, "Branch Asset Id", "AssetSubCategory", objTdll.FNReadResource(strPageName & "_AssetDetails", strlang, "CAPTION"))
+            Me.LTXTAssetSubCategory.Text = FnAsgnCaptn(xmlDoc, "Branch Asset Id", "AssetSubCategory", objTdll.FNReadResource(strPageName & "_AssetSubCategory", strlang, "CAPTION"))
             Me.LTXTGN_GuranteeDetails.Text = FnAsgnCaptn(xmlDoc, "GuranteeDetails", "GuranteeDetails", objTdll.FNReadResource(strPageName & "_GuranteeDetails", strlang, "CAPTION"))
 
         Catch ex As Exception
