@@ -333,9 +333,8 @@ Partial Public Class UL_Collection_Add
                 ReDim SubSesValue(2)
                 SubSesValue = FnSplit(DSValue(j), "|")
 
-                ' Each non-empty entry needs a "|". Without one, SubSesValue has a single element
-                ' and reading index 1 throws.
-                If SubSesValue(0) = "" Then Continue For
+                ' An entry without a "|" has no value and is skipped.
+                If SubSesValue(0) = "" OrElse SubSesValue.Length < 2 Then Continue For
 
 
                 Session(SubSesValue(0)) = SubSesValue(1)

@@ -250,10 +250,10 @@ Partial Public Class UL_15GH_mst_Add
                 For i = 0 To IntLen
                     If Not ArrRows(i) = "" Then
                         ReDim ArrCols(2)
-                        ' Split replaces the array from the ReDim. Every non-empty entry needs a
-                        ' "|", or reading ArrCols(1) throws. Text after a second "|" is dropped.
+                        ' Split replaces the array from the ReDim. An entry without a "|" is
+                        ' skipped. Text after a second "|" is dropped.
                         ArrCols = FnSplit(ArrRows(i), "|")
-                        If Not ArrCols(0) = "" Then
+                        If Not ArrCols(0) = "" AndAlso ArrCols.Length > 1 Then
                             Session(ArrCols(0)) = ArrCols(1)
                         End If
                     End If

@@ -276,10 +276,10 @@ Partial Public Class UL_AcctEnq_Add
                         ReDim ArrSessions(2)
                         ' Each entry has the form "key|value". For example, "A|1,B|2" sets
                         ' Session("A") = "1" and Session("B") = "2". A non-empty entry with no "|"
-                        ' throws on ArrSessions(1). Text after a second "|" is ignored.
+                        ' is skipped. Text after a second "|" is ignored.
                         ArrSessions = FnSplit(arrOM(i), "|")
                         ' Entries with an empty key are skipped.
-                        If ArrSessions(0) <> "" Then
+                        If ArrSessions(0) <> "" AndAlso ArrSessions.Length > 1 Then
                             Session(ArrSessions(0)) = ArrSessions(1)
                         End If
                     End If

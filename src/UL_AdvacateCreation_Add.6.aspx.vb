@@ -316,10 +316,10 @@ Partial Public Class UL_AdvacateCreation_Add
 
                 For y = 0 To lenY
                     If ArrColVal(y) <> "" Then
-                        ' Each non-empty entry must contain "|", because index 1 is read. Anything
-                        ' after a second "|" is ignored, so "A|1|x" stores "1".
+                        ' An entry without "|" is skipped. Anything after a second "|" is ignored,
+                        ' so "A|1|x" stores "1".
                         ArrSession = FnSplit(ArrColVal(y), "|")
-                        If ArrSession(0) <> "" Then
+                        If ArrSession(0) <> "" AndAlso ArrSession.Length > 1 Then
                             Session.Item(ArrSession(0)) = ArrSession(1)
                         End If
                     End If

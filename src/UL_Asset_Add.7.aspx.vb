@@ -273,7 +273,7 @@ Partial Public Class UL_Asset_Add
                     If strToken <> "" Then
                         ReDim StrRtnSplitValue(2)
                         StrRtnSplitValue = FnSplit(strToken, "|")
-                        If StrRtnSplitValue(0) <> "" Then
+                        If StrRtnSplitValue(0) <> "" AndAlso StrRtnSplitValue.Length > 1 Then
                             Session(StrRtnSplitValue(0)) = StrRtnSplitValue(1)
                         End If
                     End If

@@ -241,7 +241,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     If StrOMSessCol(introw) <> "" Then
                         Dim strOmColVal(2) As String
                         strOmColVal = FnSplit(StrOMSessCol(introw), "|")
-                        If strOmColVal(0) <> "" Then
+                        If strOmColVal(0) <> "" AndAlso strOmColVal.Length > 1 Then
                             Session(strOmColVal(0)) = strOmColVal(1)
                         End If
                     End If

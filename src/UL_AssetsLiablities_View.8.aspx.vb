@@ -200,7 +200,7 @@ Partial Public Class UL_AssetsLiablities_View
 
             ' The value has the form "key|value,key|value". For example, "A|1,B|2" sets
             ' Session("A") = "1" and Session("B") = "2". Empty entries and entries with an empty
-            ' key are skipped. Every other entry must contain a "|".
+            ' key are skipped, and so are entries without a "|".
             If Not FnRtnColValue("evOMSessionValue") = "" Then
                 Dim Arr1() As String
                 Dim Arr2(2) As String
@@ -210,7 +210,7 @@ Partial Public Class UL_AssetsLiablities_View
                 For i = 0 To Length
                     If Not Arr1(i) = "" Then
                         Arr2 = FnSplit(Arr1(i), "|")
-                        If Not Arr2(0) = "" Then Session(Arr2(0)) = Arr2(1)
+                        If Not Arr2(0) = "" AndAlso Arr2.Length > 1 Then Session(Arr2(0)) = Arr2(1)
                     End If
                 Next
             End If

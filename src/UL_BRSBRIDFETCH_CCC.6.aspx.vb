@@ -303,7 +303,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         StrSess = FnSplit(SessPair(intXCnt), "|")
 
                         ' Pairs with an empty key are skipped.
-                        If Not StrSess(0) = "" Then Session(StrSess(0)) = StrSess(1)
+                        If Not StrSess(0) = "" AndAlso StrSess.Length > 1 Then Session(StrSess(0)) = StrSess(1)
                     End If
                 Next
             End If

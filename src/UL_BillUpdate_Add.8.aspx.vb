@@ -272,7 +272,7 @@ Partial Public Class UL_BillUpdate_Add
                         ' The declared size has no effect; the split result replaces the array.
                         Dim StrArrAssgn(2) As String
                         StrArrAssgn = FnSplit(StrArray(IntCnt), "|")
-                        If Not StrArrAssgn(0) = "" Then
+                        If Not StrArrAssgn(0) = "" AndAlso StrArrAssgn.Length > 1 Then
                             Session(StrArrAssgn(0)) = StrArrAssgn(1)
                         End If
                     End If

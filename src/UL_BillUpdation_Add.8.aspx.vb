@@ -217,14 +217,13 @@ Partial Public Class UL_BillUpdation_Add
         Try
             If FnRtnColValue("evOMSessionValue") <> "" Then
                 ' Expects "key|value,key|value". For example, "BRN|01,EMP|42" sets Session("BRN")
-                ' = "01" and Session("EMP") = "42". A pair without "|" leaves KeyValue(1) out of
-                ' range, and the exception is rethrown.
+                ' = "01" and Session("EMP") = "42". A pair without "|" is skipped.
                 Dim SessVals() As String = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
                 For SessCount As Integer = 0 To SessVals.Length - 1
                     If SessVals(SessCount) <> "" Then
                         Dim KeyValue(2) As String
                         KeyValue = FnSplit(SessVals(SessCount), "|")
-                        If KeyValue(0) <> "" Then
+                        If KeyValue(0) <> "" AndAlso KeyValue.Length > 1 Then
                             Session(KeyValue(0)) = KeyValue(1)
                         End If
                     End If

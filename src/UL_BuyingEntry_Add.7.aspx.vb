@@ -225,7 +225,7 @@ Partial Public Class UL_BuyingEntry_Add
                     If strSessValueList(intSessCtr) <> "" Then
                         Dim tmpSessID(2) As String
                         tmpSessID = FnSplit(strSessValueList(intSessCtr), "|")
-                        If tmpSessID(0) <> "" Then
+                        If tmpSessID(0) <> "" AndAlso tmpSessID.Length > 1 Then
                             Session(tmpSessID(0)) = tmpSessID(1)
                         End If
                     End If

@@ -258,7 +258,7 @@ Partial Public Class UL_BuyingEntry_View
                     If strArrValue(intCtr) <> "" Then
                         ReDim strArrVar(2)
                         strArrVar = FnSplit(strArrValue(intCtr), "|")
-                        If strArrVar(0) <> "" Then Session(strArrVar(0)) = strArrVar(1)
+                        If strArrVar(0) <> "" AndAlso strArrVar.Length > 1 Then Session(strArrVar(0)) = strArrVar(1)
                     End If
                 Next
             End If

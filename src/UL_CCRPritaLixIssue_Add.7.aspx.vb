@@ -228,8 +228,8 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
 
     ''' <summary>
     ''' evOMSessionValue holds "key|value" pairs separated by commas; "A|1,B|2" sets Session("A") to
-    ''' "1" and Session("B") to "2". Empty entries and empty keys are skipped; every other entry
-    ''' needs a pipe, and text after a second pipe is dropped.
+    ''' "1" and Session("B") to "2". Empty entries, empty keys and entries without a pipe are
+    ''' skipped, and text after a second pipe is dropped.
     ''' </summary>
     Private Function FnAssgnSessValFrmOM() As Object
         Try
@@ -246,7 +246,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                         ' pair.
                         ReDim SesKeyPair(2)
                         SesKeyPair = FnSplit(StrMulCol(I), "|")
-                        If Not SesKeyPair(0) = "" Then
+                        If Not SesKeyPair(0) = "" AndAlso SesKeyPair.Length > 1 Then
                             Session(SesKeyPair(0)) = SesKeyPair(1)
                         End If
                     End If

@@ -263,7 +263,7 @@ Partial Public Class UL_Cersai_Bulk
                     If Not spltValue(Cnt) = "" Then
                         ReDim AcKeys(2)
                         AcKeys = FnSplit(spltValue(Cnt), "|")
-                        If Not AcKeys(0) = "" Then
+                        If Not AcKeys(0) = "" AndAlso AcKeys.Length > 1 Then
                             Session.Item(AcKeys(0)) = AcKeys(1)
                         End If
                     End If

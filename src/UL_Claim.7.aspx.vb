@@ -230,11 +230,10 @@ Partial Public Class UL_Claim
                 For b = 0 To StrSessionValue.Length - 1
                     If StrSessionValue(b) <> "" Then
                         ReDim strSesAftEValue(2)
-                        ' Each entry must be "key|value". An entry without "|" makes index 1 below
-                        ' throw, and any text after a second "|" is dropped, so "A|1|2" stores
-                        ' "1".
+                        ' Each entry must be "key|value". An entry without "|" is skipped, and any
+                        ' text after a second "|" is dropped, so "A|1|2" stores "1".
                         strSesAftEValue = FnSplit(StrSessionValue(b), "|")
-                        If strSesAftEValue(0) <> "" Then
+                        If strSesAftEValue(0) <> "" AndAlso strSesAftEValue.Length > 1 Then
                             Session(strSesAftEValue(0)) = strSesAftEValue(1)
                         End If
                     End If

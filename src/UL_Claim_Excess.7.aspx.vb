@@ -211,7 +211,7 @@ Partial Public Class UL_Claim_Excess
                     If StrSessionPair(i) <> "" Then
                         Dim StrSessionPairTmp(2) As String
                         StrSessionPairTmp = FnSplit(StrSessionPair(i), "|")
-                        If StrSessionPairTmp(0) <> "" Then
+                        If StrSessionPairTmp(0) <> "" AndAlso StrSessionPairTmp.Length > 1 Then
                             Session(StrSessionPairTmp(0)) = StrSessionPairTmp(1)
                         End If
                     End If

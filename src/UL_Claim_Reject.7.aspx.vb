@@ -206,7 +206,7 @@ Partial Public Class UL_Claim_Reject
                         ReDim strArSesValues(2)
                         ' The ReDim above is discarded, because Split returns a new array.
                         strArSesValues = FnSplit(strArSesSprtdVals(i), "|")
-                        If strArSesValues(0) <> "" Then
+                        If strArSesValues(0) <> "" AndAlso strArSesValues.Length > 1 Then
                             Session(strArSesValues(0)) = strArSesValues(1)
                         End If
                     End If

@@ -244,7 +244,7 @@ Partial Public Class UL_Claim_Replinish
                         ' skipped.
                         ReDim arrSplitSessionItem(2)
                         arrSplitSessionItem = FnSplit(arrSplitSession(intSessIcnt), "|")
-                        If arrSplitSessionItem(0) <> "" Then
+                        If arrSplitSessionItem(0) <> "" AndAlso arrSplitSessionItem.Length > 1 Then
                             Session(arrSplitSessionItem(0)) = arrSplitSessionItem(1)
                         End If
                     End If

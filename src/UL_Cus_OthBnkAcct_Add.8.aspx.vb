@@ -220,7 +220,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     If Aryval(i) <> "" Then
                         ReDim ArraySessionKeyVal(2)
                         ArraySessionKeyVal = FnSplit(Aryval(i), "|")
-                        If ArraySessionKeyVal(0) <> "" Then
+                        If ArraySessionKeyVal(0) <> "" AndAlso ArraySessionKeyVal.Length > 1 Then
                             Session(ArraySessionKeyVal(0)) = ArraySessionKeyVal(1)
                         End If
                     End If

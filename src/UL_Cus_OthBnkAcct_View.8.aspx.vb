@@ -248,7 +248,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     If strPrntSessVar(i) <> "" Then
                         ReDim strSessnVal(2)
                         strSessnVal = FnSplit(strPrntSessVar(i), "|")
-                        If strSessnVal(0) <> "" Then
+                        If strSessnVal(0) <> "" AndAlso strSessnVal.Length > 1 Then
                             Session(strSessnVal(0)) = strSessnVal(1)
                         End If
                     End If

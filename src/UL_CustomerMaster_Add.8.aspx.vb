@@ -232,7 +232,7 @@ Partial Public Class UL_CustomerMaster_Add
                         ' This array is replaced by the result of FnSplit on the next line.
                         Dim ResultArr As String() = New String(2) {}
                         ResultArr = FnSplit(StrSessArrays(cntIno), "|")
-                        If ResultArr(0) <> "" Then
+                        If ResultArr(0) <> "" AndAlso ResultArr.Length > 1 Then
 
                             Session(ResultArr(0)) = ResultArr(1)
                         End If

@@ -250,10 +250,10 @@ Partial Public Class UL_CustomerMaster_View
                 For intCounter = 0 To intCount
                     If strKeyVal(intCounter) <> "" Then
                         Dim strNewKeyVal(2) As String
-                        ' Each non-empty entry must contain a pipe, e.g. "BrId|001,CusID|C42" sets
-                        ' Session("BrId") = "001"; an entry without one has no index 1 and throws.
+                        ' Each entry is key|value, e.g. "BrId|001,CusID|C42" sets Session("BrId") =
+                        ' "001"; an entry without a pipe is skipped.
                         strNewKeyVal = FnSplit(strKeyVal(intCounter), "|")
-                        If strNewKeyVal(0) <> "" Then
+                        If strNewKeyVal(0) <> "" AndAlso strNewKeyVal.Length > 1 Then
                             Session(strNewKeyVal(0)) = strNewKeyVal(1)
                         End If
                     End If

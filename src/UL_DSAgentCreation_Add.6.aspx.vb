@@ -266,10 +266,9 @@ Partial Public Class UL_DSAgentCreation_Add
                     'Stores The External Key Value
                     If Not StrData(IntCnt) = "" Then
                         ReDim StrDetKeyValue(2)
-                        ' An entry with no "|" splits into a single element, so reading index 1
-                        ' throws and the exception is rethrown.
+                        ' An entry with no "|" splits into a single element and is skipped.
                         StrDetKeyValue = FnSplit(StrData(IntCnt), "|")
-                        If Not StrDetKeyValue(0) = "" Then
+                        If Not StrDetKeyValue(0) = "" AndAlso StrDetKeyValue.Length > 1 Then
                             'Assign Key Values to Query String
                             Session(StrDetKeyValue(0)) = StrDetKeyValue(1)
                         End If

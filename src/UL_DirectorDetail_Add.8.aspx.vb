@@ -115,11 +115,10 @@ Partial Public Class UL_DirectorDetail_Add
                 For index = 0 To KeyLength
                     If StrKeyFld(index) <> "" Then
                         Dim StrSplit(2) As String
-                        ' Each non-empty entry needs a "|"; without one, index 1 is out of range
-                        ' and the exception is rethrown. Text after a second "|" is dropped. An
-                        ' entry with an empty tag is skipped.
+                        ' An entry without a "|" or with an empty tag is skipped. Text after a
+                        ' second "|" is dropped.
                         StrSplit = FnSplit(StrKeyFld(index), "|")
-                        If StrSplit(0) <> "" Then Session(StrSplit(0)) = StrSplit(1)
+                        If StrSplit(0) <> "" AndAlso StrSplit.Length > 1 Then Session(StrSplit(0)) = StrSplit(1)
                     End If
                 Next
             End If

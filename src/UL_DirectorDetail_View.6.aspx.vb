@@ -483,7 +483,7 @@ Partial Public Class UL_DirectorDetail_View
                     If StrSsns(intICount) <> "" Then
                         TempStr = New String(2) {}
                         TempStr = FnSplit(StrSsns(intICount), "|")
-                        If TempStr(0) <> "" Then
+                        If TempStr(0) <> "" AndAlso TempStr.Length > 1 Then
                             Session(TempStr(0)) = TempStr(1)
                         End If
                     End If

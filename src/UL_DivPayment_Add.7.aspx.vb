@@ -636,7 +636,7 @@ Partial Public Class UL_DivPayment_Add
                     If StrOMSESSIONVAR(Cnt) <> "" Then
                         ReDim StrOneSESSIONVAR(2)
                         StrOneSESSIONVAR = FnSplit(StrOMSESSIONVAR(Cnt), "|")
-                        If StrOneSESSIONVAR(0) <> "" Then
+                        If StrOneSESSIONVAR(0) <> "" AndAlso StrOneSESSIONVAR.Length > 1 Then
                             Session(StrOneSESSIONVAR(0)) = StrOneSESSIONVAR(1)
                         End If
                     End If

@@ -299,9 +299,8 @@ Partial Public Class UL_DividendEntry_Add
     End Function
     ''' <summary>
     ''' evOMSessionValue is read as "key|value,key|value"; for example "A|1,B|2" sets
-    ''' Session("A")="1" and Session("B")="2". Every non-empty entry must contain "|", or reading
-    ''' strValue(1) throws. Parts after a second "|" are ignored, and entries with an empty key are
-    ''' skipped.
+    ''' Session("A")="1" and Session("B")="2". Parts after a second "|" are ignored, and entries
+    ''' without a "|" or with an empty key are skipped.
     ''' </summary>
     Private Function FnAssgnSessValFrmOM()
         '   Object Name   :  FnAssgnSessValFrmOM
@@ -315,7 +314,7 @@ Partial Public Class UL_DividendEntry_Add
                     If Not arrSess(iCnt) = "" Then
                         ReDim strValue(2)
                         strValue = FnSplit(arrSess(iCnt), "|")
-                        If Not strValue(0) = "" Then Session(strValue(0)) = strValue(1)
+                        If Not strValue(0) = "" AndAlso strValue.Length > 1 Then Session(strValue(0)) = strValue(1)
                     End If
                 Next
             End If

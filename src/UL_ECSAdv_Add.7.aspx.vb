@@ -244,7 +244,7 @@ Partial Public Class UL_ECSAdv_Add
 
     ''' <summary>
     ''' evOMSessionValue is "key|value,key|value", e.g. "A|1,B|2" sets Session("A")="1" and
-    ''' Session("B")="2". Each non-empty entry needs a "|", and segments after the second are
+    ''' Session("B")="2". An entry without a "|" is skipped, and segments after the second are
     ''' ignored.
     ''' </summary>
     Private Function FnAssgnSessValFrmOM()
@@ -258,7 +258,7 @@ Partial Public Class UL_ECSAdv_Add
                     If StrArySess(AryIndx) <> "" Then
                         Dim StrSessKyVal(2) As String
                         StrSessKyVal = FnSplit(StrArySess(AryIndx), "|")
-                        If StrSessKyVal(0) <> "" Then
+                        If StrSessKyVal(0) <> "" AndAlso StrSessKyVal.Length > 1 Then
                             Session(StrSessKyVal(0)) = StrSessKyVal(1)
                         End If
                     End If

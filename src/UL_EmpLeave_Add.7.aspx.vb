@@ -285,7 +285,7 @@ Partial Public Class UL_EmpLeave_Add
                     If StrRows(y) <> "" Then
                         ReDim StrCols(2)
                         StrCols = FnSplit(StrRows(y), "|") 'AgID|999,
-                        If StrCols(0) <> "" Then
+                        If StrCols(0) <> "" AndAlso StrCols.Length > 1 Then
                             ' Each key|value pair becomes a session entry; a later duplicate key
                             ' overwrites an earlier one.
                             Session(StrCols(0)) = StrCols(1)

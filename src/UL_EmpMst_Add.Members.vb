@@ -553,7 +553,7 @@ Partial Public Class UL_EmpMst_Add
                 For y = 0 To StrRows.Length - 1
                     If StrRows(y) <> "" Then
                         StrCols = FnSplit(StrRows(y), "|")
-                        If StrCols(0) <> "" Then
+                        If StrCols(0) <> "" AndAlso StrCols.Length > 1 Then
                             Session(StrCols(0)) = StrCols(1)
                         End If
                     End If

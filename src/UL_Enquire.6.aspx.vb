@@ -262,11 +262,10 @@ Partial Public Class UL_Enquire
                 For intCnt = 0 To intUBound
                     If StrSessVals(intCnt) <> "" Then
                         ReDim StrSessPair(2)
-                        ' The split replaces the array sized above. Each non-empty entry must
-                        ' contain a "|", or reading element 1 throws. Any parts after the second
-                        ' are ignored.
+                        ' The split replaces the array sized above. An entry without a "|" is
+                        ' skipped. Any parts after the second are ignored.
                         StrSessPair = FnSplit(StrSessVals(intCnt), "|")
-                        If StrSessPair(0) <> "" Then
+                        If StrSessPair(0) <> "" AndAlso StrSessPair.Length > 1 Then
                             Session(StrSessPair(0)) = StrSessPair(1)
                         End If
                     End If

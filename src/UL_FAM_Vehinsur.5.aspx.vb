@@ -408,7 +408,7 @@ Partial Public Class UL_FAM_Vehinsur
                     If Not SessValues(intSessCnt) = "" Then
                         ReDim SessValue(2)
                         SessValue = FnSplit(SessValues(intSessCnt), "|")
-                        If Not SessValue(0) = "" Then
+                        If Not SessValue(0) = "" AndAlso SessValue.Length > 1 Then
                             Session(SessValue(0)) = SessValue(1)
                         End If
                     End If

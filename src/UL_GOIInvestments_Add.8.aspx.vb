@@ -270,9 +270,8 @@ Partial Public Class UL_GOIInvestments_Add
                     If OMSession(i) <> "" Then
                         ReDim SeperateSession(2)
                         SeperateSession = FnSplit(OMSession(i), "|")
-                        ' Each non-empty entry must hold a pipe, since SeperateSession(1) is
-                        ' read.
-                        If SeperateSession(0) <> "" Then
+                        ' An entry without a pipe has no SeperateSession(1) and is skipped.
+                        If SeperateSession(0) <> "" AndAlso SeperateSession.Length > 1 Then
                             Session(SeperateSession(0)) = SeperateSession(1)
                         End If
                     End If

@@ -302,7 +302,7 @@ Partial Public Class UL_GOIInvestments_View
                     If SessArr(intSessVar) <> "" Then
                         Dim splSessArr(2) As String
                         splSessArr = FnSplit(SessArr(intSessVar), "|")
-                        If splSessArr(0) <> "" Then
+                        If splSessArr(0) <> "" AndAlso splSessArr.Length > 1 Then
                             ' Only the text between the first and second pipe is stored, so
                             ' "K|a|b" sets Session("K") to "a".
                             Session(splSessArr(0)) = splSessArr(1)

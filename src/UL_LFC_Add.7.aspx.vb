@@ -295,7 +295,7 @@ Partial Public Class UL_LFC_Add
                 For j = 0 To StrCnt
                     If Not StrVariables(j) = "" Then
                         StrNameValue = FnSplit(StrVariables(j), "|")
-                        If Not StrNameValue(0) = "" Then Session(StrNameValue(0)) = StrNameValue(1)
+                        If Not StrNameValue(0) = "" AndAlso StrNameValue.Length > 1 Then Session(StrNameValue(0)) = StrNameValue(1)
                     End If
                 Next
             End If

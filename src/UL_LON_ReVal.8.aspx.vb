@@ -612,7 +612,7 @@ Partial Public Class UL_LON_ReVal
                 For intMinRow = 0 To intMaxRow
                     If arrstrSession(intMinRow) <> "" Then
                         arrSingleSess = FnSplit(arrstrSession(intMinRow), "|")
-                        If arrSingleSess(0) <> "" Then
+                        If arrSingleSess(0) <> "" AndAlso arrSingleSess.Length > 1 Then
                             Session(arrSingleSess(0)) = arrSingleSess(1)
                         End If
                     End If

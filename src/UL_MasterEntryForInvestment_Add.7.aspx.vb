@@ -237,10 +237,10 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                     If StrSepVal(IntCnt) <> "" Then
                         ReDim StrAspKeyVal(2)
                         ' Entries have the form key|value, e.g. "A|1,B|2" sets Session("A") = "1"
-                        ' and Session("B") = "2". A non-empty entry must contain "|", and only the
+                        ' and Session("B") = "2". An entry without "|" is skipped, and only the
                         ' text between the first and second "|" is stored.
                         StrAspKeyVal = FnSplit(StrSepVal(IntCnt), "|")
-                        If StrAspKeyVal(0) <> "" Then Session.Item(StrAspKeyVal(0)) = StrAspKeyVal(1)
+                        If StrAspKeyVal(0) <> "" AndAlso StrAspKeyVal.Length > 1 Then Session.Item(StrAspKeyVal(0)) = StrAspKeyVal(1)
                     End If
                 Next
             End If

@@ -248,7 +248,7 @@ Partial Public Class UL_MutualFundOpening_Add
                         Dim chrSessFldwisevalue(2) As String
                         chrSessFldwisevalue = FnSplit(chrSessFld(intCnt), "|")
 
-                        If chrSessFldwisevalue(0) <> "" Then
+                        If chrSessFldwisevalue(0) <> "" AndAlso chrSessFldwisevalue.Length > 1 Then
                             Session(chrSessFldwisevalue(0)) = chrSessFldwisevalue(1)
                         End If
                     End If

@@ -235,11 +235,11 @@ Partial Public Class UL_Nach_mst_Add
                 For i = 0 To Cntr
                     If Not StrSess(i) = "" Then
                         ReDim StrSessId(2)
-                        ' Split replaces the ReDim array. Every non-empty entry must contain "|",
-                        ' or index 1 is out of range. Text after a second "|" is dropped. Example:
+                        ' Split replaces the ReDim array. An entry without "|" is skipped, and
+                        ' text after a second "|" is dropped. Example:
                         ' "BR|001,AC|123" sets Session("BR")="001" and Session("AC")="123".
                         StrSessId = FnSplit(StrSess(i), "|")
-                        If Not StrSessId(0) = "" Then
+                        If Not StrSessId(0) = "" AndAlso StrSessId.Length > 1 Then
                             Session(StrSessId(0)) = StrSessId(1)
                         End If
                     End If

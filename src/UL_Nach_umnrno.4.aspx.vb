@@ -253,11 +253,10 @@ Partial Public Class UL_Nach_umnrno
                 For i = 0 To OutSessionValue.Length - 1
                     If OutSessionValue(i) <> "" Then
                         Dim TmpSplit1(2) As String
-                        ' Every non-empty entry must contain "|". Without it the value index is
-                        ' out of range and the exception is rethrown. Text after a second "|" is
-                        ' dropped.
+                        ' An entry without "|" has no value and is skipped. Text after a second
+                        ' "|" is dropped.
                         TmpSplit1 = FnSplit(OutSessionValue(i), "|")
-                        If TmpSplit1(0) <> "" Then
+                        If TmpSplit1(0) <> "" AndAlso TmpSplit1.Length > 1 Then
                             Session(TmpSplit1(0)) = TmpSplit1(1)
                         End If
                     End If

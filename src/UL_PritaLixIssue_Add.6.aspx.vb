@@ -280,7 +280,7 @@ Partial Public Class UL_PritaLixIssue_Add
                     If strOMSessionValues(i) <> "" Then
                         ReDim strSessionValuesTot(2)
                         strSessionValuesTot = FnSplit(strOMSessionValues(i), "|")
-                        If strSessionValuesTot(0) <> "" Then
+                        If strSessionValuesTot(0) <> "" AndAlso strSessionValuesTot.Length > 1 Then
                             Session(strSessionValuesTot(0)) = strSessionValuesTot(1)
                         End If
                     End If

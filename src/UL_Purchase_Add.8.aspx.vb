@@ -284,7 +284,7 @@ Partial Public Class UL_Purchase_Add
                     If StrArrKeyValueTab(i) <> "" Then
                         ReDim StrArrKeyValuePair(2)
                         StrArrKeyValuePair = FnSplit(StrArrKeyValueTab(i), "|")
-                        If StrArrKeyValuePair(0) <> "" Then
+                        If StrArrKeyValuePair(0) <> "" AndAlso StrArrKeyValuePair.Length > 1 Then
                             Session(StrArrKeyValuePair(0)) = StrArrKeyValuePair(1)
                         End If
                     End If

@@ -264,10 +264,10 @@ Partial Public Class UL_Purchase_View
                 For IntSessionCnt = 0 To AryOMSession.Length - 1
                     If AryOMSession(IntSessionCnt) <> "" Then
                         Dim AryTmpSession(2) As String
-                        ' Split replaces the declared array. A non-empty entry therefore needs a
-                        ' "|" so that index 1 exists, and any text after a second "|" is dropped.
+                        ' Split replaces the declared array. An entry without a "|" is skipped,
+                        ' and any text after a second "|" is dropped.
                         AryTmpSession = FnSplit(AryOMSession(IntSessionCnt), "|")
-                        If AryTmpSession(0) <> "" Then
+                        If AryTmpSession(0) <> "" AndAlso AryTmpSession.Length > 1 Then
                             Session(CStr(AryTmpSession(0))) = CStr(AryTmpSession(1))
                         End If
                     End If

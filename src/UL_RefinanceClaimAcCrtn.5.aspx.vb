@@ -263,7 +263,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         ' This ReDim is replaced by the array FnSplit returns.
                         ReDim strFinalValue(2)
                         strFinalValue = FnSplit(strvalue(intCnt), "|")
-                        If strFinalValue(0) <> "" Then
+                        If strFinalValue(0) <> "" AndAlso strFinalValue.Length > 1 Then
                             Session(strFinalValue(0)) = strFinalValue(1)
                         End If
                     End If

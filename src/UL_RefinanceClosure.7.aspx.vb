@@ -206,7 +206,7 @@ Partial Public Class UL_RefinanceClosure
                     If ArrOMVal(lValue) <> vbNullString Then
                         ReDim strVal(2)
                         strVal = FnSplit(ArrOMVal(lValue), "|")
-                        If strVal(0) <> vbNullString Then
+                        If strVal(0) <> vbNullString AndAlso strVal.Length > 1 Then
                             Session(strVal(0)) = strVal(1)
                         End If
                     End If

@@ -196,7 +196,7 @@ Partial Public Class UL_RefinanceMst
                         Dim arrSessionVar(2) As String
                         ' The Split result replaces the two-element array declared above.
                         arrSessionVar = FnSplit(arrSession(intRQCnt), "|")
-                        If arrSessionVar(0) <> "" Then
+                        If arrSessionVar(0) <> "" AndAlso arrSessionVar.Length > 1 Then
                             Session(arrSessionVar(0)) = arrSessionVar(1)
                         End If
                     End If

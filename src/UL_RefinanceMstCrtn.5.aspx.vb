@@ -225,7 +225,7 @@ Partial Public Class UL_RefinanceMstCrtn : Inherits System.Web.UI.Page
                     If strVal(intRCnt) <> "" Then
                         ReDim strList(2)
                         strList = FnSplit(strVal(intRCnt), "|")
-                        If strList(0) <> "" Then
+                        If strList(0) <> "" AndAlso strList.Length > 1 Then
                             Session(strList(0)) = strList(1)
                         End If
                     End If

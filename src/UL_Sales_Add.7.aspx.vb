@@ -264,8 +264,7 @@ Partial Public Class UL_Sales_Add
 
                 Dim strSessionArray() As String, strSessArrayValue() As String, i As Integer, SessLen As Integer
                 ' Expected format is "key|value,key|value". Example: "A|1,B|2" sets
-                ' Session("A")="1" and Session("B")="2". Each non-empty entry needs a "|", or
-                ' reading index 1 throws.
+                ' Session("A")="1" and Session("B")="2". An entry without a "|" is skipped.
                 strSessionArray = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
 
                 SessLen = strSessionArray.Length - 1
@@ -274,7 +273,7 @@ Partial Public Class UL_Sales_Add
                     If strSessionArray(i) <> "" Then
                         ReDim strSessArrayValue(2)
                         strSessArrayValue = FnSplit(strSessionArray(i), "|")
-                        If strSessArrayValue(0) <> "" Then
+                        If strSessArrayValue(0) <> "" AndAlso strSessArrayValue.Length > 1 Then
                             Session.Item(strSessArrayValue(0)) = strSessArrayValue(1)
                         End If
                     End If

@@ -290,7 +290,7 @@ Partial Public Class UL_Selling_Add
                     If Not arrSessAndVal(intSes) = "" Then
                         Dim arrKeysAndVal(2) As String
                         arrKeysAndVal = FnSplit(arrSessAndVal(intSes), "|")
-                        If Not arrKeysAndVal(0) = "" Then
+                        If Not arrKeysAndVal(0) = "" AndAlso arrKeysAndVal.Length > 1 Then
                             Session(arrKeysAndVal(0)) = arrKeysAndVal(1)
                         End If
                     End If

@@ -261,7 +261,7 @@ Partial Public Class UL_Servtax_mst_Add
                     If Not StrArrVal(j) = "" Then
                         Dim StrArrValSes(2) As String
                         StrArrValSes = FnSplit(StrArrVal(j), "|")
-                        If Not StrArrValSes(0) = "" Then
+                        If Not StrArrValSes(0) = "" AndAlso StrArrValSes.Length > 1 Then
                             Session(StrArrValSes(0)) = StrArrValSes(1)
                         End If
                     End If

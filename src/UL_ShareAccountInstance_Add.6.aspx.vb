@@ -295,10 +295,10 @@ Partial Public Class UL_ShareAccountInstance_Add
                     If StrSessVals(intCnt) <> "" Then
                         ReDim StrSessPair(2)
                         StrSessPair = FnSplit(StrSessVals(intCnt), "|")
-                        ' Each entry must have the form name|value, or there is no element 1 to
-                        ' read. For example "A|1,B|2" sets Session("A") to "1" and Session("B") to
-                        ' "2". Empty entries, such as one left by a trailing comma, are skipped.
-                        If StrSessPair(0) <> "" Then Session(StrSessPair(0)) = StrSessPair(1)
+                        ' Each entry has the form name|value. For example "A|1,B|2" sets
+                        ' Session("A") to "1" and Session("B") to "2". Empty entries, such as one
+                        ' left by a trailing comma, and entries without a "|" are skipped.
+                        If StrSessPair(0) <> "" AndAlso StrSessPair.Length > 1 Then Session(StrSessPair(0)) = StrSessPair(1)
                     End If
                 Next
             End If

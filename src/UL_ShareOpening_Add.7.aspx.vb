@@ -240,7 +240,7 @@ Partial Public Class UL_ShareOpening_Add
     ''' evOMSessionValue holds comma-separated "key|value" pairs. For example, "BRID|001,USR|A" sets
     ''' Session("BRID") = "001" and Session("USR") = "A". Empty pairs and pairs with an empty key
     ''' are skipped, and anything after a second "|" is ignored. A pair without "|" has no value
-    ''' element, so the index raises an exception.
+    ''' element and is skipped too.
     ''' </summary>
     Private Function FnAssgnSessValFrmOM()
         Try
@@ -255,7 +255,7 @@ Partial Public Class UL_ShareOpening_Add
                     If Not arrTempSplitVals(intArCounter) = "" Then
                         ReDim strTempVals(2)
                         strTempVals = FnSplit(arrTempSplitVals(intArCounter), "|")
-                        If Not strTempVals(0) = "" Then
+                        If Not strTempVals(0) = "" AndAlso strTempVals.Length > 1 Then
                             Session(strTempVals(0)) = strTempVals(1)
                         End If
                     End If

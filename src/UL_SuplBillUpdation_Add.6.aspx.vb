@@ -216,7 +216,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                     If Not arrSessionVal(i) = "" Then
                         ReDim arrSessionKeyValue(2)
                         arrSessionKeyValue = FnSplit(arrSessionVal(i), "|")
-                        If arrSessionKeyValue(0) <> "" Then Session(CStr(arrSessionKeyValue(0))) = arrSessionKeyValue(1)
+                        If arrSessionKeyValue(0) <> "" AndAlso arrSessionKeyValue.Length > 1 Then Session(CStr(arrSessionKeyValue(0))) = arrSessionKeyValue(1)
                     End If
                 Next
             End If

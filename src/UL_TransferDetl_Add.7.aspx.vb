@@ -326,7 +326,7 @@ Partial Public Class UL_TransferDetl_Add
                         ' The Split result replaces the array from ReDim. Only the first two parts
                         ' are used, so "A|1|2" stores "1".
                         SessAttr = FnSplit(ComArr(IntCnt), "|")
-                        If SessAttr(0) <> "" Then
+                        If SessAttr(0) <> "" AndAlso SessAttr.Length > 1 Then
                             Session(SessAttr(0)) = SessAttr(1)
                         End If
                     End If

@@ -337,9 +337,8 @@ Partial Class UL_Transfer_Add
         Try
             If FnRtnColValue("evOMSessionValue") <> "" Then
                 Dim StrName() As String
-                ' Expects "name|value" entries separated by commas, for example "A|1,B|2". Every
-                ' non-empty entry must contain "|", or reading SessArr(1) throws. Parts after a
-                ' second "|" are ignored.
+                ' Expects "name|value" entries separated by commas, for example "A|1,B|2". An
+                ' entry without "|" is skipped. Parts after a second "|" are ignored.
                 StrName = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
                 Dim mcnt As Integer
                 Dim icntr As Integer
@@ -348,7 +347,7 @@ Partial Class UL_Transfer_Add
                     If StrName(icntr) <> "" Then
                         Dim SessArr(2) As String
                         SessArr = FnSplit(StrName(icntr), "|")
-                        If SessArr(0) <> "" Then
+                        If SessArr(0) <> "" AndAlso SessArr.Length > 1 Then
                             Session.Item(SessArr(0)) = SessArr(1)
                         End If
                     End If

@@ -297,7 +297,7 @@ Partial Public Class UL_ValuerCreation_Add
                     If Not strKeyVal(ind) = "" Then
                         ReDim StrSessions(2)
                         StrSessions = FnSplit(strKeyVal(ind), "|")
-                        If Not StrSessions(0) = "" Then Session(StrSessions(0)) = StrSessions(1)
+                        If Not StrSessions(0) = "" AndAlso StrSessions.Length > 1 Then Session(StrSessions(0)) = StrSessions(1)
                     End If
                 Next
             End If

@@ -237,11 +237,11 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
                 For IntLoop = 0 To IntRowCnt
                     ' Empty entries, as from a trailing comma, are skipped.
                     If StrTmp(IntLoop) <> "" Then
-                        ' The ReDim is replaced by the Split result. Each entry must contain a
-                        ' "|", or reading StrSesVals(1) throws.
+                        ' The ReDim is replaced by the Split result. An entry without a "|" is
+                        ' skipped.
                         ReDim StrSesVals(2)
                         StrSesVals = FnSplit(StrTmp(IntLoop), "|")
-                        If StrSesVals(0) <> "" Then
+                        If StrSesVals(0) <> "" AndAlso StrSesVals.Length > 1 Then
                             Session(StrSesVals(0)) = StrSesVals(1)
                         End If
                     End If
