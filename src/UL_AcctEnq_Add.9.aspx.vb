@@ -77,6 +77,7 @@ Partial Public Class UL_AcctEnq_Add
             Catch ex As Exception
                 ExceptionManager.Publish(ex)
                 xcn.Close()
+                FileToDelete = CStr(Session("filelocation"))
                 Dim stralert1 As String
                 stralert1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                 Page.RegisterStartupScript("CloseMenu", stralert1)
@@ -102,7 +103,7 @@ Partial Public Class UL_AcctEnq_Add
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub
                 End If
-                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & filename)
+                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & Guid.NewGuid().ToString("N") & extension)
                 Fil_ECS1.SaveAs(fileLocation)
                 Session("flag") = IIf(extension = ".xls", "1", "-1")
                 Session("filename") = filename

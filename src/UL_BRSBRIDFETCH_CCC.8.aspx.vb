@@ -70,7 +70,9 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 FileToDelete = (Session("filelocation"))
                 data.Close()
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 data.Close()
+                FileToDelete = (Session("filelocation"))
                 Dim message As String
 
                 message = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -166,6 +168,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     Catch ex As Exception
                         data.Close()
                         fileflag = "1"
+                        If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                         Dim message As String
 
                         message = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
@@ -223,8 +226,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             dg.DataSource = dt
             dg.DataBind()
 
-            file = file.Replace("xlsx", "csv")
-            file = file.Replace("xls", "csv")
+            file = IO.Path.ChangeExtension(file, "csv")
             dg.RenderControl(htmlWrite)
             Response.Clear()
             Response.Buffer = True

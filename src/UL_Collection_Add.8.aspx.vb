@@ -37,7 +37,7 @@ Partial Public Class UL_Collection_Add
                 End If
 
                 Dim filepathsave As String = System.Configuration.ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                Me.fileLocation = Me.Server.MapPath(filepathsave & FileName)
+                Me.fileLocation = Me.Server.MapPath(filepathsave & Guid.NewGuid().ToString("N") & Extension)
 
                 Fil_ECS1.SaveAs(fileLocation)
 
@@ -154,8 +154,7 @@ Partial Public Class UL_Collection_Add
             dtgrdExportToExcel.DataBind()
 
 
-            FileName = FileName.Replace("xlsx", "csv")
-            FileName = FileName.Replace("xls", "csv")
+            FileName = Path.ChangeExtension(FileName, "csv")
 
             dtgrdExportToExcel.RenderControl(htmlTextWriter)
 

@@ -46,7 +46,7 @@ Partial Public Class UL_ECSAdv_Add
                         Exit Sub
                     End If
                     Dim SaveExcelLocation As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")(0)
-                    fileLocation = Server.MapPath(SaveExcelLocation & filename)
+                    fileLocation = Server.MapPath(SaveExcelLocation & Guid.NewGuid().ToString("N") & fileextension)
                     Fil_ECS1.SaveAs(fileLocation)
                     If (fileextension = ".xls") Then
                         connectionString = ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fileLocation & ";Extended Properties=""Excel 8.0;HDR=Yes;IMEX=2""")
@@ -113,6 +113,7 @@ Partial Public Class UL_ECSAdv_Add
 
                         objeconnxl.Close()
                         fileflag = "1"
+                        If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                         Dim Script1 As String
                         Script1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                         RegisterStartupScript("CloseMenu", Script1)
@@ -176,8 +177,7 @@ Partial Public Class UL_ECSAdv_Add
             Dim Gridview1 As New DataGrid
             Gridview1.DataSource = dt
             Gridview1.DataBind()
-            FilepathName = FilepathName.Replace("xlsx", "csv")
-            FilepathName = FilepathName.Replace("xls", "csv")
+            FilepathName = Path.ChangeExtension(FilepathName, "csv")
             Gridview1.RenderControl(hw)
             Response.Clear()
             Response.Buffer = True

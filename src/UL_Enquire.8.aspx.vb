@@ -66,7 +66,9 @@ Partial Public Class UL_Enquire
                 FileToDelete = CType(Session("filelocation"), String)
                 objConnection.Close()
             Catch ex As Exception
+                ExceptionManager.Publish(ex)
                 objConnection.Close()
+                FileToDelete = CType(Session("filelocation"), String)
                 Dim strMsg1 As String
                 strMsg1 = "<SCRIPT language='javascript'>" & "alert('Excel is not in Correct Format');" & "</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strMsg1)
@@ -94,7 +96,7 @@ Partial Public Class UL_Enquire
                     RegisterStartupScript("CloseMenu", "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>")
                     Exit Sub
                 End If
-                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & filename)
+                fileLocation = Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("ExcelSavePath") & Guid.NewGuid().ToString("N") & extension)
                 Fil_ECS1.SaveAs(fileLocation)
                 Session("flag") = IIf(extension = ".xls", "1", "-1")
                 Session("filename") = filename

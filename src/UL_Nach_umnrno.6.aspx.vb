@@ -90,7 +90,9 @@ Partial Public Class UL_Nach_umnrno
             FileToDelete = Session("filelocation")
             MyConnection.Close()
         Catch ex As Exception
+            ExceptionManager.Publish(ex)
             MyConnection.Close()
+            FileToDelete = Session("filelocation")
             Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
             RegisterStartupScript("CloseMenu", message)
         End Try
@@ -126,7 +128,7 @@ Partial Public Class UL_Nach_umnrno
                 End If
                 Dim strExlsavePath() As String = ConfigurationSettings.AppSettings.GetValues("ExcelSavePath")
                 Dim ExlsavePath As String = (strExlsavePath(0))
-                fileLocation = (Server.MapPath(ExlsavePath & fileName))
+                fileLocation = (Server.MapPath(ExlsavePath & Guid.NewGuid().ToString("N") & FileExtension))
                 Fil_ECS1.SaveAs(fileLocation)
                 If FileExtension = ".xls" Then
                     connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", fileLocation, "Excel 8.0;HDR=Yes;IMEX=2")
@@ -188,6 +190,7 @@ Partial Public Class UL_Nach_umnrno
                 Catch ex As Exception
                     MyConnection.Close()
                     fileflag = "1"
+                    If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                     Dim message As String = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                     RegisterStartupScript("CloseMenu", message)
                 Finally
@@ -258,8 +261,7 @@ Partial Public Class UL_Nach_umnrno
 
             dgGrid.DataSource = dtOutput
             dgGrid.DataBind()
-            FileName = FileName.Replace("xlsx", "csv")
-            FileName = FileName.Replace("xls", "csv")
+            FileName = Path.ChangeExtension(FileName, "csv")
             dgGrid.RenderControl(hw)
             Response.Clear()
             Response.Buffer = True
