@@ -474,7 +474,7 @@ Partial Public Class UL_Purchase_Add_1
             LTXTSellerCode.Text = fnAsgnCaptn(xmlDoc, "Seller Code", "SellerCode", objTdll.FNReadResource(strFormID & "_SellerCode", strlang, "CAPTION"))
             LTXTAccountID.Text = fnAsgnCaptn(xmlDoc, "Account ID", "AccountID", objTdll.FNReadResource(strFormID & "_AccountID", strlang, "CAPTION"))
             LTXTGN_AssetDetails.Text = fnAsgnCaptn(xmlDoc, "AssetDetails", "AssetDetails", objTdll.FNReadResource(strFormID & "_AssetDetails", strlang, "CAPTION"))
-            LTXTAssetSubCategory.Text = fnAsgnCaptn(xmlDoc, "AssetSubCategory", "AssetSubCategory", objTdll.FNReadResource(strFormID & "_AssetDetails", strlang, "CAPTION"))
+            LTXTAssetSubCategory.Text = fnAsgnCaptn(xmlDoc, "AssetSubCategory", "AssetSubCategory", objTdll.FNReadResource(strFormID & "_AssetSubCategory", strlang, "CAPTION"))
             LTXTGN_GuranteeDetails.Text = fnAsgnCaptn(xmlDoc, "GuranteeDetails", "GuranteeDetails", objTdll.FNReadResource(strFormID & "_GuranteeDetails", strlang, "CAPTION"))
 
         Catch
