@@ -60,8 +60,8 @@ Partial Public Class UL_RefinanceMst
         Dim BussDate As String
         Dim HiddenDate As String
 
-        ' With no reference, both tab strings stay Nothing. VB concatenates Nothing as "", so only
-        ' an empty tabber wrapper is rendered.
+        ' With no reference, the eligibility tab carries a no-data message and the account tab stays
+        ' Nothing, which VB concatenates as "".
         If (RefiId <> "") Then
 
             ' Passing "balType" as calling makes each tab carry a calling attribute, and the
@@ -71,7 +71,7 @@ Partial Public Class UL_RefinanceMst
 
 
         Else
-            Tab1Id = "<div class='tabbertab' id='InvalidPrd' >" & _
+            TabEligibility = "<div class='tabbertab' id='InvalidPrd' >" & _
         " <h2>No Data</h2>" & _
         "<p>Currently No Data Available for this Product</p>" & _
         " </div>"
