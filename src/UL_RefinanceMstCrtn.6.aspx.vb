@@ -202,7 +202,7 @@ Partial Class UL_RefinanceMstCrtn
 
     Public Function FnFocusToFirstCtl()
         Try
-            SetFocus("TXTRefiId")
+            SetFocus("TXTRefiInsti")
         Catch ex As Exception
             Throw
         End Try
