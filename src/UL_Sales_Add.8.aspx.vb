@@ -353,11 +353,12 @@ Partial Public Class UL_Sales_Add
                 LBLBusnDt.Text = FnChkDBNull(.Item("BusnDt"), "String")
                 TTNInsGrpID.Text = FnChkDBNull(.Item("InsGrpID"), "Double")
                 CBOCyID.ClearSelection()
-                ' The stored CyID must match an item already in CBOCyID. If it does not,
-                ' FindByValue returns Nothing and setting Selected throws. ClearSelection on the
+                ' The stored CyID is selected only when it matches an item already in CBOCyID;
+                ' otherwise no item is selected. ClearSelection on the
                 ' line above must run first, because a DropDownList with two selected items throws
                 ' when it renders.
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                Dim liCyID As ListItem = CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))
+                If Not liCyID Is Nothing Then liCyID.Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")
