@@ -404,13 +404,13 @@ Partial Public Class UL_SuplBillUpdation_Add
     Public Function FnFocusToFirstKCtl()
         Try
             If IsChildPage Then
-                If TXTBranchID.Enabled Then
-					SetFocus("TXTBranchID")
+                If TXTEmpNo.Enabled Then
+					SetFocus("TXTEmpNo")
 				End If
                 Exit Function
             End If
-			If TXTBranchID.Enabled Then
-				SetFocus("TXTBranchID")
+			If TXTEmpNo.Enabled Then
+				SetFocus("TXTEmpNo")
 			End If
         Catch ex As Exception
            Throw
