@@ -148,15 +148,14 @@ Partial Public Class UL_ValuerCreation_Add
                 .Item("Addr1") = TXTAddress1.Text.ToString
                 .Item("Addr2") = TXTAddress2.Text.ToString
                 .Item("Addr3") = TXTAddress3.Text.ToString
-                ' FY1 to FY6 are never taken from their text boxes. Each is stored as "0", so
-                ' whatever FnRetriveFromDs put into TXTFY1 to TXTFY6 is replaced by "0" on the
-                ' next assign.
-                .Item("FY2") = "0"
-                .Item("FY3") = "0"
-                .Item("FY4") = "0"
-                .Item("FY5") = "0"
-                .Item("FY1") = "0"
-                .Item("FY6") = "0"
+                ' FY1 to FY6 are taken from their text boxes TXTFY1 to TXTFY6, the same controls
+                ' that FnRetriveFromDs fills.
+                .Item("FY2") = TXTFY2.Text.ToString
+                .Item("FY3") = TXTFY3.Text.ToString
+                .Item("FY4") = TXTFY4.Text.ToString
+                .Item("FY5") = TXTFY5.Text.ToString
+                .Item("FY1") = TXTFY1.Text.ToString
+                .Item("FY6") = TXTFY6.Text.ToString
                 .Item("ProofID") = TXTProof.Text.ToString
                 .Item("LFName") = TXTFatherName.Text.ToString
                 .Item("City") = TXTCity.Text.ToString
