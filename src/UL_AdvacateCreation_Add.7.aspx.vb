@@ -146,13 +146,12 @@ Partial Public Class UL_AdvacateCreation_Add
             EROW("Addr1") = TXTAddress1.Text.ToString
             EROW("Addr2") = TXTAddress2.Text.ToString
             EROW("Addr3") = TXTAddress3.Text.ToString
-            ' FY1 to FY6 are always stored as "0" on this path, whatever the TXTFY fields hold.
-            EROW("FY2") = "0"
-            EROW("FY3") = "0"
-            EROW("FY4") = "0"
-            EROW("FY5") = "0"
-            EROW("FY1") = "0"
-            EROW("FY6") = "0"
+            EROW("FY2") = TXTFY2.Text.ToString
+            EROW("FY3") = TXTFY3.Text.ToString
+            EROW("FY4") = TXTFY4.Text.ToString
+            EROW("FY5") = TXTFY5.Text.ToString
+            EROW("FY1") = TXTFY1.Text.ToString
+            EROW("FY6") = TXTFY6.Text.ToString
             EROW("ProofID") = TXTProof.Text.ToString
             EROW("LFName") = TXTFatherName.Text.ToString
             EROW("City") = TXTCity.Text.ToString
