@@ -389,9 +389,8 @@ Partial Class UL_CCRPritaLixIssue_Add
                 ' Clearing first leaves a single selected item; a DropDownList with more than one
                 ' selected item fails to render.
                 CBOCyID.ClearSelection()
-                ' FindByValue returns Nothing when the stored CyID is not in the list, and setting
-                ' Selected then throws.
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                ' A stored CyID that is not in the list leaves no item selected.
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 DirectCast(TXTBrID, TextBox).Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")

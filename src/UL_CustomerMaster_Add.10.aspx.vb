@@ -234,7 +234,7 @@ Partial Public Class UL_CustomerMaster_Add
                 TXTPlaceOfLanding.Text = FnChkDBNull(.Item("PlaceOfLanding"), "String")
 
                 CBOAcctCyID.ClearSelection()
-                CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String")).Selected = True
+                If Not IsNothing(CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String"))) Then CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String")).Selected = True
 
                 DTXTConstituent.Text = FnChkDBNull(.Item("DConstituent"), "String")
 

@@ -195,7 +195,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                 LBLBusnDt.Text = FnChkDBNull(.Item("BusnDt"), "String")
                 TTNInsGrpID.Text = FnChkDBNull(.Item("InsGrpID"), "Double")
                 CBOCyID.ClearSelection()
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")

@@ -554,7 +554,7 @@ Partial Public Class UL_DividendEntry_Add
             LBLBusnDt.Text = FnChkDBNull(drSubGrp3("BusnDt"), "String")
             CType(TTNInsGrpID, TextBox).Text = FnChkDBNull(drSubGrp3("InsGrpID"), "Double")
             CBOCyID.ClearSelection()
-            CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String")).Selected = True
+            If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String")).Selected = True
             DTXTBrID.Text = FnChkDBNull(drSubGrp3("DBrID"), "String")
             CType(TXTBrID, TextBox).Text = FnChkDBNull(drSubGrp3("BrID"), "String")
             DTXTAcctID.Text = FnChkDBNull(drSubGrp3("DAcctID"), "String")

@@ -130,7 +130,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 TXTInsgrpID.Text = FnChkDBNull(.Item("InsgrpID"), "String")
                 DCBOCyID.Text = FnChkDBNull(.Item("DCyID"), "String")
                 CBOCyID.ClearSelection()
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTTransOpID.Text = FnChkDBNull(.Item("DTransOpID"), "String")
                 TXTTransOpID.Text = FnChkDBNull(.Item("TransOpID"), "String")
                 DTXTTransBrID.Text = FnChkDBNull(.Item("DTransBrID"), "String")

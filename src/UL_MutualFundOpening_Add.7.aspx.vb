@@ -327,9 +327,8 @@ Partial Public Class UL_MutualFundOpening_Add
                 ' The selection is cleared first so that the stored currency ends up as the only
                 ' selected item.
                 CBOCyID.ClearSelection()
-                ' The stored CyID must match an item in CBOCyID. FindByValue returns Nothing when
-                ' no item carries that value, and setting Selected on it then throws.
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                ' A stored CyID that no item in CBOCyID carries leaves no item selected.
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")

@@ -347,10 +347,10 @@ Partial Public Class UL_PritaLixIssue_Add
             ' string form.
             TTNInsGrpID.Text = FnChkDBNull(RowINT_tGrpHdr("InsGrpID"), "Double")
             ' ClearSelection must come first, because a DropDownList refuses to render with more
-            ' than one item selected. The stored CyID must match a value in the list: FindByValue
-            ' returns Nothing otherwise, and setting Selected on it then throws.
+            ' than one item selected. A stored CyID that is not in the list leaves no item
+            ' selected.
             CBOCyID.ClearSelection()
-            CBOCyID.Items.FindByValue(FnChkDBNull(RowINT_tGrpHdr("CyID"), "String")).Selected = True
+            If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(RowINT_tGrpHdr("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(RowINT_tGrpHdr("CyID"), "String")).Selected = True
             DTXTBrID.Text = FnChkDBNull(RowINT_tGrpHdr("DBrID"), "String")
             TXTBrID.Text = FnChkDBNull(RowINT_tGrpHdr("BrID"), "String")
             DTXTAcctID.Text = FnChkDBNull(RowINT_tGrpHdr("DAcctID"), "String")

@@ -307,9 +307,8 @@ Partial Public Class UL_Selling_Add
             ' The earlier selection is cleared first because a DropDownList with two selected
             ' items throws when it renders.
             CBOCyID.ClearSelection()
-            ' FindByValue returns Nothing when the stored currency has no matching item, and this
-            ' line then throws, so CyID must always match an entry in CBOCyID.
-            CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String")).Selected = True
+            ' A stored currency with no matching item in CBOCyID leaves no item selected.
+            If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(drSubGrp3("CyID"), "String")).Selected = True
             DTXTBrID.Text = FnChkDBNull(drSubGrp3("DBrID"), "String")
             CType(TXTBrID, TextBox).Text = FnChkDBNull(drSubGrp3("BrID"), "String")
             DTXTAcctID.Text = FnChkDBNull(drSubGrp3("DAcctID"), "String")

@@ -492,7 +492,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 TTDDtOfLandingIndia.Text = FnChkDBNull(.Item("DtOfLandingIndia"), "String")
                 TXTPlaceOfLanding.Text = FnChkDBNull(.Item("PlaceOfLanding"), "String")
                 CBOAcctCyID.ClearSelection()
-                CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String")).Selected = True
+                If Not IsNothing(CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String"))) Then CBOAcctCyID.Items.FindByValue(FnChkDBNull(.Item("AcctCyID"), "String")).Selected = True
                 DTXTConstituent.Text = FnChkDBNull(.Item("DConstituent"), "String")
                 TXTConstituent.Text = FnChkDBNull(.Item("Constituent"), "String")
             End With

@@ -1485,7 +1485,7 @@ Partial Public Class UL_ShareClosure_Add
             CType(TXTOprID, TextBox).Text = CType(FnChkDBNull(objRow("OprID"), "String"), String)
             LBLBusnDt.Text = CType(FnChkDBNull(objRow("BusnDt"), "String"), String)
             CBOCyID.ClearSelection()
-            CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String)).Selected = True
+            If Not IsNothing(CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String))) Then CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String)).Selected = True
             CType(TTNInsGrpID, TextBox).Text = CType(FnChkDBNull(objRow("InsGrpID"), "Double"), String)
             DTXTBrID.Text = CType(FnChkDBNull(objRow("DBrID"), "String"), String)
             CType(TXTBrID, TextBox).Text = CType(FnChkDBNull(objRow("BrID"), "String"), String)

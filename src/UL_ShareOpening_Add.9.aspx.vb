@@ -69,10 +69,9 @@ Partial Public Class UL_ShareOpening_Add
                 LBLBusnDt.Text = FnChkDBNull(.Item("BusnDt"), "String")
                 ' The selection is cleared first so that only the matching item ends up selected.
                 CBOCyID.ClearSelection()
-                ' FindByValue returns Nothing when no list item has this value, which throws here.
-                ' After FnClearDataset stores "" in CyID, the list needs an item whose value is
-                ' "".
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                ' A value that no list item has leaves no item selected; after FnClearDataset
+                ' stores "" in CyID, the list's "" item is selected.
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 TTNInsGrpID.Text = FnChkDBNull(.Item("InsGrpID"), "Double")
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")

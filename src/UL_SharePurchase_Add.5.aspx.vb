@@ -529,10 +529,8 @@ Partial Public Class UL_SharePurchase_Add
             ' single-selection list makes ASP.NET reject the page for having more than one item
             ' selected.
             CBOCyID.ClearSelection()
-            ' FindByValue returns Nothing when the stored currency is not among the list items,
-            ' and setting Selected on Nothing throws NullReferenceException. The saved CyID must
-            ' therefore match an item value exactly.
-            CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String)).Selected = True
+            ' A stored currency that is not among the list items leaves no item selected.
+            If Not IsNothing(CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String))) Then CBOCyID.Items.FindByValue(CType(FnChkDBNull(objRow("CyID"), "String"), String)).Selected = True
             ' The Double is turned back into text with CType, which uses the current culture's
             ' number format.
             CType(TTNInsGrpID, TextBox).Text = CType(FnChkDBNull(objRow("InsGrpID"), "Double"), String)

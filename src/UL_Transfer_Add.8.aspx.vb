@@ -284,9 +284,9 @@ Partial Public Class UL_Transfer_Add
                 ' A DropDownList may have only one selected item when it renders, so the previous
                 ' selection is cleared before the stored code is marked.
                 CBOCyID.ClearSelection()
-                ' The stored currency code must match one of the list's item values. FindByValue
-                ' returns Nothing for an unknown code, and setting Selected on it throws.
-                CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
+                ' A stored currency code that matches none of the list's item values leaves no
+                ' item selected.
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")
