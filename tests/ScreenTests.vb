@@ -15,7 +15,7 @@ Public Class ScreenTests
     Public Sub ValuerIsAddedApprovedAndNotAddedTwice()
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_ValuerCreation_Add")
         objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "VT1")
-        objMaker.Toolbar("C", "btnToolHidden", "TXTAgentName", "Ravi Kumar", "CBOAgentStatus", "A", "TXTCity", "Pune")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTAgentName", "Ravi Kumar", "CBOAgentStatus", "A", "TXTCity", "Pune", "TXTFY1", "1200")
         Assert.Contains("Record saved and sent for approval", objMaker.Html)
         Assert.Equal("U", Stored("001|VT1")("State"))
 
@@ -29,6 +29,7 @@ Public Class ScreenTests
         Assert.Equal("L", RowRec("State"))
         Assert.Equal("CHECKER", RowRec("Checker"))
         Assert.Contains("<City>Pune</City>", CStr(RowRec("DataXml")))
+        Assert.Contains("<FY1>1200</FY1>", CStr(RowRec("DataXml")))
 
         objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_ValuerCreation_Add")
         objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "VT1")
@@ -40,7 +41,7 @@ Public Class ScreenTests
         Dim objMaker As WebSession = objApp.OpenScreen("MAKER", "maker123", "UL_AdvacateCreation_Add")
         Assert.Contains("Date Of Birth/Date of InCorporation</span>", objMaker.Html)
         objMaker.Toolbar("N", "btnToolHidden", "TXTBrID", "001", "TXTAgentID", "AT1")
-        objMaker.Toolbar("C", "btnToolHidden", "TXTAgentName", "Meera Rao", "TXTPANNO", "ABCDE1234F", "CBOResidential", "PP")
+        objMaker.Toolbar("C", "btnToolHidden", "TXTAgentName", "Meera Rao", "TXTPANNO", "ABCDE1234F", "CBOResidential", "PP", "TXTFY2", "800")
         Assert.Contains("Record saved and sent for approval", objMaker.Html)
 
         Dim objChecker As WebSession = objApp.OpenScreen("CHECKER", "checker123", "UL_AdvacateCreation_Add")
@@ -51,6 +52,7 @@ Public Class ScreenTests
         Dim RowRec As DataRow = Stored("001|AT1")
         Assert.Equal("L", RowRec("State"))
         Assert.Contains("<PAN>ABCDE1234F</PAN>", CStr(RowRec("DataXml")))
+        Assert.Contains("<FY2>800</FY2>", CStr(RowRec("DataXml")))
     End Sub
 
     ''' <summary>The newest stored version of a valuer or advocate record.</summary>
