@@ -189,6 +189,11 @@ Public Class RefinanceScreenTests
         Assert.Matches("<td>E1</td><td>HL01</td>.*<td>NABARD</td>", objMaker.Get("/RefiEnq.ashx?fn=FnRefiEligibleDetl&refiId=R7FC"))
         Assert.Contains("<td>R7A1</td><td>B100</td>", objMaker.Get("/RefiEnq.ashx?fn=FnRefiAccDetails&refiId=R7FC"))
         Assert.Equal("No refinance master record for R7F0", objMaker.Get("/RefiEnq.ashx?fn=FnRefiAccDetails&refiId=R7F0"))
+
+        ' Fetch with the reference left empty shows the no-data tab.
+        objMaker = objApp.OpenScreen("MAKER", "maker123", "UL_RefinanceMst")
+        objMaker.PostBack(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BTNFetch"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("Currently No Data Available for this Product", objMaker.Html)
     End Sub
 
     <Fact>
