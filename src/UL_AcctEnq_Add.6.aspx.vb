@@ -277,7 +277,7 @@ Partial Public Class UL_AcctEnq_Add
             ' Settings sent with the message take precedence over the defaults chosen by action
             ' below.
             If xNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(xDoc, StrBtnType, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(xDoc, StrBtnType, StrDefEvent, StrDefFocus)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P" 'Fetch, View Actions ,Create New actions,Modify New a,Cancel New actions,Authorisation Actions.

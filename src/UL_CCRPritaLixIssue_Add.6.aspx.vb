@@ -332,7 +332,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                 Call FnRetriveFromDs()
                 Exit Function
             End If
-            strmsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildErrMsg) & "');"
+            strmsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildErrMsg) & "');"
             ' Process is checked first, and only after a toolbar action. Validations is only
             ' considered when that test fails. Each branch chooses a different client call.
             If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then

@@ -233,7 +233,7 @@ Partial Public Class UL_EmpMst_Add
             XNode = XDoc.SelectSingleNode("ERRMSG")
             'Fn below uses xdoc for loadxml that need not be used again
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefEvent, StrDefFocus)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
