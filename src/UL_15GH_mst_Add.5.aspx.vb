@@ -467,7 +467,7 @@ Partial Class UL_15GH_mst_Add
 
 
     ''' <summary>
-    ''' Focus goes to TXTAcct only when it is enabled. A child page and a standalone page get
+    ''' Focus goes to TXTAcctID only when it is enabled. A child page and a standalone page get
     ''' the same target.
     ''' </summary>
     Function FnFocusToFirstCtl()
@@ -475,13 +475,13 @@ Partial Class UL_15GH_mst_Add
 
         Try
             If IsChildPage Then
-                If DirectCast(TXTAcct, WebControl).Enabled Then
-                    SetFocus("TXTAcct")
+                If DirectCast(TXTAcctID, WebControl).Enabled Then
+                    SetFocus("TXTAcctID")
 
                 End If
             Else
-                If DirectCast(TXTAcct, WebControl).Enabled Then
-                    SetFocus("TXTAcct")
+                If DirectCast(TXTAcctID, WebControl).Enabled Then
+                    SetFocus("TXTAcctID")
 
                 End If
             End If

@@ -411,15 +411,15 @@ Partial Public Class UL_BillUpdation_Add
     End Function
 
     ''' <summary>
-    ''' Focus is set only when the branch ID box is enabled. FnEnableKeyCtls always disables that
-    ''' box.
+    ''' Focus is set only when the employee number box is enabled. FnEnableKeyCtls always disables
+    ''' the branch ID box, so the employee number is the first key field that can take it.
     ''' </summary>
     Public Function FnFocusToFirstKCtl()
         Try
             If IsChildPage Then
-                If TXTBranchID.Enabled Then SetFocus("TXTBranchID")
+                If TXTEmpNo.Enabled Then SetFocus("TXTEmpNo")
             Else
-                If TXTBranchID.Enabled Then SetFocus("TXTBranchID")
+                If TXTEmpNo.Enabled Then SetFocus("TXTEmpNo")
             End If
         Catch
             Throw

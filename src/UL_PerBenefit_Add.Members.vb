@@ -837,9 +837,9 @@ Partial Public Class UL_PerBenefit_Add
     Function FnFocusToFirstCtl()
         Try
             If IsChildPage Then
-                If TTDContriDt.Enabled = True Then SetFocus("TTDContriDt")
+                If TTDContriDt.Enabled = True Then SetFocus("TTDContriDt_TEXT")
             Else
-                If TTDContriDt.Enabled = True Then SetFocus("TTDContriDt")
+                If TTDContriDt.Enabled = True Then SetFocus("TTDContriDt_TEXT")
             End If
         Catch
             Throw

@@ -224,7 +224,7 @@ Partial Public Class UL_RefinanceMst
     End Function
     Public Function FnFocusToFirstCtl()
         Try
-            SetFocus("TXTRefiId")
+            SetFocus("TXTRefiInsti")
         Catch
 
             Throw
