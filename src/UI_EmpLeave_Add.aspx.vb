@@ -266,7 +266,7 @@ Partial Public Class UL_EmpLeave_Add
             End If
 
             If ToolTxt.Value = "N" Then
-                SetFocus("TTDfrmDt_TEXT")
+                SetFocus("TTDFrmDt_TEXT")
             End If
 
             If CBOLevTyp.SelectedValue = "PL" Then

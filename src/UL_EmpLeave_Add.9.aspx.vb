@@ -464,7 +464,7 @@ Partial Public Class UL_EmpLeave_Add
                 CType(Me.TXTBalDays, TextBox).Text = dsRateAnnlLv.Tables(0).Rows(0)(0)
                 CType(Me.TXTBalFrcDays, TextBox).Text = dsRateAnnlLv.Tables(0).Rows(0)(1)
                 Me.HdnFrcdays.Value = dsRateAnnlLv.Tables(0).Rows(0)(1)
-                SetFocus("TTDfrmDt_TEXT")
+                SetFocus("TTDFrmDt_TEXT")
             End If
             Dim Strflg As String
             strBuilder = objOMan.FnLvCheck(EmpNo, LevTyp, BalDt)
@@ -472,7 +472,7 @@ Partial Public Class UL_EmpLeave_Add
             If dsRateAnnlLv.Tables(0).Rows(0)(0) = "Y" Then
                 Strflg = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
                 RegisterStartupScript("OMTask", Strflg)
-                SetFocus("TTDfrmDt_TEXT")
+                SetFocus("TTDFrmDt_TEXT")
             End If
         Catch ex As Exception
         End Try
