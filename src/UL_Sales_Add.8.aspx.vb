@@ -353,12 +353,10 @@ Partial Public Class UL_Sales_Add
                 LBLBusnDt.Text = FnChkDBNull(.Item("BusnDt"), "String")
                 TTNInsGrpID.Text = FnChkDBNull(.Item("InsGrpID"), "Double")
                 CBOCyID.ClearSelection()
-                ' The stored CyID is selected only when it matches an item already in CBOCyID;
-                ' otherwise no item is selected. ClearSelection on the
+                ' A stored CyID that is not in CBOCyID leaves no item selected. ClearSelection on the
                 ' line above must run first, because a DropDownList with two selected items throws
                 ' when it renders.
-                Dim liCyID As ListItem = CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))
-                If Not liCyID Is Nothing Then liCyID.Selected = True
+                If Not IsNothing(CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String"))) Then CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 DTXTBrID.Text = FnChkDBNull(.Item("DBrID"), "String")
                 TXTBrID.Text = FnChkDBNull(.Item("BrID"), "String")
                 DTXTAcctID.Text = FnChkDBNull(.Item("DAcctID"), "String")
