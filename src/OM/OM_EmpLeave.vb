@@ -21,7 +21,7 @@ Namespace OM_CustInfo
         Public Function FnLvCalculation(ByVal EmpNo As String, ByVal LevTyp As String, ByVal BalDt As String) As String()
             Try
                 Dim IntBalance, IntFraction As Integer
-                ProcBalance(EmpNo, LevTyp, BalDt, IntBalance, IntFraction)
+                FnBalance(EmpNo, LevTyp, BalDt, IntBalance, IntFraction)
                 Return FnAnswer("BALANCE", New String() {"BalDays", "BalFrcDays"}, New Object() {IntBalance, IntFraction})
             Catch Ex As Exception
                 Return New String() {"0", "", ""}
@@ -36,7 +36,7 @@ Namespace OM_CustInfo
                 Dim StrFlag As String = ""
                 Dim IntBalance, IntFraction As Integer
                 Dim DtBal As Date
-                If Not ProcBalance(EmpNo, LevTyp, BalDt, IntBalance, IntFraction) OrElse IntBalance <= 0 Then
+                If Not FnBalance(EmpNo, LevTyp, BalDt, IntBalance, IntFraction) OrElse IntBalance <= 0 Then
                     StrFlag = "N"
                 Else
                     FnDate(BalDt, DtBal)
@@ -55,7 +55,7 @@ Namespace OM_CustInfo
 
         ''' <summary>Earned days since joining less the days of approved leave of the type begun by BalDt;
         ''' False when the employee or either date is missing or BalDt is before joining.</summary>
-        Private Function ProcBalance(ByVal EmpNo As String, ByVal LevTyp As String, ByVal BalDt As String, ByRef IntBalance As Integer, ByRef IntFraction As Integer) As Boolean
+        Private Function FnBalance(ByVal EmpNo As String, ByVal LevTyp As String, ByVal BalDt As String, ByRef IntBalance As Integer, ByRef IntFraction As Integer) As Boolean
             Dim DtBal, DtJoin As Date
             IntBalance = 0
             IntFraction = 0
