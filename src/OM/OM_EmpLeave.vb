@@ -84,9 +84,8 @@ Namespace OM_CustInfo
         ''' <summary>The leave rows of the employee's live (approved) leave records of the type.</summary>
         Private Function FnApprovedLeave(ByVal EmpNo As String, ByVal LevTyp As String) As List(Of DataRow)
             Dim LstRows As New List(Of DataRow)
-            Dim TblRec As DataTable = FnQuery("SELECT DataXml FROM OM_REC WHERE Family = @p0 AND State = 'L' AND DataXml LIKE @p1",
-                                              FnFamily(), "%<EmpNo>" & System.Security.SecurityElement.Escape(Trim(EmpNo)) & "</EmpNo>%")
-            For Each RowRec As DataRow In TblRec.Rows
+            For Each RowRec As DataRow In FnQuery("SELECT DataXml FROM OM_REC WHERE Family = @p0 AND State = 'L' AND DataXml LIKE @p1",
+                                                  FnFamily(), "%<EmpNo>" & System.Security.SecurityElement.Escape(Trim(EmpNo)) & "</EmpNo>%").Rows
                 Dim dsLeave As New DataSet
                 dsLeave.ReadXml(New System.IO.StringReader(CStr(RowRec("DataXml"))), XmlReadMode.ReadSchema)
                 If dsLeave.Tables.Contains("SAM_tEmpLeave") AndAlso dsLeave.Tables("SAM_tEmpLeave").Rows.Count > 0 Then
