@@ -1,5 +1,5 @@
 ''' <summary>
-''' The menu table as the sign-in, the menu and the navigation classes read it.
+''' The menu table as the menu, Get It and the navigation classes read it.
 ''' </summary>
 Public NotInheritable Class ShellData
 
