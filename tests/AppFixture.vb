@@ -130,7 +130,7 @@ Public Class WebSession
         Next
         For Each objArea As Match In Regex.Matches(StrForm, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             If IsDisabled(objArea.Groups(1).Value, objDisabled) Then Continue For
-            objFields(Attr(objArea.Groups(1).Value, "name")) = WebUtility.HtmlDecode(objArea.Groups(2).Value).TrimStart(ChrW(13), ChrW(10))
+            objFields(Attr(objArea.Groups(1).Value, "name")) = WebUtility.HtmlDecode(objArea.Groups(2).Value).TrimStart(ControlChars.Cr, ControlChars.Lf)
         Next
         For Each objChange In changes
             If objDisabled.Contains(objChange.Key) Then Throw New InvalidOperationException("The control " & objChange.Key & " is disabled: nothing can be typed into it")
