@@ -29,8 +29,8 @@ Partial Public Class UL_15GH_mst_Add
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrId As String
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrScrAcronym As String
-            StrScrAcronym = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMenuPath As String
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAccessRights As String
             StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim() = "G" Then
@@ -44,9 +44,9 @@ Partial Public Class UL_15GH_mst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                     Exit Function
                 Else
@@ -67,9 +67,9 @@ Partial Public Class UL_15GH_mst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
 
                     Exit Function
@@ -92,9 +92,9 @@ Partial Public Class UL_15GH_mst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrScrAcronym & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                     Exit Function
                 Else

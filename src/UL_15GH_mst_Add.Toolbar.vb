@@ -46,8 +46,8 @@ Partial Public Class UL_15GH_mst_Add
             ' Positions 1 to 4 of the hidden query-string value are used to rebuild the redirect
             ' URL. Position 1 is also the screen id written to every audit entry.
             Dim MID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim PGE As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim MPGE As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim SCR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim MPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim ACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' An action letter that matches no case writes no audit entry and runs no routine. It
@@ -65,7 +65,7 @@ Partial Public Class UL_15GH_mst_Add
                         ' The session key is built from the page code. For example, page code "X"
                         ' gives "XCALLED", holding "F". Each page keeps its own first-call marker
                         ' under its own key.
-                        Session.Add(PGE & "CALLED", "F")
+                        Session.Add(SCR & "CALLED", "F")
 
                         ' The tag must change before the two save calls, so the stored state
                         ' carries the new action into the redirected page.
@@ -80,11 +80,11 @@ Partial Public Class UL_15GH_mst_Add
                             ' on past the Select, and the storage and session save at the end runs
                             ' again after the redirect. Child pages add CHILD=YES to the query
                             ' string.
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -116,7 +116,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "D")
+                        Session.Add(SCR & "CALLED", "D")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -125,11 +125,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -150,7 +150,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then  'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "N")
+                        Session.Add(SCR & "CALLED", "N")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -159,11 +159,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -181,7 +181,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then  'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "M")
+                        Session.Add(SCR & "CALLED", "M")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -190,11 +190,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -216,7 +216,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "Z")
+                        Session.Add(SCR & "CALLED", "Z")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -228,7 +228,7 @@ Partial Public Class UL_15GH_mst_Add
                         ' and session save at the end does not run for it. A child page does not
                         ' redirect here. It falls through to the shared code below, with the tag
                         ' already set to "Z".
-                        If Not IsChildPage Then Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False) : Exit Function 'Else proceed to Ajax eventing in Browser Markup
+                        If Not IsChildPage Then Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False) : Exit Function 'Else proceed to Ajax eventing in Browser Markup
 
                     End If
 
@@ -263,7 +263,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "C")
+                        Session.Add(SCR & "CALLED", "C")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -272,11 +272,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -297,7 +297,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "A")
+                        Session.Add(SCR & "CALLED", "A")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -306,11 +306,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -331,7 +331,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "R")
+                        Session.Add(SCR & "CALLED", "R")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -340,11 +340,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -365,7 +365,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "L")
+                        Session.Add(SCR & "CALLED", "L")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -374,11 +374,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -409,7 +409,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "H")
+                        Session.Add(SCR & "CALLED", "H")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -418,11 +418,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -443,7 +443,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "G")
+                        Session.Add(SCR & "CALLED", "G")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -452,11 +452,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -477,7 +477,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "U")
+                        Session.Add(SCR & "CALLED", "U")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -486,11 +486,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -511,7 +511,7 @@ Partial Public Class UL_15GH_mst_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then 'If View then page called for first time, set, CALLED to False to indicate that this is the first call to this page in this mode
 
-                        Session.Add(PGE & "CALLED", "E")
+                        Session.Add(SCR & "CALLED", "E")
 
                         FnChangeColValues("evOprtnTag", Action)
 
@@ -520,11 +520,11 @@ Partial Public Class UL_15GH_mst_Add
 
                         If IsChildPage Then
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & PGE & "&MPT=" & MPGE & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MID & "&SCR=" & SCR & "&MPT=" & MPT & "&SCRTYP=" & StrScrType, False)
 
                         End If
 

@@ -167,8 +167,8 @@ Partial Public Class UL_AcctEnq_Add
 		Try
 			Dim StrMenuid As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 			Dim StrPgScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-			Dim strScrMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-			Dim strCaption As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+			Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+			Dim strACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
 			Dim strval As Object
 
@@ -191,9 +191,9 @@ Partial Public Class UL_AcctEnq_Add
 			If IsChildPage = True Then
 				' Redirect with False does not end the response, so the rest of the page cycle
 				' still runs. CHILD=YES is added only when this page is itself a child.
-				Response.Redirect(StrOpenPageName & "?ACR=" & strCaption & "&MID=" & StrMenuid & "&SCR=" & StrPgScr & "&MPT=" & strScrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+				Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & StrMenuid & "&SCR=" & StrPgScr & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 			Else
-				Response.Redirect(StrOpenPageName & "?ACR=" & strCaption & "&MID=" & StrMenuid & "&SCR=" & StrPgScr & "&MPT=" & strScrMode & "&SCRTYP=" & StrScrType, False)
+				Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & StrMenuid & "&SCR=" & StrPgScr & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
 			End If
 		Catch
 

@@ -18,7 +18,7 @@ Partial Public Class UL_AcctEnq_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strActStage As String
+            Dim strMPT As String
             Dim strLogMID As String
             Dim strScrCode As String
             Dim strACR As String
@@ -32,7 +32,7 @@ Partial Public Class UL_AcctEnq_Add
             ' are sent back unchanged in every redirect to the add page.
             strLogMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strActStage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
                 Case "F"
@@ -55,9 +55,9 @@ Partial Public Class UL_AcctEnq_Add
                         If IsChildPage = True Then
                             ' CHILD=YES is added only for child pages. Otherwise the query string
                             ' is the same as in the Else branch.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument to FnChangeColValues.
@@ -83,9 +83,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -101,9 +101,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -119,9 +119,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -139,7 +139,7 @@ Partial Public Class UL_AcctEnq_Add
                         ' Only a page that is not a child redirects here. A child page goes on to
                         ' the IsChildPage check below.
                         If Not IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the storage calls at the end of the function.
                             ' They have already run just above, before the redirect.
                             Exit Function
@@ -169,9 +169,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -187,9 +187,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -205,9 +205,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -253,9 +253,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -271,9 +271,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -289,9 +289,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -307,9 +307,9 @@ Partial Public Class UL_AcctEnq_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strActStage & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strLogMID & "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -422,7 +422,7 @@ Partial Public Class UL_AdvacateCreation_Add
             Dim StrMnuId As String
             Dim StrScrId As String
             Dim StrMnuPath As String
-            Dim StrActionMode As String
+            Dim StrAcr As String
             Dim objResult As Object
 
             StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
@@ -430,7 +430,7 @@ Partial Public Class UL_AdvacateCreation_Add
             StrMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             ' Positions in HdnPageQryStrVal: 1 is the menu id, 2 the screen id, 3 the menu
             ' path and 4 the action mode.
-            StrActionMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             objResult = FnRetValues()
             If objResult <> "-1" Then
                 FnShowMsgPage(Me.ToolTxt.Value.Trim, False)
@@ -446,9 +446,9 @@ Partial Public Class UL_AdvacateCreation_Add
             ' them. Passing False lets the request finish without aborting the thread, so the
             ' Catch never sees an abort.
             If IsChildPage Then
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrActionMode & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrActionMode & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
             End If
         Catch ex As Exception
             Throw

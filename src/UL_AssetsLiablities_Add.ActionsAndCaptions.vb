@@ -138,7 +138,7 @@ Partial Class UL_AssetsLiablities_Add
             ' Hidden field positions: 1 is the menu id, 2 the screen type, 3 MPT and 4 ACR.
             Dim mId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim MPT As String, ACR As String
-            Dim strScrtype As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             MPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             ACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -160,9 +160,9 @@ Partial Class UL_AssetsLiablities_Add
                     ' Passing False leaves the response running instead of ending it at once. A
                     ' child page also passes CHILD=YES so the target page knows it is opened as a
                     ' child.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & mId & "&SCR=" & strScrtype & "&MPT=" & MPT & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & mId & "&SCR=" & strScrId & "&MPT=" & MPT & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & mId & "&SCR=" & strScrtype & "&MPT=" & MPT, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & mId & "&SCR=" & strScrId & "&MPT=" & MPT, False)
                 End If
 
             End If

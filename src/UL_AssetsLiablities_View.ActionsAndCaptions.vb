@@ -152,14 +152,14 @@ Partial Public Class UL_AssetsLiablities_View
     Private Sub ProcMainPgOpenAction()
         'This will handle all activities to do on mainpage open of page
         Try
-            Dim StrTaskid, StrScrID, StrMPageTask, strcusregid As String
+            Dim StrMnuId, StrScrID, StrMPT, StrAcr As String
             Dim retval
             ' The hidden query value carries task id, screen id, main page task and customer
             ' registration id in parts 1 to 4.
-            StrTaskid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMPageTask = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strcusregid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             retval = FnRetValues()
             If retval <> "-1" Then
                 ' The context menu is not loaded when the page could not be opened.
@@ -174,9 +174,9 @@ Partial Public Class UL_AssetsLiablities_View
             If IsChildPage Then
                 ' Redirect with False does not end the response, so the rest of the page lifecycle
                 ' still runs; the child form adds CHILD=YES to the query string.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strcusregid & "&MID=" & StrTaskid & "&SCR=" & StrScrID & "&MPT=" & StrMPageTask & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strcusregid & "&MID=" & StrTaskid & "&SCR=" & StrScrID & "&MPT=" & StrMPageTask, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrID & "&MPT=" & StrMPT, False)
             End If
         Catch
             Throw

@@ -15,29 +15,29 @@ Partial Public Class UL_AssetsLiablities_View
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
 
         Try
-            Dim StrOtherQryStrings As String
-            Dim StrPageFrmRef As String
-            Dim StrPageQrystr As String
+            Dim StrAcr As String
+            Dim StrMenuId As String
+            Dim StrScrId As String
             Dim StrPageMptVal As String
 
-            StrPageFrmRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrPageQrystr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrPageMptVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrOtherQryStrings = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim() = "G" Then
                 If Not blnFrmShowMsg Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrPageQrystr & "CALLED", "G")
+                    Session.Add(StrScrId & "CALLED", "G")
                     'selection action
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal, False)
                     End If
 
                 Else
@@ -52,15 +52,15 @@ Partial Public Class UL_AssetsLiablities_View
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrPageQrystr & "CALLED", "H")
+                    Session.Add(StrScrId & "CALLED", "H")
                     'selection action
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal, False)
                     End If
                 Else
                     '  and then call populate method
@@ -74,14 +74,14 @@ Partial Public Class UL_AssetsLiablities_View
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrPageQrystr & "CALLED", "U")
+                    Session.Add(StrScrId & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal + "&CHILD=" + "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" + StrOtherQryStrings + "&MID=" + StrPageFrmRef + "&SCR=" + StrPageQrystr + "&MPT=" + StrPageMptVal, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScrId + "&MPT=" + StrPageMptVal, False)
                     End If
                 Else
                     '  and then call populate method

@@ -23,10 +23,10 @@ Partial Public Class UL_AssetsLiablities_View
             ' Execute can put the page back into the mode it was in. A later call overwrites the
             ' value with whatever tag is current at that time.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
-            Dim strPgSrNo As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strCalledBy As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim intCallPgMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim intCallPgSrNo As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim intCallPgACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F" 'Draft
@@ -43,7 +43,7 @@ Partial Public Class UL_AssetsLiablities_View
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' The entry page reads this key to learn which command sent it.
                         ' Session.Add replaces any value already stored under the key.
-                        Session.Add(strCalledBy & "CALLED", "F")
+                        Session.Add(strScrId & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         ' This must run before the redirect, because the entry page rebuilds its
                         ' fields from storage and session, not from the query string.
@@ -54,9 +54,9 @@ Partial Public Class UL_AssetsLiablities_View
                             ' opened as a child. The query-string values come from the hidden
                             ' field positions read above: 4 is ACR, 1 is MID, 2 is SCR and 3 is
                             ' MPT.
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
 
                     Else
@@ -77,14 +77,14 @@ Partial Public Class UL_AssetsLiablities_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "D")
+                        Session.Add(strScrId & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -95,14 +95,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "N")
+                        Session.Add(strScrId & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -113,14 +113,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "M")
+                        Session.Add(strScrId & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -131,7 +131,7 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "Z")
+                        Session.Add(strScrId & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -139,7 +139,7 @@ Partial Public Class UL_AssetsLiablities_View
                         ' mode still has its tag and state updated, then falls through to
                         ' ProcBtnUp below.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                             ' Exit here skips the save at the end of the function. The same two
                             ' save calls have already run just above.
                             Exit Function
@@ -162,14 +162,14 @@ Partial Public Class UL_AssetsLiablities_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "C")
+                        Session.Add(strScrId & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -181,14 +181,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "A")
+                        Session.Add(strScrId & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -199,14 +199,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "R")
+                        Session.Add(strScrId & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -217,14 +217,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "L")
+                        Session.Add(strScrId & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         ' Unlike the other commands, Clear does not set the operation tag before
@@ -247,14 +247,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "H")
+                        Session.Add(strScrId & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -265,14 +265,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "G")
+                        Session.Add(strScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -283,14 +283,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "U")
+                        Session.Add(strScrId & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -302,14 +302,14 @@ Partial Public Class UL_AssetsLiablities_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCalledBy & "CALLED", "E")
+                        Session.Add(strScrId & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgSrNo & "&MID=" & strPgSrNo & "&SCR=" & strCalledBy & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

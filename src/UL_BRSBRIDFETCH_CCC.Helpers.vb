@@ -10,9 +10,9 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim MNODe As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim SCRITEM As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim ScrptPth As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim MenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim MenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim ACRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case (ToolTxt.Value.Trim)
@@ -21,14 +21,14 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SCRITEM & "CALLED", "G")
+                        Session.Add(ScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", "G")
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -41,14 +41,14 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SCRITEM & "CALLED", "H")
+                        Session.Add(ScrId & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", "H")
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -61,14 +61,14 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SCRITEM & "CALLED", "U")
+                        Session.Add(ScrId & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", "U")
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MNODe & "&SCR=" & SCRITEM & "&MPT=" & ScrptPth & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & ACRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

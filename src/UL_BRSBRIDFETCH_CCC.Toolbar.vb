@@ -27,7 +27,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
         Try
 
-            Dim evDbtCustId As String
+            Dim evMid As String
             Dim StrFnAct As String
 
             'below vars added during new page load code generate
@@ -44,7 +44,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             ' Positions 1 to 4 of the hidden query-string value. The same four values are sent
             ' back as MID, SCR, MPT and ACR on every redirect below. Position 1 is read again for
             ' each audit call.
-            evDbtCustId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            evMid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             evScr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             evmpt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             evAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -81,12 +81,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                             ' ended here. Control leaves the Select, and the storage calls at the
                             ' end of the function run a second time before the response is sent.
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt & "&SCRTYP=" & StrScrType, False)
                         End If
 
@@ -123,11 +123,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt & "&SCRTYP=" & StrScrType, False)
                         End If
 
@@ -150,11 +150,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                         "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                         "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                          "&MPT=" & evmpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
@@ -177,11 +177,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                        "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                        "&MID=" & evMid & "&SCR=" & evScr &
                                          "&MPT=" & evmpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                         "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                         "&MID=" & evMid & "&SCR=" & evScr &
                                         "&MPT=" & evmpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
@@ -207,7 +207,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         ' mode. A child page falls through to ProcBtnUp below.
                         If IsChildPage = False Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                       "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                       "&MID=" & evMid & "&SCR=" & evScr &
                                        "&MPT=" & evmpt &
                                        "&SCRTYP=" & StrScrType, False)
                             ' Exit Function skips the common storage calls at the end. The state
@@ -244,12 +244,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                        "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                        "&MID=" & evMid & "&SCR=" & evScr &
                                         "&MPT=" & evmpt &
                                         "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                        "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                        "&MID=" & evMid & "&SCR=" & evScr &
                                         "&MPT=" & evmpt &
                                         "&SCRTYP=" & StrScrType, False)
                         End If
@@ -271,12 +271,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                           "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                        "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                        "&MID=" & evMid & "&SCR=" & evScr &
                                         "&MPT=" & evmpt &
                                          "&SCRTYP=" & StrScrType, False)
                         End If
@@ -299,12 +299,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                         "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                         "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                             "&SCRTYP=" & StrScrType, False)
                         End If
@@ -327,12 +327,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                              "&MPT=" & evmpt &
                                              "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType, False)
                         End If
@@ -370,13 +370,13 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                        "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                        "&MID=" & evMid & "&SCR=" & evScr &
                                          "&MPT=" & evmpt &
                                          "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                         "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                         "&MID=" & evMid & "&SCR=" & evScr &
                                          "&MPT=" & evmpt &
                                          "&SCRTYP=" & StrScrType, False)
                         End If
@@ -399,13 +399,13 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType, False)
                         End If
@@ -427,12 +427,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                                "&MPT=" & evmpt &
                                                "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                                "&MPT=" & evmpt &
                                                "&SCRTYP=" & StrScrType, False)
                         End If
@@ -456,12 +456,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                         If IsChildPage Then
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
                             Response.Redirect(StrAddPageName & "?ACR=" & evAcr &
-                                          "&MID=" & evDbtCustId & "&SCR=" & evScr &
+                                          "&MID=" & evMid & "&SCR=" & evScr &
                                            "&MPT=" & evmpt &
                                            "&SCRTYP=" & StrScrType, False)
                         End If

@@ -12,8 +12,8 @@ Partial Public Class UL_BillUpdate_Add
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -22,14 +22,14 @@ Partial Public Class UL_BillUpdate_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrMenuId + "CALLED", "G")
+                    Session.Add(StrScrId + "CALLED", "G")
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -42,14 +42,14 @@ Partial Public Class UL_BillUpdate_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrMenuId + "CALLED", "H")
+                    Session.Add(StrScrId + "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -62,14 +62,14 @@ Partial Public Class UL_BillUpdate_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrMenuId + "CALLED", "U")
+                    Session.Add(StrScrId + "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrScrId & "&SCR=" & StrMenuId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -25,10 +25,10 @@ Partial Public Class UL_BillUpdate_Add
 
         Try
 
+            Dim MenuId As String
             Dim ScrId As String
-            Dim MsgId As String
-            Dim PrvldgId As String
-            Dim ModId As String
+            Dim MenuPath As String
+            Dim AccRights As String
 
             Dim blnCntrlCllEvnt As Boolean
             'blnCntrlCllEvnt = True and blnFrmShowMsg = False represents that this call has been invoked from ValidateFuncKeys else False
@@ -53,10 +53,10 @@ Partial Public Class UL_BillUpdate_Add
             ' Positions 1 to 4 of the hidden query-string value are screen, message, privilege and
             ' module ids. In the redirect URLs they go out as MID, SCR, MPT and ACR respectively,
             ' so keep that mapping if the order here changes.
-            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            MsgId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            PrvldgId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            ModId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            AccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
 
@@ -69,15 +69,15 @@ Partial Public Class UL_BillUpdate_Add
                     End If
 
                     ' The whole tag must equal "V" here, not just its last character. In view mode
-                    ' the action is not run on this page. It is saved in Session under MsgId &
+                    ' the action is not run on this page. It is saved in Session under ScrId &
                     ' "CALLED", the entity and dataset fields are stored, and the browser is sent
                     ' to the add page.
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        ' The key is built from MsgId, so each screen message has its own
+                        ' The key is built from ScrId, so each screen has its own
                         ' pending-action slot. Session.Add replaces an earlier value under the
                         ' same key.
-                        Session.Add(MsgId & "CALLED", "F")
+                        Session.Add(ScrId & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -87,9 +87,9 @@ Partial Public Class UL_BillUpdate_Add
                             ' Redirect with False does not end the response, so execution carries
                             ' on past End Select. The storage calls at the bottom run a second
                             ' time before the redirect takes effect.
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -122,15 +122,15 @@ Partial Public Class UL_BillUpdate_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(MsgId & "CALLED", "D")
+                        Session.Add(ScrId & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -148,15 +148,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "N")
+                        Session.Add(ScrId & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -171,15 +171,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "M")
+                        Session.Add(ScrId & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -203,13 +203,13 @@ Partial Public Class UL_BillUpdate_Add
                         ' A child page in view mode still records the pending "Z" and stores the
                         ' fields here, but it is not redirected. It falls through to ProcBtnUp
                         ' below.
-                        Session.Add(MsgId & "CALLED", "Z")
+                        Session.Add(ScrId & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If Not (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -236,15 +236,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "C")
+                        Session.Add(ScrId & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -262,15 +262,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "A")
+                        Session.Add(ScrId & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -288,15 +288,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "R")
+                        Session.Add(ScrId & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -315,16 +315,16 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "L")
+                        Session.Add(ScrId & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
 
@@ -358,16 +358,16 @@ Partial Public Class UL_BillUpdate_Add
                     ' pattern as Add, Modify and Delete.
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(MsgId & "CALLED", "H")
+                        Session.Add(ScrId & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -383,16 +383,16 @@ Partial Public Class UL_BillUpdate_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(MsgId & "CALLED", "G")
+                        Session.Add(ScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -406,16 +406,16 @@ Partial Public Class UL_BillUpdate_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(MsgId & "CALLED", "U")
+                        Session.Add(ScrId & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -435,15 +435,15 @@ Partial Public Class UL_BillUpdate_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
 
-                        Session.Add(MsgId & "CALLED", "E")
+                        Session.Add(ScrId & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & ModId & "&MID=" & ScrId & "&SCR=" & MsgId & "&MPT=" & PrvldgId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

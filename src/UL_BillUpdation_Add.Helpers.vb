@@ -19,10 +19,10 @@ Partial Public Class UL_BillUpdation_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
 
         Try
-            Dim StrScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrScrAcronym As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrScrMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrScrMenId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case ToolTxt.Value.Trim
                 Case "G"
 
@@ -38,7 +38,7 @@ Partial Public Class UL_BillUpdation_Add
                     ' the acronym key records which action was chosen.
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' Session.Add overwrites an existing entry with the same key.
-                        Session.Add(StrScrAcronym & "CALLED", "G")
+                        Session.Add(StrScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", "G")
 
 
@@ -46,9 +46,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' The tag is set before the draft is fetched and state is saved after, so
@@ -67,16 +67,16 @@ Partial Public Class UL_BillUpdation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrScrAcronym & "CALLED", "H")
+                        Session.Add(StrScrId & "CALLED", "H")
 
                         FnChangeColValues("evOprtnTag", "H")
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -91,16 +91,16 @@ Partial Public Class UL_BillUpdation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrScrAcronym & "CALLED", "U")
+                        Session.Add(StrScrId & "CALLED", "U")
 
                         FnChangeColValues("evOprtnTag", "U")
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScrMenId & "&MID=" & StrScrID & "&SCR=" & StrScrAcronym & "&MPT=" & StrScrMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

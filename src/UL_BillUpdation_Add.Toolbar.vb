@@ -38,7 +38,7 @@ Partial Public Class UL_BillUpdation_Add
             ' ACR. The redirects rebuild the entry page query string from them.
             Dim hdnMID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim hdnScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim hdnMsg As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim hdnMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim hdnACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
@@ -66,9 +66,9 @@ Partial Public Class UL_BillUpdation_Add
                             ' Passing False to Redirect does not end the response. Control falls
                             ' through to the end of the Select and the storage calls that follow
                             ' it.
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft passes True as the third argument. Only Draft and Confirm do this,
@@ -94,9 +94,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -112,9 +112,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -130,9 +130,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -151,7 +151,7 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                             ' Leaving here skips the storage calls at the end of the function. The
                             ' state saved just above is what the entry page receives.
                             Exit Function
@@ -179,9 +179,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -197,9 +197,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -215,9 +215,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -233,9 +233,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         ' Clear does not change the operation tag here, so the previous action's
@@ -262,9 +262,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -280,9 +280,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -298,9 +298,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'FromMainPage
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False) 'FromMainPage
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False) 'FromMainPage
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -316,9 +316,9 @@ Partial Public Class UL_BillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMsg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & hdnACR & "&MID=" & hdnMID & "&SCR=" & hdnScr & "&MPT=" & hdnMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Execute restores the previous tag only on this branch. From view mode

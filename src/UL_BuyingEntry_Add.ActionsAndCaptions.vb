@@ -155,7 +155,7 @@ Partial Public Class UL_BuyingEntry_Add
             ' value.
             Dim strModuleID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strMPntryID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             RtnVal = FnRetValues()
@@ -173,9 +173,9 @@ Partial Public Class UL_BuyingEntry_Add
             If (Me.IsChildPage = True) Then
                 ' Passing False to Redirect skips ending the response, so the rest of the page
                 ' lifecycle still runs. CHILD=YES is added only when this page is a child page.
-                Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strModuleID + "&SCR=" + strScrID + "&MPT=" + strMPntryID + "&SCRTYP=" + Me.StrScrType + "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strModuleID + "&SCR=" + strScrID + "&MPT=" + strMPT + "&SCRTYP=" + Me.StrScrType + "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strModuleID + "&SCR=" + strScrID + "&MPT=" + strMPntryID + "&SCRTYP=" + Me.StrScrType, False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strModuleID + "&SCR=" + strScrID + "&MPT=" + strMPT + "&SCRTYP=" + Me.StrScrType, False)
             End If
         Catch
             Throw

@@ -25,8 +25,8 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
             ' Positions 1 to 4 of the hidden query string value are sent back as MID, SCR, MPT and
             ' ACR when the add page is reopened.
             Dim strMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strPvgMnuFr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strMnuPgt As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
                 Case "F"
@@ -45,7 +45,7 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         ' From view mode the chosen letter is stored under the screen value plus
                         ' CALLED, replacing any earlier value under that key. The tag is then
                         ' switched and state saved before the add page is reopened.
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
@@ -53,10 +53,10 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         ' Passing False to Redirect leaves the request running, so control still
                         ' reaches the storage calls after End Select. CHILD=YES is added only for
                         ' child pages.
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                        Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                        
                     Else
@@ -79,15 +79,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
 
@@ -100,15 +100,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -120,15 +120,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -140,7 +140,7 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
@@ -148,7 +148,7 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         ' child page goes on to the child handling below with the tag already set
                         ' to Z.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -170,16 +170,16 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -190,15 +190,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -210,15 +210,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -230,15 +230,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                           Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                           Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                             Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                             Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
 
@@ -261,15 +261,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -281,15 +281,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -301,15 +301,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                        Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                        End If
 
                     Else
@@ -321,15 +321,15 @@ Partial Class UL_BuyingEntry_Add : Inherits System.Web.UI.Page
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strPvgMnuFr & "CALLED", Action)
+                        Session.Add(strScrId & "CALLED", Action)
                         FnChangeColValues("evOprtnTag", Action, False)
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                         Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strPvgMnuFr & "&MPT=" & strMnuPgt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else

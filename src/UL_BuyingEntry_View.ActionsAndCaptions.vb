@@ -173,7 +173,7 @@ Partial Public Class UL_BuyingEntry_View
         Try
             Dim strMenuid As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strScrTitle As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             '*****************************************'
             Dim objRetVal As Object = FnRetValues()
@@ -196,9 +196,9 @@ Partial Public Class UL_BuyingEntry_View
             If IsChildPage Then
                 ' Passing False does not end the response, so no ThreadAbortException is
                 ' raised and code after this call still runs.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & (strMenuid) & "&SCR=" & (strScrID) & "&MPT=" & strScrTitle & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & (strMenuid) & "&SCR=" & (strScrID) & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & (strMenuid) & "&SCR=" & (strScrID) & "&MPT=" & strScrTitle & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & (strMenuid) & "&SCR=" & (strScrID) & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
             End If
 
             '*****************************************'

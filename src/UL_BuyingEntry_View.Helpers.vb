@@ -18,8 +18,8 @@ Partial Class UL_BuyingEntry_View
 #Region "Tool Bar Thru Other Screens/Existing in the Page itself"
     Private Function FnGHUToolBarAction(ByVal [Action] As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim ScrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim ScrMnPath As String
             ScrMnPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim AccessRights As String
@@ -29,14 +29,14 @@ Partial Class UL_BuyingEntry_View
                     objAudTrl.FnCallFrmUIInsertAudit(Session.Item("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(ScrAcr & "CALLED", "G")
+                    Session.Add(ScrId & "CALLED", "G")
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -49,14 +49,14 @@ Partial Class UL_BuyingEntry_View
                     objAudTrl.FnCallFrmUIInsertAudit(Session.Item("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(ScrAcr & "CALLED", "H")
+                    Session.Add(ScrId & "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -69,14 +69,14 @@ Partial Class UL_BuyingEntry_View
                     objAudTrl.FnCallFrmUIInsertAudit(Session.Item("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(ScrAcr & "CALLED", "U")
+                    Session.Add(ScrId & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrScrId & "&SCR=" & ScrAcr & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccessRights & "&MID=" & StrMenuId & "&SCR=" & ScrId & "&MPT=" & ScrMnPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

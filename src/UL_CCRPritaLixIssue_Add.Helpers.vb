@@ -28,12 +28,12 @@ Partial Public Class UL_CCRPritaLixIssue_Add
         Try
             Dim StrMenuId As String
             Dim StrScrId As String
-            Dim StrAcrnm As String
-            Dim StrMnuPath As String
+            Dim StrMPath As String
+            Dim StrAcr As String
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrAcrnm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             If ToolTxt.Value.Trim() = "G" Then
                 If Not blnFrmShowMsg Then
@@ -54,9 +54,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -76,9 +76,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -97,9 +97,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrMnuPath & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrAcrnm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -27,14 +27,14 @@ Partial Public Class UL_CDSCRecon
             ' in-place Execute put this value back afterwards. Only the last character of the tag
             ' is kept, so a longer tag would not be restored whole.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
-            Dim StrMenuPgRef, StrScrRef, StrMthPgRef, StrSpName As String
+            Dim StrMenuPgRef, StrScrRef, StrMptRef, StrAcrRef As String
             ' Positions 1 to 4 of the hidden query-string value are reused as MID, SCR, MPT and
             ' ACR when redirecting. Position 1 is also the menu reference passed to every audit
             ' call.
             StrMenuPgRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMthPgRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrSpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMptRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcrRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Dim StrActionType As String
             StrActionType = Action
@@ -61,9 +61,9 @@ Partial Public Class UL_CDSCRecon
                             ' Redirect with False does not end the request, so execution runs on
                             ' past the Select and the two storage calls at the end run a second
                             ' time. Child pages add CHILD=YES to the query string.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only in-place branches that pass True here.
@@ -90,9 +90,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -109,9 +109,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -128,9 +128,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -149,7 +149,7 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -175,9 +175,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -195,9 +195,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -213,9 +213,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -231,9 +231,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear runs without setting evOprtnTag, so the previous tag stays in
@@ -261,9 +261,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -279,9 +279,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -298,9 +298,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -317,9 +317,9 @@ Partial Public Class UL_CDSCRecon
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrSpName & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMthPgRef & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcrRef & "&MID=" & StrMenuPgRef & "&SCR=" & StrScrRef & "&MPT=" & StrMptRef & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -331,13 +331,13 @@ Partial Public Class UL_Cersai_Bulk
     Private Sub ProcMainPgOpenAction()
         Dim StrMenuId As String
         Dim strScrName As String
-        Dim strMasterPage As String
+        Dim strMenuPath As String
         Dim strAccsRight As String
         Dim strTmptxt As Object
         Try
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMasterPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAccsRight = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strTmptxt = FnRetValues()
             If strTmptxt <> "-1" Then
@@ -349,9 +349,9 @@ Partial Public Class UL_Cersai_Bulk
                 AsgnDsfldsintoSession()
                 ViewState("DoLdCMenu") = "Y"
                 If (IsChildPage = True) Then
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strAccsRight & "&MID=" & StrMenuId & "&SCR=" & strScrName & "&MPT=" & strMasterPage & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strAccsRight & "&MID=" & StrMenuId & "&SCR=" & strScrName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strAccsRight & "&MID=" & StrMenuId & "&SCR=" & strScrName & "&MPT=" & strMasterPage & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strAccsRight & "&MID=" & StrMenuId & "&SCR=" & strScrName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
 

@@ -407,14 +407,14 @@ Partial Public Class UL_Claim
         Try
             Dim strMID As String
             Dim strScrId As String
-            Dim strMntPer As String
+            Dim strMPT As String
             Dim strACR As String
             Dim objRetVal As Object
             ' The hidden value is read by position: 1 is MID, 2 is the screen id, 3 is MPT and
             ' 4 is ACR. The redirect below passes them in the order ACR, MID, SCR, MPT.
             strMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMntPer = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             objRetVal = FnRetValues()
@@ -435,9 +435,9 @@ Partial Public Class UL_Claim
             If IsChildPage Then
                 ' Passing False to Redirect does not end the response. The rest of the page
                 ' lifecycle still runs after this call.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScrId & "&MPT=" & strMntPer & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScrId & "&MPT=" & strMPT & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScrId & "&MPT=" & strMntPer, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScrId & "&MPT=" & strMPT, False)
             End If
 
 

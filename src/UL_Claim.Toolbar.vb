@@ -20,7 +20,7 @@ Partial Public Class UL_Claim
             Dim currentPageLevel As String
             Dim strScr As String
             Dim strMPT As String
-            Dim strQryStr As String
+            Dim strACR As String
             ' Keeps the last character of the mode tag as it was before this action changed it.
             ' Print and Execute put it back after they run, so those actions do not leave the page
             ' in their own mode.
@@ -30,7 +30,7 @@ Partial Public Class UL_Claim
             strMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strQryStr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             currentPageLevel = Action
             ' A code that matches no case runs no action and writes no audit row. Only the storage
             ' calls after the Select run.
@@ -58,9 +58,9 @@ Partial Public Class UL_Claim
                         If IsChildPage = True Then
                             ' Redirect with False does not end the response. The rest of this
                             ' function still runs, including the storage calls after the Select.
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -86,9 +86,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -104,9 +104,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -122,9 +122,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -142,7 +142,7 @@ Partial Public Class UL_Claim
                         ' Cancel from view redirects only on a top-level page. A child page does
                         ' not redirect and falls through to ProcBtnUp below.
                         If IsChildPage <> True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                             ' This exit skips the storage calls after the Select, because they
                             ' already ran above before the redirect.
                             Exit Function
@@ -170,9 +170,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -188,9 +188,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -206,9 +206,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         ' Outside view mode, Clear is the only branch that leaves the mode tag
@@ -254,9 +254,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -272,9 +272,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -290,9 +290,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -308,9 +308,9 @@ Partial Public Class UL_Claim
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strQryStr & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strScr & "&MPT=" & strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -187,12 +187,12 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
 
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim StrMasterId, StrScrCode, StrMastPgType, StrAccr As String
+            Dim StrMenuId, StrScrCode, StrMPT, StrAccr As String
             ' Positions 1 to 4 of the hidden value feed the MID, SCR, MPT and ACR query values of
             ' the redirect.
-            StrMasterId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMastPgType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAccr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim StrRetVals As Object
             StrRetVals = FnRetValues()
@@ -206,9 +206,9 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
                 If IsChildPage Then
                     ' Passing False means the response is not ended, so no ThreadAbortException is
                     ' raised and the rest of the request still runs.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAccr & "&MID=" & StrMasterId & "&SCR=" & StrScrCode & "&MPT=" & StrMastPgType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAccr & "&MID=" & StrMenuId & "&SCR=" & StrScrCode & "&MPT=" & StrMPT & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAccr & "&MID=" & StrMasterId & "&SCR=" & StrScrCode & "&MPT=" & StrMastPgType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAccr & "&MID=" & StrMenuId & "&SCR=" & StrScrCode & "&MPT=" & StrMPT, False)
                 End If
             End If
         Catch

@@ -21,9 +21,9 @@ Partial Class UL_Claim_Excess
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrCRFId As String
+            Dim StrMnuId As String
 
-            StrCRFId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrId As String
 
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
@@ -48,9 +48,9 @@ Partial Class UL_Claim_Excess
 
                         'Redirecting  to access screen or the alone screen
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -74,9 +74,9 @@ Partial Class UL_Claim_Excess
 
                         'Redirecting  to access screen or the alone screen
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -100,9 +100,9 @@ Partial Class UL_Claim_Excess
 
                         'Redirecting  to access screen or the alone screen
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrCRFId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMpt, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

@@ -177,15 +177,15 @@ Partial Public Class UL_Claim_Reject
 #Region "Action Procedures"
 
     Private Sub ProcMainPgOpenAction()
-        Dim StrModPgName, StrModCaption As String
-        Dim ScrType, StrAction As String
+        Dim StrScrId, StrMPT As String
+        Dim StrMnuId, StrAcr As String
         Dim rtnVal As Object
         Try
 
-            ScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrModPgName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrModCaption = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             rtnVal = FnRetValues()
             If rtnVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -201,9 +201,9 @@ Partial Public Class UL_Claim_Reject
             If IsChildPage Then
                 ' Passing False lets the request finish normally instead of ending it at the
                 ' redirect.
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrAction & "&MID=" & ScrType & "&SCR=" & StrModPgName & "&MPT=" & StrModCaption & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrAction & "&MID=" & ScrType & "&SCR=" & StrModPgName & "&MPT=" & StrModCaption, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT, False)
             End If
         Catch
             Throw

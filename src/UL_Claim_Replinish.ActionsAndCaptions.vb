@@ -219,7 +219,7 @@ Partial Public Class UL_Claim_Replinish
             Dim ModuleId As String
             Dim PageScrName As String
             Dim PageMenuPth As String
-            Dim PageAcsName As String
+            Dim PageAccRights As String
 
 
             ' Positions 1 to 4 of the hidden query value hold the module id, screen name, menu
@@ -227,7 +227,7 @@ Partial Public Class UL_Claim_Replinish
             ModuleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             PageScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             PageMenuPth = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            PageAcsName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            PageAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             BC_OBJ = FnRetValues()
             If BC_OBJ <> "-1" Then
@@ -244,9 +244,9 @@ Partial Public Class UL_Claim_Replinish
                     ' Passing False to Redirect does not end the request, so the rest of the page
                     ' life cycle still runs; the Exit Sub below keeps this method from doing more
                     ' work.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & PageAcsName & "&MID=" & ModuleId & "&SCR=" & PageScrName & "&MPT=" & PageMenuPth & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & PageAccRights & "&MID=" & ModuleId & "&SCR=" & PageScrName & "&MPT=" & PageMenuPth & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & PageAcsName & "&MID=" & ModuleId & "&SCR=" & PageScrName & "&MPT=" & PageMenuPth, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & PageAccRights & "&MID=" & ModuleId & "&SCR=" & PageScrName & "&MPT=" & PageMenuPth, False)
                 End If
 
                 Exit Sub

@@ -45,12 +45,12 @@ Partial Public Class UL_Claim_Replinish
     ''' <remarks></remarks>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrScrType As String
+            Dim strACR As String
             Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strMainMenuPath As String
-            Dim stracronym As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMainMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)    'Get Path
-            StrScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'Get Access Rights
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'Get Access Rights
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
@@ -58,15 +58,15 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     'Grand selection page
-                    Session.Add(stracronym & "CALLED", "G")
+                    Session.Add(strScrId & "CALLED", "G")
 
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "", False)
                     End If
 
                 Else
@@ -84,15 +84,15 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     'Grand selection page
-                    Session.Add(stracronym & "CALLED", "H")
+                    Session.Add(strScrId & "CALLED", "H")
 
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "", False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -108,14 +108,14 @@ Partial Public Class UL_Claim_Replinish
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     'Grand selection page
-                    Session.Add(stracronym & "CALLED", "U")
+                    Session.Add(strScrId & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrScrType & "&MID=" & strMenuId & "&SCR=" & stracronym & "&MPT=" & strMainMenuPath & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMainMenuPath & "", False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

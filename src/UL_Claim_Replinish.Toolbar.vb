@@ -28,12 +28,12 @@ Partial Class UL_Claim_Replinish
             ' here once they finish, so it has to be read before any FnChangeColValues call below.
             ' It is overwritten on every call, even when Action matches no case.
             ViewState.Item("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
-            Dim Mpage, Mscreen, Mpartition, MActionName As String
+            Dim Mmenu, Mscreen, Mpath, Macr As String
             ' Parts 1 to 4 of HdnPageQryStrVal are forwarded on hand-off as MID, SCR, MPT and ACR.
-            Mpage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Mmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Mscreen = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Mpartition = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            MActionName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Mpath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Macr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
 
                 Case "F"
@@ -58,9 +58,9 @@ Partial Class UL_Claim_Replinish
                             ' end here and no ThreadAbortException is raised. Control leaves the
                             ' Select and still reaches the storage calls at the end of the method.
                             ' Child pages add CHILD=YES to the same query string.
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         ' Draft passes True to FnChangeColValues where most actions pass False,
@@ -84,9 +84,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -101,9 +101,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -118,9 +118,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -139,7 +139,7 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                             Exit Try
                         End If
                     End If
@@ -164,9 +164,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -181,9 +181,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -198,9 +198,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -215,9 +215,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         ' Outside view mode Clear leaves the tag unchanged, so the screen stays in
@@ -242,9 +242,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -260,9 +260,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -277,9 +277,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -294,9 +294,9 @@ Partial Class UL_Claim_Replinish
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & MActionName & "&MID=" & Mpage & "&SCR=" & Mscreen & "&MPT=" & Mpartition, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & Macr & "&MID=" & Mmenu & "&SCR=" & Mscreen & "&MPT=" & Mpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -31,9 +31,9 @@ Partial Public Class UL_Collection_Add
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
             ' These four values are read once and reused by every redirect below. StrScrId also
             ' prefixes the session key that records the chosen action.
-            Dim StrMTID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMPID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
@@ -58,9 +58,9 @@ Partial Public Class UL_Collection_Add
                             ' endResponse is False, so this request keeps running after the
                             ' redirect. The Select ends and the storage calls after it run a
                             ' second time. CHILD=YES is appended only when IsChildPage is True.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument, while every other
@@ -85,9 +85,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -103,9 +103,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -121,9 +121,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -142,7 +142,7 @@ Partial Public Class UL_Collection_Add
                         ' only for a main page, then exits at once, so the storage calls at the
                         ' end are skipped.
                         If ((IsChildPage) = False) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -165,9 +165,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -183,9 +183,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -201,9 +201,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -219,9 +219,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear leaves evOprtnTag unchanged, unlike the other
@@ -248,9 +248,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -266,9 +266,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -284,9 +284,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -302,9 +302,9 @@ Partial Public Class UL_Collection_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMTID & "&SCR=" & StrScrId & "&MPT=" & StrMPID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -15,11 +15,11 @@ Partial Public Class UL_CrDetail_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, _
                                         Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
-            Dim StrAcr, strEntry As String
-            Dim StrMPnePath, StrMnuId As String
+            Dim StrAcr, StrScrId As String
+            Dim StrMnuPath, StrMnuId As String
             StrMnuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
-            StrEntry = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
-            StrMPnePath = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+            StrScrId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
+            StrMnuPath = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
             StrAcr = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
             ' Only "G", "H" and "U" are handled. Any other toolbar value leaves the method without
             ' doing anything.
@@ -35,7 +35,7 @@ Partial Public Class UL_CrDetail_Add
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     ' The key is the screen id from the hidden field, so two open instances of the
                     ' same screen share this entry.
-                    Session.Add(StrEntry & "CALLED", "G")
+                    Session.Add(StrScrId & "CALLED", "G")
                     ' The mode is changed before storing the entity data so that the stored copy
                     ' carries the new mode.
                     Call FnChangeColValues("evOprtnTag", "G")
@@ -44,9 +44,9 @@ Partial Public Class UL_CrDetail_Add
                     If IsChildPage = True Then 'for child screen u need to pass 'Child = yes' in the query string
                         ' CHILD=YES tells the reopened page that it is a child screen. False keeps
                         ' the current request running instead of aborting it.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
 
 
@@ -65,14 +65,14 @@ Partial Public Class UL_CrDetail_Add
                     'eg: if there are two instances of the screen called the base screen from both the instaces then we cant retrive teh correct screenid and mode of the current screen
                     'hence we use the method of saving the current value of the mode in session and get back the values form the sessions in the base screen to retrive the screenid and mode
                     'as these are same for both instances of the screen
-                    Session.Add(StrEntry & "CALLED", "H")
+                    Session.Add(StrScrId & "CALLED", "H")
                     Call FnChangeColValues("evOprtnTag", "H")
                     Call AsgnEntColintoStorage()
                     Call AsgnDsfldsintoSession()
                     If IsChildPage = True Then 'for child screen u need to pass 'Child = yes' in the query string
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "H", False)
@@ -89,14 +89,14 @@ Partial Public Class UL_CrDetail_Add
                     'eg: if there are two instances of the screen called the base screen from both the instaces then we cant retrive teh correct screenid and mode of the current screen
                     'hence we use the method of saving the current value of the mode in session and get back the values form the sessions in the base screen to retrive the screenid and mode
                     'as these are same for both instances of the screen
-                    Session.Add(StrEntry & "CALLED", "U")
+                    Session.Add(StrScrId & "CALLED", "U")
                     Call FnChangeColValues("evOprtnTag", "U")
                     Call AsgnEntColintoStorage()
                     Call AsgnDsfldsintoSession()
                     If IsChildPage = True Then 'for child screen u need to pass 'Child = yes' in the query string
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrEntry & "&MPT=" & StrMPnePath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "U", False)

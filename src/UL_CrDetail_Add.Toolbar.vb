@@ -30,7 +30,7 @@ Partial Public Class UL_CrDetail_Add
         Try
             Dim StrScrCode As String
             Dim StrACRCode As String
-            Dim StrSessionID As String
+            Dim StrMPTCode As String
             Dim StrMnuPageCode As String
             Dim DtmCurDate As Date
 
@@ -47,7 +47,7 @@ Partial Public Class UL_CrDetail_Add
             ' and ACR.
             StrMnuPageCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrSessionID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPTCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrACRCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
 
@@ -71,9 +71,9 @@ Partial Public Class UL_CrDetail_Add
                             ' Passing False does not end the response, so execution goes on after
                             ' the redirect. The storage saves after the Select then run a second
                             ' time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument. Every other
@@ -94,9 +94,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -110,9 +110,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -126,9 +126,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -144,7 +144,7 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the final storage saves, which were already done
                             ' just above.
                             Exit Function
@@ -172,9 +172,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -188,9 +188,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -204,9 +204,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -222,9 +222,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ProcClearAction()
@@ -245,9 +245,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -261,9 +261,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -277,9 +277,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -295,9 +295,9 @@ Partial Public Class UL_CrDetail_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrSessionID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACRCode & "&MID=" & StrMnuPageCode & "&SCR=" & StrScrCode & "&MPT=" & StrMPTCode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -118,8 +118,8 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim StrMenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) 'Function FnRetPageHdnVal(Value, Index) returns the individual values assigned to the hiddenvariable HdnPageQryStrVal.Value
             Dim StrScrNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMainPgTitle As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrAddPgtitle As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             'code for redirecting to the Add page
             Dim RetVal As Object
             RetVal = FnRetValues() 'Calls OM_Retuen_Values Method to Load Controls.
@@ -137,9 +137,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                 If IsChildPage = True Then
                     ' Passing False does not end the response, so the rest of this request still
                     ' runs. CHILD=YES is added only for a child page.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAddPgtitle & "&MID=" & StrMenuID & "&SCR=" & StrScrNm & "&MPT=" & StrMainPgTitle & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrACR & "&MID=" & StrMenuID & "&SCR=" & StrScrNm & "&MPT=" & StrMPT & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAddPgtitle & "&MID=" & StrMenuID & "&SCR=" & StrScrNm & "&MPT=" & StrMainPgTitle, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrACR & "&MID=" & StrMenuID & "&SCR=" & StrScrNm & "&MPT=" & StrMPT, False)
                 End If
             End If
         Catch

@@ -15,7 +15,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
 
         Try
-            Dim ScrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim MenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -31,9 +31,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -51,9 +51,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -71,9 +71,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & ScrAcr & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & StrRights & "&MID=" & MenuId & "&SCR=" & ScrId & "&MPT=" & StrPath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

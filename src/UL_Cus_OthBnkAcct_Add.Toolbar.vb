@@ -21,7 +21,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strScrId, strMPTId, strUnqId, strTrnId, strACRId, strCrntAction As String
+            Dim strScrId, strMnuId, strMPTId, strTrnId, strACRId, strCrntAction As String
 
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
@@ -33,9 +33,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             ' Positions 1 to 4 of the hidden query value are read into these four names. The
             ' redirects send position 1 as MID, 2 as SCR, 3 as MPT and 4 as ACR, so the variable
             ' names do not match the URL keys.
-            strMPTId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strUnqId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPTId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACRId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' A letter matching no case changes nothing here, but the storage calls after this
@@ -67,9 +67,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         If IsChildPage = True Then
                             ' Redirect with False does not end the request. Execution continues
                             ' after the Select, and the storage calls run a second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument when changing the
@@ -99,9 +99,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -121,9 +121,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -142,9 +142,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -166,7 +166,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                             ' Leaving here skips the final storage calls, which already ran just
                             ' above.
                             Exit Function
@@ -195,9 +195,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -214,9 +214,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -233,9 +233,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -255,9 +255,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -287,9 +287,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -309,9 +309,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -330,9 +330,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else
@@ -352,9 +352,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMPTId & "&SCR=" & strScrId & "&MPT=" & strUnqId, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACRId & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPTId, False)
                         End If
 
                     Else

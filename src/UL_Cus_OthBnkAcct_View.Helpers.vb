@@ -18,10 +18,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     ''' </summary>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrMnuId, StrACR, StrScrId, StrScrMode As String
+            Dim StrMnuId, StrACR, StrScrId, StrMPT As String
             StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrScrMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             If ToolTxt.Value.Trim() = "G" Then
@@ -40,9 +40,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
                         ' CHILD=YES keeps the add page in child-page mode.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -60,9 +60,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -80,9 +80,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrScrMode, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -476,12 +476,12 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Dim screenID As String
         Dim moduleID As String
         Dim ScrMptVal As String
-        Dim AXN As String
+        Dim AcrVal As String
         Try
             moduleID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) 'module id
             screenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'screen id
             ScrMptVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) 'menu path
-            AXN = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'menu axn
+            AcrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'menu axn
             Dim strTbInvalid As Object
             strTbInvalid = FnRetValues()
             If strTbInvalid <> "-1" Then
@@ -498,9 +498,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             If IsChildPage Then
                 ' Passing False to Redirect lets the current request finish instead of ending
                 ' it at once. Child pages also get CHILD=YES.
-                Response.Redirect(StrOpenPageName & "?ACR=" & AXN & "&MID=" & moduleID & "&SCR=" & screenID & "&MPT=" & ScrMptVal & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & AcrVal & "&MID=" & moduleID & "&SCR=" & screenID & "&MPT=" & ScrMptVal & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & AXN & "&MID=" & moduleID & "&SCR=" & screenID & "&MPT=" & ScrMptVal, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & AcrVal & "&MID=" & moduleID & "&SCR=" & screenID & "&MPT=" & ScrMptVal, False)
             End If
 
         Catch

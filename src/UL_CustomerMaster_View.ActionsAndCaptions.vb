@@ -210,13 +210,13 @@ Partial Public Class UL_CustomerMaster_View
     'This function is used for only open page event
     Private Sub ProcMainPgOpenAction()
         Dim ErrMsg As Object
-        Dim strModuleID, strScreenID, strMpprty, strACR As String
+        Dim strModuleID, strScreenID, strMPT, strACR As String
 
         Try
             'get From  hidden control
             strModuleID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScreenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMpprty = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ErrMsg = FnRetValues()
             If ErrMsg <> "-1" Then
@@ -231,9 +231,9 @@ Partial Public Class UL_CustomerMaster_View
                 If IsChildPage Then
                     ' A child page gets CHILD=YES added, and otherwise the query string is the
                     ' same.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strModuleID & "&SCR=" & strScreenID & "&MPT=" & strMpprty & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strModuleID & "&SCR=" & strScreenID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strModuleID & "&SCR=" & strScreenID & "&MPT=" & strMpprty & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strModuleID & "&SCR=" & strScreenID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
         Catch ex As Exception

@@ -29,7 +29,7 @@ Partial Class UL_CustomerMaster_View
             ViewState("PreTBAction") = Microsoft.VisualBasic.Right(FnRtnColValue("evOprtnTag"), 1)
             'Page Query String Variables
             Dim StrEvPgMId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) 'Main Page Id
-            Dim StrEvPgId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) 'Screen Id
+            Dim StrEvPgScr As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) 'Screen Id
             Dim StrEvPgMpt As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3) 'Main Page Title
             Dim StrEvPgAcr As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) 'Menu Title
 
@@ -50,7 +50,7 @@ Partial Class UL_CustomerMaster_View
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' Session.Add replaces any value already under this key, so only the
                         ' latest action for this screen id is kept.
-                        Session.Add(StrEvPgId & "CALLED", "F")
+                        Session.Add(StrEvPgScr & "CALLED", "F")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         ' These run after the tag change so that the stored state already carries
@@ -64,9 +64,9 @@ Partial Class UL_CustomerMaster_View
                             ' Redirect is called with endResponse False, so the response is not
                             ' ended here and this function keeps running. The Select ends and the
                             ' storage calls after it run again before the request finishes.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument here. The other
@@ -88,16 +88,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "D")
+                        Session.Add(StrEvPgScr & "CALLED", "D")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -108,16 +108,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "N")
+                        Session.Add(StrEvPgScr & "CALLED", "N")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -128,16 +128,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "M")
+                        Session.Add(StrEvPgScr & "CALLED", "M")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -148,7 +148,7 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "Z")
+                        Session.Add(StrEvPgScr & "CALLED", "Z")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
@@ -157,7 +157,7 @@ Partial Class UL_CustomerMaster_View
                         ' state is stored and control falls through to ProcBtnUp below. Only a
                         ' main page in view mode redirects to the add page.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the storage calls at the end of the function,
                             ' which already ran just above.
                             Exit Function
@@ -182,16 +182,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "C")
+                        Session.Add(StrEvPgScr & "CALLED", "C")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True) 'Set Operation Tag to retain message and process action.
@@ -202,16 +202,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "A")
+                        Session.Add(StrEvPgScr & "CALLED", "A")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -222,16 +222,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "R")
+                        Session.Add(StrEvPgScr & "CALLED", "R")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -242,16 +242,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "L")
+                        Session.Add(StrEvPgScr & "CALLED", "L")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Unlike the other in-place actions, Clear leaves the operation tag as it
@@ -274,15 +274,15 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "H")
+                        Session.Add(StrEvPgScr & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -294,15 +294,15 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "G")
+                        Session.Add(StrEvPgScr & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -314,15 +314,15 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "U")
+                        Session.Add(StrEvPgScr & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.
@@ -334,16 +334,16 @@ Partial Class UL_CustomerMaster_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrEvPgId & "CALLED", "E")
+                        Session.Add(StrEvPgScr & "CALLED", "E")
                         'Page Change Of State Variables
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to show tool bar messages
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgId & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrEvPgAcr & "&MID=" & StrEvPgMId & "&SCR=" & StrEvPgScr & "&MPT=" & StrEvPgMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False) 'Set Operation Tag to retain message and process action.

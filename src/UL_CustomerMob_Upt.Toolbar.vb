@@ -32,17 +32,17 @@ Partial Class UL_CustomerMob_Upt
             ' kept.
             ViewState("PreTBAction") = Strings.Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim StrPID As String                'hidden fld val
-            Dim StrPGID As String               ' query string  PTN
-            Dim StrChildID As String            'Query string  PRO
-            Dim StrPT As String
+            Dim StrMID As String                'hidden fld val
+            Dim StrACR As String               ' query string  PTN
+            Dim StrScrID As String            'Query string  PRO
+            Dim StrMPT As String
             ' The hidden field carries four positional values: 1 is the MID, 2 the SCR, 3 the MPT
             ' and 4 the ACR. Reordering the field changes which value lands in each query
             ' parameter.
-            StrPID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrChildID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrPGID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F" 'Draft'
@@ -50,7 +50,7 @@ Partial Class UL_CustomerMob_Upt
                         ' Calls with blnFrmShowMsg True write no audit row but still perform the
                         ' action. The audit date is Now.Date formatted with
                         ' Global_asax.DateFormat, so only the day is recorded, never the time. The
-                        ' second argument reads hidden-field position 1, the same value as StrPID.
+                        ' second argument reads hidden-field position 1, the same value as StrMID.
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Draft")
                     End If
 
@@ -62,7 +62,7 @@ Partial Class UL_CustomerMob_Upt
                         ' The add page receives the action code through the session key made of
                         ' the child ID plus CALLED. Session.Add on an existing key overwrites it,
                         ' so only the latest action is kept.
-                        Session.Add(StrChildID & "CALLED", "F")
+                        Session.Add(StrScrID & "CALLED", "F")
                         ' The tag is changed before the columns are stored and copied into
                         ' session, so the stored values already carry the new action.
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -75,9 +75,9 @@ Partial Class UL_CustomerMob_Upt
                             ' function therefore still run before the browser follows the
                             ' redirect. CHILD=YES is appended only for child pages; the other
                             ' query values are the same in both branches.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else  'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -105,15 +105,15 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "D")
+                        Session.Add(StrScrID & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -130,14 +130,14 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "N")
+                        Session.Add(StrScrID & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -152,14 +152,14 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "M")
+                        Session.Add(StrScrID & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -175,7 +175,7 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "Z")
+                        Session.Add(StrScrID & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -184,7 +184,7 @@ Partial Class UL_CustomerMob_Upt
                         ' page never redirects here, even in view mode; it falls through to
                         ' ProcBtnUp below.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                             ' Exit Function skips the trailing storage refresh. That is acceptable
                             ' only because both storage calls have just run above.
                             Exit Function
@@ -209,14 +209,14 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "C")
+                        Session.Add(StrScrID & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -234,14 +234,14 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "A")
+                        Session.Add(StrScrID & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -256,14 +256,14 @@ Partial Class UL_CustomerMob_Upt
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
-                        Session.Add(StrChildID & "CALLED", "R")
+                        Session.Add(StrScrID & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -279,15 +279,15 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "L")
+                        Session.Add(StrScrID & "CALLED", "L")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -314,15 +314,15 @@ Partial Class UL_CustomerMob_Upt
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
-                        Session.Add(StrChildID & "CALLED", "H")
+                        Session.Add(StrScrID & "CALLED", "H")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -337,14 +337,14 @@ Partial Class UL_CustomerMob_Upt
                     ' GetDraft follows the same split as the other actions: a redirect in view
                     ' mode, otherwise ProcGetDraftAction runs in place.
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
-                        Session.Add(StrChildID & "CALLED", "G")
+                        Session.Add(StrScrID & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -359,14 +359,14 @@ Partial Class UL_CustomerMob_Upt
                     ' GetUnauthorised follows the same split: a redirect in view mode, otherwise
                     ' ProcGetUnauthorised runs in place.
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
-                        Session.Add(StrChildID & "CALLED", "U")
+                        Session.Add(StrScrID & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.
@@ -380,14 +380,14 @@ Partial Class UL_CustomerMob_Upt
 
                     If FnRtnColValue("evOprtnTag") = "V" Then   'at the I time loading
 
-                        Session.Add(StrChildID & "CALLED", "E")
+                        Session.Add(StrScrID & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrPGID & "&MID=" & StrPID & "&SCR=" & StrChildID & "&MPT=" & StrPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else     'not at the time of loading that is in the middle of loading operations tag itself becomes an action to do that operation in that page without loading.

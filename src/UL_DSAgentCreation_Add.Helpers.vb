@@ -19,10 +19,10 @@ Partial Public Class UL_DSAgentCreation_Add
             ' The hidden value holds four "|"-separated parts, as built in FnGetIt: menu id,
             ' screen id, menu path, access rights. Part 1 goes out as MID and part 4 as ACR in the
             ' redirects below.
-            Dim StrScrName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim strMpt As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
                 If ToolTxt.Value.Trim = "G" Then
                     ' blnFrmShowMsg suppresses the audit row, so the action is not logged a second
                     ' time when it is re-entered from the message box.
@@ -41,9 +41,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         If IsChildPage = True Then
                             ' Passing False to Redirect lets this request finish normally instead
                             ' of aborting the thread; code after this call still runs.
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -61,9 +61,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -81,9 +81,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + StrMnuId + "&MID=" + StrScrName + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMnuId + "&SCR=" + strScrId + "&MPT=" + strMpt + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

@@ -24,7 +24,7 @@ Partial Public Class UL_DSAgentCreation_Add
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
             Const THISFORM As String = "FnToolbarActions"
-            Dim strScrCd, strScrId, strScrAcsLvl, strScrNm As String
+            Dim strMnuId, strScrId, strMPT, strACR As String
             If Not blnFrmShowMsg And Strings.Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
             ' Capture the last character of the current tag before any branch changes it. Print
@@ -32,10 +32,10 @@ Partial Public Class UL_DSAgentCreation_Add
             ' FnChangeColValues call would make them restore the new action instead of the
             ' previous one.
             ViewState("PreTBAction") = Strings.Right(FnRtnColValue("evOprtnTag"), 1)
-            strScrCd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrAcsLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strScrNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 'Draft
@@ -60,9 +60,9 @@ Partial Public Class UL_DSAgentCreation_Add
                             ' after the Select still runs on this path. The query string maps part
                             ' 4 to ACR, part 1 to MID, part 2 to SCR and part 3 to MPT, which
                             ' differs from the order in which the parts are read.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only non-view branches that pass True as the
@@ -86,9 +86,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -103,9 +103,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -120,9 +120,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -139,7 +139,7 @@ Partial Public Class UL_DSAgentCreation_Add
                         ' It exits at once because the entries were already stored above. A child
                         ' page keeps the tag set to Z and continues to the check below.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -165,9 +165,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action, True)
@@ -182,9 +182,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -199,9 +199,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -216,9 +216,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear outside view mode leaves the tag as it was, so the page stays in
@@ -243,9 +243,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -260,9 +260,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -277,9 +277,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)
@@ -294,9 +294,9 @@ Partial Public Class UL_DSAgentCreation_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strScrNm & "&MID=" & strScrCd & "&SCR=" & strScrId & "&MPT=" & strScrAcsLvl & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         Call FnChangeColValues("evOprtnTag", Action)

@@ -366,8 +366,8 @@ Public Partial Class UL_DirectorDetail_Add
 
             Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScreenId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrModPrtnId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrActionId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' ****** Call ENTER Function Starts Here ***********************
             Dim Action As Object
@@ -394,13 +394,13 @@ Public Partial Class UL_DirectorDetail_Add
                 ' Passing False does not end the response, so no ThreadAbortException is raised
                 ' and the code after this line still runs.
                 Response.Redirect(StrOpenPageName & _
-                                  "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                  "&MPT=" & StrModPrtnId & "&CHILD=" & "YES", _
+                                  "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                  "&MPT=" & StrMPT & "&CHILD=" & "YES", _
                                   False)
             Else
                 Response.Redirect(StrOpenPageName & _
-                                  "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                  "&MPT=" & StrModPrtnId, _
+                                  "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                  "&MPT=" & StrMPT, _
                                   False)
             End If
 
@@ -603,8 +603,8 @@ Public Partial Class UL_DirectorDetail_Add
         Try
             Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScreenId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrModPrtnId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrActionId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             '***** For G H U Toolbar action Starts here **************
             If ToolTxt.Value.Trim = "G" Then
@@ -627,13 +627,13 @@ Public Partial Class UL_DirectorDetail_Add
 
                     If IsChildPage = True Then
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId & "&CHILD=" & "YES", _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT & "&CHILD=" & "YES", _
                                        False)
                     Else
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId, _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT, _
                                         False)
                     End If
 
@@ -663,13 +663,13 @@ Public Partial Class UL_DirectorDetail_Add
 
                     If IsChildPage = True Then
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId & "&CHILD=" & "YES", _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT & "&CHILD=" & "YES", _
                                        False)
                     Else
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId, _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT, _
                                        False)
                     End If
                 Else
@@ -696,13 +696,13 @@ Public Partial Class UL_DirectorDetail_Add
 
                     If IsChildPage = True Then
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId & "&CHILD=" & "YES", _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT & "&CHILD=" & "YES", _
                                        False)
                     Else
                         Response.Redirect(StrAddPageName & _
-                                       "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
-                                       "&MPT=" & StrModPrtnId, _
+                                       "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & _
+                                       "&MPT=" & StrMPT, _
                                        False)
                     End If
                 Else

@@ -34,10 +34,10 @@ Partial Public Class UL_DirectorDetail_View
             ' The hidden field holds at least four positional values. Position 1 also goes to the
             ' audit rows as the record key. The URL sends position 4 as ACR and position 1 as MID,
             ' so the order here must match the add page's reading of those names.
-            Dim AcrVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim SubJGID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim MidVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim ScrVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim MptVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim SrceWin As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim AcrVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F" 'Draft
@@ -53,7 +53,7 @@ Partial Public Class UL_DirectorDetail_View
                         ' The key is prefixed with the screen id so pages in the same session do
                         ' not overwrite each other's pending action. Adding to an existing key
                         ' replaces its value.
-                        Session.Add(SubJGID & "CALLED", "F")
+                        Session.Add(ScrVal & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         ' The tag is changed before storage so the add page reads the new action,
                         ' not "V".
@@ -64,9 +64,9 @@ Partial Public Class UL_DirectorDetail_View
                             ' keeps running down to the storage calls after the Select. The entity
                             ' columns and dataset fields are therefore written a second time after
                             ' the tag has changed.
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
 
@@ -102,14 +102,14 @@ Partial Public Class UL_DirectorDetail_View
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(SubJGID & "CALLED", "D")
+                        Session.Add(ScrVal & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
 
@@ -128,14 +128,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "N")
+                        Session.Add(ScrVal & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -152,14 +152,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "M")
+                        Session.Add(ScrVal & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
 
@@ -178,7 +178,7 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "Z")
+                        Session.Add(ScrVal & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -186,7 +186,7 @@ Partial Public Class UL_DirectorDetail_View
                         ' storage calls at the end. The storage calls just above have already
                         ' saved the "Z" tag.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                             Exit Function
                         End If
                     End If
@@ -216,14 +216,14 @@ Partial Public Class UL_DirectorDetail_View
 
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "C")
+                        Session.Add(ScrVal & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         ' Confirm is one of only two branches that pass True as the third
@@ -241,14 +241,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "A")
+                        Session.Add(ScrVal & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -267,14 +267,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "R")
+                        Session.Add(ScrVal & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -293,14 +293,14 @@ Partial Public Class UL_DirectorDetail_View
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "L")
+                        Session.Add(ScrVal & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
 
@@ -330,14 +330,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "H")
+                        Session.Add(ScrVal & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -354,14 +354,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "G")
+                        Session.Add(ScrVal & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -379,14 +379,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "U")
+                        Session.Add(ScrVal & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -405,14 +405,14 @@ Partial Public Class UL_DirectorDetail_View
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(SubJGID & "CALLED", "E")
+                        Session.Add(ScrVal & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & SrceWin & "&MID=" & AcrVal & "&SCR=" & SubJGID & "&MPT=" & MptVal, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AcrVal & "&MID=" & MidVal & "&SCR=" & ScrVal & "&MPT=" & MptVal, False)
                         End If
                     Else
 

@@ -16,10 +16,10 @@ Partial Public Class UL_DivPayment_Add
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
 
         Try
-            Dim mCPId As String
-            Dim mSCREVENT As String
-            Dim mRID As String
-            Dim mStrPageName As String
+            Dim mMenuId As String
+            Dim mScrId As String
+            Dim mMPT As String
+            Dim mAcr As String
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
             ' The last character of the current operation tag is saved before any case overwrites
@@ -30,10 +30,10 @@ Partial Public Class UL_DivPayment_Add
             ' The hidden field holds page values by position, 1 to 4. They go back into the
             ' redirect query string as MID, SCR, MPT and ACR, so the positions must match what the
             ' entry page reads.
-            mCPId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            mSCREVENT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            mRID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            mStrPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            mMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            mScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            mMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            mAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F"
@@ -47,7 +47,7 @@ Partial Public Class UL_DivPayment_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' The key is the screen event plus "CALLED", and its value is the action
                         ' letter. The same pattern is used for every action that redirects.
-                        Session.Add(mSCREVENT & "CALLED", "F")
+                        Session.Add(mScrId & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
@@ -57,9 +57,9 @@ Partial Public Class UL_DivPayment_Add
                             ' Because Redirect is called with False, the request does not end
                             ' here. Control falls out of the Select, and the storage calls at the
                             ' end run a second time.
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument to FnChangeColValues,
@@ -77,16 +77,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "D"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "D")
+                        Session.Add(mScrId & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -96,16 +96,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "N"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "N")
+                        Session.Add(mScrId & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage = True Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -114,16 +114,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "M"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "M")
+                        Session.Add(mScrId & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -135,14 +135,14 @@ Partial Public Class UL_DivPayment_Add
                     ' child page, it continues to the ProcBtnUp path below with the tag already
                     ' changed.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "Z")
+                        Session.Add(mScrId & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Not Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                             ' This exit skips the final storage calls, which already ran just
                             ' above.
                             Exit Function
@@ -163,16 +163,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "C"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "C")
+                        Session.Add(mScrId & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -182,16 +182,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "A"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "A")
+                        Session.Add(mScrId & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -200,16 +200,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "R"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "R")
+                        Session.Add(mScrId & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -220,16 +220,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "L"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "L")
+                        Session.Add(mScrId & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         ProcClearAction()
@@ -245,16 +245,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "H"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "H")
+                        Session.Add(mScrId & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -263,16 +263,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "G"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "G")
+                        Session.Add(mScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -281,16 +281,16 @@ Partial Public Class UL_DivPayment_Add
                 Case "U"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "U")
+                        Session.Add(mScrId & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         ''************************Modified on 05/03/2011 For Validation**********************************************
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -299,7 +299,7 @@ Partial Public Class UL_DivPayment_Add
                 Case "E"
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(mSCREVENT & "CALLED", "E")
+                        Session.Add(mScrId & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
 
                         ''************************Modified on 05/03/2011 For Validation**********************************************
@@ -307,9 +307,9 @@ Partial Public Class UL_DivPayment_Add
                         AsgnDsfldsintoSession()
                         ''*********************************************************************
                         If Me.IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mStrPageName & "&MID=" & mCPId & "&SCR=" & mSCREVENT & "&MPT=" & mRID & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & mAcr & "&MID=" & mMenuId & "&SCR=" & mScrId & "&MPT=" & mMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         ' Execute outside view mode switches the tag only for the duration of

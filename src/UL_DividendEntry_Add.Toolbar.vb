@@ -26,8 +26,8 @@ Partial Class UL_DividendEntry_Add
         ' storage calls at the end run. The function always returns Nothing.
         Try
 
-            Dim strmstrenrolid As String
-            Dim strenrolid As String
+            Dim StrMId As String
+            Dim StrScrId As String
             Dim StrAcr As String
             Dim StrMPT As String
 
@@ -37,8 +37,8 @@ Partial Class UL_DividendEntry_Add
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
             ' Positions 1 to 4 of the hidden field are passed on as MID, SCR, MPT and ACR in every
             ' redirect below. The audit calls also record the position 1 value.
-            strmstrenrolid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strenrolid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -63,7 +63,7 @@ Partial Class UL_DividendEntry_Add
                         ' The key is the enrol id followed by "CALLED"; enrol id S2 gives
                         ' "S2CALLED" holding "F". Session.Add overwrites an existing item, so a
                         ' repeated action replaces the stored letter.
-                        Session.Add(strenrolid & "CALLED", "F")
+                        Session.Add(StrScrId & "CALLED", "F")
 
 
                         FnChangeColValues("evOprtnTag", Action)
@@ -77,9 +77,9 @@ Partial Class UL_DividendEntry_Add
                             ' enrol id S2, MPT P and ACR R give StrAddPageName &
                             ' "?ACR=R&MID=M1&SCR=S2&MPT=P&SCRTYP=" & StrScrType & "&CHILD=YES".
                             ' Non-child pages get the same string without "&CHILD=YES".
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -112,16 +112,16 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "D")
+                        Session.Add(StrScrId & "CALLED", "D")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -139,16 +139,16 @@ Partial Class UL_DividendEntry_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "N")
+                        Session.Add(StrScrId & "CALLED", "N")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -166,16 +166,16 @@ Partial Class UL_DividendEntry_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "M")
+                        Session.Add(StrScrId & "CALLED", "M")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -192,13 +192,13 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "Z")
+                        Session.Add(StrScrId & "CALLED", "Z")
 
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                             ' This return skips the storage calls after End Select, which already
                             ' ran just above.
                             Return Nothing
@@ -228,16 +228,16 @@ Partial Class UL_DividendEntry_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "C")
+                        Session.Add(StrScrId & "CALLED", "C")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
 
                         End If
                     Else
@@ -256,16 +256,16 @@ Partial Class UL_DividendEntry_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "A")
+                        Session.Add(StrScrId & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -282,16 +282,16 @@ Partial Class UL_DividendEntry_Add
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "R")
+                        Session.Add(StrScrId & "CALLED", "R")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -307,16 +307,16 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "L")
+                        Session.Add(StrScrId & "CALLED", "L")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -347,17 +347,17 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "H")
+                        Session.Add(StrScrId & "CALLED", "H")
 
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -372,16 +372,16 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "G")
+                        Session.Add(StrScrId & "CALLED", "G")
 
                         FnChangeColValues("evOprtnTag", Action)
 
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
 
                         End If
                     Else
@@ -399,16 +399,16 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "U")
+                        Session.Add(StrScrId & "CALLED", "U")
 
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
 
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -426,15 +426,15 @@ Partial Class UL_DividendEntry_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(strenrolid & "CALLED", "E")
+                        Session.Add(StrScrId & "CALLED", "E")
 
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid & "&SCR=" & strenrolid & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & strmstrenrolid + "&SCR=" & strenrolid + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr + "&MID=" & StrMId + "&SCR=" & StrScrId + "&MPT=" & StrMPT + "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

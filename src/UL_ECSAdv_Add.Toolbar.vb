@@ -14,7 +14,7 @@ Partial Public Class UL_ECSAdv_Add
         ''Sub that corresponds to tool bar Actions
         Try
 
-            Dim strMPID, strSCRNCode, strMPTPG, strACR As String
+            Dim strMID, strSCRNCode, strMPTPG, strACR As String
 
             ''Toolbar Action Dummy Click
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
@@ -24,14 +24,14 @@ Partial Public Class UL_ECSAdv_Add
             ' Positions 1 to 4 of the hidden query-string value are read in the order MID, SCR,
             ' MPT, ACR. The same positions are rebuilt into every redirect URL, so changing one
             ' position means changing both the reads and the URLs.
-            strMPID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strSCRNCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPTPG = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
                 Case "F"
                     ' The audit's fifth argument reads position 1 again, which is the same value
-                    ' as strMPID. Only the date part of Now is written, formatted with
+                    ' as strMID. Only the date part of Now is written, formatted with
                     ' Global_asax.DateFormat.
                     If blnFrmShowMsg = False Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Draft")
                     If FnRtnColValue("evOprtnTag") = "V" Then
@@ -48,9 +48,9 @@ Partial Public Class UL_ECSAdv_Add
                         If IsChildPage = True Then
                             ' Passing False to Redirect avoids the ThreadAbortException, so
                             ' execution carries on after this line instead of stopping.
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and confirm pass True as the third argument. Every other action
@@ -75,9 +75,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -91,9 +91,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -108,9 +108,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -129,7 +129,7 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                             ' Exiting here skips the storage calls after the Select, which have
                             ' already run just above.
                             Exit Function
@@ -158,9 +158,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Confirm, like draft, passes True here rather than False.
@@ -177,9 +177,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -194,9 +194,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -211,9 +211,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear leaves evOprtnTag unchanged, so the screen stays in whatever mode
@@ -240,9 +240,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -257,9 +257,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -275,9 +275,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -293,9 +293,9 @@ Partial Public Class UL_ECSAdv_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMPID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strSCRNCode & "&MPT=" & strMPTPG & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

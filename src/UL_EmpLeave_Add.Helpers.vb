@@ -39,8 +39,8 @@ Partial Public Class UL_EmpLeave_Add
 #Region "GetHstryGetDraftGetUATAction"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) 'Action : "GetHistory/getdraft/GetUnauthorised"
         Try
-            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strBaseKey As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strAccessRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
@@ -49,14 +49,14 @@ Partial Public Class UL_EmpLeave_Add
                     objAudTrl.FnCallFrmUIInsertAudit(CStr(Session("UNQID")), "Screen", CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strBaseKey & "CALLED", "G")
+                    Session.Add(strScrId & "CALLED", "G")
                     Call FnChangeColValues("evOprtnTag", "G", False)
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "G", False)
@@ -70,14 +70,14 @@ Partial Public Class UL_EmpLeave_Add
                     objAudTrl.FnCallFrmUIInsertAudit(CStr(Session("UNQID")), "Screen", CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strBaseKey & "CALLED", "H")
+                    Session.Add(strScrId & "CALLED", "H")
                     Call FnChangeColValues("evOprtnTag", "H", False)
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "H", False)
@@ -90,14 +90,14 @@ Partial Public Class UL_EmpLeave_Add
                     objAudTrl.FnCallFrmUIInsertAudit(CStr(Session("UNQID")), "Screen", CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strBaseKey & "CALLED", "U")
+                    Session.Add(strScrId & "CALLED", "U")
                     Call FnChangeColValues("evOprtnTag", "U", False)
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strScrId & "&SCR=" & strBaseKey & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "U", False)

@@ -32,8 +32,8 @@ Partial Public Class UL_EmpLeave_Add
             ' parameters of the redirect URLs. Piece 1 is also the menu id written to each audit
             ' row.
             Dim CustMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim EvPNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim EvScTy As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim EvScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim EvMpt As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim EvAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' Action is a one-letter toolbar code. Any other value matches no case and only
@@ -55,21 +55,21 @@ Partial Public Class UL_EmpLeave_Add
                     End If
 
                     ' In view state ("V") the action is not run on this page. The requested code
-                    ' is saved under the session key EvPNm & "CALLED", the tag is switched, entry
+                    ' is saved under the session key EvScr & "CALLED", the tag is switched, entry
                     ' columns and dataset fields are stored, and the browser is sent to
                     ' StrAddPageName.
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' Session.Add replaces any earlier value under this key, so only the
                         ' latest requested action is kept.
-                        Session.Add(EvPNm + "CALLED", "F")
+                        Session.Add(EvScr + "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
                             ' Child pages get the same query string plus CHILD=YES.
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -102,14 +102,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "D")
+                        Session.Add(EvScr + "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -130,14 +130,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "N")
+                        Session.Add(EvScr + "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -158,14 +158,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "M")
+                        Session.Add(EvScr + "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -190,13 +190,13 @@ Partial Public Class UL_EmpLeave_Add
                     ' just above. A child page drops through to the block below even in view
                     ' state.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "Z")
+                        Session.Add(EvScr + "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
                             ' Leaves before the final store, because the state was stored just
                             ' above.
                             Exit Function
@@ -226,14 +226,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "C")
+                        Session.Add(EvScr + "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -256,14 +256,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "A")
+                        Session.Add(EvScr + "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -284,14 +284,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "R")
+                        Session.Add(EvScr + "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -312,14 +312,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "L")
+                        Session.Add(EvScr + "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -356,14 +356,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "H")
+                        Session.Add(EvScr + "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -384,14 +384,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "G")
+                        Session.Add(EvScr + "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -412,14 +412,14 @@ Partial Public Class UL_EmpLeave_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "U")
+                        Session.Add(EvScr + "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 
@@ -440,14 +440,14 @@ Partial Public Class UL_EmpLeave_Add
 
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(EvPNm + "CALLED", "E")
+                        Session.Add(EvScr + "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvPNm & "&MPT=" & EvScTy & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & EvAcr & "&MID=" & CustMenuId & "&SCR=" & EvScr & "&MPT=" & EvMpt & "&SCRTYP=" & StrScrType, False)
 
                         End If
 

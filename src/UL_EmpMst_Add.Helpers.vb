@@ -19,11 +19,11 @@ Partial Public Class UL_EmpMst_Add
         Try
             Dim StrMnuId As String
             Dim StrScrNm As String
-            Dim StrMpgNm As String
+            Dim StrMnuPath As String
             Dim StrAcsRts As String
             StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMpgNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAcsRts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
@@ -35,9 +35,9 @@ Partial Public Class UL_EmpMst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -55,9 +55,9 @@ Partial Public Class UL_EmpMst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -75,9 +75,9 @@ Partial Public Class UL_EmpMst_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMpgNm & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcsRts & "&MID=" & StrMnuId & "&SCR=" & StrScrNm & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

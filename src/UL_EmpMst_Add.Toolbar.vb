@@ -21,7 +21,7 @@ Partial Public Class UL_EmpMst_Add
 
         Try
 
-            Dim StrMPGID As String
+            Dim StrMID As String
             Dim StrSCRID As String
             Dim StrMPT As String
             Dim StrACR As String
@@ -37,7 +37,7 @@ Partial Public Class UL_EmpMst_Add
             ' Fields 1 to 4 of the hidden query-string value hold MID, SCR, MPT and ACR in that
             ' order. Every redirect below rebuilds its query string from them, so the field order
             ' must not change.
-            StrMPGID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrSCRID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -51,7 +51,7 @@ Partial Public Class UL_EmpMst_Add
 
 
                         ' The audit records only the date, formatted with Global_asax.DateFormat,
-                        ' so the time of day is lost. Field 1 is the same value as StrMPGID.
+                        ' so the time of day is lost. Field 1 is the same value as StrMID.
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen",
                                                          Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1),
                                                          Format(Now.Date, Global_asax.DateFormat), "Draft")
@@ -72,9 +72,9 @@ Partial Public Class UL_EmpMst_Add
                             ' ThreadAbortException is raised. Execution goes on after the redirect
                             ' and reaches the storage calls at the end of the method a second
                             ' time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only commands that pass True as the third
@@ -113,9 +113,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -138,9 +138,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -162,9 +162,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -190,7 +190,7 @@ Partial Public Class UL_EmpMst_Add
                         ' so the code below and the final storage calls are skipped; the state was
                         ' already stored just above.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -222,9 +222,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -246,9 +246,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -270,9 +270,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -294,9 +294,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Unlike the other commands, the in-place Clear does not change
@@ -333,9 +333,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -357,9 +357,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -381,9 +381,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -405,9 +405,9 @@ Partial Public Class UL_EmpMst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMPGID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMID & "&SCR=" & StrSCRID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -42,7 +42,7 @@ Partial Public Class UL_Enquire
         Try
             Dim strMnuId As String = Nothing
             Dim strScrId As String = Nothing
-            Dim strMPGId As String = Nothing
+            Dim strMPT As String = Nothing
             Dim strACR As String = Nothing
             ' This is captured before the Select because every branch overwrites evOprtnTag, and
             ' Print and Execute restore this value afterwards. Only the last character is kept, so
@@ -53,7 +53,7 @@ Partial Public Class UL_Enquire
             ' and the screen's CALLED session key.
             strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMPGId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
 
@@ -77,9 +77,9 @@ Partial Public Class UL_Enquire
                             ' Redirect is called with endResponse False, so the request is not
                             ' ended here. Execution continues past End Select to the final storage
                             ' and session writes.
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only branches that pass True as the third
@@ -106,9 +106,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)                   'Changing OperationTag to Delete Value
@@ -125,9 +125,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)          'Changing OperationTag to Add Value
@@ -144,9 +144,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)           'Changing OperationTag to Edit Value
@@ -166,7 +166,7 @@ Partial Public Class UL_Enquire
                         ' sent to the add page from view mode. A child page switches the tag and
                         ' saves state, then drops through to ProcBtnUp below.
                         If Not IsChildPage Then ' call up operation
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                             ' Exiting here skips the storage and session writes at the end of the
                             ' method, which the other redirect branches still reach.
                             Exit Function
@@ -195,9 +195,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)           'Changing OperationTag to Confirm Value
@@ -214,9 +214,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)               'Changing OperationTag to Approval Value
@@ -233,9 +233,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)           'Changing OperationTag to Reject Value
@@ -252,9 +252,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         ' Clear is the only action that runs without changing evOprtnTag outside
@@ -284,9 +284,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)               'Changing OperationTag to History Value
@@ -303,9 +303,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)           'Changing OperationTag to GetDraft Value
@@ -322,9 +322,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)           'Changing OperationTag to GetUnauthorised Value
@@ -341,9 +341,9 @@ Partial Public Class UL_Enquire
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPGId + "&SCRTYP=" + StrScrType, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strACR + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMPT + "&SCRTYP=" + StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)           'Changing OperationTag to Execute Value

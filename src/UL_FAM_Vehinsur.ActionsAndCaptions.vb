@@ -374,12 +374,12 @@ Partial Public Class UL_FAM_Vehinsur
             Dim strMnuID As String
             Dim strMnuPath As String
             Dim strScrID As String
-            Dim strACTCode As String
+            Dim strACR As String
             Dim outParam As Object
             strMnuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strACTCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             outParam = FnRetValues()
             If (outParam <> "-1") Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -393,11 +393,11 @@ Partial Public Class UL_FAM_Vehinsur
                 If IsChildPage Then
                     ' Passing False lets the response finish instead of ending it with a
                     ' ThreadAbortException, which the Catch below would rethrow.
-                    Response.Redirect(StrOpenPageName + "?ACR=" + strACTCode + "&MID=" + strMnuID + _
+                    Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strMnuID + _
                        "&SCR=" + strScrID + "&MPT=" + strMnuPath + _
                        "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName + "?ACR=" + strACTCode + "&MID=" + strMnuID + _
+                    Response.Redirect(StrOpenPageName + "?ACR=" + strACR + "&MID=" + strMnuID + _
                                        "&SCR=" + strScrID + "&MPT=" + strMnuPath + "&SCRTYP=" & StrScrType, False)
                 End If
             End If

@@ -135,12 +135,12 @@ Partial Public Class UL_GOIInvestments_Add
         Try
             Dim StrMenuId As String
             Dim StrPageId As String
-            Dim StrMapPath As String
+            Dim StrMenuPath As String
             Dim StrAccessRight As String
             Dim StrGetTbarXML As Object
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrPageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMapPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAccessRight = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             StrGetTbarXML = FnRetValues()
             If StrGetTbarXML <> "-1" Then
@@ -153,10 +153,10 @@ Partial Public Class UL_GOIInvestments_Add
             ViewState("DoLdCMenu") = "Y"
             If IsChildPage Then
                 Response.Redirect(StrOpenPageName & "?ACR=" & StrAccessRight & "&MID=" & StrMenuId & "&SCR=" _
-                                  & StrPageId & "&MPT=" & StrMapPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                                  & StrPageId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
             Else
                 Response.Redirect(StrOpenPageName & "?ACR=" & StrAccessRight & "&MID=" & StrMenuId & "&SCR=" & StrPageId _
-                                  & "&MPT=" & StrMapPath & "&SCRTYP=" & StrScrType, False)
+                                  & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
             End If
         Catch ex As Exception
             Throw

@@ -17,8 +17,8 @@ Partial Class UL_GOIInvestments_Add
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strScrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim strScrPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strScrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
@@ -26,15 +26,15 @@ Partial Class UL_GOIInvestments_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strScrAcr & "CALLED", "G")
+                    Session.Add(strScrId & "CALLED", "G")
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     'Adding the Dataset to Session
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -48,15 +48,15 @@ Partial Class UL_GOIInvestments_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strScrAcr & "CALLED", "H")
+                    Session.Add(strScrId & "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     'Adding the Dataset to Session
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -70,15 +70,15 @@ Partial Class UL_GOIInvestments_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strScrAcr & "CALLED", "U")
+                    Session.Add(strScrId & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     'Adding the Dataset to Session
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strScrId & "&SCR=" & strScrAcr & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strScrRights & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

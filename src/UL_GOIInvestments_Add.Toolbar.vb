@@ -34,10 +34,10 @@ Partial Public Class UL_GOIInvestments_Add
 
             ' The hidden field holds the ids by position: 1 screen, 2 previous screen, 3 MPT, 4
             ' menu item. They go into the redirect query string as MID, SCR, MPT and ACR.
-            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrPreScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMPTId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrMnuItmId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
 
@@ -70,9 +70,9 @@ Partial Public Class UL_GOIInvestments_Add
                             ' Redirect with False does not end the request. Execution falls out of
                             ' the Select, so the storage calls at the end run a second time.
                             ' CHILD=YES passes the child flag on to the reopened page.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -106,9 +106,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -129,9 +129,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -152,9 +152,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -177,7 +177,7 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If (Not Me.IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                             ' Leaves before the closing storage calls, which already ran above.
                             Exit Function
                         End If
@@ -211,9 +211,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -235,9 +235,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -259,9 +259,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -283,9 +283,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -318,9 +318,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -343,9 +343,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -368,9 +368,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -394,9 +394,9 @@ Partial Public Class UL_GOIInvestments_Add
                         Me.AsgnDsfldsintoSession()
 
                         If Me.IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrMnuItmId & "&MID=" & StrScrId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrPreScrId & "&MPT=" & StrMPTId & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 

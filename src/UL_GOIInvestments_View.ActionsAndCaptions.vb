@@ -192,13 +192,13 @@ Partial Public Class UL_GOIInvestments_View
             Dim StrMenuId As String
             Dim StrScreenId As String
             Dim StrMnuPath As String
-            Dim StrTaskName As String
+            Dim StrAcr As String
             Dim rtnval As Object
 
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScreenId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrTaskName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             rtnval = FnRetValues()
             If rtnval <> "-1" Then
@@ -219,9 +219,9 @@ Partial Public Class UL_GOIInvestments_View
 
                 ' Passing False does not end the response, so no ThreadAbortException reaches the
                 ' Catch and code after this call still runs.
-                Response.Redirect(Me.StrOpenPageName & "?ACR=" & StrTaskName & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'Added ScrType 
+                Response.Redirect(Me.StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False) 'Added ScrType 
             Else
-                Response.Redirect(Me.StrOpenPageName & "?ACR=" & StrTaskName & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(Me.StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
             End If
 
         Catch

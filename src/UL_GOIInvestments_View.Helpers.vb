@@ -9,9 +9,9 @@ Partial Public Class UL_GOIInvestments_View
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrTmpFileName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrModType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case ToolTxt.Value.Trim()
                 Case "G"
@@ -24,9 +24,9 @@ Partial Public Class UL_GOIInvestments_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -45,9 +45,9 @@ Partial Public Class UL_GOIInvestments_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -65,9 +65,9 @@ Partial Public Class UL_GOIInvestments_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrTmpFileName & "&SCR=" & strScrId & "&MPT=" & StrModType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

@@ -39,15 +39,15 @@ Partial Public Class UL_GOIInvestments_View
             ' This is saved before any branch changes evOprtnTag, so Print and the in-place
             ' Execute can put the earlier tag back. Only the last character of the tag is kept.
             Me.ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
-            Dim userCode As String
-            Dim evPageName As String
-            Dim evMdlCode As String
+            Dim evMnuId As String
+            Dim evScr As String
+            Dim evMpt As String
             Dim evAcrnm As String
             ' Positions 1 to 4 of HdnPageQryStrVal feed MID, SCR, MPT and ACR in the redirect
-            ' URLs. The audit calls read position 1 again, which is the same value as userCode.
-            userCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            evPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            evMdlCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            ' URLs. The audit calls read position 1 again, which is the same value as evMnuId.
+            evMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            evScr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            evMpt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             evAcrnm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' Action is a single letter, and its audit label is not always the obvious word. F is
             ' logged as "Draft", Z as "Cancel", L as "Clear", A as "Approval", G as "GetDraft" and
@@ -68,16 +68,16 @@ Partial Public Class UL_GOIInvestments_View
                         ' browser is sent to StrAddPageName. Every letter except V and P follows
                         ' this pattern. Session.Add replaces any earlier value under the same key,
                         ' so only the latest letter is kept.
-                        Session.Add(evPageName + "CALLED", "F")
+                        Session.Add(evScr + "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
                             ' The two redirect forms differ only in CHILD=YES, which is added when
                             ' IsChildPage is True.
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft passes True as the third argument to FnChangeColValues, and
@@ -99,14 +99,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "D")
+                        Session.Add(evScr + "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Delete in place sets the tag before ProcDeleteAction runs. The tag is
@@ -122,14 +122,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "N")
+                        Session.Add(evScr + "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -141,14 +141,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "M")
+                        Session.Add(evScr + "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -161,7 +161,7 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "Z")
+                        Session.Add(evScr + "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -169,7 +169,7 @@ Partial Public Class UL_GOIInvestments_View
                         ' redirects, and it leaves with Exit Function, so the calls at the end of
                         ' the function are not repeated.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -192,14 +192,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "C")
+                        Session.Add(evScr + "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Confirm in place passes True as the third argument, the same as Draft.
@@ -213,14 +213,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "A")
+                        Session.Add(evScr + "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -232,14 +232,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "R")
+                        Session.Add(evScr + "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -251,14 +251,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "L")
+                        Session.Add(evScr + "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear in place leaves evOprtnTag unchanged, unlike the other in-place
@@ -282,14 +282,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "H")
+                        Session.Add(evScr + "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -302,14 +302,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "G")
+                        Session.Add(evScr + "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -321,14 +321,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "U")
+                        Session.Add(evScr + "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -340,14 +340,14 @@ Partial Public Class UL_GOIInvestments_View
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(evPageName + "CALLED", "E")
+                        Session.Add(evScr + "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & userCode & "&SCR=" & evPageName & "&MPT=" & evMdlCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evAcrnm & "&MID=" & evMnuId & "&SCR=" & evScr & "&MPT=" & evMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

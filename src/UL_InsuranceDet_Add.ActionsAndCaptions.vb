@@ -317,7 +317,7 @@ Partial Class UL_InsuranceDet_Add
     Private Sub ProcMainPgOpenAction()
         Try
             Dim StrModId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
-            Dim StrSubId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
             Dim StrMPT As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
             Dim ACR As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
             Dim objRetVal = FnRetValues()
@@ -334,9 +334,9 @@ Partial Class UL_InsuranceDet_Add
                     ' Passing False to Redirect lets the request finish instead of ending the
                     ' thread, so no ThreadAbortException reaches the Catch below. Child pages also
                     ' get CHILD=YES.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & StrModId & "&SCR=" & StrSubId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & StrModId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & StrModId & "&SCR=" & StrSubId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & StrModId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
         Catch

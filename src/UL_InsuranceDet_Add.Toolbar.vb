@@ -24,10 +24,10 @@ Partial Public Class UL_InsuranceDet_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
-            Dim VstrTTUnqDocId As String = ""
+            Dim VstrTTMnuId As String = ""
             Dim VstrTTScrId As String = ""
-            Dim VstrUsrId As String = ""
-            Dim VstrOpMd As String = ""
+            Dim VstrTTMpt As String = ""
+            Dim VstrTTAcr As String = ""
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
             ' Keeps the last character of evOprtnTag from before this call changes it. Print ("P")
@@ -37,10 +37,10 @@ Partial Public Class UL_InsuranceDet_Add
 
             ' Positions 1 to 4 of HdnPageQryStrVal feed the redirect query string. Position 1
             ' becomes MID, 2 becomes SCR, 3 becomes MPT and 4 becomes ACR.
-            VstrTTUnqDocId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            VstrTTMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             VstrTTScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            VstrUsrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            VstrOpMd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            VstrTTMpt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            VstrTTAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F"
@@ -63,9 +63,9 @@ Partial Public Class UL_InsuranceDet_Add
                             ' Redirect with False does not end the response, so the rest of this
                             ' function still runs. The storage calls after End Select therefore
                             ' run a second time after the redirect.
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft ("F") and Confirm ("C") are the only actions that pass True as the
@@ -86,9 +86,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -102,9 +102,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -118,9 +118,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -137,7 +137,7 @@ Partial Public Class UL_InsuranceDet_Add
                         ' On a page that is not a child page, Cancel from view redirects and exits
                         ' at once. It skips the final storage calls.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -163,9 +163,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -179,9 +179,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -195,9 +195,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -213,9 +213,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' evOprtnTag is not updated here, so the previous mode stays in effect
@@ -239,9 +239,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -255,9 +255,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -271,9 +271,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -289,9 +289,9 @@ Partial Public Class UL_InsuranceDet_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & VstrOpMd & "&MID=" & VstrTTUnqDocId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrUsrId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & VstrTTAcr & "&MID=" & VstrTTMnuId & "&SCR=" & VstrTTScrId & "&MPT=" & VstrTTMpt & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

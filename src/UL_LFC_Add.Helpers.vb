@@ -7,8 +7,8 @@ Partial Public Class UL_LFC_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
 
         Try
-            Dim StrScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrPageID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMptId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -20,14 +20,14 @@ Partial Public Class UL_LFC_Add
 
                 If FnRtnColValue("evOprtnTag") = "V" Then
 
-                    Session.Add(StrPageID & "CALLED", "G")
+                    Session.Add(StrScrID & "CALLED", "G")
                     FnChangeColValues("evOprtnTag", "G")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -44,14 +44,14 @@ Partial Public Class UL_LFC_Add
                 End If
 
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrPageID & "CALLED", "H")
+                    Session.Add(StrScrID & "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -67,14 +67,14 @@ Partial Public Class UL_LFC_Add
                 End If
 
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(StrPageID & "CALLED", "U")
+                    Session.Add(StrScrID & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrScrID & "&SCR=" & StrPageID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScrID & "&MPT=" & StrMptId & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

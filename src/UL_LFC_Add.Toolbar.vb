@@ -31,9 +31,9 @@ Partial Public Class UL_LFC_Add
             ' ACR in the redirect URLs below. Position 2 also keys the session entry that names
             ' the requested action.
             Dim strLclMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strLclPgeId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strLclModePortal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strLclActionId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strLclScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strLclMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strLclACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim evBtnCode As String = Action
 
             Select Case evBtnCode
@@ -47,7 +47,7 @@ Partial Public Class UL_LFC_Add
                     ' the page id plus "CALLED", the tag is switched, the state is stored, and the
                     ' add page is reloaded. Session.Add replaces any earlier value under that key.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "F")
+                        Session.Add(strLclScrId & "CALLED", "F")
                         ' The tag must change before the storage calls so that the stored state
                         ' already carries the new action.
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -58,9 +58,9 @@ Partial Public Class UL_LFC_Add
                             ' thread. Without it, the abort would reach the Catch and be rethrown.
                             ' Because execution continues, the Select is left and the storage
                             ' calls at the end run a second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only cases that pass True as the third
@@ -81,14 +81,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "D")
+                        Session.Add(strLclScrId & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -99,14 +99,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "N")
+                        Session.Add(strLclScrId & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -117,14 +117,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "M")
+                        Session.Add(strLclScrId & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -138,14 +138,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "Z")
+                        Session.Add(strLclScrId & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ' This redirect never adds CHILD=YES, because child pages take the branch
                         ' below instead.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -164,14 +164,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "C")
+                        Session.Add(strLclScrId & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -182,14 +182,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "A")
+                        Session.Add(strLclScrId & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -200,14 +200,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "R")
+                        Session.Add(strLclScrId & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -218,14 +218,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "L")
+                        Session.Add(strLclScrId & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear outside view mode leaves the tag unchanged, so the page keeps the
@@ -247,14 +247,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "H")
+                        Session.Add(strLclScrId & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -265,14 +265,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "G")
+                        Session.Add(strLclScrId & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -283,14 +283,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "U")
+                        Session.Add(strLclScrId & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -301,14 +301,14 @@ Partial Public Class UL_LFC_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strLclPgeId & "CALLED", "E")
+                        Session.Add(strLclScrId & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strLclActionId & "&MID=" & strLclMenuId & "&SCR=" & strLclPgeId & "&MPT=" & strLclModePortal & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strLclACR & "&MID=" & strLclMenuId & "&SCR=" & strLclScrId & "&MPT=" & strLclMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Execute restores the earlier tag only on this branch. The view-mode

@@ -1164,16 +1164,16 @@ Partial Public Class UL_LON_ReVal
 
     Private Sub ProcMainPgOpenAction()
         'declaration and initialization
-        Dim strChildClassName As String
+        Dim strChildACR As String
         Dim strChildModId As String
-        Dim strChildMenuName As String
+        Dim strChildMPT As String
         Dim strChildScrName As String
         Try
             'Storing module id and Menu id before retriving the Query string value
             strChildModId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             strChildScrName = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
-            strChildMenuName = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
-            strChildClassName = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
+            strChildMPT = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+            strChildACR = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
 
             Dim strParamValue
             'Call the component to retrieve values and populate the dataset
@@ -1201,9 +1201,9 @@ Partial Public Class UL_LON_ReVal
                 ' ThreadAbortException is raised inside this Try and rethrown by the Catch. A
                 ' child page gets CHILD=YES and no file number; a parent page passes the file
                 ' number as File.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strChildClassName & "&MID=" & strChildModId & "&SCR=" & strChildScrName & "&MPT=" & strChildMenuName & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strChildACR & "&MID=" & strChildModId & "&SCR=" & strChildScrName & "&MPT=" & strChildMPT & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strChildClassName & "&MID=" & strChildModId & "&SCR=" & strChildScrName & "&MPT=" & strChildMenuName & "&File=" & strFileNo, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strChildACR & "&MID=" & strChildModId & "&SCR=" & strChildScrName & "&MPT=" & strChildMPT & "&File=" & strFileNo, False)
             End If
         Catch
             Throw

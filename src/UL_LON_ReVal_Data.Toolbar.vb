@@ -42,8 +42,8 @@ Partial Public Class UL_LON_ReVal_Data
             '********************************************************
             'Strings for QueryString::PageID#EntityID#PrevEntityID#State(to set next state :EX VCM/VRF/VDF/VDL etc.)
             Dim strPageID As String
-            Dim strCurrentIDX As String
-            Dim strPrevIDX As String
+            Dim strUrl_SCR As String
+            Dim strUrl_MPT As String
             Dim strUrl_ACR As String 'As based on the AccessRight(ACR) next state will be passed on to the next Page :)
             '********************************************************
             'from toolbar
@@ -57,8 +57,8 @@ Partial Public Class UL_LON_ReVal_Data
             ' The hidden field holds PageID, current entity, previous entity and access right as
             ' parts 1 to 4. These become the MID, SCR, MPT and ACR query-string values of every
             ' redirect below.
-            strCurrentIDX = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strPrevIDX = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strUrl_SCR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strUrl_MPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strUrl_ACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             '********************************************************
 
@@ -77,7 +77,7 @@ Partial Public Class UL_LON_ReVal_Data
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         ' The key is the entity ID plus "CALLED". For entity "X1" this gives
                         ' "X1CALLED" = "F", which tells the add page which action opened it.
-                        Session.Add(strCurrentIDX & "CALLED", "F")
+                        Session.Add(strUrl_SCR & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         ' Storage is filled after the tag change, so the saved copy already
                         ' carries the new action letter when the add page reads it.
@@ -87,9 +87,9 @@ Partial Public Class UL_LON_ReVal_Data
                             ' Redirect with False does not end the request. Execution continues to
                             ' the storage calls after the Select, so any code added after a
                             ' redirect will still run.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -115,14 +115,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "D")
+                        Session.Add(strUrl_SCR & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -137,14 +137,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "N")
+                        Session.Add(strUrl_SCR & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -158,14 +158,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "M")
+                        Session.Add(strUrl_SCR & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -178,7 +178,7 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "Z")
+                        Session.Add(strUrl_SCR & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -186,7 +186,7 @@ Partial Public Class UL_LON_ReVal_Data
                         ' Exit Function skips the final storage calls, because storage was already
                         ' filled above.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                             Exit Function
                         End If
                     End If
@@ -209,14 +209,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "C")
+                        Session.Add(strUrl_SCR & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -230,14 +230,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then '4 Approval
-                        Session.Add(strCurrentIDX & "CALLED", "A")
+                        Session.Add(strUrl_SCR & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -250,14 +250,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then 'Reject
-                        Session.Add(strCurrentIDX & "CALLED", "R")
+                        Session.Add(strUrl_SCR & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -270,14 +270,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "L") 'Bug 30755-Authorization button is not working
+                        Session.Add(strUrl_SCR & "CALLED", "L") 'Bug 30755-Authorization button is not working
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -304,14 +304,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "H")
+                        Session.Add(strUrl_SCR & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -323,14 +323,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "G")
+                        Session.Add(strUrl_SCR & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -344,14 +344,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "U")
+                        Session.Add(strUrl_SCR & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else
@@ -364,14 +364,14 @@ Partial Public Class UL_LON_ReVal_Data
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strCurrentIDX & "CALLED", "E")
+                        Session.Add(strUrl_SCR & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strCurrentIDX & "&MPT=" & strPrevIDX, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strUrl_ACR & "&MID=" & strPageID & "&SCR=" & strUrl_SCR & "&MPT=" & strUrl_MPT, False)
                         End If
 
                     Else

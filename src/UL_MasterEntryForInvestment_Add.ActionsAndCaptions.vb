@@ -264,7 +264,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
     Private Sub ProcMainPgOpenAction()
         'Purpose : Handling Tool bar Actions when page opens
         Dim ModId As String
-        Dim SrcId As String
+        Dim ScrId As String
         Dim MntPt As String
         Dim ACRVal As String
         Dim RetVal As Object
@@ -272,7 +272,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
             ' The page values hold, by position: 1 module id, 2 screen id, 3 mount point, 4 the
             ' ACR value.
             ModId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            SrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             MntPt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             ACRVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -291,9 +291,9 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
                 If IsChildPage = True Then
                     ' With False, the current response is not ended, so the rest of the page cycle
                     ' still runs after the redirect is set.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACRVal & "&MID=" & ModId & "&SCR=" & SrcId & "&MPT=" & MntPt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACRVal & "&MID=" & ModId & "&SCR=" & ScrId & "&MPT=" & MntPt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ACRVal & "&MID=" & ModId & "&SCR=" & SrcId & "&MPT=" & MntPt & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & ACRVal & "&MID=" & ModId & "&SCR=" & ScrId & "&MPT=" & MntPt & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
         Catch

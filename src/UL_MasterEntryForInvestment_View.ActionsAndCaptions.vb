@@ -162,7 +162,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             Dim strMenuId As String
             Dim strStatus As Object
-            Dim strOpenPageArg As String
+            Dim strACR As String
             Dim strMPT As String
             Dim strScrid As String
             ' Positions 1 to 4 of the hidden field are the menu id, screen id, MPT and the value
@@ -170,7 +170,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
             strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)  '1 refers to the menu id 
             strScrid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)  '2 refers to the screen id 
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strOpenPageArg = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strStatus = FnRetValues()  'this function retrieves the parentform values and assigns to the storage values there by, the key values passed to the child page will be retrieved form the stored values (coz. the form will get cleared by then)
             If strStatus <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -189,9 +189,9 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 ' Passing False keeps the response alive, so code after the redirect still runs
                 ' and no ThreadAbortException is raised. Child pages add CHILD=YES so the opened
                 ' page is also nested.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strOpenPageArg & "&MID=" & strMenuId & "&SCR=" & strScrid & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrid & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strOpenPageArg & "&MID=" & strMenuId & "&SCR=" & strScrid & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrid & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
             End If
         Catch
             Throw

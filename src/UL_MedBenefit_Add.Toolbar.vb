@@ -26,8 +26,8 @@ Partial Class UL_MedBenefit_Add
         ' redirect URLs below. Position 2 also prefixes the session key that records the called
         ' action.
         Dim strMstMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-        Dim strSesID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-        Dim strModPerValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+        Dim strScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+        Dim strMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
         Dim strAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
         Select Case Action
             Case "F"
@@ -43,7 +43,7 @@ Partial Class UL_MedBenefit_Add
                     ' same ACR, MID, SCR, MPT and SCRTYP values. Otherwise the tag is set and the
                     ' action runs here.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "F")
+                        Session.Add(strScrID & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -52,9 +52,9 @@ Partial Class UL_MedBenefit_Add
                             ' Passing False stops Redirect from aborting the thread. Execution
                             ' continues to the end of the Select and through the storage calls
                             ' below.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument when running on this
@@ -76,15 +76,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "D")
+                        Session.Add(strScrID & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -95,15 +95,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "N")
+                        Session.Add(strScrID & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -114,14 +114,14 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "M")
+                        Session.Add(strScrID & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -133,7 +133,7 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strSesID & "CALLED", "Z")
+                    Session.Add(strScrID & "CALLED", "Z")
                     FnChangeColValues("evOprtnTag", Action)
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
@@ -142,7 +142,7 @@ Partial Class UL_MedBenefit_Add
                     ' the end are skipped. A child page falls through to the block below, even
                     ' though the tag has already been changed.
                     If IsChildPage = False Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         Exit Function
                     End If
                     End If
@@ -162,15 +162,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "C")
+                        Session.Add(strScrID & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -183,15 +183,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "A")
+                        Session.Add(strScrID & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -202,15 +202,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "R")
+                        Session.Add(strScrID & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -221,15 +221,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "L")
+                        Session.Add(strScrID & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Unlike the other actions, Clear leaves evOprtnTag unchanged when it runs
@@ -250,15 +250,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "H")
+                        Session.Add(strScrID & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -270,15 +270,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "G")
+                        Session.Add(strScrID & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -290,15 +290,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(strSesID & "CALLED", "U")
+                        Session.Add(strScrID & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -309,15 +309,15 @@ Partial Class UL_MedBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
                 End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strSesID & "CALLED", "E")
+                    Session.Add(strScrID & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strSesID & "&MPT=" & strModPerValue & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMstMenuId & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' The tag is restored only when Execute runs here. The redirect branch

@@ -25,12 +25,12 @@ Partial Public Class UL_MonBenefit_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
             Dim StrAccRights As String
-            Dim StrPageName As String
+            Dim StrMenuPath As String
             Dim StrScrId As String
             Dim StrMenuId As String
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
                 If Not blnFrmShowMsg Then
@@ -47,9 +47,9 @@ Partial Public Class UL_MonBenefit_Add
 
                     'Child Page Implementation
                     If IsChildPage = True Then
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
                     Else
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "", False)
                     End If
                     'Child Page Implementation
                 Else
@@ -76,9 +76,9 @@ Partial Public Class UL_MonBenefit_Add
 
                     'Child Page Implementation
                     If IsChildPage = True Then
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
                     Else
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "", False)
                     End If
                     'Child Page Implementation
                 Else
@@ -105,9 +105,9 @@ Partial Public Class UL_MonBenefit_Add
 
                     'Child Page Implementation
                     If IsChildPage = True Then
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES" & "", False)
                     Else
-                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrPageName & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect("" & StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "", False)
                     End If
                     'Child Page Implementation
                 Else

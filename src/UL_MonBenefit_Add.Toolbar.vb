@@ -30,9 +30,9 @@ Partial Class UL_MonBenefit_Add
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
             Dim strScrId As String
-            Dim PageNumber As String
-            Dim strMpgScrId As String
-            Dim strActyId As String
+            Dim strMPT As String
+            Dim strMnuId As String
+            Dim strACR As String
             ' Captured before the Select because every case rewrites evOprtnTag, and Print and
             ' Execute put this value back after they run. Right(...,1) keeps only the last
             ' character, so a longer tag comes back as a single code, and an empty tag stays
@@ -41,10 +41,10 @@ Partial Class UL_MonBenefit_Add
             ' The four parts of HdnPageQryStrVal are read once and reused to rebuild the same
             ' query string for the entry page: part 1 goes to MID, 2 to SCR, 3 to MPT and 4 to
             ' ACR. The audit calls read part 1 again.
-            strMpgScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            PageNumber = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strActyId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' An unrecognised code matches no case, so nothing is audited or run, but storage is
             ' still written below.
             Select Case Action
@@ -75,9 +75,9 @@ Partial Class UL_MonBenefit_Add
 
                         If IsChildPage Then
                             ' The child and top-level URLs differ only in the trailing CHILD=YES.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -114,9 +114,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -137,9 +137,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -162,9 +162,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -189,7 +189,7 @@ Partial Class UL_MonBenefit_Add
                         ' Unlike the other actions, Cancel in view mode redirects only from a
                         ' top-level page, and its URL never carries CHILD=YES.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             ' Exit Function skips the writes after End Select; they were already
                             ' done just above.
                             Exit Function
@@ -223,9 +223,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -247,9 +247,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -271,9 +271,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -295,9 +295,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear runs without changing evOprtnTag, so the screen keeps whatever
@@ -337,9 +337,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -361,9 +361,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -384,9 +384,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -407,9 +407,9 @@ Partial Class UL_MonBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strActyId & "&MID=" & strMpgScrId & "&SCR=" & strScrId & "&MPT=" & PageNumber & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -12,14 +12,14 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Dim strMnuId As String
         Dim StrScrId As String
-        Dim strSrcTyp As String
+        Dim strMPT As String
         Dim intAccRgt As String
         Try
 
 
             strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strSrcTyp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             intAccRgt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case ToolTxt.Value.Trim
                 Case "G"
@@ -32,9 +32,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G", False)
@@ -52,9 +52,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H", False)
@@ -73,9 +73,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strSrcTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U", False)

@@ -23,10 +23,10 @@ Partial Public Class UL_MutualFundOpening_Add
 
             ' Positions 1 to 4 of the hidden field are read once here. They are needed to rebuild
             ' the query string for the redirects below.
-            Dim StrCustomerID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrMPageScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strMPageSubScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrAccRowId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAccRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' There is no Case Else. An unknown action code only runs the storage and session
             ' calls after the Select.
@@ -34,7 +34,7 @@ Partial Public Class UL_MutualFundOpening_Add
                 Case "F" 'Save as Draft
                     If blnFrmShowMsg = False Then
                         ' Every audit row uses position 1 of the hidden field, the same value as
-                        ' StrCustomerID. It is stamped with today's date in
+                        ' StrMenuId. It is stamped with today's date in
                         ' Global_asax.DateFormat, with no time part.
                         objAudTrl.FnCallFrmUIInsertAudit(Session.Item("UNQID"), "Screen", Session.Item("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Draft")
                     End If
@@ -51,9 +51,9 @@ Partial Public Class UL_MutualFundOpening_Add
                             ' Passing False to Redirect does not end the request. Execution goes
                             ' on past the Select, so the storage and session calls at the end run
                             ' a second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument when changing the
@@ -84,9 +84,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -104,9 +104,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -124,9 +124,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -146,7 +146,7 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the final storage and session calls, which were
                             ' already made just above.
                             Exit Function
@@ -177,9 +177,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -196,9 +196,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -215,9 +215,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -236,9 +236,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -268,9 +268,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -287,9 +287,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -306,9 +306,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -325,9 +325,9 @@ Partial Public Class UL_MutualFundOpening_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRowId & "&MID=" & StrCustomerID & "&SCR=" & StrMPageScr & "&MPT=" & strMPageSubScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMenuId & "&SCR=" & StrMPageScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode Execute works like Print: the tag is "E" only during

@@ -499,8 +499,8 @@ Partial Public Class UL_Nach_mst_Add
 
 #Region "  Main Page Open "
     Private Sub ProcMainPgOpenAction()
-        Dim StrLongName As String
-        Dim StrShortName As String
+        Dim StrScrId As String
+        Dim StrAcr As String
         Dim StrMenuPath As String
         Dim strMenuID As String
 
@@ -509,9 +509,9 @@ Partial Public Class UL_Nach_mst_Add
 
 
             strMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrLongName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrShortName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             RetVal = FnRetValues()
             'Returnvalue of Functions will be -1 if successfull 
             'If RetVal<>-1 then some error occured
@@ -530,9 +530,9 @@ Partial Public Class UL_Nach_mst_Add
                 If IsChildPage Then
                     ' Passing False lets the page finish its lifecycle instead of ending the
                     ' response at once. CHILD=YES marks the opened page as a child page.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrShortName & "&MID=" & strMenuID & "&SCR=" & StrLongName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & strMenuID & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrShortName & "&MID=" & strMenuID & "&SCR=" & StrLongName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & strMenuID & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
         Catch

@@ -21,8 +21,8 @@ Partial Public Class UL_Nach_mst_Add
 
             Dim strModuleId As String
             Dim strScrId As String
-            Dim strScrCatId As String
-            Dim strMnuId As String
+            Dim strMPT As String
+            Dim strACR As String
 
             ' Captured before any case changes evOprtnTag, so it holds the last character of the
             ' tag as it stood on entry. Print and the in-place Execute path write it back
@@ -34,8 +34,8 @@ Partial Public Class UL_Nach_mst_Add
             ' ACR.
             strModuleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrCatId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F"
@@ -55,9 +55,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -82,9 +82,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -100,9 +100,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -118,9 +118,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -145,7 +145,7 @@ Partial Public Class UL_Nach_mst_Add
                         ' Only the non-child view path redirects here, and it exits at once. The
                         ' storage calls just above have already run for it.
                         If IsChildPage <> True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -170,9 +170,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -188,9 +188,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -206,9 +206,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear does not set evOprtnTag, so the screen keeps
@@ -251,9 +251,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -269,9 +269,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -287,9 +287,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -305,9 +305,9 @@ Partial Public Class UL_Nach_mst_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strMnuId & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strScrCatId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strModuleId & "&SCR=" & strScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

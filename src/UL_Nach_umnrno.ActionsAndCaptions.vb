@@ -329,7 +329,7 @@ Partial Public Class UL_Nach_umnrno
         Try
             Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMpageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim ObjResult As Object = FnRetValues()
 
@@ -342,10 +342,10 @@ Partial Public Class UL_Nach_umnrno
                 AsgnDsfldsintoSession()
                 Me.ViewState("DoLdCMenu") = "Y"
                 If IsChildPage Then
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMpageName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
 
-                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMpageName & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                 End If
 
             End If

@@ -28,7 +28,7 @@ Partial Public Class UL_Nach_umnrno
         ' evOprtnTag column, ViewState and redirects. An action letter with no matching Case
         ' changes no tag and only stores state at the end.
         Try
-            Dim CompID, ScreenID, ModuleID, AccesRights As String
+            Dim MenuPath, ScreenID, ModuleID, AccesRights As String
 
             If (blnFrmShowMsg = False And Microsoft.VisualBasic.Right(FnRtnColValue("evOprtnTag"), 1) = Action) Then
             End If
@@ -42,7 +42,7 @@ Partial Public Class UL_Nach_umnrno
             ' access rights. The redirects send them back as MID, SCR, MPT and ACR.
             ModuleID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ScreenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            CompID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             AccesRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' Each branch keeps the same order: audit entry, then either the verify-mode hand-off
@@ -75,9 +75,9 @@ Partial Public Class UL_Nach_umnrno
                             ' calls after the Select. CHILD=YES is added only for child pages.
                             ' Example: module "M1", screen "S1", company "C1" and rights "R" give
                             ' "?ACR=R&MID=M1&SCR=S1&MPT=C1&SCRTYP=" followed by StrScrType.
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' This branch and the "C" branch pass True as the third argument, where
@@ -103,9 +103,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -121,9 +121,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -139,9 +139,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -160,7 +160,7 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -183,9 +183,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -202,9 +202,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -221,9 +221,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -239,9 +239,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside verify mode, Clear leaves the tag unchanged, so the screen keeps
@@ -268,9 +268,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -286,9 +286,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -304,9 +304,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -322,9 +322,9 @@ Partial Public Class UL_Nach_umnrno
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & CompID & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & AccesRights & "&MID=" & ModuleID & "&SCR=" & ScreenID & "&MPT=" & MenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

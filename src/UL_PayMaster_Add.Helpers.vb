@@ -14,10 +14,10 @@ Partial Public Class UL_PayMaster_Add
     ''' </summary>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strMenuId, strScrId, StrAcr, StrMode As String
+            Dim strMenuId, strScrId, StrAcr, StrMPT As String
             strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then ' GetDraft
                 ' No audit row is written when this is reached with blnFrmShowMsg True.
@@ -34,9 +34,9 @@ Partial Public Class UL_PayMaster_Add
                     If IsChildPage Then
                         ' Redirect with False does not end the request at once, so the Catch/Throw
                         ' below does not see a thread abort.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Me.FnChangeColValues("evOprtnTag", "G")
@@ -54,9 +54,9 @@ Partial Public Class UL_PayMaster_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Me.FnChangeColValues("evOprtnTag", "H")
@@ -76,9 +76,9 @@ Partial Public Class UL_PayMaster_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Me.FnChangeColValues("evOprtnTag", "U")

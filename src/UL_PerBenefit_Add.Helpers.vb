@@ -19,9 +19,9 @@ Partial Public Class UL_PerBenefit_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
             '''Performs G,H and U toolbar actions
-            Dim Mod_Title As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim Scr_Name As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim Submdl_Name As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim Mnu_Id As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim Scr_Id As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim Mnu_Path As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim AccRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             If ToolTxt.Value.Trim = "G" Then
@@ -32,7 +32,7 @@ Partial Public Class UL_PerBenefit_Add
                 ' the screen name plus "CALLED", state is stored, and the browser is redirected.
                 ' Outside view mode the action runs here.
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(Scr_Name & "CALLED", "G")
+                    Session.Add(Scr_Id & "CALLED", "G")
                     FnChangeColValues("evOprtnTag", "G")
                     ' Storage is written before the redirect so it is already in place for the
                     ' request that follows.
@@ -41,9 +41,9 @@ Partial Public Class UL_PerBenefit_Add
                     If IsChildPage = True Then
                         ' The query string carries ACR, MID, SCR, MPT and SCRTYP. CHILD=YES is
                         ' added only for child pages.
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     ' The tag changes before the action runs and storage is written after it, so
@@ -58,14 +58,14 @@ Partial Public Class UL_PerBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(Scr_Name & "CALLED", "H")
+                    Session.Add(Scr_Id & "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     Call AsgnEntColintoStorage()
                     Call AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "H")
@@ -78,14 +78,14 @@ Partial Public Class UL_PerBenefit_Add
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(Scr_Name & "CALLED", "U")
+                    Session.Add(Scr_Id & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
                     Call AsgnEntColintoStorage()
                     Call AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mod_Title & "&SCR=" & Scr_Name & "&MPT=" & Submdl_Name & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & AccRights & "&MID=" & Mnu_Id & "&SCR=" & Scr_Id & "&MPT=" & Mnu_Path & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     Call FnChangeColValues("evOprtnTag", "U")

@@ -39,7 +39,7 @@ Partial Public Class UL_PerBenefit_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrUserId, StrCalledScrID, StrMenuPtId, StrAcRw As String
+            Dim StrMPT, StrCalledScrID, StrMenuId, StrAcRw As String
             If Not blnFrmShowMsg And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
 
@@ -50,9 +50,9 @@ Partial Public Class UL_PerBenefit_Add
             ' Positions 1 to 4 of the hidden value are read in that order. They go into the query
             ' string as MID, SCR, MPT and ACR respectively, so the field order and the parameter
             ' names must stay matched.
-            StrMenuPtId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrCalledScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrUserId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAcRw = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
@@ -73,9 +73,9 @@ Partial Public Class UL_PerBenefit_Add
                             ' The only difference between the two redirects is the trailing
                             ' CHILD=YES, which tells the target page that it was opened as a
                             ' child.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and confirm are the only actions that pass True as the third
@@ -92,9 +92,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "D") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else : FnChangeColValues("evOprtnTag", Action, False) : ProcDeleteAction()
                     End If
@@ -103,9 +103,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "N") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else : FnChangeColValues("evOprtnTag", Action, False) : ProcAddAction()
                     End If
@@ -114,9 +114,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "M") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else : FnChangeColValues("evOprtnTag", Action, False) : ProcEditAction()
                     End If
@@ -127,7 +127,7 @@ Partial Public Class UL_PerBenefit_Add
                         ' This is a single-line If, so both the redirect and the GoTo run only for
                         ' a top-level page. A child page in view mode falls through to the child
                         ' branch below with the tag already set to "Z".
-                        If Not IsChildPage Then Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False) : GoTo Precautionary_Exit
+                        If Not IsChildPage Then Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False) : GoTo Precautionary_Exit
                     End If
                     ' A child page cancels through ProcBtnUp and records "BtnUp" in BtnTriggered.
                     ' It then leaves without ProcCancelAction, without changing the tag in this
@@ -140,9 +140,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "C") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -156,9 +156,9 @@ Partial Public Class UL_PerBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -169,9 +169,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "R") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else : FnChangeColValues("evOprtnTag", Action, False) : ProcRejectAction()
                     End If
@@ -180,9 +180,9 @@ Partial Public Class UL_PerBenefit_Add
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(StrCalledScrID & "CALLED", "L") : FnChangeColValues("evOprtnTag", Action, False) : AsgnEntColintoStorage() : AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear is the only non-view branch that leaves evOprtnTag unchanged, so
@@ -203,9 +203,9 @@ Partial Public Class UL_PerBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -219,9 +219,9 @@ Partial Public Class UL_PerBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -235,9 +235,9 @@ Partial Public Class UL_PerBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -251,9 +251,9 @@ Partial Public Class UL_PerBenefit_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuPtId & "&SCR=" & StrCalledScrID & "&MPT=" & StrUserId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcRw & "&MID=" & StrMenuId & "&SCR=" & StrCalledScrID & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -423,7 +423,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Sub ProcMainPgOpenAction()
         Dim objRetVal As Object
         Dim strMenuId As String
-        Dim strScrId, strMnPath, strAction, OurPage As String
+        Dim strScrId, strMnPath, strACR, OurPage As String
         Try
             'This procedure handles when a main page is opened
             'Get the Values from Hidden fields
@@ -431,7 +431,7 @@ Partial Public Class UL_PritaLixIssue_Add
             strMenuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
             strMnPath = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
-            strAction = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
             objRetVal = FnRetValues()
             If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
@@ -446,10 +446,10 @@ Partial Public Class UL_PritaLixIssue_Add
                 If IsChildPage = True Then
                     ' Redirect with False does not end the response, so ProcViewPgOpenAction below
                     ' still runs and registers its scripts on this response.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strAction & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMnPath & "&CHILD=YES" _
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMnPath & "&CHILD=YES" _
                     , False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & strAction & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMnPath, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMnPath, False)
                 End If
                 Call ProcViewPgOpenAction()
             End If

@@ -9,17 +9,17 @@ Partial Public Class UL_PritaLixIssue_Add
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrQryStrPreviousPageParams As String   'Last Page Query String
+            Dim StrMenuId As String   'Last Page Query String
             Dim StrQryStrCurrentPageParams As String    'Current page Query String
-            Dim StrHelpCode As String   'Acronym
+            Dim StrAcr As String   'Acronym
 
             Dim strScrId, strMpath As String  'ScreenId & menupath
 
             'Split the values in Hidden Variable 
-            StrQryStrPreviousPageParams = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMpath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrHelpCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case ToolTxt.Value.Trim
                 Case "G" '-----------------GetDraft----
@@ -35,9 +35,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
                             'If called from Search page
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else 'If not called from Browse page
                         FnChangeColValues("evOprtnTag", "G")
@@ -61,9 +61,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
                             'If called from Search page
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else 'If not called from Browse page
                         FnChangeColValues("evOprtnTag", "H")
@@ -87,9 +87,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
                             'If called from Search page
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrHelpCode & "&MID=" & StrQryStrPreviousPageParams & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & strMpath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else 'If not called from Browse page
                         FnChangeColValues("evOprtnTag", "U")

@@ -36,7 +36,7 @@ Partial Public Class UL_PritaLixIssue_Add
             ' Reordering them changes every redirect.
             Dim StrMnuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrModPgRow As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcsRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' The audit labels show the letters: F Draft, V View, D Delete, N Add, M Modify, Z
@@ -70,9 +70,9 @@ Partial Public Class UL_PritaLixIssue_Add
                             ' Passing False to Redirect does not end the response. Execution
                             ' continues past the Select, and the storage calls at the end run
                             ' again.
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -111,9 +111,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -137,9 +137,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
 
                         End If
 
@@ -165,10 +165,10 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
 
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
 
                         End If
                     Else
@@ -194,7 +194,7 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -228,9 +228,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
 
                         End If
 
@@ -255,9 +255,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -280,9 +280,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -303,9 +303,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -340,9 +340,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -367,9 +367,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -394,9 +394,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
 
                     Else
@@ -420,9 +420,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Call AsgnDsfldsintoSession()
                         If IsChildPage = True Then
 
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrModPgRow & "&SCRTYP=" & Me.StrScrType, False)
+                            Response.Redirect(Me.StrAddPageName & "?ACR=" & StrAcsRights & "&MID=" & StrMnuID & "&SCR=" & StrScrID & "&MPT=" & StrMPT & "&SCRTYP=" & Me.StrScrType, False)
                         End If
                     Else
                         ' Execute outside view mode also restores the previous tag after running,

@@ -47,7 +47,7 @@ Partial Class UL_Purchase_View
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrAcceptMenu As String
+            Dim StrAcceptAcr As String
             'selected MenuId
             Dim StrAcceptMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             'selected screenid
@@ -55,7 +55,7 @@ Partial Class UL_Purchase_View
             Dim StrMnPth As String
             StrMnPth = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             'selected AccessRights
-            StrAcceptMenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcceptAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case ToolTxt.Value.Trim
                 Case "G"
                     If Not blnFrmShowMsg Then
@@ -67,10 +67,10 @@ Partial Class UL_Purchase_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                        "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                        "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
@@ -89,10 +89,10 @@ Partial Class UL_Purchase_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                        "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                        "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
@@ -111,10 +111,10 @@ Partial Class UL_Purchase_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                    "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptMenu & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcceptAcr & "&MID=" & StrAcceptMenuId & "&SCR=" & StrAcceptScreenId & _
                    "&MPT=" & StrMnPth & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else

@@ -22,8 +22,8 @@ Partial Public Class UL_Purchase_View
         ' All paths end in the storage saves after End Select unless they leave by Exit Function.
         ' The Catch rethrows with Throw, which keeps the original stack trace for the caller.
         Try
-            Dim strMSGID As String, strPgeMode As String, strScrCode As String
-            Dim strMduleCode As String
+            Dim strMnuId As String, strACR As String, strScrCode As String
+            Dim strMPT As String
 
             'If Action Clicked and called for Edit and mode is already Edit 
             If (Not blnFrmShowMsg) And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
@@ -33,12 +33,12 @@ Partial Public Class UL_Purchase_View
             ' The hidden field holds the query-string parts by position: 1 is the message id, 2
             ' the screen code, 3 the module code and 4 the page mode. These positions must match
             ' whatever wrote HdnPageQryStrVal.
-            strMSGID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' The screen code also prefixes the session key that records which action caused a
             ' redirect, so two screens in one session keep separate keys.
             strScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMduleCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strPgeMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             'Procedure/Function Performed based on the Toolbar Action Selected
             Select Case Action
                 ' An Action that matches no Case writes no audit row and calls no handler, but it
@@ -49,7 +49,7 @@ Partial Public Class UL_Purchase_View
                     ' action.
                     If Not blnFrmShowMsg Then
                         ' Only the date is logged, in Global_asax.DateFormat; Now.Date drops the
-                        ' time of day. Argument 4 repeats the message id read into strMSGID above.
+                        ' time of day. Argument 4 repeats the menu id read into strMnuId above.
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", _
                                                                               Session("evUsrId"), _
                                                                               FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
@@ -74,12 +74,12 @@ Partial Public Class UL_Purchase_View
                             ' With endResponse False no ThreadAbortException is raised and this
                             ' method keeps running. The saves after End Select therefore run again
                             ' after the redirect has been queued.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                    "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                    "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                     "&SCRTYP=" & StrScrType, False)
 
                         End If
@@ -126,12 +126,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                    "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                    "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -156,12 +156,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -186,12 +186,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -220,8 +220,8 @@ Partial Public Class UL_Purchase_View
                         ' Only a non-child page redirects on Cancel, and no CHILD=YES form of this
                         ' redirect exists.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                     "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                     "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             ' Exit Function skips the saves after End Select. The two saves just
                             ' above have already stored the state.
                             Exit Function
@@ -257,12 +257,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -286,12 +286,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                       "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -315,12 +315,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                        "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                        "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                         "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -344,12 +344,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                        "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -392,12 +392,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                        "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -422,12 +422,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                       "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                       "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                        "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                         "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                         "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -452,12 +452,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                        "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                        "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                         "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                      "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                      "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -481,12 +481,12 @@ Partial Public Class UL_Purchase_View
                         'Save Current DataSet to View State
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                        "&SCR=" & strScrCode & "&MPT=" & strMduleCode & _
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                        "&SCR=" & strScrCode & "&MPT=" & strMPT & _
                                         "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPgeMode & "&MID=" & strMSGID & _
-                                        "&SCR=" & strScrCode & "&MPT=" & strMduleCode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & _
+                                        "&SCR=" & strScrCode & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else

@@ -446,16 +446,16 @@ Partial Public Class UL_RefinanceAcCrtn
     Private Sub ProcMainPgOpenAction()
         Try
             Dim StrModuleID As String
-            Dim StrMainPgTitle As String
-            Dim StrChildPgUrl As String
-            Dim StrAction As String
+            Dim StrScrId As String
+            Dim StrMPT As String
+            Dim StrAcr As String
 
             ' The hidden page value carries four parts in this order: module ID, main page title,
             ' child page URL and action.
             StrModuleID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrMainPgTitle = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrChildPgUrl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Dim StrRetVal
             StrRetVal = FnRetValues()
@@ -475,9 +475,9 @@ Partial Public Class UL_RefinanceAcCrtn
                     ' The result is StrOpenPageName?ACR=action&MID=module&SCR=title&MPT=url, with
                     ' &CHILD=YES added for a child page. Passing False to Redirect lets the rest
                     ' of the page lifecycle run.
-                    Response.Redirect((StrOpenPageName & ("?ACR=" & (StrAction & ("&MID=" & (StrModuleID & ("&SCR=" & (StrMainPgTitle & ("&MPT=" & (StrChildPgUrl & "&CHILD=YES"))))))))), False)
+                    Response.Redirect((StrOpenPageName & ("?ACR=" & (StrAcr & ("&MID=" & (StrModuleID & ("&SCR=" & (StrScrId & ("&MPT=" & (StrMPT & "&CHILD=YES"))))))))), False)
                 Else
-                    Response.Redirect((StrOpenPageName & ("?ACR=" & (StrAction & ("&MID=" & (StrModuleID & ("&SCR=" & (StrMainPgTitle & ("&MPT=" & StrChildPgUrl)))))))), False)
+                    Response.Redirect((StrOpenPageName & ("?ACR=" & (StrAcr & ("&MID=" & (StrModuleID & ("&SCR=" & (StrScrId & ("&MPT=" & StrMPT)))))))), False)
                 End If
             End If
         Catch

@@ -29,10 +29,10 @@ Partial Public Class UL_RefinanceAcCrtn
     '---- It also calls ProcGetDraftAction which sets the control values with the draft record
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrScreenID, StrMid, StrScrType, StrAccessRights As String
+            Dim StrScreenID, StrMid, StrMPT, StrAccessRights As String
             StrMid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScreenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             If ToolTxt.Value.Trim = "G" Then
@@ -53,10 +53,10 @@ Partial Public Class UL_RefinanceAcCrtn
                     AsgnDsfldsintoSession()
 
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT & "&CHILD=" & "YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -84,10 +84,10 @@ Partial Public Class UL_RefinanceAcCrtn
                     AsgnDsfldsintoSession()
 
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT & "&CHILD=" & "YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -116,10 +116,10 @@ Partial Public Class UL_RefinanceAcCrtn
 
                     '-- If Page is Child page then Redirect it to Add Page Otherwise Redirect to Current Page
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType & "&CHILD=" & "YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT & "&CHILD=" & "YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMid & "&SCR=" & StrScreenID & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -37,7 +37,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
             ' Positions 1 to 4 of HdnPageQryStrVal supply MID, SCR, MPT and ACR for the redirect
             ' query. The same order must be kept on the entry page that reads them.
-            Dim StrHdnMsgId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrHdnMID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrHdnSCR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrHdnMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -66,9 +66,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                             ' Because the second argument is False, the response does not end
                             ' here. Execution continues past End Select and stores the entity and
                             ' session state a second time.
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -96,9 +96,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -115,9 +115,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -134,9 +134,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -156,7 +156,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         ' once, so the storage calls after End Select do not run. A child page
                         ' falls through to the next step with the tag already set to "Z".
                         If Not IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                             Exit Function
                         End If
                     End If
@@ -185,9 +185,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -204,9 +204,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -223,9 +223,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -242,9 +242,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         ' Outside view mode, Clear does not change evOprtnTag. ProcClearAction
@@ -272,9 +272,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -291,9 +291,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -311,9 +311,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -330,9 +330,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT & "&CHILD=YES"), False)
                         Else
-                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMsgId & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
+                            Response.Redirect((StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrHdnMID & "&SCR=" & StrHdnSCR & "&MPT=" & StrHdnMPT), False)
                         End If
                     Else
                         ' Execute sets the tag to "E" only while ProcExecuteAction runs, then

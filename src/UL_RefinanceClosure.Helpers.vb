@@ -29,14 +29,14 @@ Partial Public Class UL_RefinanceClosure
 #Region "Application Fucntions"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrPgQrystr As String
+            Dim StrAcr As String
             Dim StrScr As String
-            Dim StrScrType As String
+            Dim StrMPT As String
             Dim StrMenu As String
             StrMenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrPgQrystr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
@@ -47,10 +47,10 @@ Partial Public Class UL_RefinanceClosure
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType & _
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT & _
                                                             "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -68,10 +68,10 @@ Partial Public Class UL_RefinanceClosure
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType & _
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT & _
                                                             "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -89,10 +89,10 @@ Partial Public Class UL_RefinanceClosure
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType & _
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT & _
                                                             "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPgQrystr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenu & "&SCR=" & StrScr & "&MPT=" & StrMPT, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -155,7 +155,7 @@ Partial Public Class UL_RefinanceMst
     Private Sub ProcMainPgOpenAction()
         Try
 
-            Dim strSqlQueryString As String
+            Dim strACR As String
             Dim strMenuId As String
             Dim strScrId As String
             Dim strMPTitle As String
@@ -165,7 +165,7 @@ Partial Public Class UL_RefinanceMst
             strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPTitle = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strSqlQueryString = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             strTemp = FnRetValues()
             If strTemp <> "-1" Then
@@ -185,9 +185,9 @@ Partial Public Class UL_RefinanceMst
             If IsChildPage = True Then
                 ' Passing False does not end the response, so no ThreadAbortException is raised
                 ' and the current request runs on.
-                Response.Redirect(StrOpenPageName + "?ACR=" & strSqlQueryString & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMPTitle & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMPTitle & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName + "?ACR=" & strSqlQueryString & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMPTitle & "", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & strACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMPTitle & "", False)
             End If
 
         Catch

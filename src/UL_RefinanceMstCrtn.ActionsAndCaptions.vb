@@ -183,12 +183,12 @@ Partial Public Class UL_RefinanceMstCrtn
         Try
 
             Dim strMpt As String
-            Dim uniqueID As String
-            Dim strScrType As String
+            Dim strMenuId As String
+            Dim strScrId As String
             Dim strAcr As String
             Dim strRetValues As Object
-            uniqueID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMpt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strRetValues = FnRetValues()
@@ -208,9 +208,9 @@ Partial Public Class UL_RefinanceMstCrtn
 
                 ' Passing False lets the response finish without aborting the thread, so no
                 ' ThreadAbortException reaches the Catch and the rest of the request still runs.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & uniqueID & "&SCR=" & strScrType & "&MPT=" & strMpt & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMpt & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & uniqueID & "&SCR=" & strScrType & "&MPT=" & strMpt, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAcr & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strMpt, False)
             End If
 
         Catch ex As Exception

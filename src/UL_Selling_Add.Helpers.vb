@@ -19,15 +19,15 @@ Partial Public Class UL_Selling_Add
 
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
-        Dim StrFilename, StrQryString As String
-        Dim StrAcrnym As String
+        Dim StrAcr, StrQryString As String
+        Dim StrMenuId As String
         Dim StrScreenID As String
         Dim StrMPT As String
         Try
-            StrAcrnym = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScreenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrFilename = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' G, H and U follow the same steps: audit, then either redirect when the operation tag
             ' is "V" or process in place.
             If ToolTxt.Value.Trim() = "G" Then
@@ -49,9 +49,9 @@ Partial Public Class UL_Selling_Add
                     If IsChildPage = True Then
                         ' CHILD=YES is appended only for child pages. Everything else in the query
                         ' matches the non-child redirect.
-                        Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -73,9 +73,9 @@ Partial Public Class UL_Selling_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
                     End If
 
                 Else
@@ -99,9 +99,9 @@ Partial Public Class UL_Selling_Add
                             AsgnEntColintoStorage()
                             AsgnDsfldsintoSession()
                             If IsChildPage = True Then
-                                Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                                Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
                             Else
-                                Response.Redirect(StrAddPageName + "?ACR=" + StrFilename + "&MID=" + StrAcrnym + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
+                                Response.Redirect(StrAddPageName + "?ACR=" + StrAcr + "&MID=" + StrMenuId + "&SCR=" + StrScreenID + "&MPT=" + StrMPT + "&SCRTYP=" + StrScrType, False)
                             End If
                         Else
                             FnChangeColValues("evOprtnTag", "U")

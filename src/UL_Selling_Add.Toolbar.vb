@@ -15,7 +15,7 @@ Partial Public Class UL_Selling_Add
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
 
-            Dim strACR, intDB_MnuId, intDB_MnuSubMnuId, intDB_MnuSubSubMnuId As String
+            Dim strACR, strMnuId, strScrId, strMPT As String
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
 
             End If
@@ -24,9 +24,9 @@ Partial Public Class UL_Selling_Add
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
             ' The first four positions of HdnPageQryStrVal become MID, SCR, MPT and ACR in the
             ' redirect query string below, so that order must match how the hidden value is built.
-            intDB_MnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            intDB_MnuSubMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            intDB_MnuSubSubMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' A code with no matching Case does nothing here, but it still reaches the state saves
             ' at the end of the function.
@@ -48,7 +48,7 @@ Partial Public Class UL_Selling_Add
                         ' The session key is the SCR value followed by "CALLED". For example, SCR
                         ' "12" gives "12CALLED" = "F". Two screens with the same SCR value would
                         ' share this key.
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "F")
+                        Session.Add(strScrId & "CALLED", "F")
 
                         ' The tag must change before the saves below, so the stored state carries
                         ' the new action rather than "V".
@@ -60,12 +60,12 @@ Partial Public Class UL_Selling_Add
                             ' Chr(63), Chr(61) and Chr(38) are "?", "=" and "&". This gives, for
                             ' example, "...?ACR=a&MID=1&SCR=2&MPT=3&SCRTYP=t&CHILD=YES". Child
                             ' pages are the only ones that get the CHILD pair.
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
                             ' Redirect is called with False, so the response is not ended.
                             ' Execution continues past the Select and runs the saves at the end a
                             ' second time.
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -97,16 +97,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "D")
+                        Session.Add(strScrId & "CALLED", "D")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -122,16 +122,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "N")
+                        Session.Add(strScrId & "CALLED", "N")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -147,16 +147,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "M")
+                        Session.Add(strScrId & "CALLED", "M")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -174,14 +174,14 @@ Partial Public Class UL_Selling_Add
                     ' not redirect, and falls through to the child branch below.
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "Z")
+                        Session.Add(strScrId & "CALLED", "Z")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -209,16 +209,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "C")
+                        Session.Add(strScrId & "CALLED", "C")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -232,16 +232,16 @@ Partial Public Class UL_Selling_Add
 
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "A")
+                        Session.Add(strScrId & "CALLED", "A")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -256,16 +256,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "R")
+                        Session.Add(strScrId & "CALLED", "R")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -282,16 +282,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "L")
+                        Session.Add(strScrId & "CALLED", "L")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         ' This is the only non-view branch that leaves evOprtnTag untouched.
@@ -319,16 +319,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "H")
+                        Session.Add(strScrId & "CALLED", "H")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -341,16 +341,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "G")
+                        Session.Add(strScrId & "CALLED", "G")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -363,16 +363,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "U")
+                        Session.Add(strScrId & "CALLED", "U")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -387,16 +387,16 @@ Partial Public Class UL_Selling_Add
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
 
-                        Session.Add(intDB_MnuSubMnuId & "CALLED", "E")
+                        Session.Add(strScrId & "CALLED", "E")
 
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType & Chr(38) & "CHILD" & Chr(61) & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & intDB_MnuId & Chr(38) & "SCR" & Chr(61) & intDB_MnuSubMnuId & Chr(38) & "MPT" & Chr(61) & intDB_MnuSubSubMnuId & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
+                            Response.Redirect(StrAddPageName & Chr(63) & "ACR" & Chr(61) & strACR & Chr(38) & "MID" & Chr(61) & strMnuId & Chr(38) & "SCR" & Chr(61) & strScrId & Chr(38) & "MPT" & Chr(61) & strMPT & Chr(38) & "SCRTYP" & Chr(61) & StrScrType, False)
                         End If
                     Else
                         ' Execute restores the previous mode the same way Print does, but only

@@ -193,15 +193,15 @@ Partial Public Class UL_Servtax_mst_Add
     Private Sub ProcMainPgOpenAction()
         Dim StrMenuId As String
         Dim StrScr As String
-        Dim StrMenuName As String
-        Dim StrObjAction As String
+        Dim StrMPT As String
+        Dim StrAcr As String
         Dim StrRetValue As Object
 
         Try
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMenuName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrObjAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             StrRetValue = FnRetValues()
 
@@ -222,11 +222,11 @@ Partial Public Class UL_Servtax_mst_Add
             If IsChildPage = True Then
                 ' Passing False does not end the response, so the rest of the page lifecycle still
                 ' runs after this call.
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrObjAction & "&MID=" & StrMenuId _
-                                  & "&SCR=" & StrScr & "&MPT=" & StrMenuName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId _
+                                  & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrObjAction & "&MID=" & StrMenuId _
-                                  & "&SCR=" & StrScr & "&MPT=" & StrMenuName & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId _
+                                  & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
             End If
 
         Catch

@@ -158,17 +158,17 @@ Partial Public Class UL_ShareAccountInstance_Add
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim sTaskCode As String
+            Dim sMptCode As String
             Dim sScrCode As String
             Dim sModCode As String
             Dim RetVal
-            Dim sActionCode As String
+            Dim sAcrCode As String
 
             ' HdnPageQryStrVal segments 1 to 4 are passed on as MID, SCR, MPT and ACR.
             sModCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             sScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            sTaskCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            sActionCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            sMptCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            sAcrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             RetVal = FnRetValues()
 
             If RetVal <> "-1" Then
@@ -187,9 +187,9 @@ Partial Public Class UL_ShareAccountInstance_Add
             If IsChildPage = True Then
                 ' Passing False to Redirect lets the request finish normally instead of ending
                 ' it with a ThreadAbortException, which the Catch here would rethrow.
-                Response.Redirect(StrOpenPageName + "?ACR=" + sActionCode + "&MID=" + sModCode + "&SCR=" + sScrCode + "&MPT=" + sTaskCode + "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + sAcrCode + "&MID=" + sModCode + "&SCR=" + sScrCode + "&MPT=" + sMptCode + "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName + "?ACR=" + sActionCode + "&MID=" + sModCode + "&SCR=" + sScrCode + "&MPT=" + sTaskCode, False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + sAcrCode + "&MID=" + sModCode + "&SCR=" + sScrCode + "&MPT=" + sMptCode, False)
             End If
         Catch
             Throw

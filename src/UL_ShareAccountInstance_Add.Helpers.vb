@@ -23,12 +23,12 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim CurMenuID, CurFormID, CurMenutag, crntpath As String
+            Dim CurMenuID, CurFormID, CurAccRights, crntpath As String
 
             CurMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             CurFormID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             crntpath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            CurMenutag = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            CurAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' The branch is chosen from ToolTxt.Value, not from Action. Any value other than G, H
             ' or U does nothing.
@@ -54,9 +54,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                             ' Redirect with False does not end the request, so execution continues
                             ' to the end of this function. CHILD=YES is added only for child
                             ' pages.
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -77,9 +77,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -100,9 +100,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & CurMenutag & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & CurAccRights & "&MID=" & CurMenuID & "&SCR=" & CurFormID & "&MPT=" & crntpath, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")

@@ -34,7 +34,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             Dim strMID As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) '"Menu ID"
             Dim strEvScrCde As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) '"Screen Code"
             Dim strEvMptyp As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3) '"Main/Page Type"
-            Dim strCRec As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) '"Created Record"
+            Dim strACR As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) '"Created Record"
 
             Select Case Action
 
@@ -61,9 +61,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                             ' Passing False to Redirect does not end the response. Execution
                             ' carries on past the Select, and the collections are stored a second
                             ' time at the end of the function.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
 
                     Else
@@ -101,9 +101,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -122,9 +122,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -143,9 +143,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -168,7 +168,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                         ' On a child page a reopened record is not reloaded. The session key and
                         ' storage are set, and control falls through to ProcBtnUp below.
                         If (Not IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                             ' Storage already ran just above, so returning here skips only the
                             ' repeated storage calls at the end.
                             Exit Function
@@ -201,9 +201,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         ' Passes True as the third argument, as Draft does.
@@ -223,9 +223,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -244,9 +244,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -265,9 +265,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         ' Clear is the only action whose non-reload branch leaves evOprtnTag
@@ -299,9 +299,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -318,9 +318,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -339,9 +339,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -360,9 +360,9 @@ Partial Public Class UL_ShareAccountInstance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCRec & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMID & "&SCR=" & strEvScrCde & "&MPT=" & strEvMptyp, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

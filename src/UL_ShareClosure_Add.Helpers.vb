@@ -31,14 +31,14 @@ Partial Public Class UL_ShareClosure_Add
     'Common function for Get it toolbar Action
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrModType As String
-            Dim StrPageId As String
+            Dim StrMnuId As String
+            Dim StrAcr As String
             Dim StrScrId As String
             Dim StrMPT As String
-            StrModType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrPageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' ToolTxt carries the toolbar action code. Only G (draft), H (history) and U
             ' (unauthorised) are handled here; any other code does nothing.
             If ToolTxt.Value.Trim() = "G" Then
@@ -57,9 +57,9 @@ Partial Public Class UL_ShareClosure_Add
                     If IsChildPage = True Then
                         ' Passing False to Redirect lets the current response finish instead of
                         ' aborting the thread. CHILD=YES is added only for child pages.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -77,9 +77,9 @@ Partial Public Class UL_ShareClosure_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -97,9 +97,9 @@ Partial Public Class UL_ShareClosure_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrPageId & "&MID=" & StrModType & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -29,9 +29,9 @@ Partial Public Class UL_ShareClosure_Add
             ' Positions 1 to 4 of the hidden query-string value become MID, SCR, MPT and ACR on
             ' the redirect to the add page. Position 2 also prefixes the session key that carries
             ' the action.
-            Dim evUnqID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim evMID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim evSCR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim evPGT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim evMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim evACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case (Action)
@@ -52,9 +52,9 @@ Partial Public Class UL_ShareClosure_Add
                             ' Redirect with False does not end the response. Execution carries on
                             ' past the Select and runs the storage and session calls at the end a
                             ' second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -78,9 +78,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -94,9 +94,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -110,9 +110,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -129,7 +129,7 @@ Partial Public Class UL_ShareClosure_Add
                         ' skips the storage and session calls at the end. On a child page it falls
                         ' through to the block below.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -153,9 +153,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -171,9 +171,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -187,9 +187,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -203,9 +203,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear outside view mode leaves the tag unchanged, unlike every other
@@ -229,9 +229,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -245,9 +245,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -261,9 +261,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -277,9 +277,9 @@ Partial Public Class UL_ShareClosure_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evUnqID & "&SCR=" & evSCR & "&MPT=" & evPGT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMID & "&SCR=" & evSCR & "&MPT=" & evMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

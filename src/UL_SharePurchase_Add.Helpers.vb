@@ -14,11 +14,11 @@ Partial Public Class UL_SharePurchase_Add
     ' // Get Draft
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
-            Dim StrAct, StrMnuId, StrPageName, StrAcr As String
+            Dim StrAcr, StrMnuId, StrPageName, StrMPT As String
             StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAct = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             If ToolTxt.Value.Trim() = "G" Then
                 ' The audit row is written only when blnFrmShowMsg is False.
@@ -37,9 +37,9 @@ Partial Public Class UL_SharePurchase_Add
                     If IsChildPage = True Then
                         ' Passing False keeps the response alive instead of aborting the thread.
                         ' The query passes the fourth hidden field as ACR and the third as MPT.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -57,9 +57,9 @@ Partial Public Class UL_SharePurchase_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -77,9 +77,9 @@ Partial Public Class UL_SharePurchase_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAct & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrAcr & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrPageName & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -30,8 +30,8 @@ Partial Class UL_SharePurchase_Add
         ' at the end still run.
         Try
 
-            Dim strPreScrID As String
-            Dim strExecutionMode As String
+            Dim strMenuID As String
+            Dim strACR As String
             Dim strScrID As String
             Dim strMPT As String
 
@@ -46,12 +46,12 @@ Partial Class UL_SharePurchase_Add
             ' The hidden field holds the page's query values by position. 1 is passed on as MID, 2
             ' as SCR and as the prefix of the CALLED session key, 3 as MPT, and 4 as ACR. Changing
             ' that order breaks every redirect below.
-            strPreScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
 
             strScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strExecutionMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' Codes and their audit names: F Draft, V View, D Delete, N Add, M Modify, Z Cancel, C
             ' Confirm, A Approval, R Reject, L Clear, P Print, H History, G GetDraft, U
@@ -79,9 +79,9 @@ Partial Class UL_SharePurchase_Add
                             ' Redirect with False does not end the request. The code after the
                             ' Select still runs and repeats both storage calls before the response
                             ' goes out. CHILD=YES is added only for child pages.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -111,9 +111,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -132,9 +132,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -153,9 +153,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -178,7 +178,7 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -206,9 +206,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -226,9 +226,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -247,9 +247,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -267,9 +267,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear leaves the tag as it was, so the page stays in the mode of the
@@ -302,9 +302,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -323,9 +323,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -344,9 +344,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -364,9 +364,9 @@ Partial Class UL_SharePurchase_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strExecutionMode & "&MID=" & strPreScrID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -30,7 +30,7 @@ Partial Public Class UL_ShareSales_Add
 
             Dim StrMnuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 
-            Dim StrAction As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' Only G, H and U are handled; any other toolbar value does nothing here.
             If ToolTxt.Value.Trim = "G" Then
@@ -53,9 +53,9 @@ Partial Public Class UL_ShareSales_Add
                     If IsChildPage Then
                         ' Redirect with False does not end the response. Execution returns here,
                         ' and no ThreadAbortException is raised.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     ' Outside view mode the action runs on this page. State is saved after it, so
@@ -77,9 +77,9 @@ Partial Public Class UL_ShareSales_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -100,10 +100,10 @@ Partial Public Class UL_ShareSales_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
 
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAction & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & strScrId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -18,7 +18,7 @@ Partial Public Class UL_ShareSales_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrMenuUNQIDVal, StrMainPgPriKeyVal, StrScr, StrACR, StrCmd As String
+            Dim StrMenuId, StrScr, StrMPT, StrACR, StrCmd As String
 
             ' This is captured before any case changes the tag, so Print and Execute can put it
             ' back afterwards. Right(..., 1) keeps only the last character, so a longer tag is
@@ -27,9 +27,9 @@ Partial Public Class UL_ShareSales_Add
 
             ' HdnPageQryStrVal holds positional fields read by index 1 to 4. The redirects below
             ' send field 2 as SCR and field 3 as MPT.
-            StrMenuUNQIDVal = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
-            StrMainPgPriKeyVal = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
-            StrScr = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+            StrMenuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+            StrScr = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
+            StrMPT = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
             StrACR = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
 
             StrCmd = Action
@@ -49,7 +49,7 @@ Partial Public Class UL_ShareSales_Add
                         ' session under the primary key value followed by "CALLED", saves the
                         ' screen state and reloads the add page. Session.Add overwrites any
                         ' earlier letter stored under the same key.
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "F")
+                        Session.Add(StrScr & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -58,9 +58,9 @@ Partial Public Class UL_ShareSales_Add
                             ' Passing False means the response is not ended, so no
                             ' ThreadAbortException is raised and the code after End Select still
                             ' runs. Child pages add CHILD=YES to the rebuilt query string.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -84,15 +84,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "D")
+                        Session.Add(StrScr & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -105,15 +105,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "N")
+                        Session.Add(StrScr & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -127,15 +127,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "M")
+                        Session.Add(StrScr & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -148,14 +148,14 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "Z")
+                        Session.Add(StrScr & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         ' Unlike the other actions, Cancel redirects only a top-level page. Exit
                         ' Function skips the final storage step, which has just run above.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -178,15 +178,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "C")
+                        Session.Add(StrScr & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -199,15 +199,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "A")
+                        Session.Add(StrScr & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -220,15 +220,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "R")
+                        Session.Add(StrScr & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -241,15 +241,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "L")
+                        Session.Add(StrScr & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear leaves the operation tag as it was.
@@ -274,15 +274,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "H")
+                        Session.Add(StrScr & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -296,15 +296,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "G")
+                        Session.Add(StrScr & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -317,15 +317,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "U")
+                        Session.Add(StrScr & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -338,15 +338,15 @@ Partial Public Class UL_ShareSales_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(StrMainPgPriKeyVal & "CALLED", "E")
+                        Session.Add(StrScr & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuUNQIDVal & "&SCR=" & StrMainPgPriKeyVal & "&MPT=" & StrScr & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrACR & "&MID=" & StrMenuId & "&SCR=" & StrScr & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Like Print, Execute sets the previous tag back afterwards, but only

@@ -14,10 +14,10 @@ Partial Public Class UL_SuplBillUpdation_Add
     ''' </summary>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
-            Dim StrMId, StrLinkId, StrScrId, StrMPNo As String
+            Dim StrMId, StrAcr, StrScrId, StrMPT As String
             ' The hidden field holds menu|screen|path|rights. Position 4 (rights) is what goes out
             ' as ACR. A missing position yields "".
-            StrMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) : StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) : StrMPNo = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) : StrLinkId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) : StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) : StrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) : StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
                 'success message from submit page coming like Authorise and inserted back once again click Get draft button then not inserting audit trail
                 If blnFrmShowMsg = False Then
@@ -34,9 +34,9 @@ Partial Public Class UL_SuplBillUpdation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -56,9 +56,9 @@ Partial Public Class UL_SuplBillUpdation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -77,9 +77,9 @@ Partial Public Class UL_SuplBillUpdation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrLinkId & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPNo & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -24,13 +24,13 @@ Partial Class UL_SuplBillUpdation_Add
             ' Kept before any branch changes the operation tag, because Print and Execute put
             ' this letter back once they finish.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
-            Dim StrCurrMenu, StrCurrScreen, StrCurrMenuType, StrCurrAuthAction As String
+            Dim StrCurrMenu, StrCurrScreen, StrCurrMPT, StrCurrACR As String
             ' Positions 1 to 4 of the hidden query-string value are passed back as MID, SCR,
             ' MPT and ACR when the page redirects to itself.
             StrCurrMenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrCurrScreen = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrCurrMenuType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrCurrAuthAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrCurrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrCurrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ' There is no Case Else, so an unknown letter changes nothing and only reaches the
             ' storage calls after the Select.
             Select Case Action
@@ -56,9 +56,9 @@ Partial Class UL_SuplBillUpdation_Add
                             ' Passing False to Redirect does not end the response, so
                             ' execution continues and the storage calls after the Select run a
                             ' second time. Only child pages get CHILD=YES.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument to
@@ -84,9 +84,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -102,9 +102,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -120,9 +120,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -140,7 +140,7 @@ Partial Class UL_SuplBillUpdation_Add
                         ' For Cancel in view mode, only a non-child page redirects. A child
                         ' page skips the redirect and falls through to ProcBtnUp below.
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                             ' Exit Try skips ProcCancelAction and the trailing storage calls,
                             ' which already ran just above.
                             Exit Try
@@ -170,9 +170,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -188,9 +188,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -206,9 +206,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear leaves the operation tag unchanged, unlike
@@ -257,9 +257,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -276,9 +276,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -295,9 +295,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -314,9 +314,9 @@ Partial Class UL_SuplBillUpdation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrAuthAction & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMenuType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCurrACR & "&MID=" & StrCurrMenu & "&SCR=" & StrCurrScreen & "&MPT=" & StrCurrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

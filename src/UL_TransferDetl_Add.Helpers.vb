@@ -27,7 +27,7 @@ Partial Public Class UL_TransferDetl_Add
             'AC -------------------------- Variable Definition --------------------------
             Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScreenId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             'AC -------------------------------- END of Variable Definition --------------------------
 
@@ -41,9 +41,9 @@ Partial Public Class UL_TransferDetl_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
 
                 Else
@@ -63,10 +63,10 @@ Partial Public Class UL_TransferDetl_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
 
                 Else
@@ -85,9 +85,9 @@ Partial Public Class UL_TransferDetl_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMode & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -31,17 +31,17 @@ Partial Class UL_Transfer_Add
             ' case below changes the tag.
             Me.ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim StrCrUniqPgNo As String
+            Dim StrCrMnuId As String
             Dim StrCrScrnName As String
-            Dim StrCrMnuPlc As String
+            Dim StrCrMPT As String
             Dim StrCrACR As String
 
             ' The hidden field holds the page query values in positions 1 to 4 (page number,
             ' screen name, menu place, ACR). They are used to rebuild the query string when the
             ' page redirects to the entry page.
-            StrCrUniqPgNo = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrCrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrCrScrnName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrCrMnuPlc = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrCrMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrCrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
                 Case "F"
@@ -63,9 +63,9 @@ Partial Class UL_Transfer_Add
                         If IsChildPage = True Then
                             ' CHILD=YES keeps the child-page flag on the entry page, so it opens
                             ' as a child too.
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm pass True as the third argument here, while every
@@ -90,9 +90,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -108,9 +108,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -126,9 +126,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -148,7 +148,7 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -173,9 +173,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -191,9 +191,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -209,9 +209,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -227,9 +227,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear leaves the operation tag unchanged, so the page stays in the mode
@@ -256,9 +256,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -274,9 +274,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -292,9 +292,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -310,9 +310,9 @@ Partial Class UL_Transfer_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrUniqPgNo & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMnuPlc & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrCrACR & "&MID=" & StrCrMnuId & "&SCR=" & StrCrScrnName & "&MPT=" & StrCrMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -473,7 +473,7 @@ Partial Public Class UL_ValuerCreation_Add
             Dim Mnid As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim MnPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim ActionId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim Acr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim Dsres As Object
             Dsres = FnRetValues()
             If Dsres <> "-1" Then
@@ -490,9 +490,9 @@ Partial Public Class UL_ValuerCreation_Add
                 If IsChildPage Then
                     ' Passing False to Redirect lets the request finish normally instead of
                     ' aborting the thread. Code after this call in the request still runs.
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ActionId & "&MID=" & Mnid & "&SCR=" & ScrId & "&MPT=" & MnPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & Acr & "&MID=" & Mnid & "&SCR=" & ScrId & "&MPT=" & MnPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                 Else
-                    Response.Redirect(StrOpenPageName & "?ACR=" & ActionId & "&MID=" & Mnid & "&SCR=" & ScrId & "&MPT=" & MnPath & "&SCRTYP=" & StrScrType, False)
+                    Response.Redirect(StrOpenPageName & "?ACR=" & Acr & "&MID=" & Mnid & "&SCR=" & ScrId & "&MPT=" & MnPath & "&SCRTYP=" & StrScrType, False)
                 End If
             End If
         Catch ex As Exception

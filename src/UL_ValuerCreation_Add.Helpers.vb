@@ -18,9 +18,9 @@ Partial Public Class UL_ValuerCreation_Add
     'To action according to to the toolbar button selected
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrRcrdName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then 'GetDraft
                 If Not blnFrmShowMsg Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetDraft")
@@ -30,9 +30,9 @@ Partial Public Class UL_ValuerCreation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "", False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -48,9 +48,9 @@ Partial Public Class UL_ValuerCreation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "", False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -66,9 +66,9 @@ Partial Public Class UL_ValuerCreation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrRcrdName & "&SCR=" & StrScrId & "&MPT=" & StrMnuId & "&SCRTYP=" & StrScrType & "", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "", False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -18,9 +18,9 @@ Partial Public Class UL_ValuerCreation_Add
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False) As Object
         Try
             Dim strScrnName As String
-            Dim strPageName As String
-            Dim strMode As String
-            Dim strCuno As String
+            Dim strACR As String
+            Dim strMPT As String
+            Dim strMnuId As String
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
             End If
             ' Saved before any branch overwrites evOprtnTag. Print and Execute read it back to
@@ -30,10 +30,10 @@ Partial Public Class UL_ValuerCreation_Add
             ' The hidden field holds the page context by position. Position 1 is sent as MID in
             ' forward URLs and is also the audit key. Position 2 is the screen name and the prefix
             ' of the CALLED session key, 3 the mode (MPT) and 4 the page name (ACR).
-            strCuno = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrnName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case Is = "F"
@@ -61,9 +61,9 @@ Partial Public Class UL_ValuerCreation_Add
                             ' With endResponse False the redirect does not stop this method, so
                             ' the storage calls after End Select run again before the response
                             ' ends.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -88,9 +88,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -106,9 +106,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else ' This case is for the add screen to process the action
                         FnChangeColValues("evOprtnTag", Action)
@@ -124,9 +124,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -145,7 +145,7 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -170,9 +170,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -188,9 +188,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -206,9 +206,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Unlike the other in-place actions, Clear does not set evOprtnTag before
@@ -254,9 +254,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -272,9 +272,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -290,9 +290,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -308,9 +308,9 @@ Partial Public Class UL_ValuerCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strPageName & "&MID=" & strCuno & "&SCR=" & strScrnName & "&MPT=" & strMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strACR & "&MID=" & strMnuId & "&SCR=" & strScrnName & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
