@@ -308,14 +308,14 @@ Partial Public Class UL_AcctEnq_Add
 		'Done for displaying the Property values dynamically
 		'------------------------------------------------------------
 		Dim strXPath As String
-		Dim strTableID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+		Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 		Dim xmlNodeList As XmlNodeList
 		Dim Idx As Integer
 		Dim xmlNod As XmlNode
 		Dim PagCntrlId As String
 		Try
 			For Idx = 0 To DView.Count - 1
-				PagCntrlId = Mid(DView(Idx)("Name"), strTableID.Length + 2)
+				PagCntrlId = Mid(DView(Idx)("Name"), strPrefix.Length + 2)
 				strXPath = "DETAIL/Table[PageCtlName='" & PagCntrlId & "']/PageCtlName"
 				xmlNod = xmlDoc.SelectSingleNode(strXPath)
 				If Not IsNothing(xmlNod) Then

@@ -563,14 +563,14 @@ Partial Public Class UL_AdvacateCreation_Add
         Dim xNodRead As XmlNode
         Dim xNodList As XmlNodeList
         Dim sbXpath As String
-        Dim CtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Try
             For intCnt = 0 To DView.Count - 1
                 ' Each DataView row's Name has a prefix, plus one more character, cut off
                 ' before the remainder is matched against PageCtlName in the caption XML. Rows
                 ' with no matching node are skipped.
-                sbXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), CtlName.Length + 2) & "']/PageCtlName"
+                sbXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 xNodRead = xmlDoc.SelectSingleNode(sbXpath)
                 If Not IsNothing(xNodRead) Then
                     ' Only the first PageCtlCaption under the matched node is overwritten. Any

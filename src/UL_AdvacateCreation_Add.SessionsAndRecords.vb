@@ -149,18 +149,18 @@ Partial Public Class UL_AdvacateCreation_Add
 
     Private Function FnGetItAction()
         'Var decl
-        Dim strPrevPgSrlNo As String
+        Dim strScrId As String
         'Var decl
         Try
-            strPrevPgSrlNo = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Session keys are prefixed with the SCR part of the hidden value. Nothing happens
             ' unless both the toolbar action and the CALLED key string are present.
-            If Not Session(strPrevPgSrlNo & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strPrevPgSrlNo & "CALLED") Is Nothing Then
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
                     ' The operation tag is set first, so it is already in place when
                     ' ProcRetKeyFldValFrmSes runs the toolbar action.
-                    FnChangeColValues("evOprtnTag", Session(strPrevPgSrlNo & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPrevPgSrlNo & "CALLED"))
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

@@ -579,13 +579,13 @@ Partial Public Class UL_Asset_Add
             Dim objXmlList As XmlNodeList
             Dim objXmlNode As XmlNode
             Dim i As Integer
-            Dim strLbl As String
+            Dim strPrefix As String
             Dim strTmp As String
-            strLbl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
                 ' Only the first PageCtlCaption under a matching PageCtlName is overwritten; names
                 ' with no matching node are skipped without error.
-                strTmp = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strLbl.Length + 2) & "']/PageCtlName"
+                strTmp = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 objXmlNode = xmlDoc.SelectSingleNode(strTmp)
                 If Not IsNothing(objXmlNode) Then
                     objXmlList = objXmlNode.ParentNode.SelectNodes("PageCtlCaption")
@@ -601,7 +601,7 @@ Partial Public Class UL_Asset_Add
     End Sub
 
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
-        Dim strMainTB As String
+        Dim strMenuId As String
         Dim dsMenuBars As New DataSet
         Dim TotTbl As Integer
         Dim loopcnt As Integer
@@ -613,13 +613,13 @@ Partial Public Class UL_Asset_Add
         Try
             ' A MID value in the query string overrides the page name taken from the hidden field.
             If Request.QueryString("MID") <> "" Then
-                strMainTB = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strMainTB = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ' The first argument joins user id, field 2 of the hidden value, today's date in
             ' Global_asax.DateFormat, two spaces and the time of day, so it differs on every call.
-            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMainTB, Session("evJobRole"))
+            dsMenuBars = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
 
             dsMenuBars.DataSetName = "menubars"
             If dsMenuBars.Tables.Count > 0 Then

@@ -275,7 +275,7 @@ Partial Class UL_AssetsLiablities_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strScrPgName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intI As Integer
             Dim tmpFlNode As XmlNodeList, tmpSingleNode As XmlNode
@@ -283,7 +283,7 @@ Partial Class UL_AssetsLiablities_Add
 
             For intI = 0 To DView.Count - 1
                 strCaptnNodeViewer = "DETAIL/Table[PageCtlName='" & _
-                Mid(DView(intI)("Name"), strScrPgName.Length + 2) & _
+                Mid(DView(intI)("Name"), strPrefix.Length + 2) & _
                 "']/PageCtlName"
                 ' Matches the row whose PageCtlName equals the stripped name. Rows with no match
                 ' are skipped, and only the first PageCtlCaption under the match is overwritten.

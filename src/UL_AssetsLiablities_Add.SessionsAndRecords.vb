@@ -429,7 +429,7 @@ Partial Public Class UL_AssetsLiablities_Add
             Dim StrEvent As String
             Dim strCusName As String
             Dim strArrUnAuth() As String
-            Dim strPgQrySt As String
+            Dim strMenuId As String
             TXTBrID.Text = Session("BrID")
             TXTCusID.Text = Session("CusID")
 
@@ -455,10 +455,10 @@ Partial Public Class UL_AssetsLiablities_Add
 
                     '' Added to Redirect to UnAuth page if already Record is Modified        
                     ReDim strArrUnAuth(2)
-                    strPgQrySt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     ' The lookup key is "branch|customer".
                     strCusName = TXTBrID.Text & "|" & TXTCusID.Text
-                    strArrUnAuth = FnGetUnAuthorizedId(strPgQrySt, strCusName)
+                    strArrUnAuth = FnGetUnAuthorizedId(strMenuId, strCusName)
                     If strArrUnAuth(0) = "-1" Then
                         HDN_HDU_PK_ID.Value = strArrUnAuth(1)
                     Else

@@ -281,14 +281,14 @@ Partial Public Class UL_AssetsLiablities_View
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         'This will Assign Caption
-        Dim strBlkCtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim xNdList As XmlNodeList
         Dim xNd As XmlNode
         Dim strXPath As String
         Try
             Dim i As Int32
             For i = 0 To DView.Count - 1
-                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), strBlkCtlName.Length + 2) & "']/PageCtlName"
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 xNd = xmlDoc.SelectSingleNode(strXPath)
                 ' Controls with no matching node are skipped, and only the first caption node
                 ' under a match is changed.
@@ -321,27 +321,27 @@ Partial Public Class UL_AssetsLiablities_View
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         'This will Assign caption
         Try
-            Dim strTaskID As String
-            strTaskID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each caption gets an English default, its control key and the resource read by task
             ' id, "_" and key in the current language, e.g. task T1 reads "T1_BrID".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Assets and Liabilities", "PGCaption", objTdll.FNReadResource(strTaskID & "_PGCaption", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strTaskID & "_BrID", strlang, "CAPTION"))
-            LTXTCusID.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusID", objTdll.FNReadResource(strTaskID & "_CusID", strlang, "CAPTION"))
-            LVLBAssetType.Text = FnAsgnCaptn(xmlDoc, "Type", "AssetType", objTdll.FNReadResource(strTaskID & "_AssetType", strlang, "CAPTION"))
-            LVLBAssetSubType.Text = FnAsgnCaptn(xmlDoc, "SubType", "AssetSubType", objTdll.FNReadResource(strTaskID & "_AssetSubType", strlang, "CAPTION"))
-            LVLBAssetID.Text = FnAsgnCaptn(xmlDoc, "Reference No", "AssetID", objTdll.FNReadResource(strTaskID & "_AssetID", strlang, "CAPTION"))
-            LVLBAssetManfact.Text = FnAsgnCaptn(xmlDoc, "Manfacturer", "AssetManfact", objTdll.FNReadResource(strTaskID & "_AssetManfact", strlang, "CAPTION"))
-            LVLBAssetModel.Text = FnAsgnCaptn(xmlDoc, "Model", "AssetModel", objTdll.FNReadResource(strTaskID & "_AssetModel", strlang, "CAPTION"))
-            LVLBPresentVal.Text = FnAsgnCaptn(xmlDoc, "Present Value", "PresentVal", objTdll.FNReadResource(strTaskID & "_PresentVal", strlang, "CAPTION"))
-            LVLBAssetVal.Text = FnAsgnCaptn(xmlDoc, "Total Value", "AssetVal", objTdll.FNReadResource(strTaskID & "_AssetVal", strlang, "CAPTION"))
-            LVLBvaluedDt.Text = FnAsgnCaptn(xmlDoc, "Valued Date", "valuedDt", objTdll.FNReadResource(strTaskID & "_valuedDt", strlang, "CAPTION"))
-            LVLBNoofItems.Text = FnAsgnCaptn(xmlDoc, "Number of Items", "NoofItems", objTdll.FNReadResource(strTaskID & "_NoofItems", strlang, "CAPTION"))
-            LVLBAcquiredOn.Text = FnAsgnCaptn(xmlDoc, "Acquired On", "AcquiredOn", objTdll.FNReadResource(strTaskID & "_AcquiredOn", strlang, "CAPTION"))
-            LVLBValidFrom.Text = FnAsgnCaptn(xmlDoc, "Valid From", "ValidFrom", objTdll.FNReadResource(strTaskID & "_ValidFrom", strlang, "CAPTION"))
-            LVLBValidTo.Text = FnAsgnCaptn(xmlDoc, "Valid To", "ValidTo", objTdll.FNReadResource(strTaskID & "_ValidTo", strlang, "CAPTION"))
-            LVLBRemarks.Text = FnAsgnCaptn(xmlDoc, "Remarks", "Remarks", objTdll.FNReadResource(strTaskID & "_Remarks", strlang, "CAPTION"))
-            LVLBTypes.Text = FnAsgnCaptn(xmlDoc, "Assets and Liabilities", "Types", objTdll.FNReadResource(strTaskID & "_Types", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Assets and Liabilities", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId & "_BrID", strlang, "CAPTION"))
+            LTXTCusID.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusID", objTdll.FNReadResource(strMenuId & "_CusID", strlang, "CAPTION"))
+            LVLBAssetType.Text = FnAsgnCaptn(xmlDoc, "Type", "AssetType", objTdll.FNReadResource(strMenuId & "_AssetType", strlang, "CAPTION"))
+            LVLBAssetSubType.Text = FnAsgnCaptn(xmlDoc, "SubType", "AssetSubType", objTdll.FNReadResource(strMenuId & "_AssetSubType", strlang, "CAPTION"))
+            LVLBAssetID.Text = FnAsgnCaptn(xmlDoc, "Reference No", "AssetID", objTdll.FNReadResource(strMenuId & "_AssetID", strlang, "CAPTION"))
+            LVLBAssetManfact.Text = FnAsgnCaptn(xmlDoc, "Manfacturer", "AssetManfact", objTdll.FNReadResource(strMenuId & "_AssetManfact", strlang, "CAPTION"))
+            LVLBAssetModel.Text = FnAsgnCaptn(xmlDoc, "Model", "AssetModel", objTdll.FNReadResource(strMenuId & "_AssetModel", strlang, "CAPTION"))
+            LVLBPresentVal.Text = FnAsgnCaptn(xmlDoc, "Present Value", "PresentVal", objTdll.FNReadResource(strMenuId & "_PresentVal", strlang, "CAPTION"))
+            LVLBAssetVal.Text = FnAsgnCaptn(xmlDoc, "Total Value", "AssetVal", objTdll.FNReadResource(strMenuId & "_AssetVal", strlang, "CAPTION"))
+            LVLBvaluedDt.Text = FnAsgnCaptn(xmlDoc, "Valued Date", "valuedDt", objTdll.FNReadResource(strMenuId & "_valuedDt", strlang, "CAPTION"))
+            LVLBNoofItems.Text = FnAsgnCaptn(xmlDoc, "Number of Items", "NoofItems", objTdll.FNReadResource(strMenuId & "_NoofItems", strlang, "CAPTION"))
+            LVLBAcquiredOn.Text = FnAsgnCaptn(xmlDoc, "Acquired On", "AcquiredOn", objTdll.FNReadResource(strMenuId & "_AcquiredOn", strlang, "CAPTION"))
+            LVLBValidFrom.Text = FnAsgnCaptn(xmlDoc, "Valid From", "ValidFrom", objTdll.FNReadResource(strMenuId & "_ValidFrom", strlang, "CAPTION"))
+            LVLBValidTo.Text = FnAsgnCaptn(xmlDoc, "Valid To", "ValidTo", objTdll.FNReadResource(strMenuId & "_ValidTo", strlang, "CAPTION"))
+            LVLBRemarks.Text = FnAsgnCaptn(xmlDoc, "Remarks", "Remarks", objTdll.FNReadResource(strMenuId & "_Remarks", strlang, "CAPTION"))
+            LVLBTypes.Text = FnAsgnCaptn(xmlDoc, "Assets and Liabilities", "Types", objTdll.FNReadResource(strMenuId & "_Types", strlang, "CAPTION"))
         Catch
             Throw
         End Try

@@ -93,12 +93,12 @@ Partial Public Class UL_AssetsLiablities_View
         Try
             ' Session keys are prefixed with this page's position value. Both the parent action
             ' and the CALLED key must exist before the page restores its keys.
-            Dim CtlPos As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Not Session(CtlPos & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(CtlPos & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(CtlPos & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(CtlPos & "CALLED"))
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(ScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(ScrId & "CALLED"))
                 End If
             End If
         Catch
@@ -349,7 +349,7 @@ Partial Public Class UL_AssetsLiablities_View
     Public Function FnRetSessionVar()
         Try
             Dim UnAutorizeID() As String
-            Dim DraftKey, CtlPos As String
+            Dim DraftKey, MenuId As String
 
             CType(TXTBrID, TextBox).Text = Session("BrID")
             CType(TXTCusID, TextBox).Text = Session("CusID")
@@ -367,11 +367,11 @@ Partial Public Class UL_AssetsLiablities_View
                     FnEnableBtnCtls(True)
                 Case "U"
                     ReDim UnAutorizeID(2)
-                    CtlPos = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     ' The draft key is "BrID|CusID". For example, branch "001" and customer "123"
                     ' give "001|123".
                     DraftKey = CType(TXTBrID, TextBox).Text & "|" & CType(TXTCusID, TextBox).Text
-                    UnAutorizeID = FnGetUnAuthorizedId(CtlPos, DraftKey)
+                    UnAutorizeID = FnGetUnAuthorizedId(MenuId, DraftKey)
                     ' "-1" in slot 0 means slot 1 holds the primary key. Any other result stores
                     ' "-1" and marks the page as coming from postback.
                     If UnAutorizeID(0) = "-1" Then

@@ -640,7 +640,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim BL_TabCaption As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim index As Integer
@@ -653,7 +653,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                 ' Mid is 1-based, so starting at the prefix length plus 2 drops the prefix and one
                 ' separator character from the name.
-                strQuery = ("DETAIL/Table[PageCtlName='" & Mid(DView(index).Item("Name"), BL_TabCaption.Length + 2) & "']/PageCtlName")
+                strQuery = ("DETAIL/Table[PageCtlName='" & Mid(DView(index).Item("Name"), Prefix.Length + 2) & "']/PageCtlName")
                 nodeName = xmlDoc.SelectSingleNode(strQuery)
 
                 ' Names with no matching control are skipped. Only the first PageCtlCaption under

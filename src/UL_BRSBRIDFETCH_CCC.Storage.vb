@@ -301,13 +301,13 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     End Sub
     'This function will assgin the Entity Columns table into Session object
     Private Sub AsgnEntColintoStorage()
-        Dim strSesAction As String
+        Dim strScrId As String
         Try
-            strSesAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strSesAction + "EntColl") Is Nothing Then
-                Session.Add(strSesAction + "EntColl", ColnEntVar)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId + "EntColl") Is Nothing Then
+                Session.Add(strScrId + "EntColl", ColnEntVar)
             Else
-                Session(strSesAction + "EntColl") = ColnEntVar
+                Session(strScrId + "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -318,11 +318,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     '	functions which will set default values for the entity columns
 
     Private Sub GetEntColFrmStorage()
-        Dim strSesAction As String
+        Dim strScrId As String
         Try
-            strSesAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(strSesAction + "EntColl") Is Nothing) Then
-                ColnEntVar = Session(strSesAction + "EntColl")
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(strScrId + "EntColl") Is Nothing) Then
+                ColnEntVar = Session(strScrId + "EntColl")
             Else
                 procInitEntVar()
 
@@ -334,13 +334,13 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
     'This function will asgin the dataset into Session object
     Private Sub AsgnDsfldsintoSession()
-        Dim strSesAction As String
+        Dim strScrId As String
         Try
-            strSesAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strSesAction + "Dsflds") Is Nothing Then
-                Session.Add(strSesAction + "Dsflds", dsFlds)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId + "Dsflds") Is Nothing Then
+                Session.Add(strScrId + "Dsflds", dsFlds)
             Else
-                Session(strSesAction + "Dsflds") = dsFlds
+                Session(strScrId + "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -349,11 +349,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
     'This function will get the dataset stored in the session object if existed
     Private Sub GetDsfldsFrmSession()
-        Dim strSesAction As String
+        Dim strScrId As String
         Try
-            strSesAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(strSesAction + "Dsflds") Is Nothing) Then
-                dsFlds = Session(strSesAction + "Dsflds")
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(strScrId + "Dsflds") Is Nothing) Then
+                dsFlds = Session(strScrId + "Dsflds")
             End If
         Catch ex As Exception
             Throw

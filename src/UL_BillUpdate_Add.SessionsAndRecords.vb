@@ -135,17 +135,17 @@ Partial Public Class UL_BillUpdate_Add
 
     Private Function FnGetItAction()
         Try
-            Dim ScrSeqNo As String
-            ScrSeqNo = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys carry the screen sequence number (part 2) as a prefix, so screens
             ' open in one session do not read each other's action. Nothing happens unless both
             ' keys exist.
-            If Not Session(ScrSeqNo & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(ScrSeqNo & "CALLED") Is Nothing Then
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
                     ' The operation tag is set before the key fields are restored, because
                     ' restoring them runs a toolbar action.
-                    FnChangeColValues("evOprtnTag", CStr(Session(ScrSeqNo & "PrntTlBarAXN")), False)
-                    ProcRetKeyFldValFrmSes(Session(ScrSeqNo & "CALLED"))
+                    FnChangeColValues("evOprtnTag", CStr(Session(ScrId & "PrntTlBarAXN")), False)
+                    ProcRetKeyFldValFrmSes(Session(ScrId & "CALLED"))
                 End If
             End If
         Catch

@@ -21,18 +21,18 @@ Partial Public Class UL_BranchDetl_Add
             Dim DsChildMnu As New DataSet
             Dim DrrelLst As DataRelation
             Dim i As Integer
-            Dim strUsrPrcId As String
+            Dim strMenuId As String
             Dim strUsrProcStrngLst As String
             Dim xmlChildMnu As New XmlDocument
 
             ' A MID query-string value takes precedence over the first part of the hidden field.
             If Request.QueryString("MID") <> "" Then
-                strUsrPrcId = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strUsrPrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            DsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(DateFormat), StrToolTxt, Session("evUsrId"), strUsrPrcId, Session("evJobRole"))
+            DsChildMnu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
 
             DsChildMnu.DataSetName = "menubars"
 

@@ -852,19 +852,19 @@ Partial Public Class UL_BranchDetl_Add
     ''----------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim xmlNodes As XmlNodeList
-        Dim Ctlidlen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim strlookupnode As String
         Dim xmlnode As XmlNode
         Dim iCountCtls As Integer
         Try
-            'The length of Ctlidlen removes the cntrlid prefix 
+            'The length of Prefix removes the cntrlid prefix 
             'so that the main control id can be retrieved to write into Xml node link as below
             ''<PageCtlCaption link="cntrlname"></PageCtlCaption>
             'ex: <PageCtlCaption link="TxtTst_Date"></PageCtlCaption>
             For iCountCtls = 0 To DView.Count - 1
                 'Form the xml query string based on link value to find at which node the 
                 'link value(control id ) is present
-                strlookupnode = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView(iCountCtls)("Name")), Ctlidlen.Length + 2) & "']/PageCtlName"
+                strlookupnode = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView(iCountCtls)("Name")), Prefix.Length + 2) & "']/PageCtlName"
                 'Iterate as many controls are there in the page
                 'Fetch the node based on query string derived above
                 xmlnode = xmlDoc.SelectSingleNode(strlookupnode)

@@ -199,26 +199,26 @@ Partial Public Class UL_BuyingEntry_Add
     End Sub
 
     Private Sub AsgnEntColintoStorage()
-        Dim StrObjName As String
+        Dim StrScrId As String
         Try
-            StrObjName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrObjName + "EntColl") Is Nothing Then
-                Session.Add(StrObjName + "EntColl", ColnEntVar)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId + "EntColl") Is Nothing Then
+                Session.Add(StrScrId + "EntColl", ColnEntVar)
             Else
-                Session(StrObjName + "EntColl") = ColnEntVar
+                Session(StrScrId + "EntColl") = ColnEntVar
             End If
         Catch
             Throw
         End Try
     End Sub
     Private Sub GetEntColFrmStorage()
-        Dim StrObjName As String
+        Dim StrScrId As String
         Try
-            StrObjName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrObjName + "EntColl") Is Nothing Then
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId + "EntColl") Is Nothing Then
                 procInitEntVar()
             Else
-                ColnEntVar = Session(StrObjName + "EntColl")
+                ColnEntVar = Session(StrScrId + "EntColl")
             End If
         Catch
             Throw
@@ -226,25 +226,25 @@ Partial Public Class UL_BuyingEntry_Add
     End Sub
 
     Private Sub AsgnDsfldsintoSession()
-        Dim StrObjName As String
+        Dim StrScrId As String
         Try
-            StrObjName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrObjName + "Dsflds") Is Nothing Then
-                Session.Add(StrObjName + "Dsflds", dsFlds)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId + "Dsflds") Is Nothing Then
+                Session.Add(StrScrId + "Dsflds", dsFlds)
             Else
-                Session(StrObjName + "Dsflds") = dsFlds
+                Session(StrScrId + "Dsflds") = dsFlds
             End If
         Catch
             Throw
         End Try
     End Sub
     Private Sub GetDsfldsFrmSession()
-        Dim StrObjName As String
+        Dim StrScrId As String
         Try
-            StrObjName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrObjName + "Dsflds") Is Nothing Then
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId + "Dsflds") Is Nothing Then
             Else
-                dsFlds = Session(StrObjName + "Dsflds")
+                dsFlds = Session(StrScrId + "Dsflds")
             End If
         Catch
             Throw

@@ -343,11 +343,11 @@ Partial Class UL_CCRPritaLixIssue_Add
             Dim xmlNdLstCaptn As XmlNodeList
             Dim xmlNdCaptn As XmlNode
             Dim strXmlCtlName As String
-            Dim xmlCtlNameLen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intViewCounter = 0 To DView.Count - 1
                 ' Each row's Name has a prefix cut off before it is matched against PageCtlName.
                 ' Rows with no matching node in the document are skipped.
-                strXmlCtlName = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intViewCounter)("Name"), xmlCtlNameLen.Length + 2) & "']/PageCtlName"
+                strXmlCtlName = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intViewCounter)("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 xmlNdCaptn = xmlDoc.SelectSingleNode(strXmlCtlName)
                 If Not IsNothing(xmlNdCaptn) Then
                     xmlNdLstCaptn = xmlNdCaptn.ParentNode.SelectNodes("PageCtlCaption")
@@ -484,28 +484,28 @@ Partial Class UL_CCRPritaLixIssue_Add
 
 #Region "Process Assignment of Page Values to page Caption"
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim DocTyp As String
+        Dim MenuId As String
         Try
 
             ' Resource keys combine slot 1 of the hidden query-string value with the field name.
             ' For example, a slot value "M1" gives "M1_BrID".
-            DocTyp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(DocTyp & "_PGCaption", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(DocTyp & "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(DocTyp & "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(DocTyp & "_InsGrpID", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(DocTyp & "_AcctID", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(DocTyp & "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(DocTyp & "_BusnDt", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(DocTyp & "_CHKForIDH", strlang, "CAPTION"))
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(MenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(MenuId & "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(MenuId & "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(MenuId & "_InsGrpID", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(MenuId & "_AcctID", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(MenuId & "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(MenuId & "_BusnDt", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(MenuId & "_CHKForIDH", strlang, "CAPTION"))
 
-            LTXTDepreAmt.Text = FnAsgnCaptn(xmlDoc, "Commission Amount", "DepreAmt", objTdll.FNReadResource(DocTyp & "_DepreAmt", strlang, "CAPTION"))
-            LTXTBRSPrdId.Text = FnAsgnCaptn(xmlDoc, "Payable At", "BRSPrdId", objTdll.FNReadResource(DocTyp & "_BRSPrdId", strlang, "CAPTION"))
-            LTXTBRSAcctID.Text = FnAsgnCaptn(xmlDoc, "Instrument Amount", "BRSAcctID", objTdll.FNReadResource(DocTyp & "_BRSAcctID", strlang, "CAPTION"))
-            LTTDInstrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Instrument Date", "InstrDt", objTdll.FNReadResource(DocTyp & "_InstrDt", strlang, "CAPTION"))
-            LTXTCheqNo.Text = FnAsgnCaptn(xmlDoc, "Instrument No", "CheqNo", objTdll.FNReadResource(DocTyp & "_CheqNo", strlang, "CAPTION"))
-            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Favouring", "DistTo", objTdll.FNReadResource(DocTyp & "_DistTo", strlang, "CAPTION"))
-            LblNoOfDD.Text = FnAsgnCaptn(xmlDoc, "No. Of DDs", "NoOfDD", objTdll.FNReadResource(DocTyp & "_NoOfDD", strlang, "CAPTION"))
+            LTXTDepreAmt.Text = FnAsgnCaptn(xmlDoc, "Commission Amount", "DepreAmt", objTdll.FNReadResource(MenuId & "_DepreAmt", strlang, "CAPTION"))
+            LTXTBRSPrdId.Text = FnAsgnCaptn(xmlDoc, "Payable At", "BRSPrdId", objTdll.FNReadResource(MenuId & "_BRSPrdId", strlang, "CAPTION"))
+            LTXTBRSAcctID.Text = FnAsgnCaptn(xmlDoc, "Instrument Amount", "BRSAcctID", objTdll.FNReadResource(MenuId & "_BRSAcctID", strlang, "CAPTION"))
+            LTTDInstrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Instrument Date", "InstrDt", objTdll.FNReadResource(MenuId & "_InstrDt", strlang, "CAPTION"))
+            LTXTCheqNo.Text = FnAsgnCaptn(xmlDoc, "Instrument No", "CheqNo", objTdll.FNReadResource(MenuId & "_CheqNo", strlang, "CAPTION"))
+            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Favouring", "DistTo", objTdll.FNReadResource(MenuId & "_DistTo", strlang, "CAPTION"))
+            LblNoOfDD.Text = FnAsgnCaptn(xmlDoc, "No. Of DDs", "NoOfDD", objTdll.FNReadResource(MenuId & "_NoOfDD", strlang, "CAPTION"))
         Catch ex As Exception
             Throw
         End Try

@@ -153,7 +153,7 @@ Partial Public Class UL_CDSCRecon
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Dim blncheck As Boolean
         Dim strmsgtype As String
-        Dim StrPrcRef As String
+        Dim StrScrId As String
         Try
 
             blncheck = False
@@ -180,9 +180,9 @@ Partial Public Class UL_CDSCRecon
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     Me.ViewState("IsFromPostBack") = "False"
-                    StrPrcRef = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(StrPrcRef & "EntColl") = Nothing
-                    Session(StrPrcRef & "Dsflds") = Nothing
+                    StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(StrScrId & "EntColl") = Nothing
+                    Session(StrScrId & "Dsflds") = Nothing
                     Return
                 End If
                 If Not IsNothing(Me.ViewState("IsFromEvent")) Then

@@ -134,15 +134,15 @@ Partial Public Class UL_CDSCRecon
     Public Function ProcAsgnKeyFldValToSes()
         Try
             ' The menu id is the value FnRetPageHdnVal returns for index 2 of HdnPageQryStrVal.
-            Dim MenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Plain assignment starts the entry fresh, so repeated calls replace it rather than
             ' append.
-            Session(MenuID & "CALLED") = MenuID & StrSeperator
-            Session(MenuID & "CALLED") += "E" & StrSeperator
-            Session(MenuID & "CALLED") += Session(MenuID & "PrntTlBarAXN") + StrSeperator
+            Session(ScrId & "CALLED") = ScrId & StrSeperator
+            Session(ScrId & "CALLED") += "E" & StrSeperator
+            Session(ScrId & "CALLED") += Session(ScrId & "PrntTlBarAXN") + StrSeperator
             ' DirectCast needs TXTBrId to be a TextBox at run time; any other control type throws
             ' InvalidCastException.
-            Session(MenuID & "CALLED") += DirectCast(TXTBrId, TextBox).Text.ToString & StrSeperator
+            Session(ScrId & "CALLED") += DirectCast(TXTBrId, TextBox).Text.ToString & StrSeperator
 
         Catch
             Throw

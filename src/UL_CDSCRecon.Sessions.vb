@@ -118,17 +118,17 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrChPrefix As String
+            Dim StrScrId As String
             ' Session keys are prefixed with the SCR part, so values for different screens stay
             ' apart.
-            StrChPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrChPrefix & "PrntTlBarAXN") IsNot Nothing Then
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "PrntTlBarAXN") IsNot Nothing Then
                 ' Both the action key and the CALLED key must be in the session before the parent
                 ' action and key fields are applied.
-                If Session(StrChPrefix & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", CStr(Session(StrChPrefix & "PrntTlBarAXN")), False)
+                If Session(StrScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", CStr(Session(StrScrId & "PrntTlBarAXN")), False)
                     'Call function to retrieve parent page key fields value
-                    ProcRetKeyFldValFrmSes(CStr(Session(StrChPrefix & "CALLED")))
+                    ProcRetKeyFldValFrmSes(CStr(Session(StrScrId & "CALLED")))
                 End If
             End If
         Catch

@@ -705,7 +705,7 @@ Partial Public Class UL_CDSCRecon
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strControlsId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nodlist As XmlNodeList
             Dim node As XmlNode
@@ -713,7 +713,7 @@ Partial Public Class UL_CDSCRecon
             Dim nLoopCount As Integer
             For nLoopCount = 0 To DView.Count - 1
                 'search node with the name
-                xmlParseText = "DETAIL/Table[PageCtlName='" & Mid(DView(nLoopCount)("Name"), strControlsId.Length + 2) & "']/PageCtlName"
+                xmlParseText = "DETAIL/Table[PageCtlName='" & Mid(DView(nLoopCount)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 node = xmlDoc.SelectSingleNode(xmlParseText)
 
                 If Not IsNothing(node) Then

@@ -449,11 +449,11 @@ Partial Public Class UL_Cersai_Bulk
         Dim StrSrchStr As String
         Dim xmlNodeList As XmlNodeList
         Dim tmpXMLNode, Node As XmlNode
-        Dim StrScrName As String
+        Dim StrPrefix As String
         Try
-            StrScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For icnt = 0 To DView.Count - 1
-                StrSrchStr = "DETAIL/Table[PageCtlName='" & (Mid(DView(icnt)("Name"), StrScrName.Length + 2)) & "']/PageCtlName"
+                StrSrchStr = "DETAIL/Table[PageCtlName='" & (Mid(DView(icnt)("Name"), StrPrefix.Length + 2)) & "']/PageCtlName"
                 tmpXMLNode = xmlDoc.SelectSingleNode(StrSrchStr)
                 If Not IsNothing(tmpXMLNode) Then
                     xmlNodeList = tmpXMLNode.ParentNode.SelectNodes("PageCtlCaption")

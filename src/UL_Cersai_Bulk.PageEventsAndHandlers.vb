@@ -209,14 +209,14 @@ Partial Public Class UL_Cersai_Bulk
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Try
             '-------------------------Parent Form------------------------
-            Dim strBtnName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not Page.IsPostBack Then
                 ' These parent keys are cleared only on the first load, so they pass values to one
                 ' non-postback load.
-                If Not Session(strBtnName + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strBtnName & "PrntTlBarAXN")
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strBtnName + "CALLED") Is Nothing Then Session.Remove(strBtnName & "CALLED")
+                If Not Session(strScrId + "CALLED") Is Nothing Then Session.Remove(strScrId & "CALLED")
             End If
             ' The check stops FnExecuteTask(True) when the "ExecuteTask" script has already been
             ' registered for this request.

@@ -235,12 +235,12 @@ Partial Public Class UL_Claim_Excess
     End Sub
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim s As String
-            s = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If (Session(s & "EntColl") Is Nothing) Then
-                Session.Add(s & "EntColl", ColnEntVar)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If (Session(ScrId & "EntColl") Is Nothing) Then
+                Session.Add(ScrId & "EntColl", ColnEntVar)
             Else
-                Session(s & "EntColl") = ColnEntVar
+                Session(ScrId & "EntColl") = ColnEntVar
             End If
         Catch
             Throw
@@ -249,10 +249,10 @@ Partial Public Class UL_Claim_Excess
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim s As String
-            s = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(s & "EntColl") Is Nothing) Then
-                ColnEntVar = Session(s & "EntColl")
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(ScrId & "EntColl") Is Nothing) Then
+                ColnEntVar = Session(ScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -262,12 +262,12 @@ Partial Public Class UL_Claim_Excess
     End Sub
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim s As String
-            s = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If (Session(s & "Dsflds") Is Nothing) Then
-                Session.Add(s & "Dsflds", dsFlds)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If (Session(ScrId & "Dsflds") Is Nothing) Then
+                Session.Add(ScrId & "Dsflds", dsFlds)
             Else
-                Session(s & "Dsflds") = dsFlds
+                Session(ScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
@@ -276,10 +276,10 @@ Partial Public Class UL_Claim_Excess
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim s As String
-            s = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(s & "Dsflds") Is Nothing) Then
-                dsFlds = Session(s & "Dsflds")
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(ScrId & "Dsflds") Is Nothing) Then
+                dsFlds = Session(ScrId & "Dsflds")
             End If
         Catch
             Throw

@@ -312,15 +312,15 @@ Partial Public Class UL_Claim_Reject
 #Region "UC - related Procedures"
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrModPgName, StrCaptnNode As String
+        Dim StrPrefix, StrCaptnNode As String
         Dim i As Int32
         Dim SecondNode As XmlNodeList
         Dim FirstNode As XmlNode
         Try
             ' to assign caption of control into xml or TB
-            StrModPgName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
-                StrCaptnNode = "DETAIL/Table[PageCtlName='" + Mid(DView(i).Item("Name"), StrModPgName.Length + 2) + "']/PageCtlName"
+                StrCaptnNode = "DETAIL/Table[PageCtlName='" + Mid(DView(i).Item("Name"), StrPrefix.Length + 2) + "']/PageCtlName"
                 FirstNode = xmlDoc.SelectSingleNode(StrCaptnNode)
                 If Not IsNothing(FirstNode) Then
                     SecondNode = FirstNode.ParentNode.SelectNodes("PageCtlCaption")

@@ -207,15 +207,15 @@ Partial Public Class UL_Claim_Reject
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             ' The second part of the hidden query value prefixes this page's Session keys.
-            Dim BaseIDs As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' These keys are cleared only on a first load, after Page_Load has read
                 ' PrntTlBarAXN for the parent or up navigation.
-                If Not Session(BaseIDs & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(BaseIDs & "PrntTlBarAXN")
+                If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(ScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(BaseIDs & "CALLED") Is Nothing Then
-                    Session.Remove(BaseIDs & "CALLED")
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    Session.Remove(ScrId & "CALLED")
                 End If
             End If
             ' Skips running the task a second time when this request already registered its

@@ -201,24 +201,24 @@ Partial Class UL_Claim_Reject
         End Try
     End Sub
     Private Sub AsgnEntColintoStorage()
-        Dim strPgSpName As String
+        Dim strScrId As String
         Try
-            strPgSpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPgSpName & "EntColl") Is Nothing Then
-                Session.Add(strPgSpName & "EntColl", ColnEntVar)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session.Item(strPgSpName & "EntColl") = ColnEntVar
+                Session.Item(strScrId & "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
         End Try
     End Sub
     Private Sub GetEntColFrmStorage()
-        Dim strPgSpName As String
+        Dim strScrId As String
         Try
-            strPgSpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(strPgSpName & "EntColl") Is Nothing) Then
-                ColnEntVar = CType(Session(strPgSpName & "EntColl"), Collection())
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(strScrId & "EntColl") Is Nothing) Then
+                ColnEntVar = CType(Session(strScrId & "EntColl"), Collection())
             Else
                 procInitEntVar()
             End If
@@ -227,24 +227,24 @@ Partial Class UL_Claim_Reject
         End Try
     End Sub
     Private Sub AsgnDsfldsintoSession()
-        Dim strPgSpName As String
+        Dim strScrId As String
         Try
-            strPgSpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPgSpName & "Dsflds") Is Nothing Then
-                Session.Add(strPgSpName & "Dsflds", dsFlds)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session.Item(strPgSpName & "Dsflds") = dsFlds
+                Session.Item(strScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
         End Try
     End Sub
     Private Sub GetDsfldsFrmSession()
-        Dim strPgSpName As String
+        Dim strScrId As String
         Try
-            strPgSpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(strPgSpName & "Dsflds") Is Nothing) Then
-                dsFlds = CType(Session(strPgSpName & "Dsflds"), DataSet)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(strScrId & "Dsflds") Is Nothing) Then
+                dsFlds = CType(Session(strScrId & "Dsflds"), DataSet)
             End If
         Catch
             Throw

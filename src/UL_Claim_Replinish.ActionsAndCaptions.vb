@@ -386,7 +386,7 @@ Partial Public Class UL_Claim_Replinish
         'Check whether the existing subscreene aspx has control name, if so use that and call the Function
         'FnReadCtlCaption located in XMLread.vb file
         'If the Parent page has some other control names, then modify the given below routine.
-        Dim strName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim XMLNode As XmlNode
         Dim part As String
         Dim Result As XmlNodeList
@@ -395,7 +395,7 @@ Partial Public Class UL_Claim_Replinish
         Try
             'Loop thru the DataView of the Child Page and Assign the value in to Corresponding Control in Page.
             For i As Integer = 0 To DView.Count - 1
-                part = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strName.Length + 2) & "']/PageCtlName"
+                part = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 XMLNode = xmlDoc.SelectSingleNode(part)
                 If Not IsNothing(XMLNode) Then
                     Result = XMLNode.ParentNode.SelectNodes("PageCtlCaption")

@@ -231,19 +231,19 @@ Partial Public Class UL_Claim_Replinish
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
 
         Dim sScript As String
-        Dim strTmpPageMode As String
+        Dim strScrId As String
         Try
-            strTmpPageMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' PreRender runs after Load, so the parent toolbar action and CALLED keys for this
             ' page mode have already been read. Removing them stops a later first load from
             ' reusing them.
             If Not IsPostBack Then
-                If Not Session(strTmpPageMode + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strTmpPageMode + "PrntTlBarAXN")
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId + "PrntTlBarAXN")
                 End If
-                If Not Session(strTmpPageMode + "CALLED") Is Nothing Then
-                    Session.Remove(strTmpPageMode + "CALLED")
+                If Not Session(strScrId + "CALLED") Is Nothing Then
+                    Session.Remove(strScrId + "CALLED")
                 End If
             End If
 

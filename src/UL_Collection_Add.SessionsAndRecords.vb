@@ -172,19 +172,19 @@ Partial Public Class UL_Collection_Add
 
 #Region "Function to assign parent page toolbar action, parent Id and called "
     Private Function FnGetItAction()
-        Dim ParentConstant As String
+        Dim ScrId As String
         Try
 
             ' The second part of the hidden value (SCR) prefixes the session keys set by the
             ' parent page.
-            ParentConstant = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both keys must exist. The parent's toolbar action goes into evOprtnTag before the
             ' key fields are restored, since restoring the key fields runs a toolbar action of its
             ' own.
-            If Not Session(ParentConstant & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(ParentConstant & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", CStr(Session(ParentConstant & "PrntTlBarAXN")), False)
-                    ProcRetKeyFldValFrmSes(CStr(Session(ParentConstant & "CALLED")))
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", CStr(Session(ScrId & "PrntTlBarAXN")), False)
+                    ProcRetKeyFldValFrmSes(CStr(Session(ScrId & "CALLED")))
                 End If
             End If
         Catch

@@ -660,36 +660,36 @@ Partial Public Class UL_CrDetail_Add
     ' Read values from properties file and assign them to fields.
     '***************************************************************************************************
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim strPrjNm As String
+        Dim strMenuId As String
         Try
-            strPrjNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each caption takes a default text, the field key, and the resource
             ' "<project>_<field>" in the current language. The project prefix comes from position
             ' 1 of HdnPageQryStrVal.
-            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strPrjNm & "_EmpNo", strlang, "CAPTION"))
-            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strPrjNm & "_BranchID", strlang, "CAPTION"))
-            LTXTOrgNme.Text = FnAsgnCaptn(xmlDoc, "Name of Orgination", "OrgNme", objTdll.FNReadResource(strPrjNm & "_OrgNme", strlang, "CAPTION"))
-            LTXTPstHld.Text = FnAsgnCaptn(xmlDoc, "Post Held", "PstHld", objTdll.FNReadResource(strPrjNm & "_PstHld", strlang, "CAPTION"))
-            LTXTplace.Text = FnAsgnCaptn(xmlDoc, "Place", "place", objTdll.FNReadResource(strPrjNm & "_place", strlang, "CAPTION"))
-            LTTDSrStrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Service Start Date", "SrStrDt", objTdll.FNReadResource(strPrjNm & "_SrStrDt", strlang, "CAPTION"))
-            LTXTReason.Text = FnAsgnCaptn(xmlDoc, "Reason For Leaving", "Reason", objTdll.FNReadResource(strPrjNm & "_Reason", strlang, "CAPTION"))
-            LTTDSrEndDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Service End Date", "SrEndDt", objTdll.FNReadResource(strPrjNm & "_SrEndDt", strlang, "CAPTION"))
-            LCBOOptype.Text = FnAsgnCaptn(xmlDoc, "Operation Type", "Optype", objTdll.FNReadResource(strPrjNm & "_Optype", strlang, "CAPTION"))
-            LTTDfrmDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "frmDt", objTdll.FNReadResource(strPrjNm & "_frmDt", strlang, "CAPTION"))
-            LTTDToDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "To Date", "ToDt", objTdll.FNReadResource(strPrjNm & "_ToDt", strlang, "CAPTION"))
-            LTXTBranch.Text = FnAsgnCaptn(xmlDoc, "Branch Name", "Branch", objTdll.FNReadResource(strPrjNm & "_Branch", strlang, "CAPTION"))
-            LCBODesig.Text = FnAsgnCaptn(xmlDoc, "Designation", "Desig", objTdll.FNReadResource(strPrjNm & "_Desig", strlang, "CAPTION"))
-            LCBOProb.Text = FnAsgnCaptn(xmlDoc, "Probation", "Prob", objTdll.FNReadResource(strPrjNm & "_Prob", strlang, "CAPTION"))
-            LTTCBasic.Text = FnAsgnCaptn(xmlDoc, "Basic", "Basic", objTdll.FNReadResource(strPrjNm & "_Basic", strlang, "CAPTION"))
-            LCBODepTo.Text = FnAsgnCaptn(xmlDoc, "Deputed To", "DepTo", objTdll.FNReadResource(strPrjNm & "_DepTo", strlang, "CAPTION"))
-            LTTDDepFrmDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "DepFrmDt", objTdll.FNReadResource(strPrjNm & "_DepFrmDt", strlang, "CAPTION"))
-            LTTDDepToDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Deputed to Date", "DepToDt", objTdll.FNReadResource(strPrjNm & "_DepToDt", strlang, "CAPTION"))
-            LTXTposition.Text = FnAsgnCaptn(xmlDoc, "Position Held", "position", objTdll.FNReadResource(strPrjNm & "_position", strlang, "CAPTION"))
-            LCBOPayDran.Text = FnAsgnCaptn(xmlDoc, "Pay Drawn At", "PayDran", objTdll.FNReadResource(strPrjNm & "_PayDran", strlang, "CAPTION"))
-            LTTCDepAllow.Text = FnAsgnCaptn(xmlDoc, "Deputation Allowance", "DepAllow", objTdll.FNReadResource(strPrjNm & "_DepAllow", strlang, "CAPTION"))
-            LTXTGN_PreviousExperience.Text = FnAsgnCaptn(xmlDoc, "PreviousExperience", "PreviousExperience", objTdll.FNReadResource(strPrjNm & "_PreviousExperience", strlang, "CAPTION"))
-            LTXTGN_TransferDetails.Text = FnAsgnCaptn(xmlDoc, "TransferDetails", "TransferDetails", objTdll.FNReadResource(strPrjNm & "_TransferDetails", strlang, "CAPTION"))
-            LTXTGN_DeputationDetails.Text = FnAsgnCaptn(xmlDoc, "DeputationDetails", "DeputationDetails", objTdll.FNReadResource(strPrjNm & "_DeputationDetails", strlang, "CAPTION"))
+            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strMenuId & "_EmpNo", strlang, "CAPTION"))
+            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strMenuId & "_BranchID", strlang, "CAPTION"))
+            LTXTOrgNme.Text = FnAsgnCaptn(xmlDoc, "Name of Orgination", "OrgNme", objTdll.FNReadResource(strMenuId & "_OrgNme", strlang, "CAPTION"))
+            LTXTPstHld.Text = FnAsgnCaptn(xmlDoc, "Post Held", "PstHld", objTdll.FNReadResource(strMenuId & "_PstHld", strlang, "CAPTION"))
+            LTXTplace.Text = FnAsgnCaptn(xmlDoc, "Place", "place", objTdll.FNReadResource(strMenuId & "_place", strlang, "CAPTION"))
+            LTTDSrStrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Service Start Date", "SrStrDt", objTdll.FNReadResource(strMenuId & "_SrStrDt", strlang, "CAPTION"))
+            LTXTReason.Text = FnAsgnCaptn(xmlDoc, "Reason For Leaving", "Reason", objTdll.FNReadResource(strMenuId & "_Reason", strlang, "CAPTION"))
+            LTTDSrEndDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Service End Date", "SrEndDt", objTdll.FNReadResource(strMenuId & "_SrEndDt", strlang, "CAPTION"))
+            LCBOOptype.Text = FnAsgnCaptn(xmlDoc, "Operation Type", "Optype", objTdll.FNReadResource(strMenuId & "_Optype", strlang, "CAPTION"))
+            LTTDfrmDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "frmDt", objTdll.FNReadResource(strMenuId & "_frmDt", strlang, "CAPTION"))
+            LTTDToDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "To Date", "ToDt", objTdll.FNReadResource(strMenuId & "_ToDt", strlang, "CAPTION"))
+            LTXTBranch.Text = FnAsgnCaptn(xmlDoc, "Branch Name", "Branch", objTdll.FNReadResource(strMenuId & "_Branch", strlang, "CAPTION"))
+            LCBODesig.Text = FnAsgnCaptn(xmlDoc, "Designation", "Desig", objTdll.FNReadResource(strMenuId & "_Desig", strlang, "CAPTION"))
+            LCBOProb.Text = FnAsgnCaptn(xmlDoc, "Probation", "Prob", objTdll.FNReadResource(strMenuId & "_Prob", strlang, "CAPTION"))
+            LTTCBasic.Text = FnAsgnCaptn(xmlDoc, "Basic", "Basic", objTdll.FNReadResource(strMenuId & "_Basic", strlang, "CAPTION"))
+            LCBODepTo.Text = FnAsgnCaptn(xmlDoc, "Deputed To", "DepTo", objTdll.FNReadResource(strMenuId & "_DepTo", strlang, "CAPTION"))
+            LTTDDepFrmDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "DepFrmDt", objTdll.FNReadResource(strMenuId & "_DepFrmDt", strlang, "CAPTION"))
+            LTTDDepToDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Deputed to Date", "DepToDt", objTdll.FNReadResource(strMenuId & "_DepToDt", strlang, "CAPTION"))
+            LTXTposition.Text = FnAsgnCaptn(xmlDoc, "Position Held", "position", objTdll.FNReadResource(strMenuId & "_position", strlang, "CAPTION"))
+            LCBOPayDran.Text = FnAsgnCaptn(xmlDoc, "Pay Drawn At", "PayDran", objTdll.FNReadResource(strMenuId & "_PayDran", strlang, "CAPTION"))
+            LTTCDepAllow.Text = FnAsgnCaptn(xmlDoc, "Deputation Allowance", "DepAllow", objTdll.FNReadResource(strMenuId & "_DepAllow", strlang, "CAPTION"))
+            LTXTGN_PreviousExperience.Text = FnAsgnCaptn(xmlDoc, "PreviousExperience", "PreviousExperience", objTdll.FNReadResource(strMenuId & "_PreviousExperience", strlang, "CAPTION"))
+            LTXTGN_TransferDetails.Text = FnAsgnCaptn(xmlDoc, "TransferDetails", "TransferDetails", objTdll.FNReadResource(strMenuId & "_TransferDetails", strlang, "CAPTION"))
+            LTXTGN_DeputationDetails.Text = FnAsgnCaptn(xmlDoc, "DeputationDetails", "DeputationDetails", objTdll.FNReadResource(strMenuId & "_DeputationDetails", strlang, "CAPTION"))
         Catch Ex As Exception
             Throw
         End Try

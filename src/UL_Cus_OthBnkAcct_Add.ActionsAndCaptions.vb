@@ -287,19 +287,19 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim StrDispFieldName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each caption is built from an English default, a control key and a resource named
             ' "<first HdnPageQryStrVal value>_<key>". For example, "M01" gives "M01_CusId" for the
             ' customer caption.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Other Bank Account", "PGCaption", objTdll.FNReadResource(StrDispFieldName & "_PGCaption", strlang, "CAPTION"))
-            LTXTCusId.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusId", objTdll.FNReadResource(StrDispFieldName & "_CusId", strlang, "CAPTION"))
-            LTXTBnkName.Text = FnAsgnCaptn(xmlDoc, "Bank Name", "BnkName", objTdll.FNReadResource(StrDispFieldName & "_BnkName", strlang, "CAPTION"))
-            LTXTBnkBranch.Text = FnAsgnCaptn(xmlDoc, "Bank Branch", "BnkBranch", objTdll.FNReadResource(StrDispFieldName & "_BnkBranch", strlang, "CAPTION"))
-            LTTDStDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Start Date", "StDate", objTdll.FNReadResource(StrDispFieldName & "_StDate", strlang, "CAPTION"))
-            LCHKPrimaryAcct.Text = FnAsgnCaptn(xmlDoc, "Is Primary Account", "PrimaryAcct", objTdll.FNReadResource(StrDispFieldName & "_PrimaryAcct", strlang, "CAPTION"))
-            LCBOAcctType.Text = FnAsgnCaptn(xmlDoc, "Account Type", "AcctType", objTdll.FNReadResource(StrDispFieldName & "_AcctType", strlang, "CAPTION"))
-            LTXTAcctNo.Text = FnAsgnCaptn(xmlDoc, "Account Number", "AcctNo", objTdll.FNReadResource(StrDispFieldName & "_AcctNo", strlang, "CAPTION"))
-            LTXTBrId.Text = FnAsgnCaptn(xmlDoc, "Branch Id", "BrId", objTdll.FNReadResource(StrDispFieldName & "_BrId", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Other Bank Account", "PGCaption", objTdll.FNReadResource(StrMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTCusId.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusId", objTdll.FNReadResource(StrMenuId & "_CusId", strlang, "CAPTION"))
+            LTXTBnkName.Text = FnAsgnCaptn(xmlDoc, "Bank Name", "BnkName", objTdll.FNReadResource(StrMenuId & "_BnkName", strlang, "CAPTION"))
+            LTXTBnkBranch.Text = FnAsgnCaptn(xmlDoc, "Bank Branch", "BnkBranch", objTdll.FNReadResource(StrMenuId & "_BnkBranch", strlang, "CAPTION"))
+            LTTDStDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Start Date", "StDate", objTdll.FNReadResource(StrMenuId & "_StDate", strlang, "CAPTION"))
+            LCHKPrimaryAcct.Text = FnAsgnCaptn(xmlDoc, "Is Primary Account", "PrimaryAcct", objTdll.FNReadResource(StrMenuId & "_PrimaryAcct", strlang, "CAPTION"))
+            LCBOAcctType.Text = FnAsgnCaptn(xmlDoc, "Account Type", "AcctType", objTdll.FNReadResource(StrMenuId & "_AcctType", strlang, "CAPTION"))
+            LTXTAcctNo.Text = FnAsgnCaptn(xmlDoc, "Account Number", "AcctNo", objTdll.FNReadResource(StrMenuId & "_AcctNo", strlang, "CAPTION"))
+            LTXTBrId.Text = FnAsgnCaptn(xmlDoc, "Branch Id", "BrId", objTdll.FNReadResource(StrMenuId & "_BrId", strlang, "CAPTION"))
         Catch
             Throw
         End Try

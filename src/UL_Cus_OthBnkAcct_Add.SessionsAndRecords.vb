@@ -85,16 +85,16 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
     Private Function FnGetItAction()
         Try
-            Dim StrPgMode As String
+            Dim StrScrId As String
             ' Part 2 of the hidden query-string value prefixes both session keys. This keeps the
             ' values of pages opened in different modes apart.
-            StrPgMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' The key fields are restored only when both the parent toolbar action and the CALLED
             ' value are in session.
-            If Session(StrPgMode & "PrntTlBarAXN") IsNot Nothing Then
-                If Session(StrPgMode & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(StrPgMode & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(StrPgMode & "CALLED"))
+            If Session(StrScrId & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(StrScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch
@@ -406,12 +406,12 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                     FnEnableBtnCtls(True)
                 Case "U"  'Update
                     Dim Arrstr(2) As String
-                    Dim TmpCaptn As String
+                    Dim MenuId As String
                     Dim StrValueToDB As String
                     ' The lookup key is page part 1 plus "branch|customer".
-                    TmpCaptn = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     StrValueToDB = TXTBrId.Text & "|" & TXTCusId.Text
-                    Arrstr = FnGetUnAuthorizedId(TmpCaptn, StrValueToDB)
+                    Arrstr = FnGetUnAuthorizedId(MenuId, StrValueToDB)
                     ' When the first element is "-1", the second element becomes the key.
                     ' Otherwise "-1" is stored and the page is flagged as coming from a postback.
                     If Arrstr(0) = "-1" Then

@@ -197,13 +197,13 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
 #Region "Local Procedure To Load The Entry Variable To Store"
     Private Sub AsgnEntColintoStorage()
-        Dim lStrTempMnuId As String
+        Dim lStrTempScrId As String
         Try
-            lStrTempMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(lStrTempMnuId & "EntColl") Is Nothing Then
-                Session.Add(lStrTempMnuId & "EntColl", ColnEntVar)
+            lStrTempScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(lStrTempScrId & "EntColl") Is Nothing Then
+                Session.Add(lStrTempScrId & "EntColl", ColnEntVar)
             Else
-                Session(lStrTempMnuId & "EntColl") = ColnEntVar
+                Session(lStrTempScrId & "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -213,11 +213,11 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
 #Region "Local Procedure To Get The Entry Variable From Storage"
     Private Sub GetEntColFrmStorage()
-        Dim lStrTempMnuId As String
+        Dim lStrTempScrId As String
         Try
-            lStrTempMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(lStrTempMnuId & "EntColl") Is Nothing Then
-                ColnEntVar = Session(lStrTempMnuId & "EntColl")
+            lStrTempScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(lStrTempScrId & "EntColl") Is Nothing Then
+                ColnEntVar = Session(lStrTempScrId & "EntColl")
             Else
                 Call procInitEntVar()
             End If
@@ -229,13 +229,13 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
 #Region "Local Procedure To Load The Dsflds to Storage"
     Private Sub AsgnDsfldsintoSession()
-        Dim lStrTempMnuId As String
+        Dim lStrTempScrId As String
         Try
-            lStrTempMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(lStrTempMnuId & "Dsflds") Is Nothing Then
-                Session.Add(lStrTempMnuId & "Dsflds", dsFlds)
+            lStrTempScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(lStrTempScrId & "Dsflds") Is Nothing Then
+                Session.Add(lStrTempScrId & "Dsflds", dsFlds)
             Else
-                Session(lStrTempMnuId & "Dsflds") = dsFlds
+                Session(lStrTempScrId & "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -245,11 +245,11 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
 #Region "Local Procedure To Get The dsFlds From Session"
     Private Sub GetDsfldsFrmSession()
-        Dim lStrTempMnuId As String
+        Dim lStrTempScrId As String
         Try
-            lStrTempMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(lStrTempMnuId & "Dsflds") Is Nothing Then
-                dsFlds = Session(lStrTempMnuId & "Dsflds")
+            lStrTempScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(lStrTempScrId & "Dsflds") Is Nothing Then
+                dsFlds = Session(lStrTempScrId & "Dsflds")
             End If
         Catch ex As Exception
             Throw

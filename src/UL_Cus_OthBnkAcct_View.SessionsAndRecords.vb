@@ -392,7 +392,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     End Function
     Public Function FnRetSessionVar()
         Try
-            Dim strSession As String
+            Dim strMenuId As String
             ' BrId, CusId and ParentPgAction are read back from the session values set by the
             ' parent page.
             DirectCast(TXTBrId, TEXTBOX).Text = Session("BrId")
@@ -414,12 +414,12 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     Dim StrUavail() As String
                     ReDim StrUavail(2)
                     Dim UnAuthString As String
-                    strSession = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     UnAuthString = DirectCast(TXTBrId, TEXTBOX).Text & "|" & DirectCast(TXTCusId, TEXTBOX).Text
                     ' The unauthorised lookup is keyed by "BrId|CusId", for example "001|42". A
                     ' first element of "-1" keeps the returned id. Any other value stores "-1" and
                     ' marks the page as coming from postback.
-                    StrUavail = FnGetUnAuthorizedId(strSession, UnAuthString)
+                    StrUavail = FnGetUnAuthorizedId(strMenuId, UnAuthString)
                     If StrUavail(0) = "-1" Then
                         HDN_HDU_PK_ID.Value = StrUavail(1)
                     Else

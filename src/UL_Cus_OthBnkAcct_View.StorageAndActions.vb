@@ -615,7 +615,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 #End Region
 #Region "User Procs"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrScrName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim strPageCtrl As XmlNodeList
@@ -624,7 +624,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             ' Each row's control is matched to an XML node by PageCtlName. Only the first
             ' PageCtlCaption under that node is replaced.
             For i = 0 To DView.Count - 1
-                xNodTag = "DETAIL/Table[PageCtlName='" & Mid(CType(DView(i).Item("Name"), String), StrScrName.Length + 2) & "']/" & "PageCtlName"
+                xNodTag = "DETAIL/Table[PageCtlName='" & Mid(CType(DView(i).Item("Name"), String), StrPrefix.Length + 2) & "']/" & "PageCtlName"
                 ChldnodeSlctd = xmlDoc.SelectSingleNode(xNodTag)
                 ' Rows with no matching control in the XML are skipped.
                 If Not IsNothing(ChldnodeSlctd) Then

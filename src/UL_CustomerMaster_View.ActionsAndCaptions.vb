@@ -339,13 +339,13 @@ Partial Public Class UL_CustomerMaster_View
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim I As Integer
-        Dim strXPath, strCtlName As String
+        Dim strXPath, strPrefix As String
         Dim oNode As XmlNode
         Dim oNodeList As XmlNodeList
         Try
-            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For I = 0 To DView.Count - 1
-                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(I).Item("Name"), strCtlName.Length + 2) & "']/PageCtlName"
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(I).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 oNode = xmlDoc.SelectSingleNode(strXPath)
                 If Not IsNothing(oNode) Then
                     oNodeList = oNode.ParentNode.SelectNodes("PageCtlCaption")
@@ -362,7 +362,7 @@ Partial Public Class UL_CustomerMaster_View
     End Sub
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
         Dim n As Int32
-        Dim strRootEle, strScrName As String
+        Dim strRootEle, strMenuId As String
         Dim dsmenu As New DataSet
         Dim rel As DataRelation
         Dim xmldoc1 As New XmlDocument
@@ -370,13 +370,13 @@ Partial Public Class UL_CustomerMaster_View
             ' MID from the query string takes precedence, and position 1 of the hidden page value
             ' is only a fallback.
             If Request.QueryString("MID") <> "" Then
-                strScrName = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ' The first argument joins the user id, screen id, today's date, two spaces and the
             ' time of day, so it changes on every call.
-            dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strScrName, Session("evJobRole"))
+            dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             dsmenu.DataSetName = "menubars"
             If dsmenu.Tables.Count > 0 Then
                 dsmenu.Tables(0).TableName = "menus"

@@ -273,13 +273,13 @@ Partial Public Class UL_CustomerMob_Upt
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtrl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim iLoop As Integer
             Dim CtrlName As String
 
             For iLoop = 0 To DView.Count - 1
-                CtrlName = "DETAIL/Table[PageCtlName='" & Mid(DView(iLoop)("Name"), strCtrl.Length + 2) & "']/PageCtlName"
+                CtrlName = "DETAIL/Table[PageCtlName='" & Mid(DView(iLoop)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 Dim itmNode As XmlNode
 
                 ' Views with no matching node are skipped, and only the first PageCtlCaption under

@@ -363,17 +363,17 @@ Partial Public Class UL_DSAgentCreation_Add
             Dim NoOfTabls As Integer
             Dim j As Integer
             Dim StrKey2 As String
-            Dim ToolTxtTmp As String
+            Dim MenuId As String
             Dim StrXmlNew As XmlDocument = New XmlDocument()
             ' The MID query value wins. The menu id from the hidden page value is used only when
             ' MID is missing or empty.
             If Request.QueryString("MID") <> "" Then
-                ToolTxtTmp = Request.QueryString("MID")
-            Else : ToolTxtTmp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                MenuId = Request.QueryString("MID")
+            Else : MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ' The first argument joins the user id, the screen id, today's date, two spaces and
             ' the time of day, so it differs on every call.
-            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), ToolTxtTmp, Session("evJobRole"))
+            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
 
             objDs.DataSetName = "menubars"
             If (objDs.Tables.Count > 0) Then
@@ -469,40 +469,40 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim ToolTxtTmp1 As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Out Source Creation", "PGCaption", objTdll.FNReadResource(ToolTxtTmp1 & "_PGCaption", strlang, "CAPTION"))
-            LTXTAgentName.Text = FnAsgnCaptn(xmlDoc, "Name", "AgentName", objTdll.FNReadResource(ToolTxtTmp1 & "_AgentName", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(ToolTxtTmp1 & "_BrID", strlang, "CAPTION"))
-            LTXTTxnBrID.Text = FnAsgnCaptn(xmlDoc, "Txn Branch ID", "TxnBrID", objTdll.FNReadResource(ToolTxtTmp1 & "_TxnBrID", strlang, "CAPTION"))
-            LTXTTxnID.Text = FnAsgnCaptn(xmlDoc, "Txn ID", "TxnID", objTdll.FNReadResource(ToolTxtTmp1 & "_TxnID", strlang, "CAPTION"))
-            LTXTAgentID.Text = FnAsgnCaptn(xmlDoc, "ID", "AgentID", objTdll.FNReadResource(ToolTxtTmp1 & "_AgentID", strlang, "CAPTION"))
-            LTTDJoinDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Agreement Date", "JoinDate", objTdll.FNReadResource(ToolTxtTmp1 & "_JoinDate", strlang, "CAPTION"))
-            LTTDTxnDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Txn Date", "TxnDate", objTdll.FNReadResource(ToolTxtTmp1 & "_TxnDate", strlang, "CAPTION"))
-            LCBOAgentStatus.Text = FnAsgnCaptn(xmlDoc, "Status", "AgentStatus", objTdll.FNReadResource(ToolTxtTmp1 & "_AgentStatus", strlang, "CAPTION"))
-            LTXTTDSLimit.Text = FnAsgnCaptn(xmlDoc, "TDSLimit", "TDSLimit", objTdll.FNReadResource(ToolTxtTmp1 & "_TDSLimit", strlang, "CAPTION"))
-            LTXTTDSRate.Text = FnAsgnCaptn(xmlDoc, "TDSRate", "TDSRate", objTdll.FNReadResource(ToolTxtTmp1 & "_TDSRate", strlang, "CAPTION"))
-            LCHKPrimary.Text = FnAsgnCaptn(xmlDoc, "Is Primary Branch", "Primary", objTdll.FNReadResource(ToolTxtTmp1 & "_Primary", strlang, "CAPTION"))
-            TTDDOB.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(ToolTxtTmp1 & "_DOB", strlang, "CAPTION"))
-            LTXTPANNO.Text = FnAsgnCaptn(xmlDoc, "PAN Number", "PAN", objTdll.FNReadResource(ToolTxtTmp1 & "_PAN", strlang, "CAPTION"))
-            LTXTLimitBRID.Text = FnAsgnCaptn(xmlDoc, "Linked Branches", "LBRID", objTdll.FNReadResource(ToolTxtTmp1 & "_LBRID", strlang, "CAPTION"))
-            LTXTAddress1.Text = FnAsgnCaptn(xmlDoc, "Address 1", "Addr1", objTdll.FNReadResource(ToolTxtTmp1 & "_Addr1", strlang, "CAPTION"))
-            LTXTAddress2.Text = FnAsgnCaptn(xmlDoc, "Address 2", "Addr2", objTdll.FNReadResource(ToolTxtTmp1 & "_Addr2", strlang, "CAPTION"))
-            LTXTAddress3.Text = FnAsgnCaptn(xmlDoc, "Address 3", "Addr3", objTdll.FNReadResource(ToolTxtTmp1 & "_Addr3", strlang, "CAPTION"))
-            LTXTFY1.Text = FnAsgnCaptn(xmlDoc, "2012-2013", "FY1", objTdll.FNReadResource(ToolTxtTmp1 & "_FY1", strlang, "CAPTION"))
-            LTXTFY2.Text = FnAsgnCaptn(xmlDoc, "2011-2012", "FY2", objTdll.FNReadResource(ToolTxtTmp1 & "_FY2", strlang, "CAPTION"))
-            LTXTFY3.Text = FnAsgnCaptn(xmlDoc, "2010-2011", "FY3", objTdll.FNReadResource(ToolTxtTmp1 & "_FY3", strlang, "CAPTION"))
-            LTXTFatherName.Text = FnAsgnCaptn(xmlDoc, "Father Name/Husband Name", "LFName", objTdll.FNReadResource(ToolTxtTmp1 & "_LFName", strlang, "CAPTION"))
-            LTXTCity.Text = FnAsgnCaptn(xmlDoc, "City", "City", objTdll.FNReadResource(ToolTxtTmp1 & "_City", strlang, "CAPTION"))
-            LTXTState.Text = FnAsgnCaptn(xmlDoc, "State", "State", objTdll.FNReadResource(ToolTxtTmp1 & "_State", strlang, "CAPTION"))
-            LTXTPincode.Text = FnAsgnCaptn(xmlDoc, "Pincode", "Pincode", objTdll.FNReadResource(ToolTxtTmp1 & "_Pincode", strlang, "CAPTION"))
-            LTXTResidential.Text = FnAsgnCaptn(xmlDoc, "Office Proof", "Residential", objTdll.FNReadResource(ToolTxtTmp1 & "_Residential", strlang, "CAPTION"))
-            LTXTMobile.Text = FnAsgnCaptn(xmlDoc, "Mobile No", "Mobile", objTdll.FNReadResource(ToolTxtTmp1 & "_Mobile", strlang, "CAPTION"))
-            LTXTFax.Text = FnAsgnCaptn(xmlDoc, "Fax No", "Fax", objTdll.FNReadResource(ToolTxtTmp1 & "_Fax", strlang, "CAPTION"))
-            LTXTEmail.Text = FnAsgnCaptn(xmlDoc, "Email ID", "Email", objTdll.FNReadResource(ToolTxtTmp1 & "_Email", strlang, "CAPTION"))
-            LTXTBank.Text = FnAsgnCaptn(xmlDoc, "Bank", "Bank", objTdll.FNReadResource(ToolTxtTmp1 & "_Bank", strlang, "CAPTION"))
-            LTXTBranch.Text = FnAsgnCaptn(xmlDoc, "Branch", "Branch", objTdll.FNReadResource(ToolTxtTmp1 & "_Branch", strlang, "CAPTION"))
-            LTXTAcctno.Text = FnAsgnCaptn(xmlDoc, "Account Number", "Account", objTdll.FNReadResource(ToolTxtTmp1 & "_Account", strlang, "CAPTION"))
-            LTXTProof.Text = FnAsgnCaptn(xmlDoc, "Office Proof No", "ProofID", objTdll.FNReadResource(ToolTxtTmp1 & "_ProofID", strlang, "CAPTION"))
+            Dim MenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Out Source Creation", "PGCaption", objTdll.FNReadResource(MenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTAgentName.Text = FnAsgnCaptn(xmlDoc, "Name", "AgentName", objTdll.FNReadResource(MenuId & "_AgentName", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(MenuId & "_BrID", strlang, "CAPTION"))
+            LTXTTxnBrID.Text = FnAsgnCaptn(xmlDoc, "Txn Branch ID", "TxnBrID", objTdll.FNReadResource(MenuId & "_TxnBrID", strlang, "CAPTION"))
+            LTXTTxnID.Text = FnAsgnCaptn(xmlDoc, "Txn ID", "TxnID", objTdll.FNReadResource(MenuId & "_TxnID", strlang, "CAPTION"))
+            LTXTAgentID.Text = FnAsgnCaptn(xmlDoc, "ID", "AgentID", objTdll.FNReadResource(MenuId & "_AgentID", strlang, "CAPTION"))
+            LTTDJoinDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Agreement Date", "JoinDate", objTdll.FNReadResource(MenuId & "_JoinDate", strlang, "CAPTION"))
+            LTTDTxnDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Txn Date", "TxnDate", objTdll.FNReadResource(MenuId & "_TxnDate", strlang, "CAPTION"))
+            LCBOAgentStatus.Text = FnAsgnCaptn(xmlDoc, "Status", "AgentStatus", objTdll.FNReadResource(MenuId & "_AgentStatus", strlang, "CAPTION"))
+            LTXTTDSLimit.Text = FnAsgnCaptn(xmlDoc, "TDSLimit", "TDSLimit", objTdll.FNReadResource(MenuId & "_TDSLimit", strlang, "CAPTION"))
+            LTXTTDSRate.Text = FnAsgnCaptn(xmlDoc, "TDSRate", "TDSRate", objTdll.FNReadResource(MenuId & "_TDSRate", strlang, "CAPTION"))
+            LCHKPrimary.Text = FnAsgnCaptn(xmlDoc, "Is Primary Branch", "Primary", objTdll.FNReadResource(MenuId & "_Primary", strlang, "CAPTION"))
+            TTDDOB.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth/Date of InCorporation", "DOB", objTdll.FNReadResource(MenuId & "_DOB", strlang, "CAPTION"))
+            LTXTPANNO.Text = FnAsgnCaptn(xmlDoc, "PAN Number", "PAN", objTdll.FNReadResource(MenuId & "_PAN", strlang, "CAPTION"))
+            LTXTLimitBRID.Text = FnAsgnCaptn(xmlDoc, "Linked Branches", "LBRID", objTdll.FNReadResource(MenuId & "_LBRID", strlang, "CAPTION"))
+            LTXTAddress1.Text = FnAsgnCaptn(xmlDoc, "Address 1", "Addr1", objTdll.FNReadResource(MenuId & "_Addr1", strlang, "CAPTION"))
+            LTXTAddress2.Text = FnAsgnCaptn(xmlDoc, "Address 2", "Addr2", objTdll.FNReadResource(MenuId & "_Addr2", strlang, "CAPTION"))
+            LTXTAddress3.Text = FnAsgnCaptn(xmlDoc, "Address 3", "Addr3", objTdll.FNReadResource(MenuId & "_Addr3", strlang, "CAPTION"))
+            LTXTFY1.Text = FnAsgnCaptn(xmlDoc, "2012-2013", "FY1", objTdll.FNReadResource(MenuId & "_FY1", strlang, "CAPTION"))
+            LTXTFY2.Text = FnAsgnCaptn(xmlDoc, "2011-2012", "FY2", objTdll.FNReadResource(MenuId & "_FY2", strlang, "CAPTION"))
+            LTXTFY3.Text = FnAsgnCaptn(xmlDoc, "2010-2011", "FY3", objTdll.FNReadResource(MenuId & "_FY3", strlang, "CAPTION"))
+            LTXTFatherName.Text = FnAsgnCaptn(xmlDoc, "Father Name/Husband Name", "LFName", objTdll.FNReadResource(MenuId & "_LFName", strlang, "CAPTION"))
+            LTXTCity.Text = FnAsgnCaptn(xmlDoc, "City", "City", objTdll.FNReadResource(MenuId & "_City", strlang, "CAPTION"))
+            LTXTState.Text = FnAsgnCaptn(xmlDoc, "State", "State", objTdll.FNReadResource(MenuId & "_State", strlang, "CAPTION"))
+            LTXTPincode.Text = FnAsgnCaptn(xmlDoc, "Pincode", "Pincode", objTdll.FNReadResource(MenuId & "_Pincode", strlang, "CAPTION"))
+            LTXTResidential.Text = FnAsgnCaptn(xmlDoc, "Office Proof", "Residential", objTdll.FNReadResource(MenuId & "_Residential", strlang, "CAPTION"))
+            LTXTMobile.Text = FnAsgnCaptn(xmlDoc, "Mobile No", "Mobile", objTdll.FNReadResource(MenuId & "_Mobile", strlang, "CAPTION"))
+            LTXTFax.Text = FnAsgnCaptn(xmlDoc, "Fax No", "Fax", objTdll.FNReadResource(MenuId & "_Fax", strlang, "CAPTION"))
+            LTXTEmail.Text = FnAsgnCaptn(xmlDoc, "Email ID", "Email", objTdll.FNReadResource(MenuId & "_Email", strlang, "CAPTION"))
+            LTXTBank.Text = FnAsgnCaptn(xmlDoc, "Bank", "Bank", objTdll.FNReadResource(MenuId & "_Bank", strlang, "CAPTION"))
+            LTXTBranch.Text = FnAsgnCaptn(xmlDoc, "Branch", "Branch", objTdll.FNReadResource(MenuId & "_Branch", strlang, "CAPTION"))
+            LTXTAcctno.Text = FnAsgnCaptn(xmlDoc, "Account Number", "Account", objTdll.FNReadResource(MenuId & "_Account", strlang, "CAPTION"))
+            LTXTProof.Text = FnAsgnCaptn(xmlDoc, "Office Proof No", "ProofID", objTdll.FNReadResource(MenuId & "_ProofID", strlang, "CAPTION"))
         Catch
             Throw
 

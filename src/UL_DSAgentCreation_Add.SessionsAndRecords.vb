@@ -124,15 +124,15 @@ Partial Public Class UL_DSAgentCreation_Add
 
     Private Function FnGetItAction()
         Try
-            Dim ActionVal As String
-            ActionVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys are prefixed with the SCR value from position 2 of the hidden
             ' field. If either key is missing, nothing is changed.
-            If Session(ActionVal & "PrntTlBarAXN") Is Nothing OrElse Session(ActionVal & "CALLED") Is Nothing Then
+            If Session(ScrId & "PrntTlBarAXN") Is Nothing OrElse Session(ScrId & "CALLED") Is Nothing Then
                 Exit Function
             End If
-            Call FnChangeColValues("evOprtnTag", CStr(Session(ActionVal & "PrntTlBarAXN")), False)
-            Call ProcRetKeyFldValFrmSes(CStr(Session(ActionVal & "CALLED")))
+            Call FnChangeColValues("evOprtnTag", CStr(Session(ScrId & "PrntTlBarAXN")), False)
+            Call ProcRetKeyFldValFrmSes(CStr(Session(ScrId & "CALLED")))
         Catch
             Throw
         End Try

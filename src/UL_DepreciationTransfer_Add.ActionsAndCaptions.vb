@@ -294,7 +294,7 @@ Partial Public Class UL_DepreciationTransfer_Add
     '                     xml to the controls
     '----------------------------------------------------------------------------------------------------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCntr As Integer
             Dim intMax As Integer
@@ -303,7 +303,7 @@ Partial Public Class UL_DepreciationTransfer_Add
             Dim strSelQuery As String
             intMax = DView.Count - 1
             For intCntr = 0 To intMax
-                strSelQuery = "DETAIL/Table[PageCtlName='" & Mid(DView(intCntr)("Name"), strPageName.Length + 2) & "']/PageCtlName"
+                strSelQuery = "DETAIL/Table[PageCtlName='" & Mid(DView(intCntr)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 xmlDocNd = xmlDoc.SelectSingleNode(strSelQuery)
                 ' Entries with no matching control node, or with no PageCtlCaption child, are left
                 ' unchanged. Only the first caption node is overwritten.

@@ -545,12 +545,12 @@ Public Partial Class UL_DirectorDetail_Add
             Dim ctlNode As XmlNodeList
             Dim RefNode As XmlNode
             Dim XPath As String
-            Dim UserReln As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For iRow = 0 To DView.Count - 1
                 'Retrieve the Control ID
                 'Make the XPath Query
-                XPath = "DETAIL/Table[PageCtlName='" & Mid(DView(iRow)("Name"), UserReln.Length() + 2) & "']/PageCtlName"
+                XPath = "DETAIL/Table[PageCtlName='" & Mid(DView(iRow)("Name"), Prefix.Length() + 2) & "']/PageCtlName"
                 RefNode = xmlDoc.SelectSingleNode(XPath)
                 If IsNothing(RefNode) = False Then
                     ctlNode = RefNode.ParentNode.SelectNodes("PageCtlCaption")

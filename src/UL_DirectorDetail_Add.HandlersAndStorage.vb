@@ -281,11 +281,11 @@ Partial Public Class UL_DirectorDetail_Add
     End Sub
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim TabValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TabValue + "EntColl") Is Nothing Then
-                Session.Add(TabValue + "EntColl", ColnEntVar)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "EntColl") Is Nothing Then
+                Session.Add(ScrId + "EntColl", ColnEntVar)
             Else
-                Session(TabValue + "EntColl") = ColnEntVar
+                Session(ScrId + "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -293,9 +293,9 @@ Partial Public Class UL_DirectorDetail_Add
     End Sub
     Private Sub GetEntColFrmStorage()
         Try
-            Dim TabValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TabValue + "EntColl") IsNot Nothing Then
-                ColnEntVar = Session(TabValue + "EntColl")
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "EntColl") IsNot Nothing Then
+                ColnEntVar = Session(ScrId + "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -305,11 +305,11 @@ Partial Public Class UL_DirectorDetail_Add
     End Sub
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim TabValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TabValue + "Dsflds") Is Nothing Then
-                Session.Add(TabValue + "Dsflds", dsFlds)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "Dsflds") Is Nothing Then
+                Session.Add(ScrId + "Dsflds", dsFlds)
             Else
-                Session(TabValue + "Dsflds") = dsFlds
+                Session(ScrId + "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -317,9 +317,9 @@ Partial Public Class UL_DirectorDetail_Add
     End Sub
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim TabValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TabValue + "Dsflds") IsNot Nothing Then
-                dsFlds = Session(TabValue + "Dsflds")
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "Dsflds") IsNot Nothing Then
+                dsFlds = Session(ScrId + "Dsflds")
             End If
         Catch ex As Exception
             Throw

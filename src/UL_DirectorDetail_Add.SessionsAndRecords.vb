@@ -288,12 +288,12 @@ Partial Public Class UL_DirectorDetail_Add
                 Case "U"
                     Dim StrAuthUnAuth(2) As String
                     Dim StrCompKeyAudit As String
-                    Dim StrUnAuthTxnID As String
-                    StrUnAuthTxnID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    Dim StrMenuId As String
+                    StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     ' The audit key is branch and customer joined by "|", for example "001|42".
                     StrCompKeyAudit = Me.TXTBrID.Text & "|" & TXTCusID.Text
 
-                    StrAuthUnAuth = FnGetUnAuthorizedId(StrUnAuthTxnID, StrCompKeyAudit)
+                    StrAuthUnAuth = FnGetUnAuthorizedId(StrMenuId, StrCompKeyAudit)
                     ' When the first element is "-1", the second element is the pending record id.
                     ' Any other result stores "-1" and marks the page as coming from postback.
                     If StrAuthUnAuth(0) = "-1" Then

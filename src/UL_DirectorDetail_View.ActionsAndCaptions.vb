@@ -289,14 +289,14 @@ Partial Public Class UL_DirectorDetail_View
 
 #Region "Assign Captions"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strTblName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Dim strNodePath As String
         Dim node As XmlNode
         Dim CtlNodes As XmlNodeList
         Try
             For intCnt = 0 To DView.Count - 1
-                strNodePath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt).Item("Name"), strTblName.Length + 2) & "']/PageCtlName"
+                strNodePath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 node = xmlDoc.SelectSingleNode(strNodePath)
                 ' Controls with no matching PageCtlName node keep their caption.
                 If Not IsNothing(node) Then

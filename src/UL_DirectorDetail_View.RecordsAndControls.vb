@@ -67,7 +67,7 @@ Partial Public Class UL_DirectorDetail_View
 
         Dim StrBrId As String
         Dim StrUnAuthInfo() As String
-        Dim StrPKValue As String
+        Dim StrMenuId As String
 
         Select Case ToolTxt.Value
 
@@ -86,12 +86,12 @@ Partial Public Class UL_DirectorDetail_View
             Case "U"
 
                 ReDim StrUnAuthInfo(2)
-                StrPKValue = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
                 ' The branch and customer are joined with a pipe, e.g. branch "01" and customer
                 ' "500" give "01|500".
                 StrBrId = TXTBrID.Text + "|" + TXTCusID.Text
-                StrUnAuthInfo = FnGetUnAuthorizedId(StrPKValue, StrBrId)
+                StrUnAuthInfo = FnGetUnAuthorizedId(StrMenuId, StrBrId)
 
                 ' When element 0 is "-1", element 1 becomes the pending key. Otherwise the key is
                 ' set to "-1" and the page is flagged as coming from a postback.

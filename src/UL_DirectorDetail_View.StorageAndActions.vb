@@ -265,14 +265,14 @@ Partial Public Class UL_DirectorDetail_View
 
 
     Private Sub AsgnEntColintoStorage()
-        Dim strHmenu As String
+        Dim strScrId As String
 
         Try
-            strHmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strHmenu & "EntColl") Is Nothing Then
-                Session.Add(strHmenu & "EntColl", ColnEntVar)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(strHmenu & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
         Catch
             Throw
@@ -281,12 +281,12 @@ Partial Public Class UL_DirectorDetail_View
     End Sub
 
     Private Sub GetEntColFrmStorage()
-        Dim strHmenu As String
+        Dim strScrId As String
 
         Try
-            strHmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strHmenu & "EntColl") Is Nothing Then
-                ColnEntVar = CType(Session(strHmenu & "EntColl"), Collection())
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "EntColl") Is Nothing Then
+                ColnEntVar = CType(Session(strScrId & "EntColl"), Collection())
             Else
                 procInitEntVar()
             End If
@@ -297,14 +297,14 @@ Partial Public Class UL_DirectorDetail_View
     End Sub
 
     Private Sub AsgnDsfldsintoSession()
-        Dim strHmenu As String
+        Dim strScrId As String
 
         Try
-            strHmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strHmenu & "Dsflds") Is Nothing Then
-                Session.Add(strHmenu & "Dsflds", dsFlds)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(strHmenu & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
@@ -313,12 +313,12 @@ Partial Public Class UL_DirectorDetail_View
     End Sub
 
     Private Sub GetDsfldsFrmSession()
-        Dim strHmenu As String
+        Dim strScrId As String
 
         Try
-            strHmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strHmenu & "Dsflds") Is Nothing Then
-                dsFlds = CType(Session(strHmenu & "Dsflds"), DataSet)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "Dsflds") Is Nothing Then
+                dsFlds = CType(Session(strScrId & "Dsflds"), DataSet)
             End If
         Catch
             Throw

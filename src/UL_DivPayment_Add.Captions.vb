@@ -67,16 +67,16 @@ Partial Public Class UL_DivPayment_Add
     '******************************************************************************
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrTblName As String
+        Dim StrPrefix As String
         Try
-            StrTblName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim i As Integer
             Dim XmlNodes As XmlNodeList
             Dim XmlNode As XmlNode
             Dim Name As String
             Dim StrXmlPth As String
             For i = 0 To DView.Count - 1
-                Name = Mid(CStr(DView(i).Item("Name")), StrTblName.Length + 2)
+                Name = Mid(CStr(DView(i).Item("Name")), StrPrefix.Length + 2)
                 StrXmlPth = "DETAIL/Table[PageCtlName='" & Name & "']" & "/PageCtlName"
                 ' Only the first Table node with this name gets the caption, and names with no
                 ' node are skipped.

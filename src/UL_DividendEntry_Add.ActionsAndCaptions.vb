@@ -253,14 +253,14 @@ Partial Public Class UL_DividendEntry_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strFrmName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim IntCtr As Integer
             Dim xNdLst As XmlNodeList
             Dim xNdeI As XmlNode
             Dim strPath As String
             For IntCtr = 0 To DView.Count - 1
-                strPath = "DETAIL/Table[PageCtlName='" & Mid(CType(DView.Item(IntCtr).Item("Name"), String), strFrmName.Length + 2) & "']/PageCtlName"
+                strPath = "DETAIL/Table[PageCtlName='" & Mid(CType(DView.Item(IntCtr).Item("Name"), String), strPrefix.Length + 2) & "']/PageCtlName"
                 xNdeI = xmlDoc.SelectSingleNode(strPath)
                 If Not IsNothing(xNdeI) Then
                     xNdLst = xNdeI.ParentNode.SelectNodes("PageCtlCaption")

@@ -223,16 +223,16 @@ Partial Public Class UL_ECSAdv_Add
  Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
 
    Dim StrRegStartupScript As String
-   Dim CntrlstrVal As String
+   Dim ScrId As String
    Dim ef As Exception
    Try
-     CntrlstrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+     ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
      If Not IsPostBack Then
        ' These keys were read during Load. They are dropped on the first render so they cannot
        ' affect a later page load.
-       If Not Session(CntrlstrVal & "PrntTlBarAXN") Is Nothing Then Session.Remove(CntrlstrVal & "PrntTlBarAXN")
-       If Not Session(CntrlstrVal & "CALLED") Is Nothing Then Session.Remove(CntrlstrVal & "CALLED")
+       If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(ScrId & "PrntTlBarAXN")
+       If Not Session(ScrId & "CALLED") Is Nothing Then Session.Remove(ScrId & "CALLED")
      End If
 
      ' The task runs here only if it was not already registered earlier in this request.

@@ -337,7 +337,7 @@ Partial Class UL_EmpLeave_Add
     ''Arguments   :xmlDoc - Xml output of the Page, DView - DataView Object
     ''Return Type : 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strNmSpace As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCnt As Integer
             Dim Cap As XmlNodeList
@@ -346,7 +346,7 @@ Partial Class UL_EmpLeave_Add
 
             For intCnt = 0 To DView.Count - 1           'Loop through all fields of the page DataView
                 'Xpath name of the NODE  
-                xmlStr = "DETAIL/Table[PageCtlName='" & Mid$(DView(intCnt)("Name"), strNmSpace.Length + 2) & "']/PageCtlName"
+                xmlStr = "DETAIL/Table[PageCtlName='" & Mid$(DView(intCnt)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 ' Fields with no matching node are skipped.
                 Node = xmlDoc.SelectSingleNode(xmlStr)  'NOde gets that particular xml
                 If Not IsNothing(Node) Then             'If exists the node then check for Caption and assign value otherwise ignore
@@ -374,18 +374,18 @@ Partial Class UL_EmpLeave_Add
             Dim dtrow As DataRelation
             Dim intLoop As Integer
             Dim intLoop1 As Integer
-            Dim MainPanelID As String
+            Dim MenuId As String
             Dim strChildXml As String
             Dim XmlTempDoc As XmlDocument = New XmlDocument
             ' An absent MID compares equal to "" in VB, so it falls back to the first hidden page
             ' value. A non-empty MID always takes precedence.
             If Request.QueryString("MID") <> "" Then
-                MainPanelID = Request.QueryString("MID")
+                MenuId = Request.QueryString("MID")
             Else
-                MainPanelID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             'To get the Child Menu details from the menu table for the detail Panel Type
-            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), MainPanelID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
 
             dsMenu.DataSetName = "menubars"
             If dsMenu.Tables.Count > 0 Then

@@ -253,14 +253,14 @@ Partial Public Class UL_EmpMst_Add
 
 #Region "Proc Assign Captions"
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strModCode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim strId As String
             Dim xmlNodeList As XmlNodeList
             Dim xmlNode As XmlNode
             Dim i As Integer
             For i = 0 To DView.Count - 1
-                strId = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strModCode.Length + 2) & "']/PageCtlName"
+                strId = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 ' if captions present in xml file then set the text
                 xmlNode = xmlDoc.SelectSingleNode(strId)
                 If Not IsNothing(xmlNode) Then
@@ -279,17 +279,17 @@ Partial Public Class UL_EmpMst_Add
     Private Sub ProcChildMenu(ByVal StrToolTxt As String) 
         Try
 
-            Dim DsChild As DataSet = New DataSet, IntI As Integer, IntJ As Integer, strRoleId As String, strXML As String, xmlChildMenu As XmlDocument = New XmlDocument
+            Dim DsChild As DataSet = New DataSet, IntI As Integer, IntJ As Integer, strMenuId As String, strXML As String, xmlChildMenu As XmlDocument = New XmlDocument
             Dim dtrel As DataRelation
 
 
             If Request.QueryString("MID") <> "" Then
-                strRoleId = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strRoleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            DsChild = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strRoleId, Session("evJobRole"))
+            DsChild = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
 
             DsChild.DataSetName = "menubars"
             If DsChild.Tables.Count > 0 Then
@@ -365,60 +365,60 @@ Partial Public Class UL_EmpMst_Add
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
 
-            Dim strProjId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            LCBOWheRep.Text = FnAsgnCaptn(xmlDoc, "Whether Repatriate", "WheRep", objTdll.FNReadResource(strProjId & "_WheRep", strlang, "CAPTION"))
-            LTXTDomisalPla.Text = FnAsgnCaptn(xmlDoc, "Place Of Domicile/HomeState", "DomisalPla", objTdll.FNReadResource(strProjId & "_DomisalPla", strlang, "CAPTION"))
-            LCBOEmpBld.Text = FnAsgnCaptn(xmlDoc, "Blood Group", "EmpBld", objTdll.FNReadResource(strProjId & "_EmpBld", strlang, "CAPTION"))
-            LCBOWheMarr.Text = FnAsgnCaptn(xmlDoc, "Whether Married", "WheMarr", objTdll.FNReadResource(strProjId & "_WheMarr", strlang, "CAPTION"))
-            LTTDDTMarr_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date of Married", "DTMarr", objTdll.FNReadResource(strProjId & "_DTMarr", strlang, "CAPTION"))
-            LTXTCourDesc.Text = FnAsgnCaptn(xmlDoc, "Course Description", "CourDesc", objTdll.FNReadResource(strProjId & "_CourDesc", strlang, "CAPTION"))
-            LCBORelaBank.Text = FnAsgnCaptn(xmlDoc, "Relatives In Bank", "RelaBank", objTdll.FNReadResource(strProjId & "_RelaBank", strlang, "CAPTION"))
-            LCBOBnkSplCat.Text = FnAsgnCaptn(xmlDoc, "Special Category", "BnkSplCat", objTdll.FNReadResource(strProjId & "_BnkSplCat", strlang, "CAPTION"))
-            LTXTFamDesig.Text = FnAsgnCaptn(xmlDoc, "Designation", "FamDesig", objTdll.FNReadResource(strProjId & "_FamDesig", strlang, "CAPTION"))
-            LTXTFamComNam.Text = FnAsgnCaptn(xmlDoc, "Company Name", "FamComNam", objTdll.FNReadResource(strProjId & "_FamComNam", strlang, "CAPTION"))
-            LTXTFamAnnuInc.Text = FnAsgnCaptn(xmlDoc, "Annual Income", "FamAnnuInc", objTdll.FNReadResource(strProjId & "_FamAnnuInc", strlang, "CAPTION"))
-            LTTDFamDOJOrg_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Joining", "FamDOJOrg", objTdll.FNReadResource(strProjId & "_FamDOJOrg", strlang, "CAPTION"))
-            LCBOFamWheTrans.Text = FnAsgnCaptn(xmlDoc, "Whether Transferable Job", "FamWheTrans", objTdll.FNReadResource(strProjId & "_FamWheTrans", strlang, "CAPTION"))
-            LTXTFamComAdd.Text = FnAsgnCaptn(xmlDoc, "Company Address", "FamComAdd", objTdll.FNReadResource(strProjId & "_FamComAdd", strlang, "CAPTION"))
-            LTTDDTPromtion_TEXT.Text = FnAsgnCaptn(xmlDoc, "DT.Of Promotion To Present cadre", "DTPromtion", objTdll.FNReadResource(strProjId & "_DTPromtion", strlang, "CAPTION"))
-            LCBOFamIsEmp.Text = FnAsgnCaptn(xmlDoc, "Is Employee", "FamIsEmp", objTdll.FNReadResource(strProjId & "_FamIsEmp", strlang, "CAPTION"))
-            LTXTFamOccu.Text = FnAsgnCaptn(xmlDoc, "Occupation", "FamOccu", objTdll.FNReadResource(strProjId & "_FamOccu", strlang, "CAPTION"))
-            LTXTBnkRelNme.Text = FnAsgnCaptn(xmlDoc, "Relative Name", "BnkRelNme", objTdll.FNReadResource(strProjId & "_BnkRelNme", strlang, "CAPTION"))
-            LCBOBnkGen.Text = FnAsgnCaptn(xmlDoc, "Relative Gender", "BnkGen", objTdll.FNReadResource(strProjId & "_BnkGen", strlang, "CAPTION"))
-            LTXTPlace.Text = FnAsgnCaptn(xmlDoc, "Place", "Place", objTdll.FNReadResource(strProjId & "_Place", strlang, "CAPTION"))
-            LTTDFrmDT_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "FrmDT", objTdll.FNReadResource(strProjId & "_FrmDT", strlang, "CAPTION"))
-            LTTDToDT_TEXT.Text = FnAsgnCaptn(xmlDoc, "To Date", "ToDT", objTdll.FNReadResource(strProjId & "_ToDT", strlang, "CAPTION"))
-            LTXTClsObt.Text = FnAsgnCaptn(xmlDoc, "Class Obtained", "ClsObt", objTdll.FNReadResource(strProjId & "_ClsObt", strlang, "CAPTION"))
-            LCBOIsTech.Text = FnAsgnCaptn(xmlDoc, "Is Technical", "IsTech", objTdll.FNReadResource(strProjId & "_IsTech", strlang, "CAPTION"))
-            LCBOIsProf.Text = FnAsgnCaptn(xmlDoc, "Is Professional", "IsProf", objTdll.FNReadResource(strProjId & "_IsProf", strlang, "CAPTION"))
-            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strProjId & "_EmpNo", strlang, "CAPTION"))
-            LTXTEmpName.Text = FnAsgnCaptn(xmlDoc, "Employee Name", "EmpName", objTdll.FNReadResource(strProjId & "_EmpName", strlang, "CAPTION"))
-            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strProjId & "_BranchID", strlang, "CAPTION"))
-            LCBOEmpSex.Text = FnAsgnCaptn(xmlDoc, "Gender", "EmpSex", objTdll.FNReadResource(strProjId & "_EmpSex", strlang, "CAPTION"))
-            LCBOEmpRelign.Text = FnAsgnCaptn(xmlDoc, "Employee Religion", "EmpRelign", objTdll.FNReadResource(strProjId & "_EmpRelign", strlang, "CAPTION"))
-            LCBOEmpCast.Text = FnAsgnCaptn(xmlDoc, "Employee Caste", "EmpCast", objTdll.FNReadResource(strProjId & "_EmpCast", strlang, "CAPTION"))
-            LCBOLangRd.Text = FnAsgnCaptn(xmlDoc, "Read", "LangRd", objTdll.FNReadResource(strProjId & "_LangRd", strlang, "CAPTION"))
-            LCBOEmpDesig.Text = FnAsgnCaptn(xmlDoc, "Employee Designation", "EmpDesig", objTdll.FNReadResource(strProjId & "_EmpDesig", strlang, "CAPTION"))
-            LCBONation.Text = FnAsgnCaptn(xmlDoc, "Nationality", "Nation", objTdll.FNReadResource(strProjId & "_Nation", strlang, "CAPTION"))
-            LCBOEmpType.Text = FnAsgnCaptn(xmlDoc, "Employee Type", "EmpType", objTdll.FNReadResource(strProjId & "_EmpType", strlang, "CAPTION"))
-            LADDEmpResadd.Text = FnAsgnCaptn(xmlDoc, "Employee Address", "EmpResadd", objTdll.FNReadResource(strProjId & "_EmpResadd", strlang, "CAPTION"))
-            LCBOLangWt.Text = FnAsgnCaptn(xmlDoc, "Write", "LangWt", objTdll.FNReadResource(strProjId & "_LangWt", strlang, "CAPTION"))
-            LCBOFamRelation.Text = FnAsgnCaptn(xmlDoc, "RelationShip", "FamRelation", objTdll.FNReadResource(strProjId & "_FamRelation", strlang, "CAPTION"))
-            LTTDFamDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth", "FamDOB", objTdll.FNReadResource(strProjId & "_FamDOB", strlang, "CAPTION"))
-            LCBOFamSex.Text = FnAsgnCaptn(xmlDoc, "Gender", "FamSex", objTdll.FNReadResource(strProjId & "_FamSex", strlang, "CAPTION"))
-            LCBOFamSpouse.Text = FnAsgnCaptn(xmlDoc, "Spouse/Depandent", "FamSpouse", objTdll.FNReadResource(strProjId & "_FamSpouse", strlang, "CAPTION"))
-            LCBOLang.Text = FnAsgnCaptn(xmlDoc, "Language", "Lang", objTdll.FNReadResource(strProjId & "_Lang", strlang, "CAPTION"))
-            LCBOLangsp.Text = FnAsgnCaptn(xmlDoc, "Speak", "Langsp", objTdll.FNReadResource(strProjId & "_Langsp", strlang, "CAPTION"))
-            LTTDEmpDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth", "EmpDOB", objTdll.FNReadResource(strProjId & "_EmpDOB", strlang, "CAPTION"))
-            LTTDEmpDOJ_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Joining", "EmpDOJ", objTdll.FNReadResource(strProjId & "_EmpDOJ", strlang, "CAPTION"))
-            LTXTCourse.Text = FnAsgnCaptn(xmlDoc, "Course", "Course", objTdll.FNReadResource(strProjId & "_Course", strlang, "CAPTION"))
-            LTXTUnversty.Text = FnAsgnCaptn(xmlDoc, "University", "Unversty", objTdll.FNReadResource(strProjId & "_Unversty", strlang, "CAPTION"))
-            LTXTYrPass.Text = FnAsgnCaptn(xmlDoc, "Year Of Passing", "YrPass", objTdll.FNReadResource(strProjId & "_YrPass", strlang, "CAPTION"))
-            LTXTFamNam.Text = FnAsgnCaptn(xmlDoc, "Name", "FamNam", objTdll.FNReadResource(strProjId & "_FamNam", strlang, "CAPTION"))
-            LTXTGN_PersonalDetails.Text = FnAsgnCaptn(xmlDoc, "PersonalDetails", "PersonalDetails", objTdll.FNReadResource(strProjId & "_PersonalDetails", strlang, "CAPTION"))
-            LTXTGN_Qualification.Text = FnAsgnCaptn(xmlDoc, "Qualification", "Qualification", objTdll.FNReadResource(strProjId & "_Qualification", strlang, "CAPTION"))
-            LTXTGN_FamilyDetails.Text = FnAsgnCaptn(xmlDoc, "FamilyDetails", "FamilyDetails", objTdll.FNReadResource(strProjId & "_FamilyDetails", strlang, "CAPTION"))
-            LTXTGN_LanguagesKnown.Text = FnAsgnCaptn(xmlDoc, "LanguagesKnown", "LanguagesKnown", objTdll.FNReadResource(strProjId & "_LanguagesKnown", strlang, "CAPTION"))
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            LCBOWheRep.Text = FnAsgnCaptn(xmlDoc, "Whether Repatriate", "WheRep", objTdll.FNReadResource(strMenuId & "_WheRep", strlang, "CAPTION"))
+            LTXTDomisalPla.Text = FnAsgnCaptn(xmlDoc, "Place Of Domicile/HomeState", "DomisalPla", objTdll.FNReadResource(strMenuId & "_DomisalPla", strlang, "CAPTION"))
+            LCBOEmpBld.Text = FnAsgnCaptn(xmlDoc, "Blood Group", "EmpBld", objTdll.FNReadResource(strMenuId & "_EmpBld", strlang, "CAPTION"))
+            LCBOWheMarr.Text = FnAsgnCaptn(xmlDoc, "Whether Married", "WheMarr", objTdll.FNReadResource(strMenuId & "_WheMarr", strlang, "CAPTION"))
+            LTTDDTMarr_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date of Married", "DTMarr", objTdll.FNReadResource(strMenuId & "_DTMarr", strlang, "CAPTION"))
+            LTXTCourDesc.Text = FnAsgnCaptn(xmlDoc, "Course Description", "CourDesc", objTdll.FNReadResource(strMenuId & "_CourDesc", strlang, "CAPTION"))
+            LCBORelaBank.Text = FnAsgnCaptn(xmlDoc, "Relatives In Bank", "RelaBank", objTdll.FNReadResource(strMenuId & "_RelaBank", strlang, "CAPTION"))
+            LCBOBnkSplCat.Text = FnAsgnCaptn(xmlDoc, "Special Category", "BnkSplCat", objTdll.FNReadResource(strMenuId & "_BnkSplCat", strlang, "CAPTION"))
+            LTXTFamDesig.Text = FnAsgnCaptn(xmlDoc, "Designation", "FamDesig", objTdll.FNReadResource(strMenuId & "_FamDesig", strlang, "CAPTION"))
+            LTXTFamComNam.Text = FnAsgnCaptn(xmlDoc, "Company Name", "FamComNam", objTdll.FNReadResource(strMenuId & "_FamComNam", strlang, "CAPTION"))
+            LTXTFamAnnuInc.Text = FnAsgnCaptn(xmlDoc, "Annual Income", "FamAnnuInc", objTdll.FNReadResource(strMenuId & "_FamAnnuInc", strlang, "CAPTION"))
+            LTTDFamDOJOrg_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Joining", "FamDOJOrg", objTdll.FNReadResource(strMenuId & "_FamDOJOrg", strlang, "CAPTION"))
+            LCBOFamWheTrans.Text = FnAsgnCaptn(xmlDoc, "Whether Transferable Job", "FamWheTrans", objTdll.FNReadResource(strMenuId & "_FamWheTrans", strlang, "CAPTION"))
+            LTXTFamComAdd.Text = FnAsgnCaptn(xmlDoc, "Company Address", "FamComAdd", objTdll.FNReadResource(strMenuId & "_FamComAdd", strlang, "CAPTION"))
+            LTTDDTPromtion_TEXT.Text = FnAsgnCaptn(xmlDoc, "DT.Of Promotion To Present cadre", "DTPromtion", objTdll.FNReadResource(strMenuId & "_DTPromtion", strlang, "CAPTION"))
+            LCBOFamIsEmp.Text = FnAsgnCaptn(xmlDoc, "Is Employee", "FamIsEmp", objTdll.FNReadResource(strMenuId & "_FamIsEmp", strlang, "CAPTION"))
+            LTXTFamOccu.Text = FnAsgnCaptn(xmlDoc, "Occupation", "FamOccu", objTdll.FNReadResource(strMenuId & "_FamOccu", strlang, "CAPTION"))
+            LTXTBnkRelNme.Text = FnAsgnCaptn(xmlDoc, "Relative Name", "BnkRelNme", objTdll.FNReadResource(strMenuId & "_BnkRelNme", strlang, "CAPTION"))
+            LCBOBnkGen.Text = FnAsgnCaptn(xmlDoc, "Relative Gender", "BnkGen", objTdll.FNReadResource(strMenuId & "_BnkGen", strlang, "CAPTION"))
+            LTXTPlace.Text = FnAsgnCaptn(xmlDoc, "Place", "Place", objTdll.FNReadResource(strMenuId & "_Place", strlang, "CAPTION"))
+            LTTDFrmDT_TEXT.Text = FnAsgnCaptn(xmlDoc, "From Date", "FrmDT", objTdll.FNReadResource(strMenuId & "_FrmDT", strlang, "CAPTION"))
+            LTTDToDT_TEXT.Text = FnAsgnCaptn(xmlDoc, "To Date", "ToDT", objTdll.FNReadResource(strMenuId & "_ToDT", strlang, "CAPTION"))
+            LTXTClsObt.Text = FnAsgnCaptn(xmlDoc, "Class Obtained", "ClsObt", objTdll.FNReadResource(strMenuId & "_ClsObt", strlang, "CAPTION"))
+            LCBOIsTech.Text = FnAsgnCaptn(xmlDoc, "Is Technical", "IsTech", objTdll.FNReadResource(strMenuId & "_IsTech", strlang, "CAPTION"))
+            LCBOIsProf.Text = FnAsgnCaptn(xmlDoc, "Is Professional", "IsProf", objTdll.FNReadResource(strMenuId & "_IsProf", strlang, "CAPTION"))
+            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strMenuId & "_EmpNo", strlang, "CAPTION"))
+            LTXTEmpName.Text = FnAsgnCaptn(xmlDoc, "Employee Name", "EmpName", objTdll.FNReadResource(strMenuId & "_EmpName", strlang, "CAPTION"))
+            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strMenuId & "_BranchID", strlang, "CAPTION"))
+            LCBOEmpSex.Text = FnAsgnCaptn(xmlDoc, "Gender", "EmpSex", objTdll.FNReadResource(strMenuId & "_EmpSex", strlang, "CAPTION"))
+            LCBOEmpRelign.Text = FnAsgnCaptn(xmlDoc, "Employee Religion", "EmpRelign", objTdll.FNReadResource(strMenuId & "_EmpRelign", strlang, "CAPTION"))
+            LCBOEmpCast.Text = FnAsgnCaptn(xmlDoc, "Employee Caste", "EmpCast", objTdll.FNReadResource(strMenuId & "_EmpCast", strlang, "CAPTION"))
+            LCBOLangRd.Text = FnAsgnCaptn(xmlDoc, "Read", "LangRd", objTdll.FNReadResource(strMenuId & "_LangRd", strlang, "CAPTION"))
+            LCBOEmpDesig.Text = FnAsgnCaptn(xmlDoc, "Employee Designation", "EmpDesig", objTdll.FNReadResource(strMenuId & "_EmpDesig", strlang, "CAPTION"))
+            LCBONation.Text = FnAsgnCaptn(xmlDoc, "Nationality", "Nation", objTdll.FNReadResource(strMenuId & "_Nation", strlang, "CAPTION"))
+            LCBOEmpType.Text = FnAsgnCaptn(xmlDoc, "Employee Type", "EmpType", objTdll.FNReadResource(strMenuId & "_EmpType", strlang, "CAPTION"))
+            LADDEmpResadd.Text = FnAsgnCaptn(xmlDoc, "Employee Address", "EmpResadd", objTdll.FNReadResource(strMenuId & "_EmpResadd", strlang, "CAPTION"))
+            LCBOLangWt.Text = FnAsgnCaptn(xmlDoc, "Write", "LangWt", objTdll.FNReadResource(strMenuId & "_LangWt", strlang, "CAPTION"))
+            LCBOFamRelation.Text = FnAsgnCaptn(xmlDoc, "RelationShip", "FamRelation", objTdll.FNReadResource(strMenuId & "_FamRelation", strlang, "CAPTION"))
+            LTTDFamDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth", "FamDOB", objTdll.FNReadResource(strMenuId & "_FamDOB", strlang, "CAPTION"))
+            LCBOFamSex.Text = FnAsgnCaptn(xmlDoc, "Gender", "FamSex", objTdll.FNReadResource(strMenuId & "_FamSex", strlang, "CAPTION"))
+            LCBOFamSpouse.Text = FnAsgnCaptn(xmlDoc, "Spouse/Depandent", "FamSpouse", objTdll.FNReadResource(strMenuId & "_FamSpouse", strlang, "CAPTION"))
+            LCBOLang.Text = FnAsgnCaptn(xmlDoc, "Language", "Lang", objTdll.FNReadResource(strMenuId & "_Lang", strlang, "CAPTION"))
+            LCBOLangsp.Text = FnAsgnCaptn(xmlDoc, "Speak", "Langsp", objTdll.FNReadResource(strMenuId & "_Langsp", strlang, "CAPTION"))
+            LTTDEmpDOB_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Birth", "EmpDOB", objTdll.FNReadResource(strMenuId & "_EmpDOB", strlang, "CAPTION"))
+            LTTDEmpDOJ_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Joining", "EmpDOJ", objTdll.FNReadResource(strMenuId & "_EmpDOJ", strlang, "CAPTION"))
+            LTXTCourse.Text = FnAsgnCaptn(xmlDoc, "Course", "Course", objTdll.FNReadResource(strMenuId & "_Course", strlang, "CAPTION"))
+            LTXTUnversty.Text = FnAsgnCaptn(xmlDoc, "University", "Unversty", objTdll.FNReadResource(strMenuId & "_Unversty", strlang, "CAPTION"))
+            LTXTYrPass.Text = FnAsgnCaptn(xmlDoc, "Year Of Passing", "YrPass", objTdll.FNReadResource(strMenuId & "_YrPass", strlang, "CAPTION"))
+            LTXTFamNam.Text = FnAsgnCaptn(xmlDoc, "Name", "FamNam", objTdll.FNReadResource(strMenuId & "_FamNam", strlang, "CAPTION"))
+            LTXTGN_PersonalDetails.Text = FnAsgnCaptn(xmlDoc, "PersonalDetails", "PersonalDetails", objTdll.FNReadResource(strMenuId & "_PersonalDetails", strlang, "CAPTION"))
+            LTXTGN_Qualification.Text = FnAsgnCaptn(xmlDoc, "Qualification", "Qualification", objTdll.FNReadResource(strMenuId & "_Qualification", strlang, "CAPTION"))
+            LTXTGN_FamilyDetails.Text = FnAsgnCaptn(xmlDoc, "FamilyDetails", "FamilyDetails", objTdll.FNReadResource(strMenuId & "_FamilyDetails", strlang, "CAPTION"))
+            LTXTGN_LanguagesKnown.Text = FnAsgnCaptn(xmlDoc, "LanguagesKnown", "LanguagesKnown", objTdll.FNReadResource(strMenuId & "_LanguagesKnown", strlang, "CAPTION"))
 
         Catch
             Throw

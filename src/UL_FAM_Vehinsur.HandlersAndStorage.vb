@@ -166,10 +166,10 @@ Partial Public Class UL_FAM_Vehinsur
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     Me.ViewState("IsFromPostBack") = "False"
-                    Dim strScriptId As String
-                    strScriptId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strScriptId & "EntColl") = Nothing
-                    Session(strScriptId & "Dsflds") = Nothing
+                    Dim strScrId As String
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
 
 
@@ -520,12 +520,12 @@ Partial Public Class UL_FAM_Vehinsur
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim StrScriptId As String
-            StrScriptId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrScriptId + "EntColl") Is Nothing Then
-                Session.Add(StrScriptId + "EntColl", ColnEntVar)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId + "EntColl") Is Nothing Then
+                Session.Add(StrScrId + "EntColl", ColnEntVar)
             Else
-                Session(StrScriptId + "EntColl") = ColnEntVar
+                Session(StrScrId + "EntColl") = ColnEntVar
             End If
 
         Catch
@@ -535,10 +535,10 @@ Partial Public Class UL_FAM_Vehinsur
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim StrScriptId As String
-            StrScriptId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(StrScriptId & "EntColl") Is Nothing) Then
-                ColnEntVar = CType(Session(StrScriptId & "EntColl"), Collection())
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(StrScrId & "EntColl") Is Nothing) Then
+                ColnEntVar = CType(Session(StrScrId & "EntColl"), Collection())
             Else
                 procInitEntVar()
             End If
@@ -549,12 +549,12 @@ Partial Public Class UL_FAM_Vehinsur
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim StrScriptId As String
-            StrScriptId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If (Session(StrScriptId + "Dsflds") Is Nothing) Then
-                Session.Add(StrScriptId + "Dsflds", dsFlds)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If (Session(StrScrId + "Dsflds") Is Nothing) Then
+                Session.Add(StrScrId + "Dsflds", dsFlds)
             Else
-                Session(StrScriptId + "Dsflds") = dsFlds
+                Session(StrScrId + "Dsflds") = dsFlds
             End If
 
         Catch
@@ -564,10 +564,10 @@ Partial Public Class UL_FAM_Vehinsur
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim StrScriptId As String
-            StrScriptId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(StrScriptId + "Dsflds") Is Nothing) Then
-                dsFlds = CType(Session(StrScriptId + "Dsflds"), DataSet)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(StrScrId + "Dsflds") Is Nothing) Then
+                dsFlds = CType(Session(StrScrId + "Dsflds"), DataSet)
             End If
         Catch ex As Exception
             Throw

@@ -166,15 +166,15 @@ Partial Public Class UL_GOIInvestments_View
 
     Private Function FnGetItAction()
         Try
-            Dim strPAID As String
+            Dim strScrId As String
             ' Session keys are prefixed with the screen name (part 2), so screens do not share
             ' these entries. Both the parent action and CALLED must be present before anything
             ' runs.
-            strPAID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPAID & "PrntTlBarAXN") IsNot Nothing Then
-                If Session(strPAID & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strPAID & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPAID & "CALLED"))
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(strScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

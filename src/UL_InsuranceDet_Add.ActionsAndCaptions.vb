@@ -444,7 +444,7 @@ Partial Class UL_InsuranceDet_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal DView As DataView)
-        Dim strDtlObjNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nRowCount As Integer = DView.Count - 1
             Dim nRow As Integer
@@ -453,7 +453,7 @@ Partial Class UL_InsuranceDet_Add
             Dim strFindStr As String
             For nRow = 0 To nRowCount
                 strFindStr = "DETAIL/Table[PageCtlName='" &
-                    Mid(DView(nRow)("Name"), strDtlObjNm.Length + 2) & "']/PageCtlName"
+                    Mid(DView(nRow)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 xmlCapPtnNod = xmlDoc.SelectSingleNode(strFindStr)
                 ' Controls absent from the caption XML are skipped, and only the first
                 ' PageCtlCaption under a match is replaced.

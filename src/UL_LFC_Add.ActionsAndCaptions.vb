@@ -606,15 +606,15 @@ Partial Public Class UL_LFC_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strPgCapt As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             ' The resource key is the menu id plus "_" plus the field, for example "M1_PGCaption".
             ' The English text is the default caption passed to FnAsgnCaptn.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Employee LFC", "PGCaption", objTdll.FNReadResource(strPgCapt & "_PGCaption", strlang, "CAPTION"))
-            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strPgCapt & "_BranchID", strlang, "CAPTION"))
-            LTXTBenefitID.Text = FnAsgnCaptn(xmlDoc, "LFC ID", "EmpExitID", objTdll.FNReadResource(strPgCapt & "_EmpExitID", strlang, "CAPTION"))
-            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strPgCapt & "_EmpNo", strlang, "CAPTION"))
-            LTXTGN_ExitInformation.Text = FnAsgnCaptn(xmlDoc, "LFC Information", "ExitInformation", objTdll.FNReadResource(strPgCapt & "_ExitInformation", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Employee LFC", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strMenuId & "_BranchID", strlang, "CAPTION"))
+            LTXTBenefitID.Text = FnAsgnCaptn(xmlDoc, "LFC ID", "EmpExitID", objTdll.FNReadResource(strMenuId & "_EmpExitID", strlang, "CAPTION"))
+            LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strMenuId & "_EmpNo", strlang, "CAPTION"))
+            LTXTGN_ExitInformation.Text = FnAsgnCaptn(xmlDoc, "LFC Information", "ExitInformation", objTdll.FNReadResource(strMenuId & "_ExitInformation", strlang, "CAPTION"))
         Catch
             Throw
         End Try

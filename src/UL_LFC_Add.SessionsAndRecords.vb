@@ -139,17 +139,17 @@ Partial Public Class UL_LFC_Add
 #Region "Dynamic Option Pop-Up and Group Management"
     Private Function FnGetItAction()
         Try
-            Dim StrMenuId As String
-            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Runs only when both the parent toolbar action and the called key string are in
             ' session under this SCR value.
-            If Not Session(StrMenuId & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrMenuId & "CALLED") Is Nothing Then
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
                     'Modified on 20-OCT-2007  For Bug # CCBS SIT0.0 - Paging problem in Edit Customer
-                    FnChangeColValues("evOprtnTag", Session(StrMenuId & "PrntTlBarAXN"), False)
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
                     ' evOprtnTag is set first, so it holds the parent action when the key restore
                     ' below runs the toolbar actions.
-                    ProcRetKeyFldValFrmSes(Session(StrMenuId & "CALLED"))
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

@@ -397,12 +397,12 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
             Dim i As Integer
-            Dim ctlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim ctlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xmlNode As XmlNode
             Dim SearchString As String
             Dim XmlList As XmlNodeList
             For i = 0 To DView.Count - 1
-                SearchString = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), ctlname.Length + 2) & "']/PageCtlName"
+                SearchString = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), ctlPrefix.Length + 2) & "']/PageCtlName"
                 ' Entries with no matching PageCtlName are skipped.
                 xmlNode = xmlDoc.SelectSingleNode(SearchString)
                 If Not IsNothing(xmlNode) Then
@@ -522,31 +522,31 @@ Partial Public Class UL_MasterEntryForInvestment_Add : Inherits System.Web.UI.Pa
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As System.Xml.XmlDocument)
         Try
-            Dim CltType As String
+            Dim MenuId As String
             ' Resource keys are prefixed with the first page value. A value of "CI" reads "CI_ROI"
             ' for the interest rate caption.
-            CltType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             '*********** Caption Assignment For Fields Block Starts Here *********
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Master Entry For Investment", "PGCaption", objTdll.FNReadResource(CltType & "_PGCaption", strlang, "CAPTION"))
-            LTXTPeriodInDays.Text = FnAsgnCaptn(xmlDoc, "Period In Days", "PeriodInDays", objTdll.FNReadResource(CltType & "_PeriodInDays", strlang, "CAPTION"))
-            LTXTPeriodInMonths.Text = FnAsgnCaptn(xmlDoc, "Period In Months", "PeriodInMonths", objTdll.FNReadResource(CltType & "_PeriodInMonths", strlang, "CAPTION"))
-            LTXTPeriodInYears.Text = FnAsgnCaptn(xmlDoc, "Period In Years", "PeriodInYears", objTdll.FNReadResource(CltType & "_PeriodInYears", strlang, "CAPTION"))
-            LTTNAmtOfInvestment.Text = FnAsgnCaptn(xmlDoc, "Amount Of Investment", "AmtOfInvestment", objTdll.FNReadResource(CltType & "_AmtOfInvestment", strlang, "CAPTION"))
-            LTXTNameOfSecurity.Text = FnAsgnCaptn(xmlDoc, "Name Of The Security", "NameOfSecurity", objTdll.FNReadResource(CltType & "_NameOfSecurity", strlang, "CAPTION"))
-            LTXTNameOftheInstitution.Text = FnAsgnCaptn(xmlDoc, "Name Of the Issuing Institution", "NameOftheInstitution", objTdll.FNReadResource(CltType & "_NameOftheInstitution", strlang, "CAPTION"))
-            LTTDDateOfIssue_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Issue", "DateOfIssue", objTdll.FNReadResource(CltType & "_DateOfIssue", strlang, "CAPTION"))
-            LTTDDateOfPurchase_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Purchase", "DateOfPurchase", objTdll.FNReadResource(CltType & "_DateOfPurchase", strlang, "CAPTION"))
-            LTTNNoOfUnits.Text = FnAsgnCaptn(xmlDoc, "No Of Units", "NoOfUnits", objTdll.FNReadResource(CltType & "_NoOfUnits", strlang, "CAPTION"))
-            LTTDTxnDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Transaction date", "TxnDate", objTdll.FNReadResource(CltType & "_TxnDate", strlang, "CAPTION"))
-            LTTDDateOfMaturity_TEXT.Text = FnAsgnCaptn(xmlDoc, "DateOfMaturity", "DateOfMaturity", objTdll.FNReadResource(CltType & "_DateOfMaturity", strlang, "CAPTION"))
-            LTTNROI.Text = FnAsgnCaptn(xmlDoc, "Rate Of Interest", "ROI", objTdll.FNReadResource(CltType & "_ROI", strlang, "CAPTION"))
-            LTTNFaceValue.Text = FnAsgnCaptn(xmlDoc, "Face Value", "FaceValue", objTdll.FNReadResource(CltType & "_FaceValue", strlang, "CAPTION"))
-            LTTNPrice.Text = FnAsgnCaptn(xmlDoc, "Price", "Price", objTdll.FNReadResource(CltType & "_Price", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(CltType & "_AcctID", strlang, "CAPTION"))
-            LADDAddress.Text = FnAsgnCaptn(xmlDoc, "Address", "Address", objTdll.FNReadResource(CltType & "_Address", strlang, "CAPTION"))
-            LBTNInterestParameters.Text = FnAsgnCaptn(xmlDoc, "Interest Parameters", "InterestParameters", objTdll.FNReadResource(CltType & "_InterestParameters", strlang, "CAPTION"))
-            LTXTGN_SecurityDetails.Text = FnAsgnCaptn(xmlDoc, "SecurityDetails", "SecurityDetails", objTdll.FNReadResource(CltType & "_SecurityDetails", strlang, "CAPTION"))
-            LTXTGN_PurchaseDetails.Text = FnAsgnCaptn(xmlDoc, "PurchaseDetails", "PurchaseDetails", objTdll.FNReadResource(CltType & "_PurchaseDetails", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Master Entry For Investment", "PGCaption", objTdll.FNReadResource(MenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTPeriodInDays.Text = FnAsgnCaptn(xmlDoc, "Period In Days", "PeriodInDays", objTdll.FNReadResource(MenuId & "_PeriodInDays", strlang, "CAPTION"))
+            LTXTPeriodInMonths.Text = FnAsgnCaptn(xmlDoc, "Period In Months", "PeriodInMonths", objTdll.FNReadResource(MenuId & "_PeriodInMonths", strlang, "CAPTION"))
+            LTXTPeriodInYears.Text = FnAsgnCaptn(xmlDoc, "Period In Years", "PeriodInYears", objTdll.FNReadResource(MenuId & "_PeriodInYears", strlang, "CAPTION"))
+            LTTNAmtOfInvestment.Text = FnAsgnCaptn(xmlDoc, "Amount Of Investment", "AmtOfInvestment", objTdll.FNReadResource(MenuId & "_AmtOfInvestment", strlang, "CAPTION"))
+            LTXTNameOfSecurity.Text = FnAsgnCaptn(xmlDoc, "Name Of The Security", "NameOfSecurity", objTdll.FNReadResource(MenuId & "_NameOfSecurity", strlang, "CAPTION"))
+            LTXTNameOftheInstitution.Text = FnAsgnCaptn(xmlDoc, "Name Of the Issuing Institution", "NameOftheInstitution", objTdll.FNReadResource(MenuId & "_NameOftheInstitution", strlang, "CAPTION"))
+            LTTDDateOfIssue_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Issue", "DateOfIssue", objTdll.FNReadResource(MenuId & "_DateOfIssue", strlang, "CAPTION"))
+            LTTDDateOfPurchase_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Purchase", "DateOfPurchase", objTdll.FNReadResource(MenuId & "_DateOfPurchase", strlang, "CAPTION"))
+            LTTNNoOfUnits.Text = FnAsgnCaptn(xmlDoc, "No Of Units", "NoOfUnits", objTdll.FNReadResource(MenuId & "_NoOfUnits", strlang, "CAPTION"))
+            LTTDTxnDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Transaction date", "TxnDate", objTdll.FNReadResource(MenuId & "_TxnDate", strlang, "CAPTION"))
+            LTTDDateOfMaturity_TEXT.Text = FnAsgnCaptn(xmlDoc, "DateOfMaturity", "DateOfMaturity", objTdll.FNReadResource(MenuId & "_DateOfMaturity", strlang, "CAPTION"))
+            LTTNROI.Text = FnAsgnCaptn(xmlDoc, "Rate Of Interest", "ROI", objTdll.FNReadResource(MenuId & "_ROI", strlang, "CAPTION"))
+            LTTNFaceValue.Text = FnAsgnCaptn(xmlDoc, "Face Value", "FaceValue", objTdll.FNReadResource(MenuId & "_FaceValue", strlang, "CAPTION"))
+            LTTNPrice.Text = FnAsgnCaptn(xmlDoc, "Price", "Price", objTdll.FNReadResource(MenuId & "_Price", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(MenuId & "_AcctID", strlang, "CAPTION"))
+            LADDAddress.Text = FnAsgnCaptn(xmlDoc, "Address", "Address", objTdll.FNReadResource(MenuId & "_Address", strlang, "CAPTION"))
+            LBTNInterestParameters.Text = FnAsgnCaptn(xmlDoc, "Interest Parameters", "InterestParameters", objTdll.FNReadResource(MenuId & "_InterestParameters", strlang, "CAPTION"))
+            LTXTGN_SecurityDetails.Text = FnAsgnCaptn(xmlDoc, "SecurityDetails", "SecurityDetails", objTdll.FNReadResource(MenuId & "_SecurityDetails", strlang, "CAPTION"))
+            LTXTGN_PurchaseDetails.Text = FnAsgnCaptn(xmlDoc, "PurchaseDetails", "PurchaseDetails", objTdll.FNReadResource(MenuId & "_PurchaseDetails", strlang, "CAPTION"))
             '*********** Caption Assignment For Fields Block Ends Here *********
             '*********** Caption Assignment For Table Block Starts Here *********
             '*********** Caption Assignment For Table Block Ends Here *********

@@ -270,20 +270,20 @@ Partial Public Class UL_MasterEntryForInvestment_Add
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
 
         Dim strScript As String
-        Dim strChildControlName As String
+        Dim strScrId As String
         Try
             ' The second field of the hidden query-string value prefixes the per-child session
             ' keys, such as PrntTlBarAXN, CALLED, EntColl and Dsflds.
-            strChildControlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' These keys are read during Page_Load on first load, so clearing them here means they
             ' apply once.
             If Not IsPostBack Then
-                If Not Session(strChildControlName & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strChildControlName & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strChildControlName & "CALLED") Is Nothing Then
-                    Session.Remove(strChildControlName & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 
@@ -408,7 +408,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Dim blnAction As Boolean = False
         Dim strErrType As String
-        Dim strChildControlName As String
+        Dim strScrId As String
         Dim ArrEvents() As String
         Try
             strErrType = HdnErrMsgvalue.Value
@@ -425,11 +425,11 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 ' Only a child page sets the trigger that its parent acts on when it loads again.
                 If IsChildPage Then Session("BtnTriggered") = "BtnUp"
                 ViewState("IsFromPostBack") = "False"
-                strChildControlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
                 ' The child's stored entity and dataset are cleared so a later open does not
                 ' restore them.
-                Session(strChildControlName & "EntColl") = Nothing
-                Session(strChildControlName & "Dsflds") = Nothing
+                Session(strScrId & "EntColl") = Nothing
+                Session(strScrId & "Dsflds") = Nothing
                 Exit Sub
             Else
                 If Not IsNothing(ViewState("IsFromEvent")) Then

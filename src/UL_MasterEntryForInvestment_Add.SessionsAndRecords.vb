@@ -114,15 +114,15 @@ Partial Public Class UL_MasterEntryForInvestment_Add
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrScrType As String
-            StrScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys under the screen-type prefix must exist before the operation tag
             ' and key fields are taken from the session.
-            If Not Session(StrScrType & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrScrType & "CALLED") Is Nothing Then
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
 
-                    FnChangeColValues("evOprtnTag", CStr(Session(StrScrType & "PrntTlBarAXN")), False)
-                    ProcRetKeyFldValFrmSes(CStr(Session(StrScrType & "CALLED")))
+                    FnChangeColValues("evOprtnTag", CStr(Session(StrScrId & "PrntTlBarAXN")), False)
+                    ProcRetKeyFldValFrmSes(CStr(Session(StrScrId & "CALLED")))
                 End If
             End If
         Catch

@@ -439,32 +439,32 @@ Partial Public Class UL_MasterEntryForInvestment_View
     '------------------------------------------------------------------------------------------------------------------------------------
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strCtlName As String    'this procedure applies for both controls as well as subtables
-            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String    'this procedure applies for both controls as well as subtables
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             ' Resource keys are the position 1 value, "_" and the field name, e.g. "M1" gives
             ' "M1_PGCaption". Only the page caption passes a different name as its first field.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "MasterEntryForInvestment", "PGCaption", objTdll.FNReadResource(strCtlName & "_" & "PGCaption", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "MasterEntryForInvestment", "PGCaption", objTdll.FNReadResource(strMenuId & "_" & "PGCaption", strlang, "CAPTION"))
 
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "AcctID", "AcctID", objTdll.FNReadResource(strCtlName & "_" & "AcctID", strlang, "CAPTION"))
-            LTXTNameOfSecurity.Text = FnAsgnCaptn(xmlDoc, "NameOfSecurity", "NameOfSecurity", objTdll.FNReadResource(strCtlName & "_" & "NameOfSecurity", strlang, "CAPTION"))
-            LTXTDateOfIssue.Text = FnAsgnCaptn(xmlDoc, "DateOfIssue", "DateOfIssue", objTdll.FNReadResource(strCtlName & "_" & "DateOfIssue", strlang, "CAPTION"))
-            LTXTDateOfPurchase.Text = FnAsgnCaptn(xmlDoc, "DateOfPurchase", "DateOfPurchase", objTdll.FNReadResource(strCtlName & "_" & "DateOfPurchase", strlang, "CAPTION"))
-            LTXTPeriodInDays.Text = FnAsgnCaptn(xmlDoc, "PeriodInDays", "PeriodInDays", objTdll.FNReadResource(strCtlName & "_" & "PeriodInDays", strlang, "CAPTION"))
-            LTXTPeriodInMonths.Text = FnAsgnCaptn(xmlDoc, "PeriodInMonths", "PeriodInMonths", objTdll.FNReadResource(strCtlName & "_" & "PeriodInMonths", strlang, "CAPTION"))
-            LTXTROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(strCtlName & "_" & "ROI", strlang, "CAPTION"))
-            LTXTDateOfMaturity.Text = FnAsgnCaptn(xmlDoc, "DateOfMaturity", "DateOfMaturity", objTdll.FNReadResource(strCtlName & "_" & "DateOfMaturity", strlang, "CAPTION"))
-            LTXTNameOftheInstitution.Text = FnAsgnCaptn(xmlDoc, "NameOftheInstitution", "NameOftheInstitution", objTdll.FNReadResource(strCtlName & "_" & "NameOftheInstitution", strlang, "CAPTION"))
-            LADDAddress.Text = FnAsgnCaptn(xmlDoc, "Address", "Address", objTdll.FNReadResource(strCtlName & "_" & "Address", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "AcctID", "AcctID", objTdll.FNReadResource(strMenuId & "_" & "AcctID", strlang, "CAPTION"))
+            LTXTNameOfSecurity.Text = FnAsgnCaptn(xmlDoc, "NameOfSecurity", "NameOfSecurity", objTdll.FNReadResource(strMenuId & "_" & "NameOfSecurity", strlang, "CAPTION"))
+            LTXTDateOfIssue.Text = FnAsgnCaptn(xmlDoc, "DateOfIssue", "DateOfIssue", objTdll.FNReadResource(strMenuId & "_" & "DateOfIssue", strlang, "CAPTION"))
+            LTXTDateOfPurchase.Text = FnAsgnCaptn(xmlDoc, "DateOfPurchase", "DateOfPurchase", objTdll.FNReadResource(strMenuId & "_" & "DateOfPurchase", strlang, "CAPTION"))
+            LTXTPeriodInDays.Text = FnAsgnCaptn(xmlDoc, "PeriodInDays", "PeriodInDays", objTdll.FNReadResource(strMenuId & "_" & "PeriodInDays", strlang, "CAPTION"))
+            LTXTPeriodInMonths.Text = FnAsgnCaptn(xmlDoc, "PeriodInMonths", "PeriodInMonths", objTdll.FNReadResource(strMenuId & "_" & "PeriodInMonths", strlang, "CAPTION"))
+            LTXTROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(strMenuId & "_" & "ROI", strlang, "CAPTION"))
+            LTXTDateOfMaturity.Text = FnAsgnCaptn(xmlDoc, "DateOfMaturity", "DateOfMaturity", objTdll.FNReadResource(strMenuId & "_" & "DateOfMaturity", strlang, "CAPTION"))
+            LTXTNameOftheInstitution.Text = FnAsgnCaptn(xmlDoc, "NameOftheInstitution", "NameOftheInstitution", objTdll.FNReadResource(strMenuId & "_" & "NameOftheInstitution", strlang, "CAPTION"))
+            LADDAddress.Text = FnAsgnCaptn(xmlDoc, "Address", "Address", objTdll.FNReadResource(strMenuId & "_" & "Address", strlang, "CAPTION"))
             ' InterestParametes is used as it stands in all three names. The XML and resource
             ' lookups match on these exact strings.
-            LBTNInterestParametes.Text = FnAsgnCaptn(xmlDoc, "InterestParametes", "InterestParametes", objTdll.FNReadResource(strCtlName & "_" & "InterestParametes", strlang, "CAPTION"))
-            LTXTPeriodInYears.Text = FnAsgnCaptn(xmlDoc, "PeriodInYears", "PeriodInYears", objTdll.FNReadResource(strCtlName & "_" & "PeriodInYears", strlang, "CAPTION"))
-            LTXTNoOfUnits.Text = FnAsgnCaptn(xmlDoc, "NoOfUnits", "NoOfUnits", objTdll.FNReadResource(strCtlName & "_" & "NoOfUnits", strlang, "CAPTION"))
-            LTXTFaceValue.Text = FnAsgnCaptn(xmlDoc, "FaceValue", "FaceValue", objTdll.FNReadResource(strCtlName & "_" & "FaceValue", strlang, "CAPTION"))
-            LTXTPrice.Text = FnAsgnCaptn(xmlDoc, "Price", "Price", objTdll.FNReadResource(strCtlName & "_" & "Price", strlang, "CAPTION"))
-            LTXTAmtOfInvestment.Text = FnAsgnCaptn(xmlDoc, "AmtOfInvestment", "AmtOfInvestment", objTdll.FNReadResource(strCtlName & "_" & "AmtOfInvestment", strlang, "CAPTION"))
-            LTXTTxnDate.Text = FnAsgnCaptn(xmlDoc, "TxnDate", "TxnDate", objTdll.FNReadResource(strCtlName & "_" & "TxnDate", strlang, "CAPTION"))
+            LBTNInterestParametes.Text = FnAsgnCaptn(xmlDoc, "InterestParametes", "InterestParametes", objTdll.FNReadResource(strMenuId & "_" & "InterestParametes", strlang, "CAPTION"))
+            LTXTPeriodInYears.Text = FnAsgnCaptn(xmlDoc, "PeriodInYears", "PeriodInYears", objTdll.FNReadResource(strMenuId & "_" & "PeriodInYears", strlang, "CAPTION"))
+            LTXTNoOfUnits.Text = FnAsgnCaptn(xmlDoc, "NoOfUnits", "NoOfUnits", objTdll.FNReadResource(strMenuId & "_" & "NoOfUnits", strlang, "CAPTION"))
+            LTXTFaceValue.Text = FnAsgnCaptn(xmlDoc, "FaceValue", "FaceValue", objTdll.FNReadResource(strMenuId & "_" & "FaceValue", strlang, "CAPTION"))
+            LTXTPrice.Text = FnAsgnCaptn(xmlDoc, "Price", "Price", objTdll.FNReadResource(strMenuId & "_" & "Price", strlang, "CAPTION"))
+            LTXTAmtOfInvestment.Text = FnAsgnCaptn(xmlDoc, "AmtOfInvestment", "AmtOfInvestment", objTdll.FNReadResource(strMenuId & "_" & "AmtOfInvestment", strlang, "CAPTION"))
+            LTXTTxnDate.Text = FnAsgnCaptn(xmlDoc, "TxnDate", "TxnDate", objTdll.FNReadResource(strMenuId & "_" & "TxnDate", strlang, "CAPTION"))
         Catch
             Throw
         End Try

@@ -280,13 +280,13 @@ Partial Public Class UL_MedBenefit_Add
 #Region " Ouput Xml Generation Block "
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrPrgCode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim xmlNodes As XmlNodeList
             Dim xmlNode As XmlNode
             Dim strXPath As String
             For I As Integer = 0 To DView.Count - 1
-                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(I)("Name"), StrPrgCode.Length + 2) & "']/PageCtlName"
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(I)("Name"), StrPrefix.Length + 2) & "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(strXPath)
                 If Not IsNothing(xmlNode) Then
                     ' Only the first PageCtlCaption under the matched control is overwritten.

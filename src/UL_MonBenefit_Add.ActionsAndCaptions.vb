@@ -265,7 +265,7 @@ Partial Public Class UL_MonBenefit_Add
 #End Region
 #Region " Assign Captions based on capton selectnodes "
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCtr As Integer
             Dim xmlNodeList As XmlNodeList
@@ -277,7 +277,7 @@ Partial Public Class UL_MonBenefit_Add
                 ' Mid is 1-based, so this skips the page ID plus one separator character. Example:
                 ' page ID "PY12" (4 chars) and Name "PY12_EmpNo" give Mid(..., 6), which is
                 ' "EmpNo".
-                strXMLNode = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intCtr).Item("Name"), strPageID.Length + 2) & "']/PageCtlName"
+                strXMLNode = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intCtr).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(strXMLNode)
                 If Not IsNothing(xmlNode) Then
                     ' Only the first PageCtlCaption under the matching control is overwritten.

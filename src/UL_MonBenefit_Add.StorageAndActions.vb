@@ -186,13 +186,13 @@ Partial Public Class UL_MonBenefit_Add
 #Region "Proc Entity Vars{ColnEntVar()} Handling"
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim LstrHdl As String
+            Dim ScrId As String
 
-            LstrHdl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(LstrHdl + "EntColl") Is Nothing Then
-                Session.Add(LstrHdl + "EntColl", ColnEntVar)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "EntColl") Is Nothing Then
+                Session.Add(ScrId + "EntColl", ColnEntVar)
             Else
-                Session(LstrHdl + "EntColl") = ColnEntVar
+                Session(ScrId + "EntColl") = ColnEntVar
             End If
         Catch Ex As Exception
             Throw
@@ -200,12 +200,12 @@ Partial Public Class UL_MonBenefit_Add
     End Sub
     Private Sub GetEntColFrmStorage()
         Try
-            Dim LstrHdl As String
-            LstrHdl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
 
-            If Session(LstrHdl + "EntColl") Is Nothing = False Then
-                ColnEntVar = Session(LstrHdl + "EntColl")
+            If Session(ScrId + "EntColl") Is Nothing = False Then
+                ColnEntVar = Session(ScrId + "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -217,12 +217,12 @@ Partial Public Class UL_MonBenefit_Add
 #Region "Proc DsFlds Handling"
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim LstrHdl As String
-            LstrHdl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(LstrHdl + "Dsflds") Is Nothing Then
-                Session.Add(LstrHdl + "Dsflds", dsFlds)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "Dsflds") Is Nothing Then
+                Session.Add(ScrId + "Dsflds", dsFlds)
             Else
-                Session(LstrHdl + "Dsflds") = dsFlds
+                Session(ScrId + "Dsflds") = dsFlds
             End If
         Catch Ex As Exception
             Throw
@@ -230,10 +230,10 @@ Partial Public Class UL_MonBenefit_Add
     End Sub
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim LstrHdl As String
-            LstrHdl = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(LstrHdl + "Dsflds") Is Nothing = False Then
-                dsFlds = Session(LstrHdl + "Dsflds")
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "Dsflds") Is Nothing = False Then
+                dsFlds = Session(ScrId + "Dsflds")
             End If
         Catch Ex As Exception
             Throw

@@ -138,13 +138,13 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim strmsgName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                If Not Session(strmsgName & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strmsgName & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strmsgName & "CALLED") Is Nothing Then
-                    Session.Remove(strmsgName & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
             If Not IsStartupScriptRegistered("ExecuteTask") Then FnExecuteTask(True)

@@ -131,11 +131,11 @@ Partial Public Class UL_MutualFundOpening_Add
 
             ' Session keys are prefixed with the SCR part of the hidden value. Both the toolbar
             ' action and the CALLED entry must exist before anything is restored.
-            Dim RtrnCd As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(RtrnCd & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(RtrnCd & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(RtrnCd & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(RtrnCd & "CALLED"))
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(ScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(ScrId & "CALLED"))
                 End If
             End If
 

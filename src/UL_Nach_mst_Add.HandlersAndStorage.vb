@@ -378,7 +378,7 @@ Partial Public Class UL_Nach_mst_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Dim blnAllowMsgOverride As Boolean
         Dim StrBtnActionValue As String
-        Dim StrTmpFocusCol As String
+        Dim StrScrId As String
         Try
             blnAllowMsgOverride = False
             StrBtnActionValue = HdnErrMsgvalue.Value
@@ -394,9 +394,9 @@ Partial Public Class UL_Nach_mst_Add
                     Session.Item("BtnTriggered") = "BtnUp"
                 End If
                 ViewState("IsFromPostBack") = "False"
-                StrTmpFocusCol = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) ' @ ScriptId
-                Session(StrTmpFocusCol & "EntColl") = Nothing
-                Session(StrTmpFocusCol & "Dsflds") = Nothing
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) ' @ ScriptId
+                Session(StrScrId & "EntColl") = Nothing
+                Session(StrScrId & "Dsflds") = Nothing
                 Exit Sub
             Else
 

@@ -128,16 +128,16 @@ Partial Public Class UL_Nach_umnrno
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrPrnTlBarAXN As String
+            Dim StrScrId As String
             Dim StrCALLED As String
-            StrPrnTlBarAXN = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' Both session keys are prefixed with the SCR field, so each screen keeps its own
             ' parent action and key string. Nothing is restored unless both exist.
-            If Not Session(StrPrnTlBarAXN & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrPrnTlBarAXN & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(StrPrnTlBarAXN & "PrntTlBarAXN"), False)
-                    StrCALLED = Session(StrPrnTlBarAXN & "CALLED")
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    StrCALLED = Session(StrScrId & "CALLED")
                     ProcRetKeyFldValFrmSes(StrCALLED)
                 End If
             End If

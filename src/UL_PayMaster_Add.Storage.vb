@@ -23,7 +23,7 @@ Partial Public Class UL_PayMaster_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Dim blnCancel As Boolean
         Dim strErrVal As String
-        Dim strMId As String
+        Dim strScrId As String
         Dim arrEvent() As String
         Try
             blnCancel = False
@@ -41,9 +41,9 @@ Partial Public Class UL_PayMaster_Add
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState("IsFromPostBack") = "False"
-                    strMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strMId + "EntColl") = Nothing
-                    Session(strMId + "Dsflds") = Nothing
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId + "EntColl") = Nothing
+                    Session(strScrId + "Dsflds") = Nothing
                     Exit Sub
                 End If
 
@@ -400,14 +400,14 @@ Partial Public Class UL_PayMaster_Add
     Private Sub AsgnEntColintoStorage()
 
         Try
-            Dim strMId As String
+            Dim strScrId As String
 
-            strMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Session(strMId + "EntColl") Is Nothing Then
-                Session.Add(strMId + "EntColl", ColnEntVar)
+            If Session(strScrId + "EntColl") Is Nothing Then
+                Session.Add(strScrId + "EntColl", ColnEntVar)
             Else
-                Session(strMId + "EntColl") = ColnEntVar
+                Session(strScrId + "EntColl") = ColnEntVar
             End If
 
         Catch
@@ -419,12 +419,12 @@ Partial Public Class UL_PayMaster_Add
     Private Sub GetEntColFrmStorage()
 
         Try
-            Dim strMId As String
+            Dim strScrId As String
 
-            strMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Not Session(strMId + "EntColl") Is Nothing Then
-                ColnEntVar = Session(strMId + "EntColl")
+            If Not Session(strScrId + "EntColl") Is Nothing Then
+                ColnEntVar = Session(strScrId + "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -438,14 +438,14 @@ Partial Public Class UL_PayMaster_Add
     Private Sub AsgnDsfldsintoSession()
 
         Try
-            Dim strMId As String
+            Dim strScrId As String
 
-            strMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Session(strMId + "Dsflds") Is Nothing Then
-                Session.Add(strMId + "Dsflds", dsFlds)
+            If Session(strScrId + "Dsflds") Is Nothing Then
+                Session.Add(strScrId + "Dsflds", dsFlds)
             Else
-                Session(strMId + "Dsflds") = dsFlds
+                Session(strScrId + "Dsflds") = dsFlds
             End If
 
         Catch
@@ -457,12 +457,12 @@ Partial Public Class UL_PayMaster_Add
     Private Sub GetDsfldsFrmSession()
 
         Try
-            Dim strMId As String
+            Dim strScrId As String
 
-            strMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Not Session(strMId + "Dsflds") Is Nothing Then
-                dsFlds = Session(strMId + "Dsflds")
+            If Not Session(strScrId + "Dsflds") Is Nothing Then
+                dsFlds = Session(strScrId + "Dsflds")
             End If
 
         Catch

@@ -542,20 +542,20 @@ Partial Public Class UL_PerBenefit_Add
             Dim MenuDS As New DataSet
             Dim DrParent As DataRelation
             Dim IntCount, inti As Integer
-            Dim strMenu, strQueryId As String
+            Dim strMenu, strMenuId As String
             Dim strXml As New XmlDocument
 
             ' A non-empty MID in the query string takes precedence over part 1 of the page query
             ' string.
             If Not Request.QueryString("MID") = "" Then
-                strQueryId = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strQueryId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
             ' The first argument joins the user id, entity id, today's date and the time of day,
             ' with two spaces before the time.
-            MenuDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strQueryId, Session("evJobRole"))
+            MenuDS = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             MenuDS.DataSetName = "menubars"
             If MenuDS.Tables.Count > 0 Then
                 MenuDS.Tables(0).TableName = "menus"

@@ -51,9 +51,9 @@ Partial Public Class UL_PritaLixIssue_Add
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState("IsFromPostBack") = "False"
-                    Dim strTxnID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strTxnID & "EntColl") = Nothing
-                    Session(strTxnID & "Dsflds") = Nothing
+                    Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 End If
                 If Not IsNothing(ViewState("IsFromEvent")) Then
@@ -343,11 +343,11 @@ Partial Public Class UL_PritaLixIssue_Add
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim StrTxnID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrTxnID & "EntColl") Is Nothing Then
-                Session.Add(StrTxnID & "EntColl", ColnEntVar)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "EntColl") Is Nothing Then
+                Session.Add(StrScrId & "EntColl", ColnEntVar)
             Else
-                Session(StrTxnID & "EntColl") = ColnEntVar
+                Session(StrScrId & "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -356,9 +356,9 @@ Partial Public Class UL_PritaLixIssue_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim StrTxnID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrTxnID & "EntColl") Is Nothing Then
-                ColnEntVar = Session(StrTxnID & "EntColl")
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "EntColl") Is Nothing Then
+                ColnEntVar = Session(StrScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -368,11 +368,11 @@ Partial Public Class UL_PritaLixIssue_Add
     End Sub
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim StrTxnID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrTxnID & "Dsflds") Is Nothing Then
-                Session.Add(StrTxnID & "Dsflds", dsFlds)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "Dsflds") Is Nothing Then
+                Session.Add(StrScrId & "Dsflds", dsFlds)
             Else
-                Session(StrTxnID & "Dsflds") = dsFlds
+                Session(StrScrId & "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -382,9 +382,9 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Sub GetDsfldsFrmSession()
 
         Try
-            Dim StrTxnID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrTxnID & "Dsflds") Is Nothing Then
-                dsFlds = Session(StrTxnID & "Dsflds")
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "Dsflds") Is Nothing Then
+                dsFlds = Session(StrScrId & "Dsflds")
             End If
         Catch ex As Exception
             Throw

@@ -641,14 +641,14 @@ Partial Public Class UL_Purchase_Add
 
         Dim intCount As Integer
 
-        Dim strNodePath, xFldName, StrXnode As String
+        Dim strNodePath, xFldName, StrPrefix As String
         Dim xNode As XmlNode
         Dim XMLANodelist As XmlNodeList
         Try
-            StrXnode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ''Total No OF records in XML FILE
             For intCount = 0 To DView.Count - 1
-                xFldName = Mid(DView(intCount)("Name"), (StrXnode.Length + 2))
+                xFldName = Mid(DView(intCount)("Name"), (StrPrefix.Length + 2))
 
                 ' This selects the PageCtlName node of the Table row whose PageCtlName equals
                 ' xFldName. The caption is a sibling of that node, which is why the code goes

@@ -531,11 +531,11 @@ Partial Public Class UL_Purchase_View
     ''' in the caption document are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim SrcCtrlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim j As Integer
             For j = 0 To DView.Count - 1
-                Dim Pgctlname As String = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(j)("Name"), SrcCtrlName.Length + 2) & "']/PageCtlName"
+                Dim Pgctlname As String = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(j)("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 Dim xnListCaption As XmlNodeList
                 Dim xnode As XmlNode
                 xnode = xmlDoc.SelectSingleNode(Pgctlname)

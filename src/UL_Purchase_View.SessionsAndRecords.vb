@@ -133,15 +133,15 @@ Partial Public Class UL_Purchase_View
     'If a page is called as a child page then this procedure checks the session and query string for the value of the tag and the calling page.
     Private Function FnGetItAction()
         Try
-            Dim FirstTime As String
-            FirstTime = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys are prefixed with the screen id (part 2 of the hidden value), so
             ' linked screens do not read each other's entries. Both must be present before the tag
             ' and key fields are restored.
-            If Not Session(FirstTime & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(FirstTime & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", CStr(Session(FirstTime & "PrntTlBarAXN")), False)
-                    ProcRetKeyFldValFrmSes(CStr(Session(FirstTime & "CALLED")))
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", CStr(Session(ScrId & "PrntTlBarAXN")), False)
+                    ProcRetKeyFldValFrmSes(CStr(Session(ScrId & "CALLED")))
                 End If
             End If
         Catch

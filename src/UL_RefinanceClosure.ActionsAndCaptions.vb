@@ -368,19 +368,19 @@ Partial Public Class UL_RefinanceClosure
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrDefaultCaption As String
+        Dim StrPrefix As String
         Dim xmlNodeCol As XmlNodeList
         Dim xmlSingleNode As XmlNode
         Dim StrSearchString As String
 
         Try
-            StrDefaultCaption = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For intCount As Integer = 0 To DView.Count - 1
                 ' Mid is 1-based, so starting at Length + 2 drops the default caption prefix and
                 ' one separator character, e.g. caption "ABC" and name "ABC_txtName" give
                 ' "txtName"; a name shorter than that gives an empty search value.
-                StrSearchString = "DETAIL/Table[PageCtlName='" & Mid(DView(intCount).Item("Name"), StrDefaultCaption.Length + 2) & "']/PageCtlName"
+                StrSearchString = "DETAIL/Table[PageCtlName='" & Mid(DView(intCount).Item("Name"), StrPrefix.Length + 2) & "']/PageCtlName"
 
                 xmlSingleNode = xmlDoc.SelectSingleNode(StrSearchString)
                 If IsNothing(xmlSingleNode) = False Then

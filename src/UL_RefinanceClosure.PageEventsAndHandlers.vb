@@ -258,7 +258,7 @@ Partial Public Class UL_RefinanceClosure
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Try
             Dim strScript As String
-            Dim strPrntPgeQty As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             'To remove session value which is stored to remember toolbar button clicked by user 
             'in parent page i.e is retrived during refresh parent page
@@ -266,11 +266,11 @@ Partial Public Class UL_RefinanceClosure
                 ' Only on a first load, the parent's remembered toolbar action and CALLED marker
                 ' are dropped once they have been used. A later refresh of the parent then cannot
                 ' replay them.
-                If Not Session(strPrntPgeQty & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strPrntPgeQty & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strPrntPgeQty & "CALLED") Is Nothing Then
-                    Session.Remove(strPrntPgeQty & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 

@@ -290,7 +290,7 @@ Partial Public Class UL_RefinanceMst
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim StrOpenPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim XMLChildNodes As XmlNodeList
@@ -298,7 +298,7 @@ Partial Public Class UL_RefinanceMst
             Dim strXpath As String
             Dim i As Integer
             For i = 0 To DView.Count - 1
-                strXpath = ("DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), StrOpenPageName.Length + 2) & "']/PageCtlName")
+                strXpath = ("DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), StrPrefix.Length + 2) & "']/PageCtlName")
                 xmlNdNew = xmlDoc.SelectSingleNode(strXpath)
                 ' Names with no matching PageCtlName node are skipped, and only the first caption
                 ' node is overwritten.
@@ -328,22 +328,22 @@ Partial Public Class UL_RefinanceMst
     End Sub
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strMPCaption As String
+            Dim strMenuId As String
             ' Position 1 is the same menu id used in ProcMainPgOpenAction.
-            strMPCaption = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Resource keys are "<menu id>_<control key>". For example, menu id "M1" gives
             ' "M1_PGCaption". The English text is passed along as the default caption.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Refinancement Master Screen", "PGCaption", objTdll.FNReadResource(strMPCaption & "_PGCaption", strlang, "CAPTION"))
-            LTXTRefiID.Text = FnAsgnCaptn(xmlDoc, "Refinance ID", "RefiID", objTdll.FNReadResource(strMPCaption & "_RefiID", strlang, "CAPTION"))
-            LTXTRefiInsti.Text = FnAsgnCaptn(xmlDoc, "Refinance Institution", "RefiInsti", objTdll.FNReadResource(strMPCaption & "_RefiInsti", strlang, "CAPTION"))
-            LTXTAddr1.Text = FnAsgnCaptn(xmlDoc, "Address 1", "Addr1", objTdll.FNReadResource(strMPCaption & "_Addr1", strlang, "CAPTION"))
-            LTXTAddr2.Text = FnAsgnCaptn(xmlDoc, "Address 2", "Addr2", objTdll.FNReadResource(strMPCaption & "_Addr2", strlang, "CAPTION"))
-            LTXTAddr3.Text = FnAsgnCaptn(xmlDoc, "Address 3", "Addr3", objTdll.FNReadResource(strMPCaption & "_Addr3", strlang, "CAPTION"))
-            LTXTContPersn.Text = FnAsgnCaptn(xmlDoc, "Contact Person", "ContPersn", objTdll.FNReadResource(strMPCaption & "_ContPersn", strlang, "CAPTION"))
-            LTXTEmail.Text = FnAsgnCaptn(xmlDoc, "Email ID", "Email ", objTdll.FNReadResource(strMPCaption & "_Email", strlang, "CAPTION"))
-            LTXTMbl.Text = FnAsgnCaptn(xmlDoc, "Telephone", "Mbl", objTdll.FNReadResource(strMPCaption & "_Mbl", strlang, "CAPTION"))
-            LTXTTotDisb.Text = FnAsgnCaptn(xmlDoc, "Total Amount Disbursed", "TotDisb", objTdll.FNReadResource(strMPCaption & "_TotDisb", strlang, "CAPTION"))
-            LTXTTotOutstng.Text = FnAsgnCaptn(xmlDoc, "Total Outstanding", "TotOutstng", objTdll.FNReadResource(strMPCaption & "_TotOutstng", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Refinancement Master Screen", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTRefiID.Text = FnAsgnCaptn(xmlDoc, "Refinance ID", "RefiID", objTdll.FNReadResource(strMenuId & "_RefiID", strlang, "CAPTION"))
+            LTXTRefiInsti.Text = FnAsgnCaptn(xmlDoc, "Refinance Institution", "RefiInsti", objTdll.FNReadResource(strMenuId & "_RefiInsti", strlang, "CAPTION"))
+            LTXTAddr1.Text = FnAsgnCaptn(xmlDoc, "Address 1", "Addr1", objTdll.FNReadResource(strMenuId & "_Addr1", strlang, "CAPTION"))
+            LTXTAddr2.Text = FnAsgnCaptn(xmlDoc, "Address 2", "Addr2", objTdll.FNReadResource(strMenuId & "_Addr2", strlang, "CAPTION"))
+            LTXTAddr3.Text = FnAsgnCaptn(xmlDoc, "Address 3", "Addr3", objTdll.FNReadResource(strMenuId & "_Addr3", strlang, "CAPTION"))
+            LTXTContPersn.Text = FnAsgnCaptn(xmlDoc, "Contact Person", "ContPersn", objTdll.FNReadResource(strMenuId & "_ContPersn", strlang, "CAPTION"))
+            LTXTEmail.Text = FnAsgnCaptn(xmlDoc, "Email ID", "Email ", objTdll.FNReadResource(strMenuId & "_Email", strlang, "CAPTION"))
+            LTXTMbl.Text = FnAsgnCaptn(xmlDoc, "Telephone", "Mbl", objTdll.FNReadResource(strMenuId & "_Mbl", strlang, "CAPTION"))
+            LTXTTotDisb.Text = FnAsgnCaptn(xmlDoc, "Total Amount Disbursed", "TotDisb", objTdll.FNReadResource(strMenuId & "_TotDisb", strlang, "CAPTION"))
+            LTXTTotOutstng.Text = FnAsgnCaptn(xmlDoc, "Total Outstanding", "TotOutstng", objTdll.FNReadResource(strMenuId & "_TotOutstng", strlang, "CAPTION"))
 
         Catch
             Throw

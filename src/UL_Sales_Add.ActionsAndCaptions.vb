@@ -237,16 +237,16 @@ Partial Public Class UL_Sales_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As System.Data.DataView)
-        Dim StrRepVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim key As String
             Dim ctlcaption As System.Xml.XmlNodeList
             Dim ctlval As System.Xml.XmlNode
             For i = 0 To DView.Count - 1
-                ' Mid starts at StrRepVal.Length + 2, dropping that prefix plus one separator;
+                ' Mid starts at StrPrefix.Length + 2, dropping that prefix plus one separator;
                 ' with a 3-character prefix, "ABC_BrID" gives "BrID".
-                key = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), StrRepVal.Length + 2) & "']/PageCtlName"
+                key = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), StrPrefix.Length + 2) & "']/PageCtlName"
                 ctlval = xmlDoc.SelectSingleNode(key)
                 If Not IsNothing(ctlval) Then
                     ctlcaption = ctlval.ParentNode.SelectNodes("PageCtlCaption")

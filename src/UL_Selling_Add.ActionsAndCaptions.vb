@@ -274,7 +274,7 @@ Partial Public Class UL_Selling_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, DView As DataView)
-        Dim CtlName1 As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim CtlName As String
             Dim cnt, DviewCnt As Integer
@@ -282,7 +282,7 @@ Partial Public Class UL_Selling_Add
             Dim CaptnNode As XmlNodeList
             Dim XPattern As String
             For DviewCnt = 0 To DView.Count - 1
-                CtlName = Mid(DView(DviewCnt).Item("Name"), CtlName1.Length + 2)
+                CtlName = Mid(DView(DviewCnt).Item("Name"), Prefix.Length + 2)
                 XPattern = "DETAIL/Table[PageCtlName='" & CtlName & "']/PageCtlName"
                 CtlNameNode = xmlDoc.SelectSingleNode(XPattern)
                 If Not IsNothing(CtlNameNode) Then

@@ -149,13 +149,13 @@ Partial Public Class UL_Selling_Add
     Private Function FnGetItAction()
 
         Try
-            Dim strTmpTaskStr As String
+            Dim strScrId As String
 
-            strTmpTaskStr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strTmpTaskStr & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strTmpTaskStr & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strTmpTaskStr & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strTmpTaskStr & "CALLED"))
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
             Exit Function

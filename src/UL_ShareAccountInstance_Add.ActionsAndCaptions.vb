@@ -306,7 +306,7 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     'To Assign the Captions from EntCol to the Columns in the Grid.
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strComboCaptnOf As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim Count As Integer
             Dim RCount As Integer
@@ -320,7 +320,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 ' Mid starts the control name at the prefix length plus 2, which skips the
                 ' prefix and one separator. With a 3-character prefix, "ABC_BrID" yields
                 ' "BrID".
-                strXPath = "DETAIL/Table[PageCtlName='" + Mid(DView(Count)("Name"), strComboCaptnOf.Length + 2) + "']/PageCtlName"
+                strXPath = "DETAIL/Table[PageCtlName='" + Mid(DView(Count)("Name"), strPrefix.Length + 2) + "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(strXPath)
 
                 ' A row with no matching PageCtlName is skipped, and only the first

@@ -540,7 +540,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             FnAssignToDataset()
             Dim StrKeyVal As String
             Dim StrUnAuthId() As String
-            Dim StrPgStack As String
+            Dim StrMenuId As String
             Select Case ToolTxt.Value
                 Case "G"
                     ' "H" shows the non-key fields without clearing key or non-key values.
@@ -553,11 +553,11 @@ Partial Public Class UL_ShareAccountInstance_Add
                 Case "U"
                     ReDim StrUnAuthId(2)
                     ' This reads page-stack level 1, while FnGetItAction reads level 2.
-                    StrPgStack = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                    StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     StrKeyVal = TXTBrID.Text & "|" & TXTCusID.Text
                     ' When element 0 is "-1", element 1 becomes the key ID. Any other result
                     ' stores "-1" and marks the page as coming from postback.
-                    StrUnAuthId = CType(FnGetUnAuthorizedId(StrPgStack, StrKeyVal), String())
+                    StrUnAuthId = CType(FnGetUnAuthorizedId(StrMenuId, StrKeyVal), String())
                     If StrUnAuthId(0) = "-1" Then
                         HDN_HDU_PK_ID.Value = StrUnAuthId(1)
                     Else

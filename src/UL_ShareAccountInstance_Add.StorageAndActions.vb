@@ -204,12 +204,12 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim TrnId As String
-            TrnId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TrnId + "EntColl") Is Nothing Then
-                Session.Add(TrnId + "EntColl", ColnEntVar)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "EntColl") Is Nothing Then
+                Session.Add(ScrId + "EntColl", ColnEntVar)
             Else
-                Session.Item(TrnId + "EntColl") = ColnEntVar
+                Session.Item(ScrId + "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -218,10 +218,10 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim TrnId As String
-            TrnId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(TrnId + "EntColl") Is Nothing Then
-                ColnEntVar = DirectCast(Session(TrnId + "EntColl"), Collection())
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(ScrId + "EntColl") Is Nothing Then
+                ColnEntVar = DirectCast(Session(ScrId + "EntColl"), Collection())
             Else
                 procInitEntVar()
             End If
@@ -232,12 +232,12 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim TrnId As String
-            TrnId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(TrnId + "Dsflds") Is Nothing Then
-                Session.Add(TrnId + "Dsflds", dsFlds)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(ScrId + "Dsflds") Is Nothing Then
+                Session.Add(ScrId + "Dsflds", dsFlds)
             Else
-                Session.Item(TrnId + "Dsflds") = dsFlds
+                Session.Item(ScrId + "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -246,10 +246,10 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim TrnId As String
-            TrnId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(TrnId + "Dsflds") Is Nothing Then
-                dsFlds = CType(Session(TrnId + "Dsflds"), DataSet)
+            Dim ScrId As String
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(ScrId + "Dsflds") Is Nothing Then
+                dsFlds = CType(Session(ScrId + "Dsflds"), DataSet)
             End If
         Catch ex As Exception
             Throw

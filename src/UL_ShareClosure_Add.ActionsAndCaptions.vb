@@ -465,10 +465,10 @@ Partial Public Class UL_ShareClosure_Add
             Dim xpathXML As String
             Dim xNodeList As XmlNodeList
             Dim i As Integer
-            Dim strID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xNode As XmlNode
             For i = 0 To DView.Count - 1
-                xpathXML = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(i).Item("Name"), String), strID.Length + 2) + "']/PageCtlName"
+                xpathXML = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(i).Item("Name"), String), strPrefix.Length + 2) + "']/PageCtlName"
                 xNode = xmlDoc.SelectSingleNode(xpathXML)
                 If Not IsNothing(xNode) Then
                     xNodeList = xNode.ParentNode.SelectNodes("PageCtlCaption")
@@ -489,22 +489,22 @@ Partial Public Class UL_ShareClosure_Add
             Dim Dsmenu As New DataSet
             Dim DRel As DataRelation
             Dim i As Integer
-            Dim GroupName As String
+            Dim MenuId As String
             Dim MenuPath As String
             Dim objDOmExml As New XmlDocument
 
             ' A non-empty MID query value takes precedence over the group taken from position 1 of
             ' the hidden page value.
             If Not Request.QueryString("MID") = "" Then
-                GroupName = Request.QueryString("MID")
+                MenuId = Request.QueryString("MID")
             Else
-                GroupName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
 
             ' The first argument joins the user id, task id, current date and time of day, so it
             ' changes on every call.
-            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, CType(Session("evUsrId"), String), GroupName, CType(Session("evJobRole"), String))
+            Dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, CType(Session("evUsrId"), String), MenuId, CType(Session("evJobRole"), String))
 
             Dsmenu.DataSetName = "menubars"
 
@@ -590,26 +590,26 @@ Partial Public Class UL_ShareClosure_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strPrimaryParamVal As String
-            strPrimaryParamVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' The resource key is the group id from position 1, an underscore and the control
             ' name. For example, group G1 gives G1_PGCaption. The English text is passed alongside
             ' the resource value.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Closure", "PGCaption", objTdll.FNReadResource(strPrimaryParamVal + "_PGCaption", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strPrimaryParamVal + "_CHKForIDH", strlang, "CAPTION"))
-            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strPrimaryParamVal + "_Image", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strPrimaryParamVal + "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Busns. Date", "BusnDt", objTdll.FNReadResource(strPrimaryParamVal + "_BusnDt", strlang, "CAPTION"))
-            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strPrimaryParamVal + "_ShareAmount", strlang, "CAPTION"))
-            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strPrimaryParamVal + "_CertNo", strlang, "CAPTION"))
-            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "Distinct From", "DistFrom", objTdll.FNReadResource(strPrimaryParamVal + "_DistFrom", strlang, "CAPTION"))
-            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Distinct To", "DistTo", objTdll.FNReadResource(strPrimaryParamVal + "_DistTo", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strPrimaryParamVal + "_AcctID", strlang, "CAPTION"))
-            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strPrimaryParamVal + "_NoOfShr", strlang, "CAPTION"))
-            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strPrimaryParamVal + "_ShrAmt", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strPrimaryParamVal + "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strPrimaryParamVal + "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strPrimaryParamVal + "_InsGrpID", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Closure", "PGCaption", objTdll.FNReadResource(strMenuId + "_PGCaption", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strMenuId + "_CHKForIDH", strlang, "CAPTION"))
+            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strMenuId + "_Image", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strMenuId + "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Busns. Date", "BusnDt", objTdll.FNReadResource(strMenuId + "_BusnDt", strlang, "CAPTION"))
+            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strMenuId + "_ShareAmount", strlang, "CAPTION"))
+            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strMenuId + "_CertNo", strlang, "CAPTION"))
+            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "Distinct From", "DistFrom", objTdll.FNReadResource(strMenuId + "_DistFrom", strlang, "CAPTION"))
+            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Distinct To", "DistTo", objTdll.FNReadResource(strMenuId + "_DistTo", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strMenuId + "_AcctID", strlang, "CAPTION"))
+            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strMenuId + "_NoOfShr", strlang, "CAPTION"))
+            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strMenuId + "_ShrAmt", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId + "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strMenuId + "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strMenuId + "_InsGrpID", strlang, "CAPTION"))
 
         Catch
             Throw

@@ -206,13 +206,13 @@ Partial Public Class UL_ShareOpening_Add
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim TaskString As String
-            Dim FunName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If (Not IsPostBack) Then
                 ' The parent toolbar action and the called marker are read during the first load,
                 ' so they are cleared here to keep them from applying to a later first load of the
                 ' same function.
-                If Session(FunName & "PrntTlBarAXN") IsNot Nothing Then Session.Remove(FunName & "PrntTlBarAXN")
-                If Session(FunName & "CALLED") IsNot Nothing Then Session.Remove(FunName & "CALLED")
+                If Session(ScrId & "PrntTlBarAXN") IsNot Nothing Then Session.Remove(ScrId & "PrntTlBarAXN")
+                If Session(ScrId & "CALLED") IsNot Nothing Then Session.Remove(ScrId & "CALLED")
             End If
             ''''Executing ExecuteTask
             If Not IsStartupScriptRegistered("ExecuteTask") Then

@@ -663,14 +663,14 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
         Dim nodeList As XmlNodeList
         Dim node As XmlNode
         Dim strPath As String
-        Dim strCtrlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             For i = 0 To (DView.Count - 1)
                 ' Each view row's Name minus its prefix and one separator character is matched
                 ' against PageCtlName. Only the first PageCtlCaption of that entry is
                 ' overwritten. Rows with no matching entry are skipped, so their captions stay
                 ' as they were.
-                strPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i)("Name"), strCtrlName.Length + 2) & "']/PageCtlName"
+                strPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 node = xmlDoc.SelectSingleNode(strPath)
 
                 If Not IsNothing(node) Then
@@ -845,26 +845,26 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
         '********************************************************************************
         Try
 
-            Dim strCtrlId As String = Nothing
-            strCtrlId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String = Nothing
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each caption resource is looked up under the menu id, an underscore and the
             ' control name, for example "<menu id>_CertNo". The English text is passed to
             ' FnAsgnCaptn as the default.
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Purchase", "PGCaption", objTdll.FNReadResource(strCtrlId & "_PGCaption", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strCtrlId & "_CHKForIDH", strlang, "CAPTION"))
-            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strCtrlId & "_Image", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strCtrlId & "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Busns. Date", "BusnDt", objTdll.FNReadResource(strCtrlId & "_BusnDt", strlang, "CAPTION"))
-            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strCtrlId & "_ShareAmount", strlang, "CAPTION"))
-            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strCtrlId & "_CertNo", strlang, "CAPTION"))
-            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "Distinct From", "DistFrom", objTdll.FNReadResource(strCtrlId & "_DistFrom", strlang, "CAPTION"))
-            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Distinct To", "DistTo", objTdll.FNReadResource(strCtrlId & "_DistTo", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strCtrlId & "_AcctID", strlang, "CAPTION"))
-            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strCtrlId & "_NoOfShr", strlang, "CAPTION"))
-            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strCtrlId & "_ShrAmt", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strCtrlId & "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strCtrlId & "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strCtrlId & "_InsGrpID", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Purchase", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strMenuId & "_CHKForIDH", strlang, "CAPTION"))
+            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strMenuId & "_Image", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strMenuId & "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Busns. Date", "BusnDt", objTdll.FNReadResource(strMenuId & "_BusnDt", strlang, "CAPTION"))
+            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strMenuId & "_ShareAmount", strlang, "CAPTION"))
+            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strMenuId & "_CertNo", strlang, "CAPTION"))
+            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "Distinct From", "DistFrom", objTdll.FNReadResource(strMenuId & "_DistFrom", strlang, "CAPTION"))
+            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "Distinct To", "DistTo", objTdll.FNReadResource(strMenuId & "_DistTo", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strMenuId & "_AcctID", strlang, "CAPTION"))
+            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strMenuId & "_NoOfShr", strlang, "CAPTION"))
+            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strMenuId & "_ShrAmt", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId & "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strMenuId & "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strMenuId & "_InsGrpID", strlang, "CAPTION"))
 
         Catch
             Throw

@@ -382,7 +382,7 @@ Partial Public Class UL_ShareSales_Add
 
 #End Region
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCnt As Integer
             Dim PageCtlName As String
@@ -390,7 +390,7 @@ Partial Public Class UL_ShareSales_Add
             Dim xmlNode As XmlNode
             Dim xmlNodelist As XmlNodeList
             For intCnt = 0 To DView.Count - 1
-                PageCtlName = Mid$(CStr(DView(intCnt)("Name")), strPageName.Length + 2)
+                PageCtlName = Mid$(CStr(DView(intCnt)("Name")), strPrefix.Length + 2)
                 strXPath = "DETAIL/Table[PageCtlName='" & PageCtlName & "']/PageCtlName"
                 ' Only the first Table node with a matching PageCtlName is updated. Rows with no
                 ' node are skipped.
@@ -521,25 +521,25 @@ Partial Public Class UL_ShareSales_Add
 #End Region
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strTmpQryStr As String
-            strTmpQryStr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Resource keys are the first hidden field, an underscore and the control key, so "SS"
             ' gives "SS_PGCaption".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Sales", "PGCaption", objTdll.FNReadResource(strTmpQryStr & "_PGCaption", strlang, "CAPTION"))
-            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strTmpQryStr & "_Image", strlang, "CAPTION"))
-            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strTmpQryStr & "_ShareAmount", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strTmpQryStr & "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(strTmpQryStr & "_BusnDt", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strTmpQryStr & "_CHKForIDH", strlang, "CAPTION"))
-            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strTmpQryStr & "_CertNo", strlang, "CAPTION"))
-            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "DistFrom", "DistFrom", objTdll.FNReadResource(strTmpQryStr & "_DistFrom", strlang, "CAPTION"))
-            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "DistTo", "DistTo", objTdll.FNReadResource(strTmpQryStr & "_DistTo", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strTmpQryStr & "_AcctID", strlang, "CAPTION"))
-            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strTmpQryStr & "_NoOfShr", strlang, "CAPTION"))
-            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strTmpQryStr & "_ShrAmt", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strTmpQryStr & "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strTmpQryStr & "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strTmpQryStr & "_InsGrpID", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Sales", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LIMGImage.Text = FnAsgnCaptn(xmlDoc, "Image", "Image", objTdll.FNReadResource(strMenuId & "_Image", strlang, "CAPTION"))
+            LLBLShareAmount.Text = FnAsgnCaptn(xmlDoc, "ShareAmount", "ShareAmount", objTdll.FNReadResource(strMenuId & "_ShareAmount", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Busns. Operation", "OprID", objTdll.FNReadResource(strMenuId & "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(strMenuId & "_BusnDt", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strMenuId & "_CHKForIDH", strlang, "CAPTION"))
+            LTXTCertNo.Text = FnAsgnCaptn(xmlDoc, "Certificate No.", "CertNo", objTdll.FNReadResource(strMenuId & "_CertNo", strlang, "CAPTION"))
+            LTXTDistFrom.Text = FnAsgnCaptn(xmlDoc, "DistFrom", "DistFrom", objTdll.FNReadResource(strMenuId & "_DistFrom", strlang, "CAPTION"))
+            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "DistTo", "DistTo", objTdll.FNReadResource(strMenuId & "_DistTo", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strMenuId & "_AcctID", strlang, "CAPTION"))
+            LTTNNoOfShr.Text = FnAsgnCaptn(xmlDoc, "No. Of Shares", "NoOfShr", objTdll.FNReadResource(strMenuId & "_NoOfShr", strlang, "CAPTION"))
+            LLBLShrAmt.Text = FnAsgnCaptn(xmlDoc, "Per Share Amount", "ShrAmt", objTdll.FNReadResource(strMenuId & "_ShrAmt", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId & "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strMenuId & "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transaction ID", "InsGrpID", objTdll.FNReadResource(strMenuId & "_InsGrpID", strlang, "CAPTION"))
         Catch
             Throw
         End Try

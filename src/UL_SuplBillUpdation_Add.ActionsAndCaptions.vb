@@ -533,7 +533,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
         Dim icount As Integer
         Dim intItemcnt As Integer
-        Dim strTagid As String
+        Dim strMenuId As String
         Dim DsDataSetObj As New DataSet
         Dim DataRelationobj As DataRelation
         Dim xmlDoc As XmlDocument = New XmlDocument()
@@ -548,14 +548,14 @@ Partial Public Class UL_SuplBillUpdation_Add
             ' An MID query string value takes precedence over the tag id held in the hidden
             ' query-string field.
             If Request.QueryString("MID") <> "" Then
-                strTagid = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strTagid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
             ' The first argument joins user id, page id, today's date, two spaces and the time of
             ' day, so each call passes a different string.
-            DsDataSetObj = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strTagid, Session("evJobRole"))
+            DsDataSetObj = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
 
             DsDataSetObj.DataSetName = "menubars"
             If DsDataSetObj.Tables.Count > 0 Then

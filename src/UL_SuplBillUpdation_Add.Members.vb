@@ -152,13 +152,13 @@ Partial Public Class UL_SuplBillUpdation_Add
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim strOnProcessEnd As String
-            Dim pgQryStrVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                If Not Session(pgQryStrVal & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(pgQryStrVal & "PrntTlBarAXN")
+                If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(ScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(pgQryStrVal & "CALLED") Is Nothing Then
-                    Session.Remove(pgQryStrVal & "CALLED")
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    Session.Remove(ScrId & "CALLED")
                 End If
             End If
 

@@ -576,14 +576,14 @@ Partial Public Class UL_TransferDetl_Add
 
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim PageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim idx As Integer
             Dim nlNodes As XmlNodeList
             Dim IfNode As XmlNode
             Dim strSrchString As String
             For idx = 0 To DView.Count - 1
-                strSrchString = "DETAIL/Table[PageCtlName='" & Mid(DView(idx)("Name"), PageName.Length + 2) & "']/PageCtlName"
+                strSrchString = "DETAIL/Table[PageCtlName='" & Mid(DView(idx)("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 ' Controls with no matching PageCtlName node are skipped. When several caption
                 ' nodes exist, only the first is overwritten.
                 IfNode = xmlDoc.SelectSingleNode(strSrchString)

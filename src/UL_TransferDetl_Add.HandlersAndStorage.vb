@@ -48,9 +48,9 @@ Partial Public Class UL_TransferDetl_Add
                     ProcBtnUp()
                     If IsChildPage Then Session("BtnTriggered") = "BtnUp"
                     Me.ViewState("IsFromPostBack") = "False"
-                    Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session.Item(strPath & "EntColl") = Nothing
-                    Session.Item(strPath & "Dsflds") = Nothing
+                    Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session.Item(strScrId & "EntColl") = Nothing
+                    Session.Item(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 ElseIf Not IsNothing(Me.ViewState("IsFromEvent")) Then
                     StrSplitValue = Me.ViewState("IsFromEvent").Split("#")
@@ -316,11 +316,11 @@ Partial Public Class UL_TransferDetl_Add
 #Region "ColnEntVar, dsFlds, OMAN"
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPath & "EntColl") Is Nothing Then
-                Session.Add(strPath & "EntColl", ColnEntVar)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(strPath & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
         Catch : Throw
         End Try
@@ -328,9 +328,9 @@ Partial Public Class UL_TransferDetl_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strPath & "EntColl") Is Nothing Then
-                ColnEntVar = Session(strPath & "EntColl")
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "EntColl") Is Nothing Then
+                ColnEntVar = Session(strScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -339,20 +339,20 @@ Partial Public Class UL_TransferDetl_Add
     End Sub
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPath & "Dsflds") Is Nothing Then
-                Session.Add(strPath & "Dsflds", dsFlds)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(strPath & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch : Throw
         End Try
     End Sub
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strPath & "Dsflds") Is Nothing Then
-                dsFlds = Session(strPath & "Dsflds")
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "Dsflds") Is Nothing Then
+                dsFlds = Session(strScrId & "Dsflds")
             End If
         Catch : Throw
         End Try

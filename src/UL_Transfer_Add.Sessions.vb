@@ -182,17 +182,17 @@ Partial Class UL_Transfer_Add
     'Functionality 	: 	This function should be called for calling the return from child calls
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Function FnGetItAction()
-        Dim pageinst As String
+        Dim ScrId As String
         Try
             ' Session keys are prefixed with the SCR field, so each screen instance reads only its
             ' own return values.
-            pageinst = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' Both keys must be set before the returned action and key values are applied.
-            If Not Session(pageinst & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(pageinst & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(pageinst & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(pageinst & "CALLED"))
+            If Not Session(ScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(ScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(ScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(ScrId & "CALLED"))
                 End If
             End If
         Catch

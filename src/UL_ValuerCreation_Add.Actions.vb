@@ -626,14 +626,14 @@ Partial Public Class UL_ValuerCreation_Add
 
     ' Assigns the data view values to the control captions of the menu xml
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim CtrlId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim CtlCaptions As XmlNodeList
         Dim XmlStr As String
         Dim XmlNod As XmlNode
         Dim i As Integer
         Try
             For i = 0 To DView.Count - 1
-                XmlStr = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), CtrlId.Length + 2) & "']/PageCtlName"
+                XmlStr = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 XmlNod = xmlDoc.SelectSingleNode(XmlStr)
                 ' Names with no matching PageCtlName node are skipped. Only the first
                 ' PageCtlCaption under a match is changed.

@@ -67,7 +67,7 @@ Partial Public Class UL_ValuerCreation_Add
         Try
             Dim blnIsErrOverride As Boolean = False
             Dim StrHdnErrVal As String = HdnErrMsgvalue.Value                                       'value of the hidden error message field
-            Dim StrBrId As String                                                                   'string variable for Branch Id
+            Dim StrScrId As String                                                                   'string variable for Screen Id
             If StrHdnErrVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState.Item("PreTBAction"), False)
@@ -81,9 +81,9 @@ Partial Public Class UL_ValuerCreation_Add
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState.Item("IsFromPostBack") = "False"
-                    StrBrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(StrBrId + "EntColl") = Nothing
-                    Session(StrBrId + "Dsflds") = Nothing
+                    StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(StrScrId + "EntColl") = Nothing
+                    Session(StrScrId + "Dsflds") = Nothing
                     Exit Sub
                 End If
                 If Not IsNothing(ViewState.Item("IsFromEvent")) Then
