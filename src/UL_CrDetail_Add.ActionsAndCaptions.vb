@@ -664,7 +664,7 @@ Partial Public Class UL_CrDetail_Add
         Try
             strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each caption takes a default text, the field key, and the resource
-            ' "<project>_<field>" in the current language. The project prefix comes from position
+            ' "<menu id>_<field>" in the current language. The menu id comes from position
             ' 1 of HdnPageQryStrVal.
             LTXTEmpNo.Text = FnAsgnCaptn(xmlDoc, "Employee No", "EmpNo", objTdll.FNReadResource(strMenuId & "_EmpNo", strlang, "CAPTION"))
             LTXTBranchID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BranchID", objTdll.FNReadResource(strMenuId & "_BranchID", strlang, "CAPTION"))
