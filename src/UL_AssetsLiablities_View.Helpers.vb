@@ -373,8 +373,8 @@ Partial Public Class UL_AssetsLiablities_View
 
 
             Dim StrsUN(2) As String
-            Dim StrJRole As String = Session("UNQID")
-            StrsUN = objUIFunctions.FnGetUnAuthorizedId(StrJRole, ScrId, KeyFields)
+            Dim StrUnqId As String = Session("UNQID")
+            StrsUN = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
 
             Return StrsUN
         Catch

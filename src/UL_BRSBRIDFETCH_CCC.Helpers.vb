@@ -332,10 +332,10 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     End Function
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrUnauthKeyFields(2) As String
+            Dim StrUnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            StrUnauthKeyFields = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return StrUnauthKeyFields
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

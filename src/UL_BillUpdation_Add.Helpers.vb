@@ -417,13 +417,13 @@ Partial Public Class UL_BillUpdation_Add
 #Region "Screen Global Function"
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
 
-        Dim StrFldVal(2) As String
+        Dim StrUnAuthId(2) As String
 
         Try
             ' The session's UNQID is passed as the client id.
-            Dim strClientID As String = Session("UNQID")
-            StrFldVal = objUIFunctions.FnGetUnAuthorizedId(strClientID, ScrId, KeyFields)
-            Return StrFldVal
+            Dim strUnqId As String = Session("UNQID")
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

@@ -463,13 +463,13 @@ Partial Public Class UL_CDSCRecon
     End Function
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim strKeyFldVals(2) As String
-        Dim ScrLangId As String
+        Dim strUnAuthId(2) As String
+        Dim UnqId As String
         Try
             ' The session's UNQID is what is passed on as the screen language id.
-            ScrLangId = Session("UNQID")
-            strKeyFldVals = objUIFunctions.FnGetUnAuthorizedId(ScrLangId, ScrId, KeyFields)
-            Return strKeyFldVals
+            UnqId = Session("UNQID")
+            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return strUnAuthId
         Catch ex As Exception
             Throw
         End Try

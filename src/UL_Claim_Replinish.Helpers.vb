@@ -398,10 +398,10 @@ Partial Public Class UL_Claim_Replinish
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim strData(2) As String
-            Dim ProcRetVal As String
+            Dim UnqId As String
 
-            ProcRetVal = Session("UNQID")
-            strData = objUIFunctions.FnGetUnAuthorizedId(ProcRetVal, ScrId, KeyFields)
+            UnqId = Session("UNQID")
+            strData = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
             Return strData
         Catch
             Throw

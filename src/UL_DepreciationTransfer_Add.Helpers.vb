@@ -357,11 +357,11 @@ Partial Public Class UL_DepreciationTransfer_Add
 #Region " Unauthorized Fumctions "
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrOprtnTag(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrUnqId As String
             StrUnqId = Session("UNQID")
-            StrOprtnTag = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return StrOprtnTag
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch ex As Exception
             Throw
         End Try

@@ -349,9 +349,9 @@ Partial Public Class UL_DivPayment_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnInfo(2) As String
-            Dim wTrnUID As String
-            wTrnUID = Session("UNQID")
-            StrRtnInfo = objUIFunctions.FnGetUnAuthorizedId(wTrnUID, ScrId, KeyFields)
+            Dim UnqId As String
+            UnqId = Session("UNQID")
+            StrRtnInfo = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
             Return StrRtnInfo
         Catch
             Throw

@@ -368,9 +368,9 @@ Partial Public Class UL_EmpMst_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnArr(2) As String
-            Dim StrGetUnAuthIpXml As String
-            StrGetUnAuthIpXml = CStr(Session("UNQID"))
-            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(StrGetUnAuthIpXml, ScrId, KeyFields)
+            Dim StrUnqId As String
+            StrUnqId = CStr(Session("UNQID"))
+            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
             Return StrRtnArr
 
         Catch

@@ -350,10 +350,10 @@ Partial Class UL_GOIInvestments_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim RetColl(2) As String
+            Dim UnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            RetColl = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return RetColl
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return UnAuthId
         Catch
             Throw
         End Try

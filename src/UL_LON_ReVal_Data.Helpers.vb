@@ -343,10 +343,10 @@ Partial Public Class UL_LON_ReVal_Data
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim Dummy(2) As String, UnAuthId As String
-            UnAuthId = CStr(Session("UNQID"))
-            Dummy = objUIFunctions.FnGetUnAuthorizedId(UnAuthId, ScrId, KeyFields)
-            Return Dummy
+            Dim UnAuthId(2) As String, UnqId As String
+            UnqId = CStr(Session("UNQID"))
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return UnAuthId
         Catch
             Throw
         End Try

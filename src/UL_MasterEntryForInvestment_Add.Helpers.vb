@@ -403,10 +403,10 @@ Partial Public Class UL_MasterEntryForInvestment_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim strDtlsArry(2) As String
+            Dim strUnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            strDtlsArry = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return strDtlsArry
+            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return strUnAuthId
         Catch
             Throw
         End Try

@@ -464,11 +464,11 @@ Partial Public Class UL_MedBenefit_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim StrRtrnId() As String
-            Dim EvId As String
+            Dim UnqId As String
 
             StrRtrnId = New String(2) {}
-            EvId = Session("UNQID")
-            StrRtrnId = objUIFunctions.FnGetUnAuthorizedId(EvId, ScrId, KeyFields)
+            UnqId = Session("UNQID")
+            StrRtrnId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
 
             Return StrRtrnId
 

@@ -388,11 +388,11 @@ Partial Public Class UL_MonBenefit_Add
     'Method added to call method of clsUIfunction to check if given ID has unAuthorised record or not. 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrRtnMsg(2) As String
+            Dim StrUnAuthId(2) As String
             Dim strUnqId As String
             strUnqId = Session("UNQID")
-            StrRtnMsg = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
-            Return StrRtnMsg
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch ex As Exception
             Throw
         End Try

@@ -385,12 +385,12 @@ Partial Public Class UL_PayMaster_Add
 #Region "Get UnAuthorized Item Ids"
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim ColTabDets(2) As String
+            Dim ArrUnAuthId(2) As String
             Dim UnqId As String
             UnqId = Session("UNQID")
             ' The fixed-size array above is replaced by whatever this call returns.
-            ColTabDets = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return ColTabDets
+            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return ArrUnAuthId
         Catch
             Throw
         End Try

@@ -419,12 +419,12 @@ Partial Public Class UL_PerBenefit_Add
     ''' The lookup is scoped to the session's UNQID. The returned array is passed back unchanged.
     ''' </summary>
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim ArrColQueryStrFlds(2) As String
+        Dim ArrUnAuthId(2) As String
         Dim strUNQID As String
         Try
             strUNQID = Session("UNQID")
-            ArrColQueryStrFlds = objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
-            Return ArrColQueryStrFlds
+            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
+            Return ArrUnAuthId
         Catch
             Throw
         End Try

@@ -444,12 +444,12 @@ Partial Class UL_Purchase_View
 
 #Region "Fn Get Unauthorized Id"
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim StrUnAuthorisedDs(2) As String
-        Dim Ln As String
+        Dim StrUnAuthId(2) As String
+        Dim UnqId As String
         Try
-            Ln = Session("UNQID")
-            StrUnAuthorisedDs = objUIFunctions.FnGetUnAuthorizedId(Ln, ScrId, KeyFields)
-            Return StrUnAuthorisedDs
+            UnqId = Session("UNQID")
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

@@ -338,11 +338,11 @@ Partial Public Class UL_RefinanceMstCrtn
 
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim UnqIdDetails(2) As String
+        Dim UnAuthId(2) As String
         Try
             Dim stSession As String = Session("UNQID")
-            UnqIdDetails = objUIFunctions.FnGetUnAuthorizedId(stSession, ScrId, KeyFields)
-            Return UnqIdDetails
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(stSession, ScrId, KeyFields)
+            Return UnAuthId
         Catch
             Throw
         End Try

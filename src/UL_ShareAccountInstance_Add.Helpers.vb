@@ -429,14 +429,14 @@ Partial Public Class UL_ShareAccountInstance_Add
 #End Region
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim StrUnAuthKeyFields(2) As String
+        Dim StrUnAuthId(2) As String
         Try
 
             ' The user's unique id is passed so the lookup can leave out records this user
             ' entered.
             Dim StrUsrId As String = Session("UNQID")        'Get Session of User Login Id To Avoid Self Authorization
-            StrUnAuthKeyFields = objUIFunctions.FnGetUnAuthorizedId(StrUsrId, ScrId, KeyFields)
-            Return StrUnAuthKeyFields
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUsrId, ScrId, KeyFields)
+            Return StrUnAuthId
 
         Catch
             Throw

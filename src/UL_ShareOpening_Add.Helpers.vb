@@ -331,8 +331,8 @@ Partial Public Class UL_ShareOpening_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim StrTemp(2) As String
-            Dim StrBrnCode As String = Session("UNQID")
-            StrTemp = objUIFunctions.FnGetUnAuthorizedId(StrBrnCode, ScrId, KeyFields)
+            Dim StrUnqId As String = Session("UNQID")
+            StrTemp = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
             Return StrTemp
         Catch
             Throw

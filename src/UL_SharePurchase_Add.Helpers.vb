@@ -385,10 +385,10 @@ Partial Public Class UL_SharePurchase_Add
     End Function
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim rsltTbl(2) As String
+            Dim UnAuthId(2) As String
             Dim UnQId As String = Session("UNQID")
-            rsltTbl = objUIFunctions.FnGetUnAuthorizedId(UnQId, ScrId, KeyFields)
-            Return rsltTbl
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnQId, ScrId, KeyFields)
+            Return UnAuthId
         Catch
             Throw
         End Try

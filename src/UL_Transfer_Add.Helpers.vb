@@ -436,12 +436,12 @@ Partial Public Class UL_Transfer_Add
 #Region "Function to Get the UnAuthorizedId..."
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrUnqId() As String
-            ReDim StrUnqId(2)
+            Dim StrUnAuthId() As String
+            ReDim StrUnAuthId(2)
             ' The unique id is read from the session, so it must be set before this call.
             Dim StrUserId As String = Session("UNQID")
-            StrUnqId = objUIFunctions.FnGetUnAuthorizedId(StrUserId, ScrId, KeyFields)
-            FnGetUnAuthorizedId = StrUnqId
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUserId, ScrId, KeyFields)
+            FnGetUnAuthorizedId = StrUnAuthId
         Catch
             Throw
         End Try

@@ -318,10 +318,10 @@ Partial Public Class UL_ValuerCreation_Add
     End Function
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrKeyValues(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrUnqueId As String = Session("UNQID")
-            StrKeyValues = objUIFunctions.FnGetUnAuthorizedId(StrUnqueId, ScrId, KeyFields)
-            Return StrKeyValues
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqueId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch oExcp As Exception
             Throw
         End Try
