@@ -420,7 +420,6 @@ Partial Public Class UL_BillUpdation_Add
         Dim StrUnAuthId(2) As String
 
         Try
-            ' The session's UNQID is passed as the client id.
             Dim strUnqId As String = Session("UNQID")
             StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
             Return StrUnAuthId

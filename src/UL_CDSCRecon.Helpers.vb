@@ -466,7 +466,6 @@ Partial Public Class UL_CDSCRecon
         Dim strUnAuthId(2) As String
         Dim UnqId As String
         Try
-            ' The session's UNQID is what is passed on as the screen language id.
             UnqId = Session("UNQID")
             strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
             Return strUnAuthId
