@@ -106,15 +106,15 @@ Partial Public Class UL_AssetsLiablities_View
         Try
 
 
-            Dim StrGetPageName As String
+            Dim StrGetIt As String
             Dim ColnGetItData As Collection
             Dim StrPageFrmRef As String
 
-            StrGetPageName = Request.Form("txtGetIt").ToUpper
+            StrGetIt = Request.Form("txtGetIt").ToUpper
 
             ColnGetItData = New Collection
 
-            ColnGetItData = objUIFunctions.FnGetItCommon(StrGetPageName, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColnGetItData = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(ColnGetItData) Then
                 SetFocus("txtGetIt")
                 Exit Function

@@ -93,10 +93,10 @@ Partial Class UL_BranchDetl_Add
 
     Private Function FnGetIt()
         Try
-            Dim strScrAcr As String
-            strScrAcr = Request.Form("txtGetIt").ToUpper
+            Dim strGetIt As String
+            strGetIt = Request.Form("txtGetIt").ToUpper
             Dim objColl As New Collection
-            objColl = objUIFunctions.FnGetItCommon(strScrAcr, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            objColl = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' ---If user does not have access rights to this screen
             If IsNothing(objColl) = True Then
                 SetFocus("txtGetIt")

@@ -81,10 +81,10 @@ Partial Public Class UL_BuyingEntry_Add
     End Function
     Private Function FnGetIt()
         Try
-            Dim StrItemSes, StrGetItMsg As String
+            Dim StrItemSes, StrGetIt As String
             Dim ColItemDtl As New Collection
-            StrGetItMsg = Request.Form("txtGetIt").ToUpper
-            ColItemDtl = objUIFunctions.FnGetItCommon(StrGetItMsg, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            StrGetIt = Request.Form("txtGetIt").ToUpper
+            ColItemDtl = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(ColItemDtl) = True Then
                 Me.SetFocus("txtGetIt")
                 Exit Function

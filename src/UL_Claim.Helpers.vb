@@ -95,13 +95,13 @@ Partial Public Class UL_Claim
 
     Private Function FnGetIt()
         Try
-            Dim strFromControls As String
+            Dim strGetIt As String
             Dim AL As Collection
 
-            strFromControls = Request.Form("txtGetIt").ToUpper
+            strGetIt = Request.Form("txtGetIt").ToUpper
 
             AL = New Collection
-            AL = objUIFunctions.FnGetItCommon(strFromControls, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), _
+            AL = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), _
                                               CType(Session("evUsrId"), String), CType(Session("evJobRole"), String))
             If IsNothing(AL) Then
                 SetFocus("txtGetIt")

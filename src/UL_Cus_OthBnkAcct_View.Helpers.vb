@@ -104,11 +104,11 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
     Private Function FnGetIt()
         Try
-            Dim ScrId As String
+            Dim GetItVal As String
             Dim MnuDet As Collection
-            ScrId = Request.Form("txtGetIt").ToUpper()
+            GetItVal = Request.Form("txtGetIt").ToUpper()
             MnuDet = New Collection
-            MnuDet = objUIFunctions.FnGetItCommon(ScrId, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            MnuDet = objUIFunctions.FnGetItCommon(GetItVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' No match: focus returns to the Get It box and nothing else changes.
             If IsNothing(MnuDet) Then
                 SetFocus("txtGetIt")

@@ -103,10 +103,10 @@ Partial Public Class UL_DSAgentCreation_Add
     ''' </summary>
     Private Function FnGetIt()
         Try
-            Dim StrGetDemo As String = Request.Form("txtGetIt").ToUpper
+            Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
             Dim ColResult As New Collection
             Dim strTmpQS As String
-            ColResult = objUIFunctions.FnGetItCommon(StrGetDemo, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
+            ColResult = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
             ' Nothing means the code was not resolved. Focus returns to the box and no state
             ' changes.
             If IsNothing(ColResult) Then

@@ -149,13 +149,13 @@ Partial Public Class UL_FAM_Vehinsur
 
     Private Function FnGetIt()
         Try
-            Dim STRSCREEN As String
+            Dim StrGetIt As String
             ' The number is upper-cased before it is sent for lookup.
-            STRSCREEN = Request.Form("txtGetIt").ToUpper() 'agreement number
+            StrGetIt = Request.Form("txtGetIt").ToUpper() 'agreement number
             'CODE FOR VALIDATION OF AGREEMENT NUMBER 
             Dim colGetItVal As Collection
             colGetItVal = New Collection
-            colGetItVal = objUIFunctions.FnGetItCommon(STRSCREEN, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            colGetItVal = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' Nothing means the number was not accepted, so focus returns to the input box and no
             ' session or hidden-field value is changed.
             If IsNothing(colGetItVal) Then

@@ -93,10 +93,10 @@ Partial Public Class UL_LFC_Add
 
     Private Function FnGetIt()
         Try
-            Dim StrScrAcr As String = Request.Form("txtGetIt").ToUpper
+            Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
             Dim ColData As Collection
             ColData = New Collection
-            ColData = objUIFunctions.FnGetItCommon(StrScrAcr, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColData = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             If IsNothing(ColData) Then
                 SetFocus("txtGetIt")

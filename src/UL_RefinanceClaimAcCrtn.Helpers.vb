@@ -125,9 +125,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     'Function called GetIt button Clicked
     Private Function FnGetIt()
         Try
-            Dim TextLoc As String = Request.Form("txtGetIt").ToUpper
+            Dim GetItText As String = Request.Form("txtGetIt").ToUpper
             Dim ReturnCollection As New Collection
-            ReturnCollection = objUIFunctions.FnGetItCommon(TextLoc, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ReturnCollection = objUIFunctions.FnGetItCommon(GetItText, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             If IsNothing(ReturnCollection) Then
                 SetFocus("txtGetIt")

@@ -121,15 +121,15 @@ Partial Public Class UL_Selling_Add
 
     Private Function FnGetIt()
         Try
-            Dim StrGetirfilename As String
+            Dim StrGetIt As String
             ' Throws if the posted form has no txtGetIt field.
-            StrGetirfilename = Request.Form("txtGetIt").ToUpper()
+            StrGetIt = Request.Form("txtGetIt").ToUpper()
             Dim StrAcrnym As String
             Dim StrScreenID As String
             Dim StrMPT As String
             Dim ColGetItVar As Collection
             ColGetItVar = New Collection
-            ColGetItVar = objUIFunctions.FnGetItCommon(StrGetirfilename, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session.Item("evUsrId")), CStr(Session.Item("evJobRole")))
+            ColGetItVar = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session.Item("evUsrId")), CStr(Session.Item("evJobRole")))
             ' No match from FnGetItCommon returns focus to the box and does nothing else.
             If IsNothing(ColGetItVar) Then
                 SetFocus("txtGetIt") 'single textbox setfocus.

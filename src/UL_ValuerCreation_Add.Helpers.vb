@@ -83,11 +83,11 @@ Partial Public Class UL_ValuerCreation_Add
     End Function
     Private Function FnGetIt()
         Try
-            Dim StrScrName As String = Request.Form("txtGetIt").ToUpper
+            Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
             Dim strMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim GetColn As Collection = New Collection
             Dim strPagePath As String
-            GetColn = objUIFunctions.FnGetItCommon(StrScrName, strMnuId, Session("evUsrId"), Session("evJobRole"))
+            GetColn = objUIFunctions.FnGetItCommon(StrGetIt, strMnuId, Session("evUsrId"), Session("evJobRole"))
             If IsNothing(GetColn) Then
                 SetFocus("txtGetIt")
             Else
