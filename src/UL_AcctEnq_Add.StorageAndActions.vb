@@ -132,7 +132,7 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub ProcBtnUp()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strHdnVal As String
+        Dim strSUPath, strMenuPath, strMnuType, strScript As String
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
             ds = New DataSet
@@ -156,8 +156,8 @@ Partial Public Class UL_AcctEnq_Add
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strHdnVal = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("UpMenu", strHdnVal)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("UpMenu", strScript)
             End If
 
         Catch ex As Exception
@@ -168,7 +168,7 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub ProcBtnClose()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strHdnVal As String
+        Dim strSUPath, strMenuPath, strMnuType, strScript As String
 
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
@@ -193,8 +193,8 @@ Partial Public Class UL_AcctEnq_Add
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strHdnVal = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("CloseMenu", strHdnVal)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("CloseMenu", strScript)
             End If
 
         Catch ex As Exception

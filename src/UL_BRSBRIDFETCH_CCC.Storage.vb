@@ -229,8 +229,8 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     Private Sub ProcBtnUp()
         Dim dsTemp As New DataSet
         Dim drTemp As DataRow
-        Dim strMPath, strLink As String
-        Dim strCmd As String
+        Dim strScript, strLink As String
+        Dim strLinkUrl As String
         Dim strMnuType As String
         Dim strSesValtemp As String
         Try
@@ -246,17 +246,17 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 strLink = FnChkDBNull(drTemp.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strCmd = strLink
+                    strLinkUrl = strLink
                 Else
-                    strCmd = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + _
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strSesValtemp
                 drTemp = Nothing
-                strMPath = "<SCRIPT language='javascript'>FnLinkUp('" + strCmd + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strMPath)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch ex As Exception
             Throw
@@ -265,8 +265,8 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     Private Sub ProcBtnClose()
         Dim dsTemp As New DataSet
         Dim drTemp As DataRow
-        Dim strMPath, strLink As String
-        Dim strCmd As String
+        Dim strScript, strLink As String
+        Dim strLinkUrl As String
         Dim strMnuType As String
         Dim strSesValtemp As String
         Try
@@ -282,9 +282,9 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 strLink = FnChkDBNull(drTemp.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strCmd = strLink
+                    strLinkUrl = strLink
                 Else
-                    strCmd = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + _
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
@@ -292,8 +292,8 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
                 HdnPageQryStrVal.Value = strSesValtemp
                 drTemp = Nothing
-                strMPath = "<SCRIPT language='javascript'>FnLinkUp('" + strCmd + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strMPath)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch ex As Exception
             Throw

@@ -117,7 +117,7 @@ Partial Public Class UL_BillUpdate_Add
         Try
 
             Dim dsUpCnt As New Data.DataSet
-            Dim strMurl, strScr, strMType, lstrMsg As String
+            Dim strMurl, strScr, strMType, lstrScript As String
             Dim strHoldHdnPageQryStrVal As String
             Dim drow As DataRow
             dsUpCnt = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + DateAndTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -139,8 +139,8 @@ Partial Public Class UL_BillUpdate_Add
 
                 HdnPageQryStrVal.Value = strHoldHdnPageQryStrVal
                 drow = Nothing
-                lstrMsg = "<SCRIPT language='javascript'>FnLinkUp('" & strMurl & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", lstrMsg)
+                lstrScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMurl & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", lstrScript)
             End If
         Catch ex As Exception
             Throw
@@ -149,7 +149,7 @@ Partial Public Class UL_BillUpdate_Add
     Private Sub ProcBtnClose()
         Try
             Dim dsUpCnt As New Data.DataSet
-            Dim strMurl, strScr, strMType, lstrMsg As String
+            Dim strMurl, strScr, strMType, lstrScript As String
             Dim strHoldHdnPageQryStrVal As String
             Dim drow As DataRow
             dsUpCnt = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + DateAndTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -172,8 +172,8 @@ Partial Public Class UL_BillUpdate_Add
 
                 HdnPageQryStrVal.Value = strHoldHdnPageQryStrVal
                 drow = Nothing
-                lstrMsg = "<SCRIPT language='javascript'>FnLinkUp('" & strMurl & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", lstrMsg)
+                lstrScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMurl & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", lstrScript)
             End If
         Catch ex As Exception
             Throw

@@ -137,7 +137,7 @@ Partial Class UL_BuyingEntry_View
 #Region "Up & Close Option Buttons"
     Private Sub ProcBtnUp()
         Dim dsMenu As New DataSet
-        Dim strNewLink, strLink, strType, strValue As String
+        Dim strNewLink, strLink, strType, strScript As String
 
         Try
             dsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -158,8 +158,8 @@ Partial Class UL_BuyingEntry_View
                 End If
                 HdnPageQryStrVal.Value = strHdn
                 dtrow = Nothing
-                strValue = "<SCRIPT language='javascript'>FnLinkUp('" + strNewLink + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strValue)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strNewLink + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
 
         Catch ex As Exception
@@ -169,7 +169,7 @@ Partial Class UL_BuyingEntry_View
 
     Private Sub ProcBtnClose()
         Dim dsMenu As New DataSet
-        Dim strNewLink, strLink, strType, strValue As String
+        Dim strNewLink, strLink, strType, strScript As String
         Try
             dsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
@@ -189,8 +189,8 @@ Partial Class UL_BuyingEntry_View
                 End If
                 HdnPageQryStrVal.Value = strHdn
                 dtrow = Nothing
-                strValue = "<SCRIPT language='javascript'>FnLinkUp('" + strNewLink + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strValue)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strNewLink + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
 
         Catch ex As Exception

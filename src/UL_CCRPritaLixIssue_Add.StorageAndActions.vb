@@ -136,7 +136,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
     Private Sub ProcBtnUp()
         Dim ds As New System.Data.DataSet
-        Dim strVrtDir, strPgName, StrMnuType, strTmp, StrOldLink As String
+        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrOldLink As String
         Try
             ds = ObjOmMgr.FnGetUpMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
@@ -154,14 +154,14 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                 strVrtDir = FnChkDBNull(dr("link").Trim, "String")
                 StrMnuType = FnChkDBNull(dr("MnuType").Trim, "String")
                 If StrMnuType = "M" Then
-                    strPgName = strVrtDir
+                    strLinkUrl = strVrtDir
                 Else
-                    strPgName = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
 
                 End If
                 HdnPageQryStrVal.Value = StrOldLink
                 dr = Nothing
-                strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strPgName & "')</SCRIPT>"
+                strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strTmp)
             End If
         Catch ex As Exception
@@ -175,7 +175,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
     Private Sub ProcBtnClose()
         Dim ds As New System.Data.DataSet
-        Dim strVrtDir, strPgName, StrMnuType, strTmp, StrOldLink As String
+        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrOldLink As String
         Try
             ds = ObjOmMgr.FnGetTopMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
@@ -193,13 +193,13 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                 strVrtDir = FnChkDBNull(dr("link").Trim, "String")
                 StrMnuType = FnChkDBNull(dr("MnuType").Trim, "String")
                 If StrMnuType = "M" Then
-                    strPgName = strVrtDir
+                    strLinkUrl = strVrtDir
                 Else
-                    strPgName = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrOldLink
                 dr = Nothing
-                strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strPgName & "')</SCRIPT>"
+                strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strTmp)
             End If
         Catch ex As Exception

@@ -221,7 +221,7 @@ Partial Public Class UL_Cersai_Bulk
         Try
             Dim objMenuDataSet As New Data.DataSet
             objMenuDataSet = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            Dim strmenulink, strjavascript, strmenutyp, strSetFocusScript, strHdnPageQryStrVal As String
+            Dim strmenulink, strLinkUrl, strmenutyp, strScript, strHdnPageQryStrVal As String
             Dim objMenuDataRow As DataRow
 
             If objMenuDataSet.Tables.Count > 0 Then
@@ -235,18 +235,18 @@ Partial Public Class UL_Cersai_Bulk
                 strmenutyp = FnChkDBNull(objMenuDataRow("MnuType").Trim, "String")
                 If strmenutyp = "M" Then
 
-                    strjavascript = strmenulink
+                    strLinkUrl = strmenulink
 
                 Else
 
-                    strjavascript = strmenulink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strmenulink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 
                 End If
 
                 HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 objMenuDataRow = Nothing
-                strSetFocusScript = "<SCRIPT language='javascript'>FnLinkUp('" & strjavascript & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strSetFocusScript)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
 
             End If
 
@@ -260,7 +260,7 @@ Partial Public Class UL_Cersai_Bulk
         Try
             Dim objMenuDataSet As New Data.DataSet
             objMenuDataSet = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            Dim strmenulink, strjavascript, strmenutyp, strSetFocusScript, strHdnPageQryStrVal As String
+            Dim strmenulink, strLinkUrl, strmenutyp, strScript, strHdnPageQryStrVal As String
             Dim objMenuDataRow As DataRow
 
             If objMenuDataSet.Tables.Count > 0 Then
@@ -274,18 +274,18 @@ Partial Public Class UL_Cersai_Bulk
                 strmenutyp = FnChkDBNull(objMenuDataRow("MnuType").Trim, "String")
                 If strmenutyp = "M" Then
 
-                    strjavascript = strmenulink
+                    strLinkUrl = strmenulink
 
                 Else
 
-                    strjavascript = strmenulink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strmenulink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 
                 End If
 
                 HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 objMenuDataRow = Nothing
-                strSetFocusScript = "<SCRIPT language='javascript'>FnLinkUp('" & strjavascript & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strSetFocusScript)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
 
             End If
 

@@ -259,7 +259,7 @@ Partial Public Class UL_CrDetail_Add
     Private Sub ProcBtnUp()
         Try
             Dim DsUpMenu As New DataSet
-            Dim StrScrollFunc As String
+            Dim StrLinkUrl As String
             Dim StrUPLink As String
             Dim StrQrystr As String
             Dim strMnuType As String
@@ -276,13 +276,13 @@ Partial Public Class UL_CrDetail_Add
                     StrUPLink = FnChkDBNull(.Item("link").Trim, "String")
                     strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
                     If strMnuType = "M" Then
-                        StrScrollFunc = StrUPLink
+                        StrLinkUrl = StrUPLink
                     Else
-                        StrScrollFunc = StrUPLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                        StrLinkUrl = StrUPLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
                     HdnPageQryStrVal.Value = StrQrystr
                 End With
-                Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrScrollFunc & "')</SCRIPT>"
+                Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", StrScript)
             End If
         Catch Exc As Exception
@@ -296,7 +296,7 @@ Partial Public Class UL_CrDetail_Add
     Private Sub ProcBtnClose()
         Try
             Dim DsTopMenu As New DataSet
-            Dim StrScrollFunc As String
+            Dim StrLinkUrl As String
             Dim StrUPLink As String
             Dim StrQrystr As String
             Dim strMnuType As String
@@ -313,13 +313,13 @@ Partial Public Class UL_CrDetail_Add
                     StrUPLink = FnChkDBNull(.Item("link").Trim, "String")
                     strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
                     If strMnuType = "M" Then
-                        StrScrollFunc = StrUPLink
+                        StrLinkUrl = StrUPLink
                     Else
-                        StrScrollFunc = StrUPLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                        StrLinkUrl = StrUPLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
                     HdnPageQryStrVal.Value = StrQrystr
                 End With
-                Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrScrollFunc & "')</SCRIPT>"
+                Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", StrScript)
             End If
         Catch Exc As Exception

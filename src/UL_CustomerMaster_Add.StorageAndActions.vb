@@ -18,7 +18,7 @@ Partial Public Class UL_CustomerMaster_Add
 
 
     Private Sub ProcBtnUp()
-        Dim strSQLQuery, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
+        Dim strScript, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -53,17 +53,17 @@ Partial Public Class UL_CustomerMaster_Add
                 ' this screen's ids and not the parent's.
                 HdnPageQryStrVal.Value = strPreMenuLink
                 drMenu = Nothing
-                strSQLQuery = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
                 ' A startup script registered under the same key twice in one request keeps only
                 ' the first.
-                RegisterStartupScript("UpMenu", strSQLQuery)
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch ex As Exception
             Throw
         End Try
     End Sub
     Private Sub ProcBtnClose()
-        Dim strSQLQuery, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
+        Dim strScript, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -86,9 +86,9 @@ Partial Public Class UL_CustomerMaster_Add
                 End If
                 HdnPageQryStrVal.Value = strPreMenuLink
                 drMenu = Nothing
-                strSQLQuery = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
                 ' Same as ProcBtnUp, but it asks for the top menu and registers under its own key.
-                RegisterStartupScript("CloseMenu", strSQLQuery)
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch ex As Exception
             Throw

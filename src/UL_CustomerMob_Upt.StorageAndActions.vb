@@ -140,7 +140,7 @@ Partial Public Class UL_CustomerMob_Upt
         Dim dsUpMenu As DataSet
         Dim DrUpMenu As DataRow
         Dim strEntQueryString As String
-        Dim strEntQueryStrUpDatRc As String
+        Dim strLinkUrl As String
         Dim strMnuType As String
         Dim strClScript As String
         Dim stOldPgQryStringValue As String
@@ -162,13 +162,13 @@ Partial Public Class UL_CustomerMob_Upt
                 strEntQueryString = FnChkDBNull(DrUpMenu("link").Trim(), "String")
                 strMnuType = FnChkDBNull(DrUpMenu("MnuType").Trim(), "String")
                 If strMnuType = "M" Then
-                    strEntQueryStrUpDatRc = strEntQueryString
+                    strLinkUrl = strEntQueryString
                 Else
-                    strEntQueryStrUpDatRc = (strEntQueryString + "?ACR=") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = (strEntQueryString + "?ACR=") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = stOldPgQryStringValue
                 DrUpMenu = Nothing
-                strClScript = "<SCRIPT language='javascript'>FnLinkUp('" + strEntQueryStrUpDatRc + "')</SCRIPT>"
+                strClScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strClScript)
             End If
         Catch Excp As Exception
@@ -182,7 +182,7 @@ Partial Public Class UL_CustomerMob_Upt
         Dim dsUpMenu As DataSet
         Dim drUpMenu As DataRow
         Dim strEntQueryString As String
-        Dim strEntQueryStrUpDatRc As String
+        Dim strLinkUrl As String
         Dim strMnuType As String
         Dim strClScript As String
         Dim stOldPgQryStringValue As String
@@ -204,13 +204,13 @@ Partial Public Class UL_CustomerMob_Upt
                 strEntQueryString = FnChkDBNull(drUpMenu("link").Trim(), "String")
                 strMnuType = FnChkDBNull(drUpMenu("MnuType").Trim(), "String")
                 If strMnuType = "M" Then
-                    strEntQueryStrUpDatRc = strEntQueryString
+                    strLinkUrl = strEntQueryString
                 Else
-                    strEntQueryStrUpDatRc = (strEntQueryString + "?ACR=") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = (strEntQueryString + "?ACR=") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = stOldPgQryStringValue
                 drUpMenu = Nothing
-                strClScript = "<SCRIPT language='javascript'>FnLinkUp('" + strEntQueryStrUpDatRc + "')</SCRIPT>"
+                strClScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strClScript)
             End If
         Catch excp As Exception

@@ -219,7 +219,7 @@ Partial Public Class UL_DirectorDetail_Add
         Try
             Dim DSmenu As DataSet = New Data.DataSet
             Dim TempDrow As Data.DataRow
-            Dim detlink, menutype, UrlString, l_strOpenPageDtls, tempval As String
+            Dim detlink, menutype, UrlString, l_strScript, tempval As String
             DSmenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), _
                                                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                                                     Session("evUsrId"), _
@@ -240,8 +240,8 @@ Partial Public Class UL_DirectorDetail_Add
                 End If
                 HdnPageQryStrVal.Value = tempval
                 TempDrow = Nothing
-                l_strOpenPageDtls = "<SCRIPT language='javascript'>FnLinkUp('" & UrlString & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", l_strOpenPageDtls)
+                l_strScript = "<SCRIPT language='javascript'>FnLinkUp('" & UrlString & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", l_strScript)
             End If
         Catch ex As Exception
             Throw
@@ -251,7 +251,7 @@ Partial Public Class UL_DirectorDetail_Add
         Try
             Dim DSmenu As DataSet = New Data.DataSet
             Dim TempDrow As Data.DataRow
-            Dim detlink, menutype, UrlString, l_strOpenPageDtls, tempval As String
+            Dim detlink, menutype, UrlString, l_strScript, tempval As String
             DSmenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), _
                                                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                                                     Session("evUsrId"), _
@@ -272,8 +272,8 @@ Partial Public Class UL_DirectorDetail_Add
                 End If
                 HdnPageQryStrVal.Value = tempval
                 TempDrow = Nothing
-                l_strOpenPageDtls = "<SCRIPT language='javascript'>FnLinkUp('" & UrlString & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", l_strOpenPageDtls)
+                l_strScript = "<SCRIPT language='javascript'>FnLinkUp('" & UrlString & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", l_strScript)
             End If
         Catch ex As Exception
             Throw

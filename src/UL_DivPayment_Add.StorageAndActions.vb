@@ -22,8 +22,8 @@ Partial Public Class UL_DivPayment_Add
     Private Sub ProcBtnUp()
         Try
             Dim objDsMenuDet As New DataSet
-            Dim strPprName, strPagePath, strQryStr As String
-            Dim strCloseMenuScript As String
+            Dim strLinkUrl, strPagePath, strQryStr As String
+            Dim strUpMenuScript As String
             Dim drDetlRow As DataRow
 
             ' The first argument joins the screen ID, the user ID and the current time of day.
@@ -40,22 +40,22 @@ Partial Public Class UL_DivPayment_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("AccessRights").Trim, "String")
-                strPprName = FnChkDBNull(drDetlRow("link").Trim, "String")
+                strLinkUrl = FnChkDBNull(drDetlRow("link").Trim, "String")
                 strPagePath = FnChkDBNull(drDetlRow("MnuType").Trim, "String")
                 If strPagePath = "M" Then
-                    strPprName = strPprName
+                    strLinkUrl = strLinkUrl
                 Else
                     ' Links that are not of type "M" get the target's rights and IDs as a query
                     ' string. With the fields above this gives "link?ACR=RW&MID=M1&SCR=S2&MPT=P".
                     ' Links of type "M" are used as they are.
-                    strPprName = strPprName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLinkUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strQryStr
                 drDetlRow = Nothing
-                strCloseMenuScript = "<SCRIPT language='javascript'>FnLinkUp('" & strPprName & "')</SCRIPT>"
+                strUpMenuScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 ' RegisterStartupScript keeps only the first script registered under a key in a
                 ' response. This key differs from the one used by ProcBtnClose.
-                RegisterStartupScript("UpMenu", strCloseMenuScript)
+                RegisterStartupScript("UpMenu", strUpMenuScript)
             End If
         Catch
             Throw
@@ -70,7 +70,7 @@ Partial Public Class UL_DivPayment_Add
     Private Sub ProcBtnClose()
         Try
             Dim objDsMenuDet As New DataSet
-            Dim strPprName, strPagePath, strQryStr As String
+            Dim strLinkUrl, strPagePath, strQryStr As String
             Dim strCloseMenuScript As String
             Dim drDetlRow As DataRow
 
@@ -84,16 +84,16 @@ Partial Public Class UL_DivPayment_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDetlRow("AccessRights").Trim, "String")
-                strPprName = FnChkDBNull(drDetlRow("link").Trim, "String")
+                strLinkUrl = FnChkDBNull(drDetlRow("link").Trim, "String")
                 strPagePath = FnChkDBNull(drDetlRow("MnuType").Trim, "String")
                 If strPagePath = "M" Then
-                    strPprName = strPprName
+                    strLinkUrl = strLinkUrl
                 Else
-                    strPprName = strPprName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLinkUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strQryStr
                 drDetlRow = Nothing
-                strCloseMenuScript = "<SCRIPT language='javascript'>FnLinkUp('" & strPprName & "')</SCRIPT>"
+                strCloseMenuScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strCloseMenuScript)
             End If
         Catch

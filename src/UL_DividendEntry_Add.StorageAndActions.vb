@@ -103,7 +103,7 @@ Partial Public Class UL_DividendEntry_Add
 		Dim StrMLink As String
 		Dim StrMTarget As String
 		Dim StrMType As String
-		Dim strListTrg As String
+		Dim strScript As String
 		Try
 			DrTmp = New DataSet()
 			DrTmp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -125,8 +125,8 @@ Partial Public Class UL_DividendEntry_Add
 				End If
 				HdnPageQryStrVal.Value = StrPrevPageQueryStrValue
 				DrTmp1 = Nothing
-				strListTrg = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
-				Me.RegisterStartupScript("UpMenu", strListTrg)
+				strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
+				Me.RegisterStartupScript("UpMenu", strScript)
 			End If
 		Catch e1 As Exception
 			Throw
@@ -138,7 +138,7 @@ Partial Public Class UL_DividendEntry_Add
 		Dim StrMLink As String
 		Dim StrMTarget As String
 		Dim StrMType As String
-		Dim strListTrg As String
+		Dim strScript As String
 		Try
 			DrTmp = New DataSet()
 			DrTmp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -160,8 +160,8 @@ Partial Public Class UL_DividendEntry_Add
 				End If
 				HdnPageQryStrVal.Value = StrPrevPageQueryStrValue
 				DrTmp1 = Nothing
-				strListTrg = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
-				Me.RegisterStartupScript("CloseMenu", strListTrg)
+				strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
+				Me.RegisterStartupScript("CloseMenu", strScript)
 			End If
 		Catch e1 As Exception
 			Throw

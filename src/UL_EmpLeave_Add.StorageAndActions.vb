@@ -117,7 +117,7 @@ Partial Public Class UL_EmpLeave_Add
     End Sub
 
     Private Sub ProcBtnUp()
-        Dim msg As String
+        Dim script As String
         Dim rwarray As DataSet
         Dim rwarrayData As DataRow
         Dim strPrevMenuLink, strPrevMenuType As String
@@ -161,8 +161,8 @@ Partial Public Class UL_EmpLeave_Add
 
                 HdnPageQryStrVal.Value = strPassThrgrecpath
                 rwarrayData = Nothing
-                msg = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
-                Page.RegisterStartupScript("UpMenu", msg)
+                script = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
+                Page.RegisterStartupScript("UpMenu", script)
             End If
 
         Catch ex As Exception
@@ -171,7 +171,7 @@ Partial Public Class UL_EmpLeave_Add
     End Sub
 
     Private Sub ProcBtnClose()
-        Dim msg As String
+        Dim script As String
         Dim rwarray As DataSet
         Dim rwarrayData As DataRow
         Dim strPrevMenuLink, strPrevMenuType As String
@@ -215,8 +215,8 @@ Partial Public Class UL_EmpLeave_Add
 
                 HdnPageQryStrVal.Value = strPassThrgrecpath
                 rwarrayData = Nothing
-                msg = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
-                Page.RegisterStartupScript("CloseMenu", msg)
+                script = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
+                Page.RegisterStartupScript("CloseMenu", script)
             End If
 
         Catch ex As Exception

@@ -117,7 +117,7 @@ Partial Public Class UL_Enquire
 
     Private Sub ProcBtnUp()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strHdnVal As String
+        Dim strSUPath, strMenuPath, strMnuType, strScript As String
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
             ds = New DataSet
@@ -141,8 +141,8 @@ Partial Public Class UL_Enquire
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strHdnVal = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("UpMenu", strHdnVal)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("UpMenu", strScript)
             End If
 
         Catch ex As Exception
@@ -153,7 +153,7 @@ Partial Public Class UL_Enquire
 
     Private Sub ProcBtnClose()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strHdnVal As String
+        Dim strSUPath, strMenuPath, strMnuType, strScript As String
 
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
@@ -178,8 +178,8 @@ Partial Public Class UL_Enquire
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strHdnVal = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("CloseMenu", strHdnVal)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("CloseMenu", strScript)
             End If
 
         Catch ex As Exception

@@ -181,7 +181,7 @@ Partial Public Class UL_LON_ReVal
         Dim strMPT As String          ' Menu path
         Dim strMenuPath As String     ' Menu path with parameters
         Dim strMnuType As String      ' Menu Type
-        Dim strLinkOp As String       ' For window open
+        Dim strScript As String       ' For window open
         Dim strHdn As String          ' for the preserving query string value
         Try
             dsUpScr = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + System.DateTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -201,8 +201,8 @@ Partial Public Class UL_LON_ReVal
                 End If
                 HdnPageQryStrVal.Value = strHdn
                 dtrUpScr = Nothing
-                strLinkOp = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("UpMenu", strLinkOp)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("UpMenu", strScript)
             End If
 
         Catch ex As Exception
@@ -221,7 +221,7 @@ Partial Public Class UL_LON_ReVal
         Dim strMPT As String          ' Menu path
         Dim strMenuPath As String     ' Menu path with parameters
         Dim strMnuType As String      ' Menu Type
-        Dim strLinkOp As String       ' For window open
+        Dim strScript As String       ' For window open
         Dim strHdn As String          ' for the preserving query string value
         Try
             dsTopScr = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + System.DateTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -241,8 +241,8 @@ Partial Public Class UL_LON_ReVal
                 End If
                 HdnPageQryStrVal.Value = strHdn
                 dtrTopScr = Nothing
-                strLinkOp = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
-                Page.RegisterStartupScript("CloseMenu", strLinkOp)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                Page.RegisterStartupScript("CloseMenu", strScript)
             End If
 
         Catch ex As Exception

@@ -135,7 +135,7 @@ Partial Public Class UL_LON_ReVal_Data
         Dim drw As DataRow
         Dim strMnuPath As String
         Dim strMnuType As String
-        Dim strMnuDB As String
+        Dim strLinkUrl As String
         Dim strMnuLink As String
         Dim strJs As String
         Dim strFinalUpLink As String
@@ -150,15 +150,15 @@ Partial Public Class UL_LON_ReVal_Data
                 HdnPageQryStrVal.Value += FnChkDBNull(drw("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drw("AccessRights").Trim, "String")
                 strMnuLink = FnChkDBNull(drw("link").Trim, "String")
-                strMnuDB = FnChkDBNull(drw("MnuType").Trim, "String")
-                If strMnuDB = "M" Then
-                    strMnuDB = strMnuLink
+                strLinkUrl = FnChkDBNull(drw("MnuType").Trim, "String")
+                If strLinkUrl = "M" Then
+                    strLinkUrl = strMnuLink
                 Else
-                    strMnuDB = strMnuLink + "?" + "ACR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&" + "MID" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&" + "SCR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&" + "MPT" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strMnuLink + "?" + "ACR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&" + "MID" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&" + "SCR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&" + "MPT" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strFinalUpLink
                 drw = Nothing
-                strJs = "<SCRIPT language='javascript'>FnLinkUp('" + strMnuDB + "')</SCRIPT>"
+                strJs = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strJs)
             End If
         Catch ex As Exception
@@ -171,7 +171,7 @@ Partial Public Class UL_LON_ReVal_Data
         Dim drw As DataRow
         Dim strMnuPath As String
         Dim strMnuType As String
-        Dim strMnuDB As String
+        Dim strLinkUrl As String
         Dim strMnuLink As String
         Dim strJs As String
         Dim strFinalTopLink As String
@@ -186,15 +186,15 @@ Partial Public Class UL_LON_ReVal_Data
                 HdnPageQryStrVal.Value += FnChkDBNull(drw("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drw("AccessRights").Trim, "String")
                 strMnuLink = FnChkDBNull(drw("link").Trim, "String")
-                strMnuDB = FnChkDBNull(drw("MnuType").Trim, "String")
-                If strMnuDB = "M" Then
-                    strMnuDB = strMnuLink
+                strLinkUrl = FnChkDBNull(drw("MnuType").Trim, "String")
+                If strLinkUrl = "M" Then
+                    strLinkUrl = strMnuLink
                 Else
-                    strMnuDB = strMnuLink + "?" + "ACR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&" + "MID" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&" + "SCR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&" + "MPT" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strMnuLink + "?" + "ACR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&" + "MID" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&" + "SCR" & "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&" + "MPT" + "=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strFinalTopLink
                 drw = Nothing
-                strJs = "<SCRIPT language='javascript'>FnLinkUp('" + strMnuDB + "')</SCRIPT>"
+                strJs = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strJs)
             End If
         Catch ex As Exception

@@ -115,13 +115,13 @@ Partial Public Class UL_MonBenefit_Add
 #Region "Menu Button Events"
     Private Sub ProcBtnUp()
         Try
-            Dim strMIDAdd As String
+            Dim strScript As String
             Dim strMnuType As String
             Dim strSavHdl As String
             Dim DsUp As New DataSet
             Dim DRUpSer As DataRow
             Dim strlink As String
-            Dim strQryStr As String
+            Dim strLinkUrl As String
             'UP
             DsUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DsUp.Tables.Count > 0 Then
@@ -134,14 +134,14 @@ Partial Public Class UL_MonBenefit_Add
                 strlink = FnChkDBNull(DRUpSer.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(DRUpSer.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strQryStr = strlink
+                    strLinkUrl = strlink
                 Else
-                    strQryStr = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strSavHdl
                 DRUpSer = Nothing
-                strMIDAdd = "<SCRIPT language='javascript'>FnLinkUp('" + strQryStr + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strMIDAdd)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch ex As Exception
             Throw
@@ -150,13 +150,13 @@ Partial Public Class UL_MonBenefit_Add
 
     Private Sub ProcBtnClose()
         Try
-            Dim strMIDAdd As String
+            Dim strScript As String
             Dim strMnuType As String
             Dim strSavHdl As String
             Dim DsClose As New DataSet
             Dim DRCloseSer As DataRow
             Dim strlink As String
-            Dim strQryStr As String
+            Dim strLinkUrl As String
             'Close
             DsClose = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DsClose.Tables.Count > 0 Then
@@ -169,14 +169,14 @@ Partial Public Class UL_MonBenefit_Add
                 strlink = FnChkDBNull(DRCloseSer.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(DRCloseSer.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strQryStr = strlink
+                    strLinkUrl = strlink
                 Else
-                    strQryStr = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strSavHdl
                 DRCloseSer = Nothing
-                strMIDAdd = "<SCRIPT language='javascript'>FnLinkUp('" + strQryStr + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strMIDAdd)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch ex As Exception
             Throw

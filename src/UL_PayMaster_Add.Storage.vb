@@ -322,7 +322,7 @@ Partial Public Class UL_PayMaster_Add
         Try
             Dim dsGMDet As DataSet = New DataSet
             Dim DrGm As DataRow
-            Dim strtidup As String
+            Dim strLinkUrl As String
             Dim CloCommand As String
             Dim strParafrmHid As String
 
@@ -339,14 +339,14 @@ Partial Public Class UL_PayMaster_Add
                 Dim strLink As String = FnChkDBNull(DrGm("link").Trim, "String")
                 Dim strMnuType As String = FnChkDBNull(DrGm("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strtidup = strLink
+                    strLinkUrl = strLink
                 Else
-                    strtidup = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strParafrmHid
                 DrGm = Nothing
 
-                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strtidup & "')</SCRIPT>"
+                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", CloCommand)
             End If
         Catch
@@ -360,7 +360,7 @@ Partial Public Class UL_PayMaster_Add
         Try
             Dim dsGMDet As DataSet = New DataSet
             Dim DrGm As DataRow
-            Dim strtidup As String
+            Dim strLinkUrl As String
             Dim CloCommand As String
             Dim strParafrmHid As String
 
@@ -377,14 +377,14 @@ Partial Public Class UL_PayMaster_Add
                 Dim strLink As String = FnChkDBNull(DrGm("link").Trim, "String")
                 Dim strMnuType As String = FnChkDBNull(DrGm("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strtidup = strLink
+                    strLinkUrl = strLink
                 Else
-                    strtidup = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strParafrmHid
                 DrGm = Nothing
 
-                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strtidup & "')</SCRIPT>"
+                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", CloCommand)
             End If
         Catch

@@ -289,7 +289,7 @@ Partial Public Class UL_PritaLixIssue_Add
             dsTopMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsTopMenu.Tables.Count > 0 Then
                 Dim drTopMenu As DataRow = dsTopMenu.Tables(0).Rows(0)
-                Dim StrScreen As String
+                Dim StrLinkUrl As String
                 Dim StrTempHdn As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTopMenu.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTopMenu.Item("ScrId").Trim, "String") + "|"
@@ -298,13 +298,13 @@ Partial Public Class UL_PritaLixIssue_Add
                 Dim StrScrPath As String = FnChkDBNull(drTopMenu.Item("link").Trim, "String")
                 Dim strTkType As String = FnChkDBNull(drTopMenu.Item("MnuType").Trim, "String")
                 If strTkType = "M" Then
-                    StrScreen = StrScrPath
+                    StrLinkUrl = StrScrPath
                 Else
-                    StrScreen = StrScrPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrLinkUrl = StrScrPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrTempHdn
                 drTopMenu = Nothing
-                Dim StrJsScreenFunc As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrScreen & "')</SCRIPT>"
+                Dim StrJsScreenFunc As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 Call RegisterStartupScript("UpMenu", StrJsScreenFunc)
             End If
         Catch ex As Exception
@@ -318,7 +318,7 @@ Partial Public Class UL_PritaLixIssue_Add
             dsTopMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsTopMenu.Tables.Count > 0 Then
                 Dim drTopMenu As DataRow = dsTopMenu.Tables(0).Rows(0)
-                Dim StrScreen As String
+                Dim StrLinkUrl As String
                 Dim StrTempHdn As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTopMenu.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTopMenu.Item("ScrId").Trim, "String") + "|"
@@ -327,13 +327,13 @@ Partial Public Class UL_PritaLixIssue_Add
                 Dim StrScrPath As String = FnChkDBNull(drTopMenu.Item("link").Trim, "String")
                 Dim strTkType As String = FnChkDBNull(drTopMenu.Item("MnuType").Trim, "String")
                 If strTkType = "M" Then
-                    StrScreen = StrScrPath
+                    StrLinkUrl = StrScrPath
                 Else
-                    StrScreen = StrScrPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrLinkUrl = StrScrPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrTempHdn
                 drTopMenu = Nothing
-                Dim StrJsScreenFunc As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrScreen & "')</SCRIPT>"
+                Dim StrJsScreenFunc As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 Call RegisterStartupScript("CloseMenu", StrJsScreenFunc)
             End If
         Catch ex As Exception

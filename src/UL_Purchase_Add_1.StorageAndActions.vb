@@ -125,8 +125,8 @@ Partial Public Class UL_Purchase_Add_1
         Dim rowUpMenu As DataRow
         Dim ds As DataSet
         Dim strHostName As String
-        Dim strkey As String
-        Dim strQuerySelected As String
+        Dim strLinkUrl As String
+        Dim strScript As String
         Dim MnuType As String
         Dim strTemp As String
         Try
@@ -142,14 +142,14 @@ Partial Public Class UL_Purchase_Add_1
                 strHostName = FnChkDBNull(rowUpMenu.Item("link").Trim, "String")
                 MnuType = FnChkDBNull(rowUpMenu.Item("MnuType").Trim, "String")
                 If MnuType = "M" Then
-                    strkey = strHostName
+                    strLinkUrl = strHostName
                 Else
-                    strkey = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strTemp
                 rowUpMenu = Nothing
-                strQuerySelected = "<SCRIPT language='javascript'>FnLinkUp('" & strkey & "')</SCRIPT>"
-                Page.RegisterStartupScript("UpMenu", strQuerySelected)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                Page.RegisterStartupScript("UpMenu", strScript)
             End If
         Catch
             Throw
@@ -161,8 +161,8 @@ Partial Public Class UL_Purchase_Add_1
         Dim rowCloseMenu As DataRow
         Dim ds As DataSet
         Dim strHostName As String
-        Dim strkey As String
-        Dim strQuerySelected As String
+        Dim strLinkUrl As String
+        Dim strScript As String
         Dim MnuType As String
         Dim strTemp As String
         Try
@@ -178,14 +178,14 @@ Partial Public Class UL_Purchase_Add_1
                 strHostName = FnChkDBNull(rowCloseMenu.Item("link").Trim, "String")
                 MnuType = FnChkDBNull(rowCloseMenu.Item("MnuType").Trim, "String")
                 If MnuType = "M" Then
-                    strkey = strHostName
+                    strLinkUrl = strHostName
                 Else
-                    strkey = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strTemp
                 rowCloseMenu = Nothing
-                strQuerySelected = "<SCRIPT language='javascript'>FnLinkUp('" & strkey & "')</SCRIPT>"
-                Page.RegisterStartupScript("CloseMenu", strQuerySelected)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                Page.RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch
             Throw

@@ -232,8 +232,8 @@ Partial Public Class UL_RefinanceAcCrtn
         Dim drwMnuRow As DataRow
         Dim strMnuCatCode As String
         Dim dstPth As New DataSet
-        Dim strPthHav As String
-        Dim strStyleSht As String
+        Dim strLinkUrl As String
+        Dim strScript As String
         Dim TempStr As String
         Dim strMnuType As String
         Try
@@ -248,14 +248,14 @@ Partial Public Class UL_RefinanceAcCrtn
                 strMnuCatCode = FnChkDBNull(drwMnuRow("link").Trim, "String")
                 strMnuType = FnChkDBNull(drwMnuRow("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strPthHav = strMnuCatCode
+                    strLinkUrl = strMnuCatCode
                 Else
-                    strPthHav = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = TempStr
                 drwMnuRow = Nothing
-                strStyleSht = "<SCRIPT language='javascript'>FnLinkUp('" + strPthHav + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strStyleSht)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
 
         Catch
@@ -267,8 +267,8 @@ Partial Public Class UL_RefinanceAcCrtn
         Dim drwMnuRow As DataRow
         Dim strMnuCatCode As String
         Dim dstPth As New DataSet
-        Dim strPthHav As String
-        Dim strStyleSht As String
+        Dim strLinkUrl As String
+        Dim strScript As String
         Dim TempStr As String
         Dim strMnuType As String
 
@@ -284,14 +284,14 @@ Partial Public Class UL_RefinanceAcCrtn
                 strMnuCatCode = FnChkDBNull(drwMnuRow("link").Trim, "String")
                 strMnuType = FnChkDBNull(drwMnuRow("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strPthHav = strMnuCatCode
+                    strLinkUrl = strMnuCatCode
                 Else
-                    strPthHav = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = TempStr
                 drwMnuRow = Nothing
-                strStyleSht = "<SCRIPT language='javascript'>FnLinkUp('" + strPthHav + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strStyleSht)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
 
             End If
         Catch

@@ -116,7 +116,7 @@ Partial Public Class UL_RefinanceMstCrtn
         Dim strMenuLink As String
         Dim strMenuURL As String
         Dim strMenuType As String
-        Dim strShowError As String
+        Dim strScript As String
         Dim strQryStrVal As String
         Try
             dsMenuDetl = New DataSet
@@ -145,8 +145,8 @@ Partial Public Class UL_RefinanceMstCrtn
                 HdnPageQryStrVal.Value = strQryStrVal
                 drParent = Nothing
 
-                strShowError = "<SCRIPT language='javascript'>FnLinkUp('" + strMenuURL + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strShowError)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strMenuURL + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch ex As Exception
             Throw
@@ -160,7 +160,7 @@ Partial Public Class UL_RefinanceMstCrtn
         Dim strMenuLink As String
         Dim strMenuURL As String
         Dim strMenuType As String
-        Dim strShowError As String
+        Dim strScript As String
         Dim strQryStrVal As String
         Try
             dsMenuDetl = New DataSet
@@ -189,8 +189,8 @@ Partial Public Class UL_RefinanceMstCrtn
                 HdnPageQryStrVal.Value = strQryStrVal
                 drParent = Nothing
 
-                strShowError = "<SCRIPT language='javascript'>FnLinkUp('" + strMenuURL + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strShowError)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strMenuURL + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch ex As Exception
             Throw

@@ -293,10 +293,10 @@ Partial Public Class UL_ValuerCreation_Add
     Private Sub ProcBtnUp()
         Dim DSMenuParent As New DataSet
         Dim DRParent As DataRow
-        Dim StrRtnWithVal As String
+        Dim StrLinkUrl As String
         Dim StrPageUrl As String
         Dim StrMnuType As String
-        Dim StrAttributes As String
+        Dim StrScript As String
         Dim StrTemp As String
         Try
 
@@ -311,13 +311,13 @@ Partial Public Class UL_ValuerCreation_Add
 
                 StrPageUrl = FnChkDBNull(DRParent("link").Trim, "String")
                 StrMnuType = FnChkDBNull(DRParent("MnuType").Trim, "String")
-                If StrMnuType = "M" Then StrRtnWithVal = StrPageUrl _
-                Else StrRtnWithVal = StrPageUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
+                If StrMnuType = "M" Then StrLinkUrl = StrPageUrl _
+                Else StrLinkUrl = StrPageUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
                 & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 HdnPageQryStrVal.Value = StrTemp
                 DRParent = Nothing
-                StrAttributes = "<SCRIPT language='javascript'>FnLinkUp('" & StrRtnWithVal & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", StrAttributes)
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", StrScript)
             End If
 
 
@@ -329,10 +329,10 @@ Partial Public Class UL_ValuerCreation_Add
     Private Sub ProcBtnClose()
         Dim DSMenuParent As New DataSet
         Dim DRParent As DataRow
-        Dim StrRtnWithVal As String
+        Dim StrLinkUrl As String
         Dim StrPageUrl As String
         Dim StrMnuType As String
-        Dim StrAttributes As String
+        Dim StrScript As String
         Dim StrTemp As String
         Try
 
@@ -347,13 +347,13 @@ Partial Public Class UL_ValuerCreation_Add
 
                 StrPageUrl = FnChkDBNull(DRParent("link").Trim, "String")
                 StrMnuType = FnChkDBNull(DRParent("MnuType").Trim, "String")
-                If StrMnuType = "M" Then StrRtnWithVal = StrPageUrl _
-                Else StrRtnWithVal = StrPageUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
+                If StrMnuType = "M" Then StrLinkUrl = StrPageUrl _
+                Else StrLinkUrl = StrPageUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
                 & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 HdnPageQryStrVal.Value = StrTemp
                 DRParent = Nothing
-                StrAttributes = "<SCRIPT language='javascript'>FnLinkUp('" & StrRtnWithVal & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", StrAttributes)
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", StrScript)
             End If
 
 
