@@ -269,7 +269,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim xDoc As System.Xml.XmlDocument
             Dim xNode As System.Xml.XmlNode
             Dim blnErrMsg As Boolean
-            Dim Linj As String
+            Dim StrChildMsg As String
 
             xDoc = New System.Xml.XmlDocument
             xDoc.LoadXml(StrRtnErrMsg)
@@ -302,10 +302,10 @@ Partial Public Class UL_AcctEnq_Add
                             StrDefFocus = "ok"
                         End If
                     Case "CN"
-                        ' Linj stays empty unless a child page exists. It is passed as the last
+                        ' StrChildMsg stays empty unless a child page exists. It is passed as the last
                         ' argument of FnDispMsg.
                         If blnHasChildPage = True Then
-                            Linj = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefEvent = "yes"
                             StrDefFocus = "yes"
@@ -325,7 +325,7 @@ Partial Public Class UL_AcctEnq_Add
             End If
 
             Dim StrCode As String, strsts As String, StrJavaCode As String
-            StrJavaCode = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(Linj) & "');"
+            StrJavaCode = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             ' A Process message after a toolbar action restores the toolbar from ViewState
             ' ScrType, falling back to Y when the screen has a child page and N otherwise. A
             ' Validations message instead puts the previous toolbar action back into ToolTxt and

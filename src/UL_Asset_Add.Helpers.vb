@@ -245,16 +245,16 @@ Partial Public Class UL_Asset_Add
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim XMlllDom As XmlDocument
-            Dim XMlllNde As XmlNode
+            Dim XmlDom As XmlDocument
+            Dim XmlNde As XmlNode
             Dim RowCount As Integer
             FnIsMsgTypeExist = False
 
-            XMlllDom = New XmlDocument
-            XMlllDom.LoadXml(StrXML)
+            XmlDom = New XmlDocument
+            XmlDom.LoadXml(StrXML)
 
-            XMlllNde = XMlllDom.SelectSingleNode("ERRMSG")
-            RowCount = XMlllNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            XmlNde = XmlDom.SelectSingleNode("ERRMSG")
+            RowCount = XmlNde.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
             If RowCount > 0 Then FnIsMsgTypeExist = True
 
         Catch

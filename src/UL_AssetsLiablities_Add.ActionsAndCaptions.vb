@@ -210,8 +210,8 @@ Partial Class UL_AssetsLiablities_Add
             HdnScrType.Value = Trim(strScrType)
             ' The same screen type rebuilds the client toolbar and switches its buttons, so
             ' HdnScrType and the toolbar agree.
-            Dim BoOp As String = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');objTB.fnChangeTBBtn('" & Trim(strScrType) & "');</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", BoOp)
+            Dim strScript As String = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');objTB.fnChangeTBBtn('" & Trim(strScrType) & "');</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch
             Throw
         End Try
@@ -304,8 +304,8 @@ Partial Class UL_AssetsLiablities_Add
             ' Backslashes are doubled so the path stays intact inside the JavaScript string
             ' literal, e.g. C:\r\a.pdf becomes C:\\r\\a.pdf.
             StrReportPath = StrReportPath.Replace("\", "\\")
-            Dim BoOp As String = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
-            RegisterStartupScript("OpenReport", BoOp)
+            Dim strScript As String = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

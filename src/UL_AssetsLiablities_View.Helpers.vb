@@ -372,11 +372,11 @@ Partial Public Class UL_AssetsLiablities_View
         Try
 
 
-            Dim StrsUN(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            StrsUN = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
 
-            Return StrsUN
+            Return StrUnAuthId
         Catch
 
             Throw

@@ -110,13 +110,13 @@ Partial Public Class UL_BuyingEntry_Add
 
     Private Function FnGetItAction()
         Try
-            Dim EngineWrapScr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, TTPgQryStrPos.ScreenId)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, TTPgQryStrPos.ScreenId)
             '-- 1. if the parent page is passed into this page, retrieve the value which determines the action 
             '--    (toolbar action)performed by this page to the corresponding coln entvar
-            If Session(EngineWrapScr & "PrntTlBarAXN") IsNot Nothing Then
-                If Session(EngineWrapScr & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(EngineWrapScr & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(EngineWrapScr & "CALLED"))
+            If Session(strScrId & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(strScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch ex As Exception

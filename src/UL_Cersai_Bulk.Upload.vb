@@ -75,9 +75,9 @@ Partial Public Class UL_Cersai_Bulk
                     FnAssignToDataset()
                     FnRetriveFromDs()
 
-                    Dim Struppkg() As String
-                    Struppkg = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), fileNameText, flag, filename)
-                    If Struppkg(0) = -1 Then
+                    Dim StrRtnArr() As String
+                    StrRtnArr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), fileNameText, flag, filename)
+                    If StrRtnArr(0) = -1 Then
                         Dim strArr() As String
                         strArr = objOMan.FnCallUpdateEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", filename, blnAllowOverride)
                         StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")

@@ -466,23 +466,23 @@ Partial Public Class UL_Claim_Excess
 
                 gridclaimDet.DataSource = dsTaskGpClear.Tables("Table1")
                 gridclaimDet.DataBind()
-                Dim omanipNll As New WELNONOFRW.FRW.TTDeveloper.StrManip
+                Dim objStrManip As New WELNONOFRW.FRW.TTDeveloper.StrManip
                 Dim dsTran As New DataSet
                 Dim dtblTran As New DataTable
                 Dim dtTran As New DataTable
                 Dim j As Integer
-                Dim totoff As Double = 0
+                Dim totaloutstanding As Double = 0
 
-                dsTran = omanipNll.FnXMLToDS(btnHidden.Value, "")
+                dsTran = objStrManip.FnXMLToDS(btnHidden.Value, "")
 
                 dsTran = dsTaskGpClear
                 dtTran = dsTaskGpClear.Tables(0)
 
                 For j = 0 To gridclaimDet.Items.Count - 1
-                    totoff += Convert.ToDouble(dsTaskGpClear.Tables("Table1").Rows(j).Item("Totos"))
+                    totaloutstanding += Convert.ToDouble(dsTaskGpClear.Tables("Table1").Rows(j).Item("Totos"))
                 Next
-                TXTClaimAmt.Text = totoff
-                TTNTotAmt.Text = totoff
+                TXTClaimAmt.Text = totaloutstanding
+                TTNTotAmt.Text = totaloutstanding
 
 
 

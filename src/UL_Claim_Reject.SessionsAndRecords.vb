@@ -440,9 +440,9 @@ Partial Public Class UL_Claim_Reject
                 Dim dt As New DataTable
                 Dim otempresultSet As DataSet
                 Dim otempdt As New DataTable
-                Dim tempfresheries As Double
+                Dim totaloutstanding As Double
                 Dim j As Integer
-                tempfresheries = 0
+                totaloutstanding = 0
                 ' The totals are read back from the XML kept in btnHidden.Value, not from dsclaim.
                 ' That hidden value must therefore be set before this line.
                 otempresultSet = objStrManip.FnXMLToDS(btnHidden.Value, "")
@@ -452,11 +452,11 @@ Partial Public Class UL_Claim_Reject
                 ' grid is bound to that same table just above, so the two counts match. For
                 ' example, OSAMT values 100.50 and 49.50 give 150.
                 For j = 0 To gridclaimdet.Items.Count - 1
-                    tempfresheries = tempfresheries + Convert.ToDouble(otempresultSet.Tables("Table1").Rows(j)("OSAMT"))
+                    totaloutstanding = totaloutstanding + Convert.ToDouble(otempresultSet.Tables("Table1").Rows(j)("OSAMT"))
                 Next
 
-                TXTClaimAmt.Text = tempfresheries
-                TTNTotAmt.Text = tempfresheries
+                TXTClaimAmt.Text = totaloutstanding
+                TTNTotAmt.Text = totaloutstanding
 
             End If
 

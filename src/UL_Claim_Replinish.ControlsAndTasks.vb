@@ -614,15 +614,15 @@ Partial Public Class UL_Claim_Replinish
     ''' </summary>
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim arses() As String, i As Integer
-            arses = Split(Value, "|")
-            For i = 0 To arses.Length - 1
+            Dim arrTasks() As String, i As Integer
+            arrTasks = Split(Value, "|")
+            For i = 0 To arrTasks.Length - 1
                 If FnName <> "" Then
                     ' The result starts as Nothing, and Nothing plus a string gives that string,
                     ' so the first task needs no special case.
-                    FnSplitTaskGrp = FnSplitTaskGrp + FnName + "('" + arses(i) + "');"
+                    FnSplitTaskGrp = FnSplitTaskGrp + FnName + "('" + arrTasks(i) + "');"
                 Else
-                    FnExeCuteServerTasks(arses(i))
+                    FnExeCuteServerTasks(arrTasks(i))
                 End If
             Next
         Catch

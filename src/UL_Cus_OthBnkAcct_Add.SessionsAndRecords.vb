@@ -170,21 +170,21 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
 
     Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim TrpdXL As System.Xml.XmlNodeList
-            Dim Trpdlocto As System.Xml.XmlNode
-            Dim StrImpFldSrc As String
+            Dim xmlNdList As System.Xml.XmlNodeList
+            Dim xmlNd As System.Xml.XmlNode
+            Dim strXPath As String
             Dim blnFound As Boolean = False
 
             ' VB treats Nothing and "" as equal here, so an empty resource value also keeps the
             ' given caption.
             If Not ResValue = Nothing Then
-                StrImpFldSrc = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                Trpdlocto = xmlDoc.SelectSingleNode(StrImpFldSrc)
+                strXPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
+                xmlNd = xmlDoc.SelectSingleNode(strXPath)
 
-                If Not IsNothing(Trpdlocto) Then
-                    TrpdXL = Trpdlocto.ParentNode.SelectNodes("PageCtlCaption")
-                    If TrpdXL.Count > 0 Then
-                        TrpdXL.Item(0).InnerText = ResValue
+                If Not IsNothing(xmlNd) Then
+                    xmlNdList = xmlNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlNdList.Count > 0 Then
+                        xmlNdList.Item(0).InnerText = ResValue
                         blnFound = True
                     End If
                 End If

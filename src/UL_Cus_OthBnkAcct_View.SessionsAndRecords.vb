@@ -411,17 +411,17 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                     FnShowNonKeyFlds(False, True)
                     FnEnableBtnCtls(True)
                 Case "U"
-                    Dim StrUavail() As String
-                    ReDim StrUavail(2)
+                    Dim StrUnAuthId() As String
+                    ReDim StrUnAuthId(2)
                     Dim UnAuthString As String
                     strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     UnAuthString = DirectCast(TXTBrId, TEXTBOX).Text & "|" & DirectCast(TXTCusId, TEXTBOX).Text
                     ' The unauthorised lookup is keyed by "BrId|CusId", for example "001|42". A
                     ' first element of "-1" keeps the returned id. Any other value stores "-1" and
                     ' marks the page as coming from postback.
-                    StrUavail = FnGetUnAuthorizedId(strMenuId, UnAuthString)
-                    If StrUavail(0) = "-1" Then
-                        HDN_HDU_PK_ID.Value = StrUavail(1)
+                    StrUnAuthId = FnGetUnAuthorizedId(strMenuId, UnAuthString)
+                    If StrUnAuthId(0) = "-1" Then
+                        HDN_HDU_PK_ID.Value = StrUnAuthId(1)
                     Else
                         HDN_HDU_PK_ID.Value = "-1"
 

@@ -214,8 +214,8 @@ Partial Public Class UL_DSAgentCreation_Add
 
     Private Function FnAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim rSpn As System.Xml.XmlNodeList
-            Dim rNde As System.Xml.XmlNode
+            Dim xmlNdList As System.Xml.XmlNodeList
+            Dim xmlNd As System.Xml.XmlNode
             'PURPOSE : This Function Is Used To Assign The Resource Values To The Label
             'ARGUMENTS : xmlDoc - XML Document, Control - Control Collection, StrName - Label Name, ResValue)
             'RETURN : Label Value
@@ -227,11 +227,11 @@ Partial Public Class UL_DSAgentCreation_Add
                 ' and a PageCtlCaption child. Otherwise strCaptn is returned unchanged. An empty
                 ' ResValue counts as Nothing here, so it never blanks a caption.
                 strXPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                rNde = xmlDoc.SelectSingleNode(strXPath)
-                If Not IsNothing(rNde) Then
-                    rSpn = rNde.ParentNode.SelectNodes("PageCtlCaption")
-                    If rSpn.Count > 0 Then
-                        rSpn.Item(0).InnerText = ResValue
+                xmlNd = xmlDoc.SelectSingleNode(strXPath)
+                If Not IsNothing(xmlNd) Then
+                    xmlNdList = xmlNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlNdList.Count > 0 Then
+                        xmlNdList.Item(0).InnerText = ResValue
                         BlnCaptionFound = True
                     End If
                 End If

@@ -77,7 +77,7 @@ Partial Public Class UL_DirectorDetail_Add
     ''' </summary>
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim chIsBilled As Boolean = False
+            Dim blnFound As Boolean = False
             ' VB treats Nothing as "" in string comparison, so both a null and an empty ResValue
             ' keep the original caption.
             If ResValue <> Nothing Then
@@ -89,11 +89,11 @@ Partial Public Class UL_DirectorDetail_Add
                     Dim objNodeList As XmlNodeList = objNode.ParentNode.SelectNodes("PageCtlCaption")
                     If objNodeList.Count > 0 Then
                         objNodeList.Item(0).InnerText = ResValue
-                        chIsBilled = True
+                        blnFound = True
                     End If
                 End If
             End If
-            If chIsBilled Then
+            If blnFound Then
                 Return ResValue
             Else
                 Return strCaptn

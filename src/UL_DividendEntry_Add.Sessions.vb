@@ -399,7 +399,7 @@ Partial Public Class UL_DividendEntry_Add
         Dim strGrpDg As String = ""
         Try
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTia As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
+            Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The selection must be read before Items.Clear, which discards it.
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strGrp = ctrlName.SelectedItem.Text
@@ -407,9 +407,9 @@ Partial Public Class UL_DividendEntry_Add
             End If
             ctrlName.Items.Clear()
             ctrlName.Items.Add(New ListItem("<Select>", ""))
-            If dsTia.Tables.Count > 0 Then
+            If dsCombo.Tables.Count > 0 Then
                 Dim dtCapt As DataTable
-                dtCapt = dsTia.Tables(0)
+                dtCapt = dsCombo.Tables(0)
                 If dtCapt.Rows.Count > 0 Then
                     Dim iVal As Integer
                     For iCount = 0 To dtCapt.Rows.Count - 1

@@ -444,21 +444,21 @@ Partial Public Class UL_GOIInvestments_View
         End Try
     End Function
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
-        Dim strftl As String()
+        Dim strTasks As String()
         Dim len As Integer
         Dim i As Integer
         Try
             ' Each "|" separates one task. A value with no "|" yields a single task, and a
             ' trailing "|" yields a final empty task name.
-            strftl = Split(Value, "|")
-            len = strftl.Length - 1
+            strTasks = Split(Value, "|")
+            len = strTasks.Length - 1
             For i = 0 To len
                 ' A non-empty FnName builds client script and returns it. An empty FnName runs
                 ' each task on the server and returns Nothing.
                 If FnName <> "" Then
-                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & strftl(i) & "');"
+                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & strTasks(i) & "');"
                 Else
-                    FnExeCuteServerTasks(strftl(i))
+                    FnExeCuteServerTasks(strTasks(i))
                 End If
             Next
         Catch

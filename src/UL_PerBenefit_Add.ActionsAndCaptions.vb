@@ -517,19 +517,19 @@ Partial Public Class UL_PerBenefit_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
-            Dim IntlY As Integer
+            Dim IntRow As Integer
             Dim PageCtlCaptn As XmlNodeList
             Dim PageCtlName As XmlNode
             Dim Path As String
-            For IntlY = 0 To DView.Count - 1
-                Path = "DETAIL/Table[PageCtlName='" & Mid(DView(IntlY)("Name"), strCtlPrefix.Length + 2) & "']/PageCtlName"
+            For IntRow = 0 To DView.Count - 1
+                Path = "DETAIL/Table[PageCtlName='" & Mid(DView(IntRow)("Name"), strCtlPrefix.Length + 2) & "']/PageCtlName"
                 ' A name with no matching Table node is skipped.
                 PageCtlName = xmlDoc.SelectSingleNode(Path)
                 If Not IsNothing(PageCtlName) Then
                     PageCtlCaptn = PageCtlName.ParentNode.SelectNodes("PageCtlCaption")
                     If PageCtlCaptn.Count > 0 Then
                         ' Only the first PageCtlCaption under the match is overwritten.
-                        PageCtlCaptn.Item(0).InnerText = DView(IntlY)("Value")
+                        PageCtlCaptn.Item(0).InnerText = DView(IntRow)("Value")
                     End If
                 End If
             Next

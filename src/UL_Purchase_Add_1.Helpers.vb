@@ -101,8 +101,8 @@ Partial Public Class UL_Purchase_Add_1
             End If
             Session("BtnTriggered") = "btnGetIt"
             If ClnRtnVal("HasValues") = True Then
-                Dim NewPgm As String
-                NewPgm = HdnPageQryStrVal.Value
+                Dim OldPageQryStrVal As String
+                OldPageQryStrVal = HdnPageQryStrVal.Value
                 ' Builds the target screen's string in the same four-field order that
                 ' FnRetPageHdnVal reads.
                 HdnPageQryStrVal.Value = ClnRtnVal("MnuId") + "|"
@@ -132,9 +132,9 @@ Partial Public Class UL_Purchase_Add_1
                 Else
                     Response.Redirect(ClnRtnVal("PageType"), False)
                 End If
-                ' Puts back the page's own menu|screen|path|rights string saved in NewPgm, so
+                ' Puts back the page's own menu|screen|path|rights string saved in OldPageQryStrVal, so
                 ' later postbacks of this page carry its own identifiers again.
-                HdnPageQryStrVal.Value = NewPgm
+                HdnPageQryStrVal.Value = OldPageQryStrVal
             End If
         Catch
             Throw

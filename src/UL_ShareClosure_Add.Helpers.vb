@@ -118,7 +118,7 @@ Partial Public Class UL_ShareClosure_Add
         Try
             Dim ColcmnData As Collection
             Dim txtGetIt As String
-            Dim StrRotPg As String
+            Dim StrOldPageQryStrVal As String
             ' This local variable hides the txtGetIt control field. The typed code is uppercased
             ' before the lookup.
             txtGetIt = Request.Form("txtGetIt").ToUpper
@@ -134,7 +134,7 @@ Partial Public Class UL_ShareClosure_Add
                 If ColcmnData("HasValues") = -1 Then
                     ' The page value is overwritten with the target screen's fields, in the same
                     ' order FnRetPageHdnVal reads them. It is restored at the end of this block.
-                    StrRotPg = HdnPageQryStrVal.Value
+                    StrOldPageQryStrVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = ColcmnData("MnuId") + "|"
                     HdnPageQryStrVal.Value += ColcmnData("ScreenId") + "|"
                     HdnPageQryStrVal.Value += ColcmnData("MenuPath") + "|"
@@ -163,7 +163,7 @@ Partial Public Class UL_ShareClosure_Add
                     End If
                     ' This restores this page's own value once the target has been registered or
                     ' redirected to.
-                    HdnPageQryStrVal.Value = StrRotPg
+                    HdnPageQryStrVal.Value = StrOldPageQryStrVal
 
                 End If
             End If
