@@ -182,12 +182,12 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
         Try
             Dim objXmlDOC As New System.Xml.XmlDocument
             Dim objErrNode As System.Xml.XmlNode
-            Dim MatchingNode As Integer
+            Dim MsgCount As Integer
 
             objXmlDOC.LoadXml(StrXML)
             objErrNode = objXmlDOC.SelectSingleNode("ERRMSG")
-            MatchingNode = objErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If MatchingNode > 0 Then
+            MsgCount = objErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then
                 Return True
             End If
         Catch ex As Exception

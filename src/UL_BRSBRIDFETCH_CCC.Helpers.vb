@@ -181,11 +181,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Try
             Dim XDoc As New XmlDocument
             XDoc.LoadXml(StrXML)
-            Dim NodList As Integer
+            Dim MsgCount As Integer
             Dim Xnode As XmlNode
             Xnode = XDoc.SelectSingleNode("ERRMSG")
-            NodList = Xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If NodList > 0 Then Return True
+            MsgCount = Xnode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then Return True
         Catch
             Throw
         End Try

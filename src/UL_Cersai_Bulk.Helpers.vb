@@ -408,15 +408,15 @@ Partial Public Class UL_Cersai_Bulk
         ' The root must be ERRMSG, or oNode is Nothing and the count call throws. Only direct
         ' children of ERRMSG are counted, and the result stays False when there are none.
         Try
-            Dim StrVal As Integer
+            Dim MsgCount As Integer
             Dim oDom As XmlDocument
             Dim oNode As XmlNode
             oDom = New XmlDocument
             oDom.LoadXml(StrXML)
             oNode = oDom.SelectSingleNode("ERRMSG")
 
-            StrVal = oNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If StrVal > 0 Then
+            MsgCount = oNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch

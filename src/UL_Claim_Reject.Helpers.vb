@@ -177,15 +177,15 @@ Partial Public Class UL_Claim_Reject
 
 #Region "Message Handling"
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim nodeList As Integer
-        Dim xMLAttribute As Xml.XmlNode
+        Dim MsgCount As Integer
+        Dim xMLErrNode As Xml.XmlNode
         Try
             Dim xMLDocument As New Xml.XmlDocument
             xMLDocument.XmlResolver = Nothing
             xMLDocument.LoadXml(StrXML)
-            xMLAttribute = xMLDocument.SelectSingleNode("ERRMSG")
-            nodeList = xMLAttribute.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If nodeList > 0 Then
+            xMLErrNode = xMLDocument.SelectSingleNode("ERRMSG")
+            MsgCount = xMLErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then
                 Return True
             End If
         Catch

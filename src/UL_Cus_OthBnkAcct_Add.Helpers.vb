@@ -184,15 +184,15 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
 
         Dim ErrorNode As XmlNode
-        Dim CountofQustions As Integer
+        Dim MsgCount As Integer
         Try
             Dim xdocument As New XmlDocument
             xdocument.XmlResolver = Nothing
             xdocument.LoadXml(StrXML)
             ErrorNode = xdocument.SelectSingleNode("ERRMSG")
-            CountofQustions = ErrorNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            MsgCount = ErrorNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
-            If CountofQustions > 0 Then
+            If MsgCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch

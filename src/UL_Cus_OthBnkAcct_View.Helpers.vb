@@ -212,15 +212,15 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim XDoc As System.Xml.XmlDocument
         Dim ERRMSG As XmlNode
-        Dim ScsNode As Integer
+        Dim MsgCount As Integer
         Try
             XDoc = New XmlDocument()
             ' No resolver, so the parser fetches no external DTDs or entities.
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
             ERRMSG = XDoc.SelectSingleNode("ERRMSG")
-            ScsNode = ERRMSG.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If ScsNode > 0 Then Return True
+            MsgCount = ERRMSG.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then Return True
         Catch
             Throw
         End Try

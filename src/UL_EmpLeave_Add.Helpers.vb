@@ -219,9 +219,9 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
             Dim xRoot As XmlNode
             xdoc.LoadXml(StrXML)
             xRoot = xdoc.SelectSingleNode("ERRMSG")
-            Dim blnIsMsgTypeExist As Integer
-            blnIsMsgTypeExist = xRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If blnIsMsgTypeExist > 0 Then Return True
+            Dim MsgCount As Integer
+            MsgCount = xRoot.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then Return True
         Catch
             Throw
         End Try

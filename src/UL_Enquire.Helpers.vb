@@ -182,15 +182,15 @@ Partial Public Class UL_Enquire
 #Region "Is MessageExist"
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim XDoc As XmlDocument
-        Dim File As XmlNode
-        Dim ByEnt As Integer
+        Dim ErrNode As XmlNode
+        Dim MsgCount As Integer
         Try
             XDoc = New XmlDocument
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrXML)
-            File = XDoc.SelectSingleNode("ERRMSG")
-            ByEnt = File.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If ByEnt > 0 Then
+            ErrNode = XDoc.SelectSingleNode("ERRMSG")
+            MsgCount = ErrNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch

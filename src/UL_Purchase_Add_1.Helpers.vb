@@ -187,13 +187,13 @@ Partial Public Class UL_Purchase_Add_1
         Try
             Dim xdoc As New XmlDocument
             Dim xelm As XmlNode
-            Dim XNdLst As Integer
+            Dim MsgCount As Integer
             xdoc.LoadXml(StrXML)
             xelm = xdoc.SelectSingleNode("ERRMSG")
             ' Counts child elements of the ERRMSG root with this name, in any case. A missing root
             ' throws.
-            XNdLst = xelm.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-            If XNdLst > 0 Then
+            MsgCount = xelm.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            If MsgCount > 0 Then
                 FnIsMsgTypeExist = True
             End If
         Catch

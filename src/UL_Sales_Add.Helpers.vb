@@ -175,14 +175,14 @@ Partial Public Class UL_Sales_Add
   ''' </summary>
   Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
     Dim XmlNd As XmlNode
-    Dim StrRtn As Integer
+    Dim MsgCount As Integer
     Try
       Dim MsgXDoc As New XmlDocument
       MsgXDoc.XmlResolver = Nothing
       MsgXDoc.LoadXml(StrXML)
       XmlNd = MsgXDoc.SelectSingleNode("ERRMSG")
-      StrRtn = XmlNd.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
-      If StrRtn > 0 Then FnIsMsgTypeExist = True
+      MsgCount = XmlNd.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+      If MsgCount > 0 Then FnIsMsgTypeExist = True
     Catch Ex As Exception
       Throw
     End Try

@@ -198,11 +198,11 @@ Partial Public Class UL_TransferDetl_Add
     End Function
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim xa As New XmlDocument
+            Dim xDoc As New XmlDocument
             Dim xnErr As XmlNode
             Dim intCount As Integer
-            xa.LoadXml(StrXML)
-            xnErr = xa.SelectSingleNode("ERRMSG")
+            xDoc.LoadXml(StrXML)
+            xnErr = xDoc.SelectSingleNode("ERRMSG")
             intCount = xnErr.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count()
             If intCount > 0 Then
                 Return True
