@@ -44,7 +44,7 @@ Partial Public Class UL_Nach_umnrno
         End If
 
         connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", DCBOPurpose.Text, "Excel 12.0;HDR=Yes;IMEX=2")
-        Dim DCBOPurporeT As String = DCBOPurpose.Text
+        Dim PurposeText As String = DCBOPurpose.Text
         Dim FileName As String = Session("filename")
         flag = Session("flag")
         CycleId = CBOPurpose.SelectedItem.Value.ToString
@@ -78,7 +78,7 @@ Partial Public Class UL_Nach_umnrno
             FnRetriveFromDs()
             strXmlmsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", blnAllowOverride, False)
             Dim errorr As String()
-            errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), DCBOPurporeT, flag, FileName)
+            errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, FileName)
             If errorr(0) = -1 Then
                 StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                 FnShowMsgPage("N", False)
@@ -155,7 +155,7 @@ Partial Public Class UL_Nach_umnrno
                 Try
                     MyConnection.Open()
                     DCBOPurpose.Text = fileLocation
-                    Dim DCBOPurporeT As String = DCBOPurpose.Text
+                    Dim PurposeText As String = DCBOPurpose.Text
                     Dim dbSchema As DataTable = MyConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
                     Dim tableName As String = dbSchema.Rows(0)("Table_Name").ToString
                     cmd.CommandText = "Select [SLNo],[ConsumerReferenceNumber],[AccountHolderName],[UMNRno],[MandateStatus]  from [" & tableName & "] where [ConsumerReferenceNumber]<>Null OR  [AccountHolderName]<>Null OR [UMNRno]<>Null OR [MandateStatus]<>Null"
@@ -169,7 +169,7 @@ Partial Public Class UL_Nach_umnrno
                     FnRetriveFromDs()
 
                     Dim errorr As String()
-                    errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), DCBOPurporeT, flag, fileName)
+                    errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, fileName)
                     If errorr(0) = -1 Then
                         ExportToExcel()
                         StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
