@@ -245,7 +245,7 @@ Partial Class UL_EmpLeave_Add
 
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim Sbutil As String                        'Stores Script in sbutil
+            Dim StrScript As String                     'Stores Script in StrScript
             Dim strTolBr As String                      'Stores script in strTolBr
             ' In VB an empty stored screen type compares equal to Nothing, so it counts as unset.
             ' The screen type then follows whether the page has a child page.
@@ -261,9 +261,9 @@ Partial Class UL_EmpLeave_Add
             HdnScrType.Value = Trim(strTolBr)           'Store in hidden control
             ' The same value goes to both toolbar calls, quoted as a JavaScript string. Without a
             ' stored screen type it is always "Y" or "N".
-            Sbutil = "<SCRIPT language='javascript'>objTB.Build('" + Trim(strTolBr) + "');objTB.fnChangeTBBtn('" + Trim(strTolBr) + "');</SCRIPT>"
+            StrScript = "<SCRIPT language='javascript'>objTB.Build('" + Trim(strTolBr) + "');objTB.fnChangeTBBtn('" + Trim(strTolBr) + "');</SCRIPT>"
             ' Only the first registration under this key in a request takes effect.
-            RegisterStartupScript("ChangeToPreTBAction", Sbutil)  'Register Startup script for the page ChangeToPreTBAction
+            RegisterStartupScript("ChangeToPreTBAction", StrScript)  'Register Startup script for the page ChangeToPreTBAction
         Catch
             Throw
         End Try

@@ -428,7 +428,7 @@ Partial Public Class UL_FAM_Vehinsur
     End Sub
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim strFocusScript As String
+            Dim strTBScript As String
             ' This local shadows the page field set from SCRTYP, so the query string value plays
             ' no part here. The stored ScrType wins, then Y when the page has child pages, else N.
             Dim StrScrType As String
@@ -441,10 +441,10 @@ Partial Public Class UL_FAM_Vehinsur
             End If
             HdnScrType.Value = Trim(StrScrType)
             ' Build and fnChangeTBBtn both receive the same screen type.
-            strFocusScript = "<SCRIPT language='javascript'>objTB.Build('" _
+            strTBScript = "<SCRIPT language='javascript'>objTB.Build('" _
                                 & Trim(StrScrType) & "');" _
                                  & "objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');" & "</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", strFocusScript)
+            RegisterStartupScript("ChangeToPreTBAction", strTBScript)
         Catch Exp As Exception
             Throw Exp
         Finally

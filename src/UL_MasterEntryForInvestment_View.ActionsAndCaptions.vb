@@ -227,7 +227,7 @@ Partial Public Class UL_MasterEntryForInvestment_View
     ''''''******************************************************************
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim StrVal, strtoolbar As String
+            Dim StrTBScript, strtoolbar As String
             ' A screen type in ViewState takes precedence. Otherwise it is "Y" when the page has
             ' child pages and "N" when it does not. The same value goes to HdnScrType and to both
             ' toolbar calls.
@@ -239,8 +239,8 @@ Partial Public Class UL_MasterEntryForInvestment_View
                 strtoolbar = "N"
             End If
             HdnScrType.Value = Trim(strtoolbar)
-            StrVal = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strtoolbar) & "');objTB.fnChangeTBBtn('" & Trim(strtoolbar) & "');</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", StrVal)
+            StrTBScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strtoolbar) & "');objTB.fnChangeTBBtn('" & Trim(strtoolbar) & "');</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", StrTBScript)
         Catch
             Throw
         End Try

@@ -255,7 +255,7 @@ Partial Public Class UL_MutualFundOpening_Add
 #Region " To Change ToolBar Images & Action Depends on List of OM Subtask "
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim StrListOfOMTask As String
+            Dim StrTBScript As String
             Dim StrScrType As String
             ' A ScrType stored in ViewState wins. Otherwise the value is "Y" when the page has a
             ' child page and "N" when it has none. The browser toolbar is built from this value.
@@ -270,8 +270,8 @@ Partial Public Class UL_MutualFundOpening_Add
             End If
 
             HdnScrType.Value = Trim(StrScrType)
-            StrListOfOMTask = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", StrListOfOMTask)
+            StrTBScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", StrTBScript)
 
         Catch
             Throw
