@@ -580,7 +580,7 @@ Partial Public Class UL_Nach_mst_Add
         ' This local hides the field of the same name, so the SCRTYP value read from the query
         ' string is not used here. The type comes only from ViewState or blnHasChildPage.
         Dim StrScrType As String
-        Dim Str As String
+        Dim StrScript As String
         Try
 
             ' Under late binding Nothing compares equal to an empty string, so a stored empty
@@ -595,11 +595,11 @@ Partial Public Class UL_Nach_mst_Add
                 End If
             End If
             HdnScrType.Value = Trim(StrScrType)
-            Str = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');" _
+            StrScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');" _
                   & "objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');</" & "SCRIPT>"
             ' RegisterStartupScript keeps only the first script per key, so a second call in the
             ' same request does not build the toolbar again.
-            RegisterStartupScript("ChangeToPreTBAction", Str)
+            RegisterStartupScript("ChangeToPreTBAction", StrScript)
         Catch
             Throw
         End Try
@@ -608,14 +608,14 @@ Partial Public Class UL_Nach_mst_Add
 
 #Region " To Focus on the given control "
     Private Sub SetFocus(ByVal ctrl As String)
-        Dim Str As String
+        Dim StrScript As String
         Try
 
             ' The id must exist in the rendered page, because a null result from getElementById
             ' makes the script fail. A disabled control is left unfocused.
-            Str = "<SCRIPT language='javascript'>if (document.getElementById('" & ctrl & "').disabled == false){document.getElementById('" & ctrl & "').focus()};</" & "SCRIPT>"
+            StrScript = "<SCRIPT language='javascript'>if (document.getElementById('" & ctrl & "').disabled == false){document.getElementById('" & ctrl & "').focus()};</" & "SCRIPT>"
             ' With the fixed key "focus", only the first focus request in a response takes effect.
-            RegisterStartupScript("focus", Str)
+            RegisterStartupScript("focus", StrScript)
         Catch
             Throw
         End Try

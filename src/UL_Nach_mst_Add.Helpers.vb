@@ -199,7 +199,7 @@ Partial Public Class UL_Nach_mst_Add
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim StrXml As String
+            Dim StrScript As String
             Dim StrButtons As String
             Dim StrDefautButn As String
             Dim StrDefautEvent As String
@@ -246,7 +246,7 @@ Partial Public Class UL_Nach_mst_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrXml = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtons & "', 'Alert',true,'" & StrDefautButn & "','" & StrDefautEvent + "','" & HttpUtility.JavaScriptStringEncode(StrCustomMsg) + "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrButtons & "', 'Alert',true,'" & StrDefautButn & "','" & StrDefautEvent + "','" & HttpUtility.JavaScriptStringEncode(StrCustomMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrScrType = Me.ViewState("ScrType")
@@ -258,7 +258,7 @@ Partial Public Class UL_Nach_mst_Add
                         End If
                     End If
                     HdnScrType.Value = Trim(StrScrType)
-                    StrXml += "FnAfterTBaction('" + Trim(StrScrType) + "');"
+                    StrScript += "FnAfterTBaction('" + Trim(StrScrType) + "');"
                 Else
                     If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
@@ -272,11 +272,11 @@ Partial Public Class UL_Nach_mst_Add
                             End If
                         End If
                         HdnScrType.Value = Trim(StrScrType)
-                        StrXml += "objTB.Build('" + Trim(StrScrType) + "');objTB.fnChangeTBBtn('" + Trim(StrScrType) + "');"
+                        StrScript += "objTB.Build('" + Trim(StrScrType) + "');objTB.fnChangeTBBtn('" + Trim(StrScrType) + "');"
                     End If
                 End If
-                StrXml += "</SCRIPT>"
-                RegisterStartupScript("ErrorMsg", StrXml)
+                StrScript += "</SCRIPT>"
+                RegisterStartupScript("ErrorMsg", StrScript)
             End If
             Me.ViewState("StrRtnErrMsg") = StrRtnErrMsg
         Catch

@@ -592,9 +592,9 @@ Partial Class UL_PayMaster_Add
             ' C:\Rpt\a.rpt is written as C:\\Rpt\\a.rpt and the browser reads it back
             ' unchanged.
             StrReportPath = StrReportPath.Replace("\", "\\")
-            Dim striscrstype As String = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            Dim strScript As String = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
 
-            RegisterStartupScript("OpenReport", striscrstype)
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

@@ -323,7 +323,7 @@ Partial Public Class UL_PayMaster_Add
             Dim dsGMDet As DataSet = New DataSet
             Dim DrGm As DataRow
             Dim strLinkUrl As String
-            Dim CloCommand As String
+            Dim strScript As String
             Dim strParafrmHid As String
 
             dsGMDet = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), _
@@ -346,8 +346,8 @@ Partial Public Class UL_PayMaster_Add
                 HdnPageQryStrVal.Value = strParafrmHid
                 DrGm = Nothing
 
-                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", CloCommand)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch
             Throw
@@ -361,7 +361,7 @@ Partial Public Class UL_PayMaster_Add
             Dim dsGMDet As DataSet = New DataSet
             Dim DrGm As DataRow
             Dim strLinkUrl As String
-            Dim CloCommand As String
+            Dim strScript As String
             Dim strParafrmHid As String
 
             dsGMDet = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), _
@@ -384,8 +384,8 @@ Partial Public Class UL_PayMaster_Add
                 HdnPageQryStrVal.Value = strParafrmHid
                 DrGm = Nothing
 
-                CloCommand = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", CloCommand)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch
             Throw

@@ -150,7 +150,7 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Sub TXTAcctID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXTAcctID.TextChanged
         Try
 
-            Dim StrJsScreenFunc, StrScrId, StrOMValue2 As String
+            Dim StrJsScreenFunc, StrOMSplValue, StrPendScript As String
             TXTAcctID.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim strExecRes As Object = FnUIEventRtnFuncs("TXTAcctID", "TextChanged")
             If strExecRes <> "-1" Then
@@ -166,8 +166,8 @@ Partial Public Class UL_PritaLixIssue_Add
             FnAssgnSessValFrmOM()
             ' Add the Script after the Script rendered from the Result of Execution of User Defined Function
             If Not FnRtnColValue("evOMSplValue") = "" Then
-                StrScrId = FnRtnColValue("evOMSplValue")
-                Call RegisterStartupScript("TXTAcctID", StrScrId)
+                StrOMSplValue = FnRtnColValue("evOMSplValue")
+                Call RegisterStartupScript("TXTAcctID", StrOMSplValue)
             End If
             ' Sets the focus to next TextBox/DdnWebBox based on its Appropriate value
             StrJsScreenFunc = "<SCRIPT language='javascript'>function OnLoad(){FnAppropriate('','TTBIntAcctTxn');} OnLoad()</SCRIPT>"
@@ -179,8 +179,8 @@ Partial Public Class UL_PritaLixIssue_Add
             'Code to Show Pending Details when OMShowPending Tag is set to Y
 
             If TTBIntAcctTxn.ShowPending = "Y" Then
-                StrOMValue2 = "<SCRIPT language='javascript'>function OnLoad(){FnShowPendingDet('TTBIntAcctTxn');} OnLoad()</SCRIPT>"
-                Call RegisterStartupScript("Pending", StrOMValue2)
+                StrPendScript = "<SCRIPT language='javascript'>function OnLoad(){FnShowPendingDet('TTBIntAcctTxn');} OnLoad()</SCRIPT>"
+                Call RegisterStartupScript("Pending", StrPendScript)
             End If
             Call SetFocus("TXTAcctID")
             Exit Sub

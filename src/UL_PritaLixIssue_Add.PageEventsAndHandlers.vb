@@ -328,8 +328,8 @@ Partial Public Class UL_PritaLixIssue_Add
             ' The value is registered as startup script exactly as it stands, so it must already
             ' be complete script markup.
             If FnRtnColValue("evOMSplValue") <> "" Then
-                Dim strFGVal As String = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", strFGVal)
+                Dim strSplValue As String = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strSplValue)
             End If
 
         Catch ex As Exception

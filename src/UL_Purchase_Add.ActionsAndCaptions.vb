@@ -575,13 +575,13 @@ Partial Public Class UL_Purchase_Add
     ''' </summary>
     ''' <param name="ctrl">Control Name</param>
     Private Sub SetFocus(ByVal ctrl As String)
-        Dim StrTab As String
+        Dim StrScript As String
         Try
             ' The element is focused only if it is not disabled. If no element has this id,
             ' getElementById returns null and the script fails in the browser.
-            StrTab = "<SCRIPT language='javascript'>if (document.getElementById('" + ctrl + "').disabled == false){document.getElementById('" + ctrl + "').focus()};</SCRIPT>"
+            StrScript = "<SCRIPT language='javascript'>if (document.getElementById('" + ctrl + "').disabled == false){document.getElementById('" + ctrl + "').focus()};</SCRIPT>"
 
-            RegisterStartupScript("focus", StrTab)
+            RegisterStartupScript("focus", StrScript)
         Catch ex As Exception
             Throw
         End Try

@@ -259,8 +259,8 @@ Partial Public Class UL_Purchase_Add
                 'This is to handle the postvalidation error which do not have any msg to show.
                 Call FnRetriveFromDs()
             Else
-                Dim StrBtn As String
-                StrBtn = "<SCRIPT language='javascript'>" & _
+                Dim StrScript As String
+                StrScript = "<SCRIPT language='javascript'>" & _
                     "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrLinkTxt) & "');"
                 '--- If Tb action has occured , then set the current tb action state again, becuase in postbackaction the defualt state will be set
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
@@ -275,7 +275,7 @@ Partial Public Class UL_Purchase_Add
 
                     HdnScrType.Value = Trim(TbState)
 
-                    StrBtn = StrBtn & "FnAfterTBaction('" & Trim(TbState) & "');"
+                    StrScript = StrScript & "FnAfterTBaction('" & Trim(TbState) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     Dim TbState As String
                     '---------- Check button state in ToolBar has to change as per the status  
@@ -289,10 +289,10 @@ Partial Public Class UL_Purchase_Add
                     End If
                     HdnScrType.Value = Trim(TbState)
 
-                    StrBtn = StrBtn & "objTB.Build('" & Trim(TbState) & "');objTB.fnChangeTBBtn('" & Trim(TbState) & "');"
+                    StrScript = StrScript & "objTB.Build('" & Trim(TbState) & "');objTB.fnChangeTBBtn('" & Trim(TbState) & "');"
                 End If
-                StrBtn = StrBtn & "</SCRIPT>"
-                RegisterStartupScript("ErrorMsg", StrBtn)
+                StrScript = StrScript & "</SCRIPT>"
+                RegisterStartupScript("ErrorMsg", StrScript)
                 ViewState("StrRtnErrMsg") = StrRtnErrMsg
             End If
 

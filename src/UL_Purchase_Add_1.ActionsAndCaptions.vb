@@ -222,9 +222,9 @@ Partial Public Class UL_Purchase_Add_1
     End Sub
     Private Sub fnChangeToPreTBAction()
         Try
-            Dim strCtrlToAss As String
+            Dim strScript As String
             Dim strTableID As String
-            Dim stt() As String
+            Dim strScriptParts() As String
             ' A screen type already kept in ViewState overrides the default. Otherwise the type is
             ' "Y" when the page has a child page and "N" when it does not.
             If ViewState("ScrType") <> Nothing Then
@@ -237,16 +237,16 @@ Partial Public Class UL_Purchase_Add_1
                 End If
             End If
             HdnScrType.Value = Trim(strTableID)
-            ReDim stt(4)
-            stt(0) = "<SCRIPT language='javascript'>objTB.Build('"
-            stt(1) = Trim(strTableID)
-            stt(2) = "');objTB.fnChangeTBBtn('"
-            stt(3) = Trim(strTableID)
-            stt(4) = "');</SCRIPT>"
+            ReDim strScriptParts(4)
+            strScriptParts(0) = "<SCRIPT language='javascript'>objTB.Build('"
+            strScriptParts(1) = Trim(strTableID)
+            strScriptParts(2) = "');objTB.fnChangeTBBtn('"
+            strScriptParts(3) = Trim(strTableID)
+            strScriptParts(4) = "');</SCRIPT>"
             ' With type "Y" the script is objTB.Build('Y');objTB.fnChangeTBBtn('Y'). The same
             ' value is copied to HdnScrType for the client.
-            strCtrlToAss = String.Concat(stt)
-            RegisterStartupScript("ChangeToPreTBAction", strCtrlToAss)
+            strScript = String.Concat(strScriptParts)
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
 
         Catch
             Throw
@@ -255,16 +255,16 @@ Partial Public Class UL_Purchase_Add_1
     Private Sub SetFocus(ByVal ctrl As String)
         Try
             Dim strFocus As String
-            Dim stt() As String
-            ReDim stt(4)
+            Dim strScriptParts() As String
+            ReDim strScriptParts(4)
             ' Focus is applied only when the element is not disabled, because focusing a disabled
             ' element throws in some browsers.
-            stt(0) = "<SCRIPT language='javascript'>if (document.getElementById('"
-            stt(1) = ctrl
-            stt(2) = "').disabled == false){document.getElementById('"
-            stt(3) = ctrl
-            stt(4) = "').focus()};</SCRIPT>"
-            strFocus = String.Concat(stt)
+            strScriptParts(0) = "<SCRIPT language='javascript'>if (document.getElementById('"
+            strScriptParts(1) = ctrl
+            strScriptParts(2) = "').disabled == false){document.getElementById('"
+            strScriptParts(3) = ctrl
+            strScriptParts(4) = "').focus()};</SCRIPT>"
+            strFocus = String.Concat(strScriptParts)
             RegisterStartupScript("focus", strFocus)
 
         Catch

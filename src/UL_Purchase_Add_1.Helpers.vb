@@ -266,10 +266,10 @@ Partial Public Class UL_Purchase_Add_1
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                Dim StrSTr As String
+                Dim StrScript As String
                 ' Every value is encoded because it is placed inside single-quoted JavaScript
                 ' literals.
-                StrSTr = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     ' A screen type saved in ViewState wins. Otherwise it is Y with a child page
                     ' and N without.
@@ -283,7 +283,7 @@ Partial Public Class UL_Purchase_Add_1
                         End If
                     End If
                     HdnScrType.Value = Trim(StrScrType)
-                    StrSTr = StrSTr + "FnAfterTBaction('" & Trim(StrScrType) & "');"
+                    StrScript = StrScript + "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
                     If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ' After validation messages the previous toolbar action is restored and
@@ -299,11 +299,11 @@ Partial Public Class UL_Purchase_Add_1
                             End If
                         End If
                         HdnScrType.Value = Trim(StrScrType)
-                        StrSTr = StrSTr + "objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
+                        StrScript = StrScript + "objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
                     End If
                 End If
-                StrSTr = StrSTr + "</SCRIPT>"
-                RegisterStartupScript("ErrorMsg", StrSTr)
+                StrScript = StrScript + "</SCRIPT>"
+                RegisterStartupScript("ErrorMsg", StrScript)
                 ' The message is kept in ViewState so it is still available on the next postback.
                 ViewState.Item("StrRtnErrMsg") = StrRtnErrMsg
             End If

@@ -445,7 +445,7 @@ Partial Public Class UL_Purchase_View
     ''' </summary>
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim strFBName, strScrTyp As String
+            Dim strScript, strScrTyp As String
             If ViewState("ScrType") <> Nothing Then
                 strScrTyp = ViewState("ScrType")
             ElseIf blnHasChildPage = True Then
@@ -455,11 +455,11 @@ Partial Public Class UL_Purchase_View
             End If
             HdnScrType.Value = (Trim(strScrTyp))
 
-            strFBName = "<SCRIPT language='javascript'>" & _
+            strScript = "<SCRIPT language='javascript'>" & _
                     "objTB.Build('" & Trim(strScrTyp) & "');" & _
                     "objTB.fnChangeTBBtn('" & Trim(strScrTyp) & "');" & _
                 "</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", strFBName)
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch ex As Exception
             Throw ex
         End Try
@@ -471,11 +471,11 @@ Partial Public Class UL_Purchase_View
     ''' </summary>
     Private Sub SetFocus(ByVal ctrl As String)
         Try
-            Dim strFBName As String
-            strFBName = "<SCRIPT language='javascript'>" & _
+            Dim strScript As String
+            strScript = "<SCRIPT language='javascript'>" & _
                     "if (document.getElementById('" & ctrl & "').disabled == false)" & _
                     "{document.getElementById('" & ctrl & "').focus()};</SCRIPT>"
-            RegisterStartupScript("focus", strFBName)
+            RegisterStartupScript("focus", strScript)
         Catch ex As Exception
             Throw ex
         End Try
@@ -487,15 +487,15 @@ Partial Public Class UL_Purchase_View
     ''' </summary>
     Private Sub ProcRegStartOMTask(ByVal strTaskGroup As String, Optional ByVal IsFromPB As Boolean = False)
         Try
-            Dim strFBName As String
-            strFBName = "<SCRIPT language='javascript'>" & _
+            Dim strScript As String
+            strScript = "<SCRIPT language='javascript'>" & _
                                 strTaskGroup & _
                         "</SCRIPT>"
             If IsFromPB = False Then
-                RegisterStartupScript("OMTask", strFBName)
+                RegisterStartupScript("OMTask", strScript)
 
             Else
-                RegisterStartupScript("DefaultOMTask", strFBName)
+                RegisterStartupScript("DefaultOMTask", strScript)
 
             End If
         Catch ex As Exception

@@ -250,7 +250,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
         Dim xmlDoc As XmlDocument
         Dim xmlNode As XmlNode
-        Dim TStr As String
+        Dim StrScript As String
 
         Dim StrBtnType, StrDefFocus, StrDefEvent, StrScrType As String
         Try
@@ -290,7 +290,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 FnRetriveFromDs()
             Else
 
-                TStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType")
@@ -302,7 +302,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                     End If
 
                     HdnScrType.Value = Trim(StrScrType)
-                    TStr &= "FnAfterTBaction('" & Trim(StrScrType) & "');"
+                    StrScript &= "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
@@ -314,11 +314,11 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                     End If
 
                     HdnScrType.Value = Trim(StrScrType)
-                    TStr &= "objTB.Build('" & Trim(StrScrType) & "');"
-                    TStr &= "objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
+                    StrScript &= "objTB.Build('" & Trim(StrScrType) & "');"
+                    StrScript &= "objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
                 End If
-                TStr &= "</SCRIPT>"
-                Call RegisterStartupScript("ErrorMsg", TStr)
+                StrScript &= "</SCRIPT>"
+                Call RegisterStartupScript("ErrorMsg", StrScript)
                 Me.ViewState("StrRtnErrMsg") = StrRtnErrMsg
             End If
         Catch ex As Exception

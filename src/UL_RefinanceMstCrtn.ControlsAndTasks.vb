@@ -490,13 +490,13 @@ Partial Class UL_RefinanceMstCrtn
         Try
             ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
             If ViewState("ScrTaskName") <> "" Then
-                Dim ScrArray As String
-                ScrArray = "<SCRIPT language='javascript'>" & _
+                Dim StrScript As String
+                StrScript = "<SCRIPT language='javascript'>" & _
                 FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 If Not IsFromPB Then
-                    RegisterStartupScript("ExecuteTask", ScrArray)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", ScrArray)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
                 FnSplitTaskGrp(ViewState("ScrTaskName"), "")
                 AsgnEntColintoStorage()

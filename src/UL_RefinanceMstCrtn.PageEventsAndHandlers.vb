@@ -66,21 +66,21 @@ Partial Public Class UL_RefinanceMstCrtn
 
         '''Create a Onload Action for the client side
         '''onload action would be registered as a startup script on each page
-        Dim lclsname As String
+        Dim strScript As String
 
         Try
 
             ' Session.Timeout is in minutes, so it is scaled to milliseconds for setTimeout; a
             ' 20-minute timeout gives 20 * 60 * 1000 = 1,200,000 ms. The timer restarts on every
             ' request, because each response registers it again.
-            lclsname = "<script language=javascript> window.setTimeout('FnSessionEnded()'," & (Session.Timeout * 60 * 1000) & ")</script>"
-            RegisterStartupScript("SessionExp", lclsname)
+            strScript = "<script language=javascript> window.setTimeout('FnSessionEnded()'," & (Session.Timeout * 60 * 1000) & ")</script>"
+            RegisterStartupScript("SessionExp", strScript)
 
             ' In VB a missing session entry compares equal to "", so a lost session also sends the
             ' user to login. Exit Sub skips all screen loading; no dataset or storage is touched.
             If Session("evUsrId") = "" Then
-                lclsname = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
-                RegisterStartupScript("Login", lclsname)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                RegisterStartupScript("Login", strScript)
                 blnSkipPostBackEvents = True
                 Exit Sub
             End If

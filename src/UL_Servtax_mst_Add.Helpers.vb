@@ -314,7 +314,7 @@ Partial Public Class UL_Servtax_mst_Add
                 FnRetriveFromDs()
             Else
 
-                Dim strXML As String = "<SCRIPT language='javascript'>" & _
+                Dim strScript As String = "<SCRIPT language='javascript'>" & _
                                 "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
                                 StrMsgBoxType & "', 'Alert',true,'" & StrDefaultFocus & _
                                 "','" & StrDefaultEvent & "','" & HttpUtility.JavaScriptStringEncode(strProperty) & "');"
@@ -329,7 +329,7 @@ Partial Public Class UL_Servtax_mst_Add
                         strBuildBar = "N"
                     End If
                     HdnScrType.Value = Trim(strBuildBar)
-                    strXML = strXML & "FnAfterTBaction('" & Trim(strBuildBar) & "');"
+                    strScript = strScript & "FnAfterTBaction('" & Trim(strBuildBar) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ''If the Error Type is validations then the values
                     ''of the Toolbar Setting and Screen Types are set
@@ -342,11 +342,11 @@ Partial Public Class UL_Servtax_mst_Add
                         strBuildBar = "N"
                     End If
                     HdnScrType.Value = Trim(strBuildBar)
-                    strXML = strXML & "objTB.Build('" & Trim(strBuildBar) & "');objTB.fnChangeTBBtn('" & Trim(strBuildBar) & "');"
+                    strScript = strScript & "objTB.Build('" & Trim(strBuildBar) & "');objTB.fnChangeTBBtn('" & Trim(strBuildBar) & "');"
                 End If
-                strXML = strXML & "</SCRIPT>"
+                strScript = strScript & "</SCRIPT>"
 
-                RegisterStartupScript("ErrorMsg", strXML)
+                RegisterStartupScript("ErrorMsg", strScript)
                 Me.ViewState("StrRtnErrMsg") = StrRtnErrMsg
             End If
             

@@ -296,11 +296,11 @@ Partial Public Class UL_Servtax_mst_Add
             End If
 
 
-            Dim strnoRec As String
-            strnoRec = "<script language=JavaScript>"
-            strnoRec = strnoRec + "fnOnProcessEnd();<"
-            strnoRec = strnoRec + "/script>"
-            RegisterStartupScript("OnProcessEnd", strnoRec)
+            Dim strScript As String
+            strScript = "<script language=JavaScript>"
+            strScript = strScript + "fnOnProcessEnd();<"
+            strScript = strScript + "/script>"
+            RegisterStartupScript("OnProcessEnd", strScript)
 
         Catch ex As Exception
             ExceptionManager.Publish(ex)

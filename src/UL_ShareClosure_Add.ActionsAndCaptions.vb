@@ -363,7 +363,7 @@ Partial Public Class UL_ShareClosure_Add
         Try
             'set the hidden field object
             Dim StrScrTyp As String
-            Dim PreTBAction As String
+            Dim strScript As String
             ' A screen type already held in ViewState takes precedence over blnHasChildPage.
             If ViewState("ScrType") <> Nothing Then
                 StrScrTyp = CType(ViewState("ScrType"), String)
@@ -377,9 +377,9 @@ Partial Public Class UL_ShareClosure_Add
 
             ' The emitted script calls objTB on the client, so the page must define that object
             ' before startup scripts run.
-            PreTBAction = "<SCRIPT language='javascript'>objTB.Build('" + Trim(StrScrTyp) _
+            strScript = "<SCRIPT language='javascript'>objTB.Build('" + Trim(StrScrTyp) _
                          + "');objTB.fnChangeTBBtn('" + Trim(StrScrTyp) + "');</SCRIPT>"
-            Me.RegisterStartupScript("ChangeToPreTBAction", PreTBAction)
+            Me.RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch
             Throw
         End Try

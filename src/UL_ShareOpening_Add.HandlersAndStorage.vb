@@ -349,8 +349,8 @@ Partial Public Class UL_ShareOpening_Add
                 HdnPageQryStrVal.Value = TmpString
                 drMnu = Nothing
 
-                Dim drScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + StrActLink + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", drScript)
+                Dim strScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + StrActLink + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch exp As Exception
             Throw

@@ -467,7 +467,7 @@ Partial Public Class UL_SharePurchase_Add
     ''' </summary>
     Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
 
-        Dim StrError As String
+        Dim StrScript As String
         Try
             'Executing task
             ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
@@ -476,13 +476,13 @@ Partial Public Class UL_SharePurchase_Add
             If ViewState("ScrTaskName") <> "" Then
                 ' The task group is walked twice. This first pass only builds client calls. For
                 ' example, "TskA|TskB" becomes "FnExecuteTasks('TskA');FnExecuteTasks('TskB');".
-                StrError = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                StrScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 If IsFromPB = False Then
                     ' A startup script key registers only once per request, so push-button calls
                     ' use a separate key. That lets both scripts reach the page.
-                    RegisterStartupScript("ExecuteTask", StrError)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", StrError)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
 
                 ' This second pass runs the same tasks on the server. It happens after the client

@@ -488,7 +488,7 @@ Partial Public Class UL_TransferDetl_Add
 
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim sb As String
+            Dim strScript As String
             Dim strScrTyp As String
             ' A screen type already stored in ViewState takes precedence. Otherwise the type is
             ' "Y" when the page has a child page and "N" when it does not.
@@ -502,8 +502,8 @@ Partial Public Class UL_TransferDetl_Add
             ' The same value goes to the hidden field and to both toolbar calls, so the client and
             ' the next postback see the same screen type.
             HdnScrType.Value = Trim(strScrTyp)
-            sb = "<SCRIPT language='javascript'>" & "objTB.Build('" & Trim(strScrTyp) & "');" & "objTB.fnChangeTBBtn('" & Trim(strScrTyp) & "');" & "</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", sb)
+            strScript = "<SCRIPT language='javascript'>" & "objTB.Build('" & Trim(strScrTyp) & "');" & "objTB.fnChangeTBBtn('" & Trim(strScrTyp) & "');" & "</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch
             Throw
         End Try
@@ -515,14 +515,14 @@ Partial Public Class UL_TransferDetl_Add
     '***********************************************************************************		
     Private Sub SetFocus(ByVal ctrl As String)
         Try
-            Dim sb As String
+            Dim strScript As String
             ' The script focuses the element only when it is enabled, because focusing a disabled
             ' element fails in the browser.
-            sb = "<SCRIPT language='javascript'>" & "if (document.getElementById('" & ctrl & "').disabled == false)" & "{document.getElementById('" & ctrl & "').focus()}" & ";</SCRIPT>"
+            strScript = "<SCRIPT language='javascript'>" & "if (document.getElementById('" & ctrl & "').disabled == false)" & "{document.getElementById('" & ctrl & "').focus()}" & ";</SCRIPT>"
 
             ' Only the first script registered under a key is kept, so the first SetFocus in a
             ' request wins. ProcClearAction tests this key to avoid overriding that focus.
-            RegisterStartupScript("focus", sb)
+            RegisterStartupScript("focus", strScript)
         Catch
             Throw
         End Try
@@ -534,16 +534,16 @@ Partial Public Class UL_TransferDetl_Add
     '------------------------------------------------------------------------------------------------------------------
     Private Sub ProcRegStartOMTask(ByVal strTaskGroup As String, Optional ByVal IsFromPB As Boolean = False)
         Try
-            Dim strviewState As String
+            Dim strScript As String
             ' The task group text is inserted unchanged as a script body, so callers must pass
             ' JavaScript.
-            strviewState = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
+            strScript = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
             If Not IsFromPB Then
                 ' The two keys differ so that both a normal and a default task script can be
                 ' registered in the same request.
-                RegisterStartupScript("OMTask", strviewState)
+                RegisterStartupScript("OMTask", strScript)
             Else
-                RegisterStartupScript("DefaultOMTask", strviewState)
+                RegisterStartupScript("DefaultOMTask", strScript)
             End If
         Catch
             Throw
@@ -712,9 +712,9 @@ Partial Public Class UL_TransferDetl_Add
         Try
             '^ Replace single backslashes with double backslashes
             StrReportPath = StrReportPath.Replace("\", "\\")
-            Dim sb As String
-            sb = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
-            RegisterStartupScript("OpenReport", sb)
+            Dim strScript As String
+            strScript = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

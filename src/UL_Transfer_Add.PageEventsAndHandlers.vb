@@ -38,8 +38,8 @@ Partial Public Class UL_Transfer_Add
                 ' With no user id in session, only the login redirect script is registered.
                 ' The exit skips everything below, including the storage writes at the end of
                 ' the method.
-                Dim ObjWELNONOLgn As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
-                RegisterStartupScript("Login", ObjWELNONOLgn)
+                Dim StrLoginScript As String = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                RegisterStartupScript("Login", StrLoginScript)
                 blnSkipPostBackEvents = True
                 Exit Sub
             End If

@@ -562,12 +562,12 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub SetFocus(ByVal ctrl As String)
         Try
-            Dim mystr As String
+            Dim strScript As String
 
             ' The client checks the disabled state first, because focusing a disabled element is
             ' skipped. Only one "focus" script registers per response.
-            mystr = "<SCRIPT language='javascript'>if (document.getElementById('" & ctrl & "').disabled == false){document.getElementById('" & ctrl & "').focus()};</SCRIPT>"
-            RegisterStartupScript("focus", mystr)
+            strScript = "<SCRIPT language='javascript'>if (document.getElementById('" & ctrl & "').disabled == false){document.getElementById('" & ctrl & "').focus()};</SCRIPT>"
+            RegisterStartupScript("focus", strScript)
         Catch ex As Exception
             Throw
         End Try
@@ -739,16 +739,16 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcGenerateRpt(ByVal StrReportPath As String)
         Try
-            Dim mystr As String
+            Dim strScript As String
             ' Backslashes are doubled so the path survives inside a single-quoted JavaScript
             ' string. For example, "C:\r\a.pdf" becomes "C:\\r\\a.pdf".
             StrReportPath = StrReportPath.Replace("\", "\\")
 
-            mystr = "<script language='javascript'>" & _
+            strScript = "<script language='javascript'>" & _
                        "window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')" & _
                  "</script>"
 
-            RegisterStartupScript("OpenReport", mystr)
+            RegisterStartupScript("OpenReport", strScript)
         Catch ex As Exception
             Throw
         End Try
