@@ -218,13 +218,13 @@ Partial Public Class UL_Nach_mst_Add
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim StrErrScript, StrParentID As String
-            StrParentID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrErrScript, StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack() Then
                 ' Page_Load runs before PreRender and has already used the parent's entries, so
                 ' they are dropped here on the first render.
-                If Not Session(StrParentID & "PrntTlBarAXN") Is Nothing Then Session.Remove(StrParentID & "PrntTlBarAXN")
-                If Not Session(StrParentID & "CALLED") Is Nothing Then Session.Remove(StrParentID & "CALLED")
+                If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(StrScrId & "PrntTlBarAXN")
+                If Not Session(StrScrId & "CALLED") Is Nothing Then Session.Remove(StrScrId & "CALLED")
             End If
             ' The execute-task script is added only when no earlier handler registered it, to
             ' avoid registering it twice.

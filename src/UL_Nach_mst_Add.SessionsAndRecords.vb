@@ -112,13 +112,13 @@ Partial Public Class UL_Nach_mst_Add
 
     Private Function FnGetItAction()
         Try
-            Dim FncKey As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session entries, keyed by the SCR segment, must exist. The parent's toolbar
             ' action is recorded as evOprtnTag before the key fields and toolbar are loaded.
-            If Not (Session(FncKey & "PrntTlBarAXN") Is Nothing) Then
-                If Not (Session(FncKey & "CALLED") Is Nothing) Then
-                    FnChangeColValues("evOprtnTag", Session(FncKey & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(FncKey & "CALLED"))
+            If Not (Session(strScrId & "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(strScrId & "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

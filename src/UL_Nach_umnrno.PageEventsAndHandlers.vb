@@ -259,18 +259,18 @@ Partial Public Class UL_Nach_umnrno
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Try
             Dim StrCallFunc As String
-            Dim strCID As String
+            Dim strScrId As String
 
-            strCID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' These session keys are hand-offs from the parent screen for this page id. They
                 ' are dropped after the first load has used them so a later load does not act on
                 ' them again.
-                If Not Session(strCID + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strCID + "PrntTlBarAXN")
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId + "PrntTlBarAXN")
                 End If
-                If Not Session(strCID & "CALLED") Is Nothing Then
-                    Session.Remove(strCID & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 

@@ -63,10 +63,10 @@ Partial Class UL_Purchase_Add
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState("IsFromPostBack") = "False"
-                    Dim StrChildParnt As String
-                    StrChildParnt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(StrChildParnt + "EntColl") = Nothing
-                    Session(StrChildParnt + "Dsflds") = Nothing
+                    Dim StrScrId As String
+                    StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(StrScrId + "EntColl") = Nothing
+                    Session(StrScrId + "Dsflds") = Nothing
                 Else
 
                     If Not IsNothing(ViewState("IsFromEvent")) Then
@@ -370,14 +370,14 @@ Partial Class UL_Purchase_Add
 
     Private Sub AsgnDsfldsintoSession()
 
-        Dim strChildParnt As String
+        Dim strScrId As String
         Try
-            strChildParnt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strChildParnt + "Dsflds") Is Nothing Then
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId + "Dsflds") Is Nothing Then
                 'Store the fields dataset in the session
-                Session.Add(strChildParnt + "Dsflds", dsFlds)
+                Session.Add(strScrId + "Dsflds", dsFlds)
             Else
-                Session(strChildParnt + "Dsflds") = dsFlds
+                Session(strScrId + "Dsflds") = dsFlds
             End If
 
         Catch
@@ -387,11 +387,11 @@ Partial Class UL_Purchase_Add
 
     Private Sub GetDsfldsFrmSession()
 
-        Dim strChildParnt As String
+        Dim strScrId As String
         Try
-            strChildParnt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strChildParnt + "Dsflds") IsNot Nothing Then
-                dsFlds = Session(strChildParnt + "Dsflds")
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId + "Dsflds") IsNot Nothing Then
+                dsFlds = Session(strScrId + "Dsflds")
             End If
         Catch
             Throw

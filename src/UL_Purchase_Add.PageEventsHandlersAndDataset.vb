@@ -153,12 +153,12 @@ Partial Class UL_Purchase_Add
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript As String
-        Dim PrntQryStrID As String
+        Dim strScrId As String
         Try
-            PrntQryStrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                If Not Session(PrntQryStrID & "PrntTlBarAXN") Is Nothing Then Session.Remove(PrntQryStrID & "PrntTlBarAXN")
-                If Not Session(PrntQryStrID & "CALLED") Is Nothing Then Session.Remove(PrntQryStrID & "CALLED")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(strScrId & "PrntTlBarAXN")
+                If Not Session(strScrId & "CALLED") Is Nothing Then Session.Remove(strScrId & "CALLED")
             End If
             If Not IsStartupScriptRegistered("ExecuteTask") Then FnExecuteTask(True)
             If Me.ViewState("OMTaskGroup") <> Nothing Then ProcRegStartOMTask(Me.ViewState("OMTaskGroup"), False)

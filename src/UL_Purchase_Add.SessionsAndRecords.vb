@@ -142,13 +142,13 @@ Partial Public Class UL_Purchase_Add
     Private Function FnGetItAction()
 
         Try
-            Dim strPrntWinID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Session keys carry the parent window id (the second hidden segment) as a prefix.
             ' Both PrntTlBarAXN and CALLED must be present before the action is applied.
-            If Not (Session(strPrntWinID & "PrntTlBarAXN") Is Nothing) Then
-                If Not (Session(strPrntWinID & "CALLED") Is Nothing) Then
-                    FnChangeColValues("evOprtnTag", Session(strPrntWinID & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPrntWinID & "CALLED"))
+            If Not (Session(strScrId & "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(strScrId & "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

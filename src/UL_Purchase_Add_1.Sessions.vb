@@ -153,12 +153,12 @@ Partial Public Class UL_Purchase_Add_1
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript As String
-        Dim PrntQryStrID As String
+        Dim strScrId As String
         Try
-            PrntQryStrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                If Not Session(PrntQryStrID & "PrntTlBarAXN") Is Nothing Then Session.Remove(PrntQryStrID & "PrntTlBarAXN")
-                If Not Session(PrntQryStrID & "CALLED") Is Nothing Then Session.Remove(PrntQryStrID & "CALLED")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(strScrId & "PrntTlBarAXN")
+                If Not Session(strScrId & "CALLED") Is Nothing Then Session.Remove(strScrId & "CALLED")
             End If
             If Not IsStartupScriptRegistered("ExecuteTask") Then FnExecuteTask(True)
             If Me.ViewState("OMTaskGroup") <> Nothing Then ProcRegStartOMTask(Me.ViewState("OMTaskGroup"), False)
@@ -272,10 +272,10 @@ Partial Public Class UL_Purchase_Add_1
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState("IsFromPostBack") = "False"
-                    Dim StrChildParnt As String
-                    StrChildParnt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(StrChildParnt + "EntColl") = Nothing
-                    Session(StrChildParnt + "Dsflds") = Nothing
+                    Dim StrScrId As String
+                    StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(StrScrId + "EntColl") = Nothing
+                    Session(StrScrId + "Dsflds") = Nothing
                 Else
 
                     If Not IsNothing(ViewState("IsFromEvent")) Then
@@ -432,11 +432,11 @@ Partial Public Class UL_Purchase_Add_1
     Private Function FnGetItAction()
 
         Try
-            Dim strPrntWinID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(strPrntWinID & "PrntTlBarAXN") Is Nothing) Then
-                If Not (Session(strPrntWinID & "CALLED") Is Nothing) Then
-                    FnChangeColValues("evOprtnTag", Session(strPrntWinID & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPrntWinID & "CALLED"))
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(strScrId & "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(strScrId & "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

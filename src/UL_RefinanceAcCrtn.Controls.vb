@@ -202,10 +202,10 @@ Partial Public Class UL_RefinanceAcCrtn
 
     'The screen opened through Get It, or from a child's toolbar, runs the action left for it in the session.
     Private Function FnGetItAction()
-        Dim StrPrevPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-        If Not Session(StrPrevPage + "PrntTlBarAXN") Is Nothing AndAlso Not Session(StrPrevPage + "CALLED") Is Nothing Then
-            FnChangeColValues("evOprtnTag", Session(StrPrevPage + "PrntTlBarAXN"), False)
-            ProcRetKeyFldValFrmSes(Session(StrPrevPage + "CALLED"))
+        Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+        If Not Session(StrScrId + "PrntTlBarAXN") Is Nothing AndAlso Not Session(StrScrId + "CALLED") Is Nothing Then
+            FnChangeColValues("evOprtnTag", Session(StrScrId + "PrntTlBarAXN"), False)
+            ProcRetKeyFldValFrmSes(Session(StrScrId + "CALLED"))
         End If
     End Function
 

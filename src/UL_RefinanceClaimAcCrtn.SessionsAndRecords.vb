@@ -112,18 +112,18 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 
     Private Function FnGetItAction()
         Try
-            Dim strPrevPage As String
+            Dim strScrId As String
             'Bug 60499 - Child Parent IFrame Issue
-            strPrevPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Session keys are prefixed with the previous page name taken from part 2 of
             ' HdnPageQryStrVal, so each page has its own slots. Both keys must be present.
-            If Not (Session(strPrevPage + "PrntTlBarAXN")) Is Nothing Then
+            If Not (Session(strScrId + "PrntTlBarAXN")) Is Nothing Then
                 ' This block is called when page is called from child Tool Bar.
-                If Not Session(strPrevPage + "CALLED") Is Nothing Then
+                If Not Session(strScrId + "CALLED") Is Nothing Then
                     ' The parent's toolbar action must be in evOprtnTag before the key fields are
                     ' restored, because ProcRetKeyFldValFrmSes then runs FnToolbarActions.
-                    FnChangeColValues("evOprtnTag", Session(strPrevPage + "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPrevPage + "CALLED"))
+                    FnChangeColValues("evOprtnTag", Session(strScrId + "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId + "CALLED"))
                 End If
             End If
         Catch

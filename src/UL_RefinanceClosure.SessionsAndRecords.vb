@@ -84,14 +84,14 @@ Partial Public Class UL_RefinanceClosure
     ''' are restored because restoring them runs toolbar actions.
     ''' </summary>
     Private Function FnGetItAction()
-        Dim strHdnVal As String
+        Dim strScrId As String
         Try
 
-            strHdnVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strHdnVal & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strHdnVal & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strHdnVal & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strHdnVal & "CALLED"))
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

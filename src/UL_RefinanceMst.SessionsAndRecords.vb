@@ -73,18 +73,18 @@ Partial Public Class UL_RefinanceMst
 
     Private Function FnGetItAction()
         Try
-            Dim strCalled As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Nothing happens unless both the parent toolbar action and the CALLED keywords are in
             ' the session.
-            If Session(strCalled & "PrntTlBarAXN") Is Nothing Then
+            If Session(strScrId & "PrntTlBarAXN") Is Nothing Then
             Else
-                If Session(strCalled & "CALLED") Is Nothing Then
+                If Session(strScrId & "CALLED") Is Nothing Then
 
                 Else
                     ' The operation tag is set first because ProcRetKeyFldValFrmSes runs the
                     ' toolbar action straight after filling the key fields.
-                    FnChangeColValues("evOprtnTag", Session(strCalled & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strCalled & "CALLED"))
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

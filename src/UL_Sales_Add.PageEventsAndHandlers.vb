@@ -200,15 +200,15 @@ Partial Public Class UL_Sales_Add
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim strStartUpScriptt As String
-            Dim HdnVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
 
 
                 ' These page-keyed entries are removed after Load has used them, so they apply to
                 ' a single first load only.
-                If Not Session(HdnVal & "PrntTlBarAXN") Is Nothing Then Session.Remove(HdnVal & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(strScrId & "PrntTlBarAXN")
 
-                If Not Session(HdnVal & "CALLED") Is Nothing Then Session.Remove(HdnVal & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then Session.Remove(strScrId & "CALLED")
 
             End If
             ' FnExecuteTask is skipped here if something earlier in the request has already
@@ -378,9 +378,9 @@ Partial Public Class UL_Sales_Add
                     Session("BtnTriggered") = "BtnUp"
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
-                Dim HdnVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(HdnVal & "EntColl") = Nothing
-                Session(HdnVal & "Dsflds") = Nothing
+                Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId & "EntColl") = Nothing
+                Session(strScrId & "Dsflds") = Nothing
 
                 Exit Sub
             Else

@@ -129,17 +129,17 @@ Partial Public Class UL_Sales_Add
         Try
 
 
-            Dim StrCalling As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' Both session keys carry the calling screen (part 2 of the hidden field) as prefix.
             ' The parent action is restored only when both exist, and before the key fields, so
             ' the operation tag is set first.
-            If Not Session(StrCalling & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrCalling & "CALLED") Is Nothing Then
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
 
-                    FnChangeColValues("evOprtnTag", Session(StrCalling & "PrntTlBarAXN"), False)
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
 
-                    ProcRetKeyFldValFrmSes(Session(StrCalling & "CALLED"))
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
 
 
                 End If

@@ -267,20 +267,20 @@ Partial Public Class UL_Servtax_mst_Add
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim strPrntpage As String
+            Dim strScrId As String
 
-            strPrntpage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             If IsPostBack = False Then
 
                 ' The parent's toolbar action and CALLED flag are read during Page_Load of the
                 ' first request. They are removed here so a later first load does not replay them.
-                If Not (Session(strPrntpage & "PrntTlBarAXN") Is Nothing) Then
-                    Session.Remove(strPrntpage & "PrntTlBarAXN")
+                If Not (Session(strScrId & "PrntTlBarAXN") Is Nothing) Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
 
-                If Not (Session(strPrntpage & "CALLED") Is Nothing) Then
-                    Session.Remove(strPrntpage & "CALLED")
+                If Not (Session(strScrId & "CALLED") Is Nothing) Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 
@@ -435,11 +435,11 @@ Partial Public Class UL_Servtax_mst_Add
 
 
                     ViewState("IsFromPostBack") = "False"
-                    Dim strPrntpage As String
-                    strPrntpage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Dim strScrId As String
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-                    Session(strPrntpage & "EntColl") = Nothing
-                    Session(strPrntpage & "Dsflds") = Nothing
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 ElseIf Not IsNothing(ViewState("IsFromEvent")) Then
                     strBRErrFlg = ViewState("IsFromEvent").Split("#")

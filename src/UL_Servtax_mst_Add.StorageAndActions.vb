@@ -253,12 +253,12 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
     ''' </summary>
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim strPNm As String
-            strPNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPNm & "EntColl") Is Nothing Then
-                Session.Add(strPNm & "EntColl", ColnEntVar)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(strPNm & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
 
         Catch ex As Exception
@@ -271,10 +271,10 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
     ''' </summary>
     Private Sub GetEntColFrmStorage()
         Try
-            Dim strPNm As String
-            strPNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPNm & "EntColl") IsNot Nothing Then
-                ColnEntVar = Session(strPNm & "EntColl")
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") IsNot Nothing Then
+                ColnEntVar = Session(strScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -288,12 +288,12 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
     ''' </summary>
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim strPNm As String
-            strPNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPNm & "Dsflds") Is Nothing Then
-                Session.Add(strPNm & "Dsflds", dsFlds)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(strPNm & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -305,10 +305,10 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
     ''' </summary>
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim strPNm As String
-            strPNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPNm & "Dsflds") IsNot Nothing Then
-                dsFlds = Session(strPNm & "Dsflds")
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") IsNot Nothing Then
+                dsFlds = Session(strScrId & "Dsflds")
             End If
         Catch ex As Exception
             Throw

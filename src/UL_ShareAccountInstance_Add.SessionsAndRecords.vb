@@ -129,15 +129,15 @@ Partial Public Class UL_ShareAccountInstance_Add
     ''' </summary>
     Private Function FnGetItAction()
         Try
-            Dim PgStack As String
-            PgStack = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session entries must exist under this page-stack prefix. The operation tag is
             ' set first so it is already in place when ProcRetKeyFldValFrmSes starts the toolbar
             ' action.
-            If Not Session(PgStack & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(PgStack & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(PgStack & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(PgStack & "CALLED"))
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

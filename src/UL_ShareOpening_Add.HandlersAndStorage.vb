@@ -42,10 +42,10 @@ Partial Public Class UL_ShareOpening_Add
                 ProcBtnUp() '14236
                 If IsChildPage = True Then Session("BtnTriggered") = "BtnUp"
                 ViewState("IsFromPostBack") = "False"
-                Dim StrCurrPageState As String
-                StrCurrPageState = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(StrCurrPageState + "EntColl") = Nothing
-                Session(StrCurrPageState + "Dsflds") = Nothing
+                Dim StrScrId As String
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(StrScrId + "EntColl") = Nothing
+                Session(StrScrId + "Dsflds") = Nothing
                 Exit Sub
             End If
 

@@ -311,10 +311,10 @@ Partial Public Class UL_ShareSales_Add
                 ProcBtnUp()
                 If IsChildPage = True Then Session("BtnTriggered") = "BtnUp"
                 ViewState("IsFromPostBack") = "False"
-                Dim StrCurrPageState As String
-                StrCurrPageState = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(StrCurrPageState + "EntColl") = Nothing
-                Session(StrCurrPageState + "Dsflds") = Nothing
+                Dim StrScrId As String
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(StrScrId + "EntColl") = Nothing
+                Session(StrScrId + "Dsflds") = Nothing
                 Exit Sub
             End If
 

@@ -168,17 +168,17 @@ Partial Public Class UL_TransferDetl_Add
     '*******************************************************************************
     Private Function FnGetItAction()
         Try
-            Dim StrTemp As String
-            StrTemp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys are prefixed with the screen part of the hidden value, so each
             ' screen reads only its own parent entries. Both keys must be present before anything
             ' is restored.
-            If Not Session(StrTemp & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrTemp & "CALLED") Is Nothing Then
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
                     ' The operation tag is set before the key fields are restored, because
                     ' restoring also runs the toolbar actions.
-                    FnChangeColValues("evOprtnTag", Session(StrTemp & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(StrTemp & "CALLED"))
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

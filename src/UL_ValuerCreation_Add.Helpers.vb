@@ -84,10 +84,10 @@ Partial Public Class UL_ValuerCreation_Add
     Private Function FnGetIt()
         Try
             Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
-            Dim strMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim GetColn As Collection = New Collection
             Dim strPagePath As String
-            GetColn = objUIFunctions.FnGetItCommon(StrGetIt, strMnuId, Session("evUsrId"), Session("evJobRole"))
+            GetColn = objUIFunctions.FnGetItCommon(StrGetIt, strScrId, Session("evUsrId"), Session("evJobRole"))
             If IsNothing(GetColn) Then
                 SetFocus("txtGetIt")
             Else
