@@ -557,13 +557,13 @@ Partial Public Class UL_Nach_umnrno
     '--- Assigning the Captions to Caption ID
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim StrPgNm As String
+            Dim StrMenuId As String
 
-            StrPgNm = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "UMNRNO Difference", "PGCaption", objTdll.FNReadResource(StrPgNm & "_PGCaption", strlang, "CAPTION"))
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "UMNRNO Difference", "PGCaption", objTdll.FNReadResource(StrMenuId & "_PGCaption", strlang, "CAPTION"))
 
-            LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(StrPgNm & "_Purpose", strlang, "CAPTION"))
-            LFILFilePath.Text = FnAsgnCaptn(xmlDoc, "FilePath", "FilePath", objTdll.FNReadResource(StrPgNm & "_FilePath", strlang, "CAPTION"))
+            LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(StrMenuId & "_Purpose", strlang, "CAPTION"))
+            LFILFilePath.Text = FnAsgnCaptn(xmlDoc, "FilePath", "FilePath", objTdll.FNReadResource(StrMenuId & "_FilePath", strlang, "CAPTION"))
         Catch
             Throw
         End Try

@@ -702,30 +702,30 @@ Partial Public Class UL_PritaLixIssue_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strScrId As String
-            strScrId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             ' Each caption gets a default text, the XML key, and a resource read by "<first hidden
             ' field>_<key>" in strlang. For a first field "M1", the key is "M1_BrID".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(strScrId & "_PGCaption", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strScrId & "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strScrId & "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(strScrId & "_InsGrpID", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId & "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(strMenuId & "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(strMenuId & "_InsGrpID", strlang, "CAPTION"))
 
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strScrId & "_AcctID", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(strScrId & "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(strScrId & "_BusnDt", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strScrId & "_CHKForIDH", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(strMenuId & "_AcctID", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(strMenuId & "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(strMenuId & "_BusnDt", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(strMenuId & "_CHKForIDH", strlang, "CAPTION"))
 
 
-            LTXTBRSPrdId.Text = FnAsgnCaptn(xmlDoc, "MemberID", "BRSPrdId", objTdll.FNReadResource(strScrId & "_BRSPrdId", strlang, "CAPTION"))
-            LTXTBRSAcctID.Text = FnAsgnCaptn(xmlDoc, "DD Amount", "BRSAcctID", objTdll.FNReadResource(strScrId & "_BRSAcctID", strlang, "CAPTION"))
+            LTXTBRSPrdId.Text = FnAsgnCaptn(xmlDoc, "MemberID", "BRSPrdId", objTdll.FNReadResource(strMenuId & "_BRSPrdId", strlang, "CAPTION"))
+            LTXTBRSAcctID.Text = FnAsgnCaptn(xmlDoc, "DD Amount", "BRSAcctID", objTdll.FNReadResource(strMenuId & "_BRSAcctID", strlang, "CAPTION"))
 
-            LTXTCheqNo.Text = FnAsgnCaptn(xmlDoc, "Cheque No", "CheqNo", objTdll.FNReadResource(strScrId & "_CheqNo", strlang, "CAPTION"))
-            LTTDInstrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Cheque Date", "InstrDt", objTdll.FNReadResource(strScrId & "_InstrDt", strlang, "CAPTION"))
+            LTXTCheqNo.Text = FnAsgnCaptn(xmlDoc, "Cheque No", "CheqNo", objTdll.FNReadResource(strMenuId & "_CheqNo", strlang, "CAPTION"))
+            LTTDInstrDt_TEXT.Text = FnAsgnCaptn(xmlDoc, "Cheque Date", "InstrDt", objTdll.FNReadResource(strMenuId & "_InstrDt", strlang, "CAPTION"))
 
             ' The resource key suffix here is "DistTo", while the XML key is "InFavourOf". They
             ' are looked up independently.
-            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "InFavourOf", "InFavourOf", objTdll.FNReadResource(strScrId & "_DistTo", strlang, "CAPTION"))
+            LTXTDistTo.Text = FnAsgnCaptn(xmlDoc, "InFavourOf", "InFavourOf", objTdll.FNReadResource(strMenuId & "_DistTo", strlang, "CAPTION"))
 
 
 

@@ -412,10 +412,10 @@ Partial Public Class UL_RefinanceClosure
     End Sub
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim StrDefaultCaption As String
+        Dim StrMenuId As String
 
         Try
-            StrDefaultCaption = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Catch
             Throw
         End Try

@@ -405,17 +405,17 @@ Partial Public Class UL_Selling_Add
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
 
-            Dim PGID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim MenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ' Each label gets its text from FnAsgnCaptn with an English default, the field key and
-            ' a resource read under the key "<page id>_<field key>".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(PGID + "_PGCaption", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(PGID + "_BrID", strlang, "CAPTION"))
-            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(PGID + "_CyID", strlang, "CAPTION"))
-            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(PGID + "_InsGrpID", strlang, "CAPTION"))
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(PGID + "_AcctID", strlang, "CAPTION"))
-            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(PGID + "_OprID", strlang, "CAPTION"))
-            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(PGID + "_BusnDt", strlang, "CAPTION"))
-            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(PGID + "_CHKForIDH", strlang, "CAPTION"))
+            ' a resource read under the key "<menu id>_<field key>".
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Internal Account Transaction", "PGCaption", objTdll.FNReadResource(MenuId + "_PGCaption", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(MenuId + "_BrID", strlang, "CAPTION"))
+            LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ID", "CyID", objTdll.FNReadResource(MenuId + "_CyID", strlang, "CAPTION"))
+            LTTNInsGrpID.Text = FnAsgnCaptn(xmlDoc, "Transactions ID", "InsGrpID", objTdll.FNReadResource(MenuId + "_InsGrpID", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AcctID", objTdll.FNReadResource(MenuId + "_AcctID", strlang, "CAPTION"))
+            LTXTOprID.Text = FnAsgnCaptn(xmlDoc, "Business Operation", "OprID", objTdll.FNReadResource(MenuId + "_OprID", strlang, "CAPTION"))
+            LLBLBusnDt.Text = FnAsgnCaptn(xmlDoc, "Business Date", "BusnDt", objTdll.FNReadResource(MenuId + "_BusnDt", strlang, "CAPTION"))
+            LCHKCHKForIDH.Text = FnAsgnCaptn(xmlDoc, "Fetch Transactions", "CHKForIDH", objTdll.FNReadResource(MenuId + "_CHKForIDH", strlang, "CAPTION"))
         Catch
             Throw
         End Try

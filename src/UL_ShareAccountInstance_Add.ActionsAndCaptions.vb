@@ -360,41 +360,41 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strPageCode As String
-            strPageCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             ' Each resource key is segment 1 plus "_" plus the field name. For example,
             ' segment 1 "SA" gives "SA_PGCaption".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Account Instance", "PGCaption", objTdll.FNReadResource(strPageCode + "_" + "PGCaption", strlang, "CAPTION"))
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Share Account Instance", "PGCaption", objTdll.FNReadResource(strMenuId + "_" + "PGCaption", strlang, "CAPTION"))
 
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strPageCode + "_" + "BrID", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId + "_" + "BrID", strlang, "CAPTION"))
 
-            LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Member Type", "PrdID", objTdll.FNReadResource(strPageCode + "_" + "PrdID", strlang, "CAPTION"))
+            LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Member Type", "PrdID", objTdll.FNReadResource(strMenuId + "_" + "PrdID", strlang, "CAPTION"))
 
-            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Member Id", "AcctID", objTdll.FNReadResource(strPageCode + "_" + "AcctID", strlang, "CAPTION"))
-
-
-            LTXTCusID.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusID", objTdll.FNReadResource(strPageCode + "_" + "CusID", strlang, "CAPTION"))
-
-            LCBOAcctCyID.Text = FnAsgnCaptn(xmlDoc, "Currency Id", "AcctCyID", objTdll.FNReadResource(strPageCode + "_" + "AcctCyID", strlang, "CAPTION"))
+            LTXTAcctID.Text = FnAsgnCaptn(xmlDoc, "Member Id", "AcctID", objTdll.FNReadResource(strMenuId + "_" + "AcctID", strlang, "CAPTION"))
 
 
-            LLBLWhetherRepatriate.Text = FnAsgnCaptn(xmlDoc, "Whether Repatriate", "WhetherRepatriate", objTdll.FNReadResource(strPageCode + "_" + "WhetherRepatriate", strlang, "CAPTION"))
+            LTXTCusID.Text = FnAsgnCaptn(xmlDoc, "Customer/Folio NO", "CusID", objTdll.FNReadResource(strMenuId + "_" + "CusID", strlang, "CAPTION"))
+
+            LCBOAcctCyID.Text = FnAsgnCaptn(xmlDoc, "Currency Id", "AcctCyID", objTdll.FNReadResource(strMenuId + "_" + "AcctCyID", strlang, "CAPTION"))
 
 
-            LTXTRepatriateCountry.Text = FnAsgnCaptn(xmlDoc, "Repatriate Country", "RepatriateCountry", objTdll.FNReadResource(strPageCode + "_" + "RepatriateCountry", strlang, "CAPTION"))
+            LLBLWhetherRepatriate.Text = FnAsgnCaptn(xmlDoc, "Whether Repatriate", "WhetherRepatriate", objTdll.FNReadResource(strMenuId + "_" + "WhetherRepatriate", strlang, "CAPTION"))
 
 
-            LTTDDtOfLeaving_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Leaving", "DtOfLeaving", objTdll.FNReadResource(strPageCode + "_" + "DtOfLeaving", strlang, "CAPTION"))
-
-            LTTDDtOfLandingIndia_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Landing", "DtOfLandingIndia", objTdll.FNReadResource(strPageCode + "_" + "DtOfLandingIndia", strlang, "CAPTION"))
-
-            LTXTPlaceOfLanding.Text = FnAsgnCaptn(xmlDoc, "Place Of Landing", "PlaceOfLanding", objTdll.FNReadResource(strPageCode + "_" + "PlaceOfLanding", strlang, "CAPTION"))
+            LTXTRepatriateCountry.Text = FnAsgnCaptn(xmlDoc, "Repatriate Country", "RepatriateCountry", objTdll.FNReadResource(strMenuId + "_" + "RepatriateCountry", strlang, "CAPTION"))
 
 
-            LTXTConstituent.Text = FnAsgnCaptn(xmlDoc, "Constituent", "Constituent", objTdll.FNReadResource(strPageCode + "_" + "Constituent", strlang, "CAPTION"))
+            LTTDDtOfLeaving_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Leaving", "DtOfLeaving", objTdll.FNReadResource(strMenuId + "_" + "DtOfLeaving", strlang, "CAPTION"))
 
-            LMULRemarks.Text = FnAsgnCaptn(xmlDoc, "Remarks", "Remarks", objTdll.FNReadResource(strPageCode + "_" + "Remarks", strlang, "CAPTION"))
+            LTTDDtOfLandingIndia_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Landing", "DtOfLandingIndia", objTdll.FNReadResource(strMenuId + "_" + "DtOfLandingIndia", strlang, "CAPTION"))
+
+            LTXTPlaceOfLanding.Text = FnAsgnCaptn(xmlDoc, "Place Of Landing", "PlaceOfLanding", objTdll.FNReadResource(strMenuId + "_" + "PlaceOfLanding", strlang, "CAPTION"))
+
+
+            LTXTConstituent.Text = FnAsgnCaptn(xmlDoc, "Constituent", "Constituent", objTdll.FNReadResource(strMenuId + "_" + "Constituent", strlang, "CAPTION"))
+
+            LMULRemarks.Text = FnAsgnCaptn(xmlDoc, "Remarks", "Remarks", objTdll.FNReadResource(strMenuId + "_" + "Remarks", strlang, "CAPTION"))
 
 
         Catch

@@ -505,7 +505,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim Strpagectlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim xmlndPageCtlCaption As XmlNodeList
         Dim icount As Integer
         Dim strxpNode As String
@@ -513,7 +513,7 @@ Partial Public Class UL_SuplBillUpdation_Add
 
         Try
             For icount = 0 To DView.Count - 1
-                strxpNode = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView(icount)("Name")), Strpagectlname.Length + 2) & "']/PageCtlName"
+                strxpNode = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView(icount)("Name")), StrPrefix.Length + 2) & "']/PageCtlName"
                 xmlndparent = xmlDoc.SelectSingleNode(strxpNode)
 
                 ' Controls with no matching PageCtlName in the XML are skipped. Only the first
