@@ -544,25 +544,25 @@ Partial Public Class UL_Purchase_Add
     ''' </summary>
     Private Sub FnChangeToPreTBAction()
         Dim StrScript As String
-        Dim strStyle As String
+        Dim strScrType As String
         Try
             ' ViewState returns an Object, and the comparison with Nothing is late-bound. An empty
             ' string counts as equal to Nothing, so an empty ScrType falls through to the
             ' child-page test.
             If ViewState("ScrType") <> Nothing Then
-                strStyle = ViewState("ScrType")
+                strScrType = ViewState("ScrType")
             ElseIf blnHasChildPage Then
-                strStyle = "Y"
+                strScrType = "Y"
             Else
-                strStyle = "N"
+                strScrType = "N"
             End If
-            HdnScrType.Value = Trim(strStyle)
+            HdnScrType.Value = Trim(strScrType)
 
 
 
             ' The same style letter (Y when there is a child page, N otherwise) is passed to both
             ' toolbar calls and also kept in HdnScrType.
-            StrScript = "<SCRIPT language='javascript'>objTB.Build('" + Trim(strStyle) + "');objTB.fnChangeTBBtn('" + Trim(strStyle) + "');</SCRIPT>"
+            StrScript = "<SCRIPT language='javascript'>objTB.Build('" + Trim(strScrType) + "');objTB.fnChangeTBBtn('" + Trim(strScrType) + "');</SCRIPT>"
 
             RegisterStartupScript("ChangeToPreTBAction", StrScript)
         Catch ex As Exception

@@ -223,25 +223,25 @@ Partial Public Class UL_Purchase_Add_1
     Private Sub fnChangeToPreTBAction()
         Try
             Dim strScript As String
-            Dim strTableID As String
+            Dim strScrType As String
             Dim strScriptParts() As String
             ' A screen type already kept in ViewState overrides the default. Otherwise the type is
             ' "Y" when the page has a child page and "N" when it does not.
             If ViewState("ScrType") <> Nothing Then
-                strTableID = ViewState("ScrType")
+                strScrType = ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    strTableID = "Y"
+                    strScrType = "Y"
                 Else
-                    strTableID = "N"
+                    strScrType = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(strTableID)
+            HdnScrType.Value = Trim(strScrType)
             ReDim strScriptParts(4)
             strScriptParts(0) = "<SCRIPT language='javascript'>objTB.Build('"
-            strScriptParts(1) = Trim(strTableID)
+            strScriptParts(1) = Trim(strScrType)
             strScriptParts(2) = "');objTB.fnChangeTBBtn('"
-            strScriptParts(3) = Trim(strTableID)
+            strScriptParts(3) = Trim(strScrType)
             strScriptParts(4) = "');</SCRIPT>"
             ' With type "Y" the script is objTB.Build('Y');objTB.fnChangeTBBtn('Y'). The same
             ' value is copied to HdnScrType for the client.

@@ -285,22 +285,22 @@ Partial Public Class UL_RefinanceClosure
     Private Sub FnChangeToPreTBAction()
         Try
             Dim StrPreTBScript As String
-            Dim StrPTBAction As String
+            Dim StrScrType As String
 
             ' A screen type stored in view state takes precedence; otherwise the mode is "Y" with
             ' a child page and "N" without one.
             If Me.ViewState("ScrType") <> Nothing Then
-                StrPTBAction = Me.ViewState("ScrType")
+                StrScrType = Me.ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    StrPTBAction = "Y"
+                    StrScrType = "Y"
                 Else
-                    StrPTBAction = "N"
+                    StrScrType = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(StrPTBAction)
+            HdnScrType.Value = Trim(StrScrType)
 
-            StrPreTBScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrPTBAction) & "');objTB.fnChangeTBBtn('" & Trim(StrPTBAction) & "');</SCRIPT>"
+            StrPreTBScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", StrPreTBScript)
         Catch
             Throw

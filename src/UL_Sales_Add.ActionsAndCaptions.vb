@@ -164,21 +164,21 @@ Partial Public Class UL_Sales_Add
     End Sub
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim StrRegPreTB, sbtype As String
+            Dim StrRegPreTB, strScrType As String
             ' A screen type stored in ViewState wins; otherwise it is "Y" only when a child page
             ' exists.
             If ViewState("ScrType") <> Nothing Then
-                sbtype = ViewState("ScrType")
+                strScrType = ViewState("ScrType")
             Else
                 If blnHasChildPage Then
-                    sbtype = "Y"
+                    strScrType = "Y"
                 Else
-                    sbtype = "N"
+                    strScrType = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(sbtype)
-            StrRegPreTB = "<SCRIPT language='javascript'>objTB.Build('" & Trim(sbtype) & "');" & _
-                          "objTB.fnChangeTBBtn('" & Trim(sbtype) & "');" & _
+            HdnScrType.Value = Trim(strScrType)
+            StrRegPreTB = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');" & _
+                          "objTB.fnChangeTBBtn('" & Trim(strScrType) & "');" & _
                           "</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", StrRegPreTB)
         Catch

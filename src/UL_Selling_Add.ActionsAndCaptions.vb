@@ -199,25 +199,25 @@ Partial Public Class UL_Selling_Add
         Try
 
             Dim vStrScriptlet As String
-            Dim vStrPrevTB As String
+            Dim strScrTyp As String
 
             ' A screen type kept in ViewState takes precedence. Otherwise "Y" or "N" is chosen by
             ' whether the page has a child page.
             If (ViewState("ScrType") <> Nothing) Then
 
-                vStrPrevTB = ViewState("ScrType")
+                strScrTyp = ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    vStrPrevTB = "Y"
+                    strScrTyp = "Y"
                 Else
-                    vStrPrevTB = "N"
+                    strScrTyp = "N"
                 End If
             End If
 
             ' The same value is mirrored into a hidden field and passed to the client toolbar
             ' script.
-            HdnScrType.Value = Trim(vStrPrevTB)
-            vStrScriptlet = "<SCRIPT language='javascript'>objTB.Build('" + Trim(vStrPrevTB) + "');objTB.fnChangeTBBtn('" + Trim(vStrPrevTB) + "');</SCRIPT>"
+            HdnScrType.Value = Trim(strScrTyp)
+            vStrScriptlet = "<SCRIPT language='javascript'>objTB.Build('" + Trim(strScrTyp) + "');objTB.fnChangeTBBtn('" + Trim(strScrTyp) + "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", vStrScriptlet)
         Catch
             Throw

@@ -272,7 +272,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             Dim XDoc As XmlDocument = New XmlDocument
             XDoc.LoadXml(StrRtnErrMsg)
             Dim XRoot As System.Xml.XmlNode
-            Dim StrBtnType, StrDefFocus, StrDefEvent, StrPAckTyp As String
+            Dim StrBtnType, StrDefFocus, StrDefEvent, StrScrType As String
             XRoot = XDoc.SelectSingleNode("ERRMSG")
             'get message Box Parameters 
             If XRoot.SelectNodes("MSGBOXSET").Count > 0 Then
@@ -318,20 +318,20 @@ Partial Public Class UL_ShareAccountInstance_Add
                 'therefore we are accessing the type of Screen from stored screen type.
 
                 If Me.ViewState("ScrType") <> Nothing Then
-                    StrPAckTyp = CType(Me.ViewState("ScrType"), String)
+                    StrScrType = CType(Me.ViewState("ScrType"), String)
                 Else
                     ''Here we are reching if viewstate is no effective for Screen
                     ''Means, there is no Child,
                     ''Set the Variable according to value of blnHasChildPage
                     If blnHasChildPage Then
-                        StrPAckTyp = "Y"
+                        StrScrType = "Y"
                     Else
-                        StrPAckTyp = "N"
+                        StrScrType = "N"
                     End If
                 End If
-                HdnScrType.Value = Trim(StrPAckTyp)
+                HdnScrType.Value = Trim(StrScrType)
                 'set focus to next control on ok keypress
-                StrScriptdetail = StrScriptdetail & "FnAfterTBaction('" & Trim(StrPAckTyp) & "');"
+                StrScriptdetail = StrScriptdetail & "FnAfterTBaction('" & Trim(StrScrType) & "');"
             ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 'Purpose     :	When Checker gives back the screen in modify mode, it goes to validations with its previous 
                 'toolbar action.
@@ -341,20 +341,20 @@ Partial Public Class UL_ShareAccountInstance_Add
                 ToolTxt.Value = Me.ViewState("PreTBAction")
 
                 If Me.ViewState("ScrType") <> Nothing Then
-                    StrPAckTyp = CType(Me.ViewState("ScrType"), String)
+                    StrScrType = CType(Me.ViewState("ScrType"), String)
                 Else
                     ''Here we are reching if viewstate is no effective for Screen
                     ''Means, there is no Child,
                     ''Set the Variable according to value of blnHasChildPage
                     If blnHasChildPage Then
-                        StrPAckTyp = "Y"
+                        StrScrType = "Y"
                     Else
-                        StrPAckTyp = "N"
+                        StrScrType = "N"
                     End If
 
                 End If
-                HdnScrType.Value = Trim(StrPAckTyp)
-                StrScriptdetail = StrScriptdetail & "objTB.Build('" & Trim(StrPAckTyp) & "');objTB.fnChangeTBBtn('" & Trim(StrPAckTyp) & "');"
+                HdnScrType.Value = Trim(StrScrType)
+                StrScriptdetail = StrScriptdetail & "objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
             End If
 
             StrScriptdetail = StrScriptdetail & "</SCRIPT>"

@@ -306,19 +306,19 @@ Partial Public Class UL_ShareSales_Add
     Private Sub FnChangeToPreTBAction()
         Try
             Dim StrTmpScript As String
-            Dim StrToolTxt As String
+            Dim StrScrType As String
             ' An empty ScrType compares equal to Nothing, so it counts as unset. Otherwise "Y" is
             ' used when the page has a child page and "N" when it does not.
             If ViewState("ScrType") <> Nothing Then
-                StrToolTxt = ViewState("ScrType")
+                StrScrType = ViewState("ScrType")
             ElseIf blnHasChildPage Then
-                StrToolTxt = "Y"
+                StrScrType = "Y"
             Else
-                StrToolTxt = "N"
+                StrScrType = "N"
             End If
-            HdnScrType.Value = Trim(StrToolTxt)
+            HdnScrType.Value = Trim(StrScrType)
             ' Build and fnChangeTBBtn are both given the same screen type.
-            StrTmpScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrToolTxt) & "');objTB.fnChangeTBBtn('" & Trim(StrToolTxt) & "');</SCRIPT>"
+            StrTmpScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');</SCRIPT>"
             Me.RegisterStartupScript("ChangeToPreTBAction", StrTmpScript)
         Catch
             Throw

@@ -423,23 +423,23 @@ Partial Public Class UL_SuplBillUpdation_Add
     'Function for altering the toolbar buttons when pre-toolbar in VIEW mode and STANDALONE mode of PGUL page
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim tb As String
+            Dim strScrType As String
             Dim scr As String
             ' A screen type stored in ViewState takes precedence. Otherwise the toolbar type is
             ' "Y" when the page has a child page and "N" when it does not.
             If ViewState("ScrType") <> Nothing Then
-                tb = ViewState("ScrType")
+                strScrType = ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    tb = "Y"
+                    strScrType = "Y"
                 Else
-                    tb = "N"
+                    strScrType = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(tb)
+            HdnScrType.Value = Trim(strScrType)
             ' The same type is passed to Build and fnChangeTBBtn, and it is also kept in
             ' HdnScrType so the client can read it.
-            scr = "<SCRIPT language='javascript'>objTB.Build('" & Trim(tb) & "');objTB.fnChangeTBBtn('" & Trim(tb) & "');</SCRIPT>"
+            scr = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');objTB.fnChangeTBBtn('" & Trim(strScrType) & "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", scr)
         Catch
             Throw
