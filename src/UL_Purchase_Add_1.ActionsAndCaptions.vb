@@ -341,7 +341,7 @@ Partial Public Class UL_Purchase_Add_1
         Dim viewrel As DataRelation
         Try
             Dim dsMenu As New DataSet
-            Dim i, RelCmdCount As Integer
+            Dim i, intUbound As Integer
             Dim strQTree, strMID As String
             Dim ChildMenu As New XmlDocument
 
@@ -387,11 +387,11 @@ Partial Public Class UL_Purchase_Add_1
                 End If
             End If
 
-            RelCmdCount = dsMenu.Tables.Count - 1
+            intUbound = dsMenu.Tables.Count - 1
             ' Each table i links its second column to the first column of table i + 1, and every
             ' relation is nested, so GetXml writes one tree instead of flat sibling tables. Table
             ' 1 is renamed from items to items1 here as well.
-            For i = 1 To RelCmdCount
+            For i = 1 To intUbound
                 viewrel.Nested = False
                 dsMenu.Tables(i).TableName = "items" & i.ToString
                 viewrel.Nested = True
@@ -406,8 +406,8 @@ Partial Public Class UL_Purchase_Add_1
 
             If dsMenu.Tables.Count > 1 Then
 
-                RelCmdCount = dsMenu.Tables.Count - 1
-                For i = 1 To RelCmdCount
+                intUbound = dsMenu.Tables.Count - 1
+                For i = 1 To intUbound
                     ' DataSet table names must be unique, so the levels are built as items1,
                     ' items2 and so on; here every level's tag is rewritten to plain items so the
                     ' menu XML has the same element name at each depth.

@@ -478,15 +478,15 @@ Partial Public Class UL_Sales_Add
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
 
         Try
-            Dim Arr() As String, TTSecLoop As Integer, CboCount As Integer
+            Dim Arr() As String, intUbound As Integer, CboCount As Integer
             Dim CtlID As String
 
             ' Parts 3 to 7 fill the fields below. When fewer parts arrive, the missing fields are
             ' left as they are.
             Arr = Split(KeyWords, StrSeperator)
-            TTSecLoop = Arr.Length - 1
+            intUbound = Arr.Length - 1
 
-            For CboCount = 3 To TTSecLoop
+            For CboCount = 3 To intUbound
                 Select Case CboCount
                     Case 3 'Group/Branch ID
                         HDNOprBrID.Value = Arr(CboCount).ToString()

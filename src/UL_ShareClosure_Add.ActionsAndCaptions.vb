@@ -532,8 +532,8 @@ Partial Public Class UL_ShareClosure_Add
                 DRel.Nested = True
             End If
 
-            Dim ilth As Integer = Dsmenu.Tables.Count - 1
-            For i = 1 To ilth
+            Dim intUbound As Integer = Dsmenu.Tables.Count - 1
+            For i = 1 To intUbound
                 Dsmenu.Tables(i).TableName = "items" + CType(i, String)
                 If i + 1 <= Dsmenu.Tables.Count - 1 Then
                     ' Each deeper table links its column 1 to column 0 of the next table. The
@@ -547,8 +547,8 @@ Partial Public Class UL_ShareClosure_Add
             MenuPath = Dsmenu.GetXml
 
             If Dsmenu.Tables.Count > 1 Then
-                ilth = Dsmenu.Tables.Count - 1
-                For i = 1 To ilth
+                intUbound = Dsmenu.Tables.Count - 1
+                For i = 1 To intUbound
                     ' GetXml names each level's elements after its table (items1, items2, …), so
                     ' these are renamed back to items so that every menu depth uses the same
                     ' element name, e.g. <items2> becomes <items>.

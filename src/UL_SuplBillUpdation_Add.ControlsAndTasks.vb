@@ -489,14 +489,14 @@ Partial Public Class UL_SuplBillUpdation_Add
 
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim i, DimenV As Integer
+            Dim i, intUbound As Integer
             Dim StrSplit(), ScrTasks As String
             ' With FnName given, each part is appended to the returned script. With FnName empty,
             ' each part is run on the server and nothing is appended, so the return value is
             ' Nothing.
             StrSplit = Split(Value, "|")
-            DimenV = StrSplit.Length - 1
-            For i = 0 To DimenV
+            intUbound = StrSplit.Length - 1
+            For i = 0 To intUbound
                 If FnName <> "" Then
                     ScrTasks = ScrTasks & FnName & "('" & StrSplit(i) & "');"
                 Else

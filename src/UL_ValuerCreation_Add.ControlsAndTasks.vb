@@ -350,12 +350,12 @@ Partial Public Class UL_ValuerCreation_Add
     ''' </summary>
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim arrRetValues() As String, intLoop, intintervar As Integer
+            Dim arrRetValues() As String, intLoop, intUbound As Integer
             ' Splitting an empty string yields one empty element, not zero, so an empty Value
             ' would still produce one call with ''.
             arrRetValues = Split(Value, "|")
-            intintervar = arrRetValues.Length - 1
-            For intLoop = 0 To intintervar
+            intUbound = arrRetValues.Length - 1
+            For intLoop = 0 To intUbound
                 If Not FnName = "" Then
                     ' The result starts as Nothing, which concatenates as an empty string, so the
                     ' first pass needs no initial value.

@@ -287,13 +287,13 @@ Partial Public Class UL_ValuerCreation_Add
     Private Function FnAssgnSessValFrmOM() As Object
 
         Dim strKeyVal(), StrSessions() As String
-        Dim SessReps, ind As Integer
+        Dim intUbound, ind As Integer
 
         Try
             If Not FnRtnColValue("evOMSessionValue") = "" Then
                 strKeyVal = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
-                SessReps = strKeyVal.Length - 1
-                For ind = 0 To SessReps
+                intUbound = strKeyVal.Length - 1
+                For ind = 0 To intUbound
                     If Not strKeyVal(ind) = "" Then
                         ReDim StrSessions(2)
                         StrSessions = FnSplit(strKeyVal(ind), "|")
@@ -408,14 +408,14 @@ Partial Public Class UL_ValuerCreation_Add
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
             Dim strKeyVal() As String
-            Dim SessReps, ind As Integer
+            Dim intUbound, ind As Integer
             strKeyVal = Split(KeyWords, StrSeperator)
 
-            SessReps = strKeyVal.Length - 1
+            intUbound = strKeyVal.Length - 1
             ' Slots 0 to 2 are not fields. Slot 3 fills the branch ID and slot 4 the agent ID, and
             ' slots past 4 are ignored. When trailing slots are absent, their controls keep what
             ' they hold.
-            For ind = 3 To SessReps
+            For ind = 3 To intUbound
                 Select Case ind
                     Case 3
                         CType(TXTBrID, TextBox).Text = strKeyVal(3).ToString
