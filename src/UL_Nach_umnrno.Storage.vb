@@ -18,7 +18,7 @@ Partial Public Class UL_Nach_umnrno
         Try
 
             ViewState("FLAG") = "1"
-            Dim blnOpenFa As Boolean = False
+            Dim blnCancel As Boolean = False
             Dim strMsgValue As String = HdnErrMsgvalue.Value
             If strMsgValue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
@@ -59,7 +59,7 @@ Partial Public Class UL_Nach_umnrno
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             'CHECK-UP THE POPUP VALUE TO CANCEL FURTHER ACTION AND CLOSE THE POPUP
                             If strMsgValue = "N" Then
-                                blnOpenFa = True
+                                blnCancel = True
                             Else
                                 If blnHasChildPage Then
                                     ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -70,7 +70,7 @@ Partial Public Class UL_Nach_umnrno
                     End If
                     FnRetriveFromDs()
 
-                    If blnOpenFa Then
+                    If blnCancel Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then

@@ -77,9 +77,9 @@ Partial Public Class UL_Nach_umnrno
             FnAssignToDataset()
             FnRetriveFromDs()
             strXmlmsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", blnAllowOverride, False)
-            Dim errorr As String()
-            errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, FileName)
-            If errorr(0) = -1 Then
+            Dim StrRtnArr As String()
+            StrRtnArr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, FileName)
+            If StrRtnArr(0) = -1 Then
                 StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                 FnShowMsgPage("N", False)
             Else
@@ -168,9 +168,9 @@ Partial Public Class UL_Nach_umnrno
                     FnAssignToDataset()
                     FnRetriveFromDs()
 
-                    Dim errorr As String()
-                    errorr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, fileName)
-                    If errorr(0) = -1 Then
+                    Dim StrRtnArr As String()
+                    StrRtnArr = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), PurposeText, flag, fileName)
+                    If StrRtnArr(0) = -1 Then
                         ExportToExcel()
                         StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                         FnShowMsgPage("N", False)

@@ -36,9 +36,9 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
 
-            Dim blnCanca As Boolean = False
-            Dim strcheck As String = HdnErrMsgvalue.Value
-            If strcheck = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
+            Dim blnCancel As Boolean = False
+            Dim strMsgValue As String = HdnErrMsgvalue.Value
+            If strMsgValue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 Call FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -71,8 +71,8 @@ Partial Public Class UL_PritaLixIssue_Add
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) = True Then
-                            If strcheck = "N" Then
-                                blnCanca = True
+                            If strMsgValue = "N" Then
+                                blnCancel = True
                             ElseIf blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"
@@ -80,7 +80,7 @@ Partial Public Class UL_PritaLixIssue_Add
                         End If
                     End If
                     FnRetriveFromDs()
-                    If blnCanca = True Then
+                    If blnCancel = True Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then

@@ -68,27 +68,27 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Function FnInitScrSessions()
 
         Try
-            Dim VsVwStatValue As String = HdnPageQryStrVal.Value
+            Dim StrOldPageQryStrVal As String = HdnPageQryStrVal.Value
             If (Request.QueryString("MID") <> "") Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") + "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(VsVwStatValue, 1) + "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrOldPageQryStrVal, 1) + "|"
             End If
             If (Request.QueryString("SCR") <> "") Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") + "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(VsVwStatValue, 2) + "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 2) + "|"
             End If
             If (Request.QueryString("MPT") <> "") Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") + "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(VsVwStatValue, 3) + "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 3) + "|"
             End If
             If (Request.QueryString("ACR") <> "") Then
 
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(VsVwStatValue, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 4)
 
             End If
             If (FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "") Then

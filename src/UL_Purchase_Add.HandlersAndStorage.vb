@@ -259,16 +259,16 @@ Partial Class UL_Purchase_Add
         End Try
     End Sub
     Private Sub ProcBtnUp()
-        Dim dsUmen As New DataSet
+        Dim dsMenu As New DataSet
         Dim strPage As String
         Dim strSource As String
         Dim drAllMnu As DataRow
         Dim strScripts As String
         Dim strChildRnk As String
         Try
-            dsUmen = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUmen.Tables.Count > 0 Then
-                drAllMnu = dsUmen.Tables(0).Rows(0)
+            dsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsMenu.Tables.Count > 0 Then
+                drAllMnu = dsMenu.Tables(0).Rows(0)
                 strChildRnk = Me.HdnPageQryStrVal.Value
                 'set the page mid, scrid, menu path and accessrights on the hdn var on the page
                 Me.HdnPageQryStrVal.Value = FnChkDBNull(drAllMnu.Item("MId").Trim(), "String") + "|"
@@ -296,7 +296,7 @@ Partial Class UL_Purchase_Add
     End Sub
 
     Private Sub ProcBtnClose()
-        Dim dsUmen As New DataSet
+        Dim dsMenu As New DataSet
         Dim strPage As String
         Dim strSource As String
         Dim drAllMnu As DataRow
@@ -304,9 +304,9 @@ Partial Class UL_Purchase_Add
         Dim strChildRnk As String
 
         Try
-            dsUmen = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUmen.Tables.Count > 0 Then
-                drAllMnu = dsUmen.Tables(0).Rows(0)
+            dsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsMenu.Tables.Count > 0 Then
+                drAllMnu = dsMenu.Tables(0).Rows(0)
                 strChildRnk = Me.HdnPageQryStrVal.Value
                 'set the page mid, scrid, menu path and accessrights on the hdn var on the page
                 Me.HdnPageQryStrVal.Value = FnChkDBNull(drAllMnu.Item("MId").Trim(), "String") + "|"

@@ -204,12 +204,12 @@ Partial Public Class UL_Purchase_View
                 Exit Sub
 
             End If
-            Dim drContSix As DataRow
+            Dim drCtrlDef As DataRow
             ' The report address is taken from the URL column of the first TBLCONTROLDEF row, so
             ' this table must hold at least one row.
-            drContSix = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+            drCtrlDef = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
 
-            ProcGenerateRpt(drContSix.Item("URL"))
+            ProcGenerateRpt(drCtrlDef.Item("URL"))
             FnFocusToFirstCtl()
         Catch ex As Exception
             Throw ex

@@ -24,7 +24,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 	Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
 		Try
 			Dim StrHdnErrMsgvalue As String
-			Dim MSArrRetMsg() As String
+			Dim IsFrmEventarr() As String
 
 			StrHdnErrMsgvalue = HdnErrMsgvalue.Value
 			If StrHdnErrMsgvalue = "Y" Then
@@ -42,15 +42,15 @@ Partial Public Class UL_RefinanceClaimAcCrtn
 					Exit Sub
 				End If
 				If Not IsNothing(Me.ViewState("IsFromEvent")) Then
-					MSArrRetMsg = Me.ViewState("IsFromEvent").Split("#")
-					Select Case MSArrRetMsg.Length
+					IsFrmEventarr = Me.ViewState("IsFromEvent").Split("#")
+					Select Case IsFrmEventarr.Length
 						Case 0
 							Me.ViewState("IsFromEvent") = "False"
 						Case 1
-							Me.ViewState("IsFromEvent") = MSArrRetMsg(0)
+							Me.ViewState("IsFromEvent") = IsFrmEventarr(0)
 						Case 2
-							Me.ViewState("IsFromEvent") = MSArrRetMsg(0)
-							SetFocus(MSArrRetMsg(1))
+							Me.ViewState("IsFromEvent") = IsFrmEventarr(0)
+							SetFocus(IsFrmEventarr(1))
 					End Select
 				End If
 				If Me.ViewState("IsFromEvent") <> "True" Then

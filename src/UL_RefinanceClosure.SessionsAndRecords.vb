@@ -278,7 +278,7 @@ Partial Public Class UL_RefinanceClosure
             Dim strSelValue As String = ""
             Dim lCount As Integer
             Dim DS As DataSet
-            Dim adrs As DataTable
+            Dim dtLstItem As DataTable
             ' The time stamp is set before the request XML is built from the collection. It looks
             ' like the date in Global_asax.DateFormat, two spaces, then a time such as
             ' 14:05:09.1234567.
@@ -291,17 +291,17 @@ Partial Public Class UL_RefinanceClosure
             ctrlName.Items.Clear()
             ctrlName.Items.Add(New ListItem("<Select>", ""))
             If DS.Tables.Count > 0 Then
-                adrs = DS.Tables(0)
-                If adrs.Rows.Count > 0 Then
-                    For lCount = 0 To adrs.Rows.Count - 1
-                        If adrs.Columns.Count > 1 Then
-                            ctrlName.Items.Add(New ListItem(adrs.Rows(lCount)(0), adrs.Rows(lCount)(1)))
+                dtLstItem = DS.Tables(0)
+                If dtLstItem.Rows.Count > 0 Then
+                    For lCount = 0 To dtLstItem.Rows.Count - 1
+                        If dtLstItem.Columns.Count > 1 Then
+                            ctrlName.Items.Add(New ListItem(dtLstItem.Rows(lCount)(0), dtLstItem.Rows(lCount)(1)))
                         Else
-                            ctrlName.Items.Add(New ListItem(adrs.Rows(lCount)(0), adrs.Rows(lCount)(0)))
+                            ctrlName.Items.Add(New ListItem(dtLstItem.Rows(lCount)(0), dtLstItem.Rows(lCount)(0)))
                         End If
                     Next
                 End If
-                adrs = Nothing
+                dtLstItem = Nothing
             End If
             Dim selItem As ListItem
             selItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(strSelValue, "String")))

@@ -180,13 +180,13 @@ Partial Public Class UL_RefinanceMstCrtn
                 'This function implements the internatiolizing of the controls in the screen
                 'Go thro the same function to Know how the internationalization of the screen works
 
-                Dim HArry As System.Xml.XmlDocument
+                Dim docCaption As System.Xml.XmlDocument
                 ' The caption XML is loaded, filled with values, then serialised again. It is kept
                 ' in ViewState so postbacks reuse it instead of calling FnXMLforCaption again.
-                HArry = New System.Xml.XmlDocument
-                HArry.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(HArry)
-                StrXmlCaption = HArry.InnerXml
+                docCaption = New System.Xml.XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml
 
                 objOMan.ScrXmlCaption = StrXmlCaption
                 Me.ViewState("StrXmlCaption") = StrXmlCaption

@@ -490,8 +490,8 @@ Partial Public Class UL_ShareClosure_Add
             Dim DRel As DataRelation
             Dim i As Integer
             Dim MenuId As String
-            Dim MenuPath As String
-            Dim objDOmExml As New XmlDocument
+            Dim strMenuXml As String
+            Dim objXmlDoc As New XmlDocument
 
             ' A non-empty MID query value takes precedence over the group taken from position 1 of
             ' the hidden page value.
@@ -544,7 +544,7 @@ Partial Public Class UL_ShareClosure_Add
                     DRel.Nested = True
                 End If
             Next
-            MenuPath = Dsmenu.GetXml
+            strMenuXml = Dsmenu.GetXml
 
             If Dsmenu.Tables.Count > 1 Then
                 intUbound = Dsmenu.Tables.Count - 1
@@ -552,16 +552,16 @@ Partial Public Class UL_ShareClosure_Add
                     ' GetXml names each level's elements after its table (items1, items2, …), so
                     ' these are renamed back to items so that every menu depth uses the same
                     ' element name, e.g. <items2> becomes <items>.
-                    MenuPath = Replace(MenuPath, "<items" + CType(i, String) + ">", "<items>")
-                    MenuPath = Replace(MenuPath, "</items" + CType(i, String) + ">", "</items>")
+                    strMenuXml = Replace(strMenuXml, "<items" + CType(i, String) + ">", "<items>")
+                    strMenuXml = Replace(strMenuXml, "</items" + CType(i, String) + ">", "</items>")
                 Next
             End If
 
             ' With no tables returned, the menu control keeps whatever visibility it had before
             ' this call.
             If Dsmenu.Tables.Count > 0 Then
-                objDOmExml.LoadXml(MenuPath)
-                Xml2.Document = objDOmExml
+                objXmlDoc.LoadXml(strMenuXml)
+                Xml2.Document = objXmlDoc
                 Xml2.Visible = True
             End If
         Catch

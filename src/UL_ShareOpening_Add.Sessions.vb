@@ -369,7 +369,7 @@ Partial Public Class UL_ShareOpening_Add
             Dim blnAlreadyPresent As Boolean
             Dim intRowCtr As Integer
             Dim intRowCntr As Integer
-            Dim strBridgeCntr As Integer
+            Dim intCompRowCtr As Integer
             Dim dblAmount As Double
             Dim dtrNewRowCU As DataRow
             Dim drNewCUItemDet As DataRow
@@ -397,8 +397,8 @@ Partial Public Class UL_ShareOpening_Add
                     For intRowCtr = 0 To dsDenom.Tables(0).Rows.Count - 1
                         If dsDenomComp.Tables(0).Rows.Count > 0 Then
                             blnAlreadyPresent = False
-                            For strBridgeCntr = 0 To dsDenomComp.Tables(0).Rows.Count - 1
-                                If dsDenom.Tables(0).Rows(intRowCtr)("CyID") = dsDenomComp.Tables(0).Rows(strBridgeCntr)("CyID") Then
+                            For intCompRowCtr = 0 To dsDenomComp.Tables(0).Rows.Count - 1
+                                If dsDenom.Tables(0).Rows(intRowCtr)("CyID") = dsDenomComp.Tables(0).Rows(intCompRowCtr)("CyID") Then
                                     dblAmount = CDbl(dsDenom.Tables(0).Rows(intRowCtr)("TxnAmount")) + dblAmount
                                     blnAlreadyPresent = True
                                     Exit For
@@ -425,10 +425,10 @@ Partial Public Class UL_ShareOpening_Add
                             ' For a repeated currency the total is taken from the stored Amount
                             ' plus this row. The dblAmount worked out by the scan above is not
                             ' used here.
-                            For strBridgeCntr = 0 To dsDenomComp.Tables(0).Rows.Count - 1
-                                If dsDenom.Tables(0).Rows(intRowCtr)("CyID") = dsDenomComp.Tables(0).Rows(strBridgeCntr)("CyID") Then
-                                    dsDenomComp.Tables(0).Rows(strBridgeCntr)("Amount") = CDbl(dsDenomComp.Tables(0).Rows(strBridgeCntr)("Amount")) + CDbl(dsDenom.Tables(0).Rows(intRowCtr)("TxnAmount"))
-                                    dsDenomComp.Tables(0).Rows(strBridgeCntr)("DenAmt") = "0"
+                            For intCompRowCtr = 0 To dsDenomComp.Tables(0).Rows.Count - 1
+                                If dsDenom.Tables(0).Rows(intRowCtr)("CyID") = dsDenomComp.Tables(0).Rows(intCompRowCtr)("CyID") Then
+                                    dsDenomComp.Tables(0).Rows(intCompRowCtr)("Amount") = CDbl(dsDenomComp.Tables(0).Rows(intCompRowCtr)("Amount")) + CDbl(dsDenom.Tables(0).Rows(intRowCtr)("TxnAmount"))
+                                    dsDenomComp.Tables(0).Rows(intCompRowCtr)("DenAmt") = "0"
                                 End If
                             Next
                         End If

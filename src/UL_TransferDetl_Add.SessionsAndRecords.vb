@@ -273,10 +273,10 @@ Partial Public Class UL_TransferDetl_Add
     '*******************************************************************************
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim BlsValueHit As Boolean
+            Dim blnNodeAsgned As Boolean
             Dim XmlNodList As XmlNodeList
             Dim XmlNode As XmlNode
-            BlsValueHit = False
+            blnNodeAsgned = False
             ' Nothing and "" compare equal here, so an empty ResValue leaves the document
             ' unchanged and strCaptn is returned.
             If ResValue <> Nothing Then
@@ -287,12 +287,12 @@ Partial Public Class UL_TransferDetl_Add
                     XmlNodList = XmlNode.ParentNode.SelectNodes("PageCtlCaption")
                     If XmlNodList.Count > 0 Then
                         XmlNodList.Item(0).InnerText = ResValue
-                        BlsValueHit = True
+                        blnNodeAsgned = True
                     End If
                 End If
             End If
             ' ResValue is returned only when a caption node was actually updated.
-            If BlsValueHit = True Then
+            If blnNodeAsgned = True Then
                 Return ResValue
             Else
                 Return strCaptn

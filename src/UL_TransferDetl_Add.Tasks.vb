@@ -13,10 +13,10 @@ Partial Public Class UL_TransferDetl_Add
     ''' </summary>
     Function FnClearDataset() As Object
         Try
-            Dim DRtv As DataRow
+            Dim drNewRow As DataRow
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
-                DRtv = dsFlds.Tables("TBLCONTROL").NewRow()
-                dsFlds.Tables("TBLCONTROL").Rows.Add(DRtv)
+                drNewRow = dsFlds.Tables("TBLCONTROL").NewRow()
+                dsFlds.Tables("TBLCONTROL").Rows.Add(drNewRow)
             End If
 
             With dsFlds.Tables("TBLCONTROL").Rows(0)
@@ -57,8 +57,8 @@ Partial Public Class UL_TransferDetl_Add
                 .Item("WheRelieve") = ""
             End With
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
-                DRtv = dsFlds.Tables("TBLCONTROLDEF").NewRow()
-                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(DRtv)
+                drNewRow = dsFlds.Tables("TBLCONTROLDEF").NewRow()
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(drNewRow)
             End If
 
             With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
@@ -68,8 +68,8 @@ Partial Public Class UL_TransferDetl_Add
                 .Item("DisableAll") = ""
             End With
             If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then
-                DRtv = dsFlds.Tables("TBLOMTASK").NewRow()
-                dsFlds.Tables("TBLOMTASK").Rows.Add(DRtv)
+                drNewRow = dsFlds.Tables("TBLOMTASK").NewRow()
+                dsFlds.Tables("TBLOMTASK").Rows.Add(drNewRow)
             End If
             ' TBLOMTASK is given a row first so ProcClearOMTaskDS always has a row to clear.
             ProcClearOMTaskDS(dsFlds)

@@ -195,7 +195,7 @@ Partial Public Class UL_ValuerCreation_Add
     'If AfterTbAction = True then used to dispaly message box after performing tollbar action
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim StrDefEvent As String, StrDefFocus As String, StrReadWat As String
+            Dim StrDefEvent As String, StrDefFocus As String, StrChildMsg As String
             Dim StrBtnType As String
             Dim StrScrType As String
             '0.Retreive button type,enents of msg box from xml string
@@ -222,7 +222,7 @@ Partial Public Class UL_ValuerCreation_Add
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            StrReadWat = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
@@ -234,7 +234,7 @@ Partial Public Class UL_ValuerCreation_Add
                 Exit Function
             Else
                 'To show message in message area with msg type,button type,default focus & event
-                Dim StrScriptValue As String = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrReadWat) + "');"
+                Dim StrScriptValue As String = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then 'Call function after sucessful tollbar action       FnAfterTBaction
                     If ViewState("ScrType") <> Nothing Then
                         StrScrType = ViewState("ScrType") 'handles ScreenType Manipulation after Postback

@@ -140,10 +140,10 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 End If
                 ProcAsgnEntValues()
                 StrXmlCaption = FnXMLforCaption()
-                Dim xDComp As XmlDocument = New XmlDocument
-                xDComp.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(xDComp)
-                StrXmlCaption = xDComp.InnerXml()
+                Dim docCaption As XmlDocument = New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml()
                 objOMan.ScrXmlCaption = StrXmlCaption
                 Me.ViewState("StrXmlCaption") = StrXmlCaption
                 StrDetXmlSchema = dsFlds.GetXmlSchema()
