@@ -711,7 +711,7 @@ Partial Public Class UL_Nach_mst_Add
 #End Region
 #Region "  To Handle Child Menus Of  User controls  "
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
-        Dim my_xml As DataSet
+        Dim dsMenu As DataSet
         Dim rel1 As DataRelation
         Dim mstrMenuId As String
         Dim NumTables As Integer
@@ -720,7 +720,7 @@ Partial Public Class UL_Nach_mst_Add
         Dim my_dom As XmlDocument = New XmlDocument
         Try
 
-            my_xml = New DataSet
+            dsMenu = New DataSet
 
             ' A missing MID gives Nothing, which VB compares equal to "". Both a missing and an
             ' empty parameter therefore fall back to slot 1 of the hidden query-string value.
@@ -729,50 +729,50 @@ Partial Public Class UL_Nach_mst_Add
             Else
                 mstrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            my_xml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), _
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), _
                                                           StrToolTxt, Session("evUsrId"), mstrMenuId, Session("evJobRole"))
 
             'modify ds, TableName
-            my_xml.DataSetName = "menubars"
-            If my_xml.Tables.Count > 0 Then
-                my_xml.Tables(0).TableName = "menus"
+            dsMenu.DataSetName = "menubars"
+            If dsMenu.Tables.Count > 0 Then
+                dsMenu.Tables(0).TableName = "menus"
                 ' A first column named "Exit" means no menu is shown, so the menu control is
                 ' hidden and nothing more is built.
-                If my_xml.Tables(0).Columns(0).ColumnName = "Exit" Then
+                If dsMenu.Tables(0).Columns(0).ColumnName = "Exit" Then
                     Xml2.Visible = False
                     Exit Sub
                 End If
             End If
-            If my_xml.Tables.Count > 1 Then 'xmltable(1)= TBLITM
+            If dsMenu.Tables.Count > 1 Then 'xmltable(1)= TBLITM
                 ' An empty second table means there are no child menu items.
-                If my_xml.Tables(1).Rows.Count = 0 Then 'no childmenu
+                If dsMenu.Tables(1).Rows.Count = 0 Then 'no childmenu
                     Xml2.Visible = False
                     Exit Sub
                 End If
-                my_xml.Tables(1).TableName = "items"
+                dsMenu.Tables(1).TableName = "items"
                 ' Passing True adds constraints. Column 0 of menus must be unique and every items
                 ' row must point at an existing menu, otherwise Add throws. Nested makes GetXml
                 ' write child rows inside their parent row.
-                rel1 = New DataRelation("items", my_xml.Tables(0).Columns(0), my_xml.Tables(1).Columns(0), True)
-                my_xml.Relations.Add(rel1)
+                rel1 = New DataRelation("items", dsMenu.Tables(0).Columns(0), dsMenu.Tables(1).Columns(0), True)
+                dsMenu.Relations.Add(rel1)
                 rel1.Nested = True
             End If
-            NumTables = my_xml.Tables.Count - 1
+            NumTables = dsMenu.Tables.Count - 1
             For loop1 = 1 To NumTables
                 ' This overwrites the "items" name set above, so table 1 becomes items1 from here
                 ' on. Each level links its column 1 to column 0 of the next level.
-                my_xml.Tables(loop1).TableName = "items" + CStr(loop1)
-                If (loop1 + 1 <= my_xml.Tables.Count - 1) Then
+                dsMenu.Tables(loop1).TableName = "items" + CStr(loop1)
+                If (loop1 + 1 <= dsMenu.Tables.Count - 1) Then
 
-                    rel1 = New DataRelation("items" + CStr(loop1), my_xml.Tables(loop1).Columns(1), my_xml.Tables(loop1 + 1).Columns(0), True)
-                    my_xml.Relations.Add(rel1)
+                    rel1 = New DataRelation("items" + CStr(loop1), dsMenu.Tables(loop1).Columns(1), dsMenu.Tables(loop1 + 1).Columns(0), True)
+                    dsMenu.Relations.Add(rel1)
                     rel1.Nested = True
                 End If
             Next
-            strHTML = my_xml.GetXml
+            strHTML = dsMenu.GetXml
 
-            If my_xml.Tables.Count > 1 Then
-                NumTables = my_xml.Tables.Count - 1
+            If dsMenu.Tables.Count > 1 Then
+                NumTables = dsMenu.Tables.Count - 1
                 For loop1 = 1 To NumTables
                     ' Every nesting level is renamed back to one element name, so "<items2>" and
                     ' "</items2>" both become plain items tags at any depth. The closing ">" in
@@ -782,7 +782,7 @@ Partial Public Class UL_Nach_mst_Add
                 Next
             End If
             ' When no tables come back nothing is loaded, and Xml2 keeps its earlier visibility.
-            If my_xml.Tables.Count > 0 Then
+            If dsMenu.Tables.Count > 0 Then
                 my_dom.LoadXml(strHTML)
                 Xml2.Document = my_dom
                 Xml2.Visible = True

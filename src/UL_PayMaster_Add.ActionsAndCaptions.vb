@@ -57,8 +57,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcGetHistoryAction()
         Try
-            Dim BlnRetVal As Object = FnGetHistoryValues()
-            If BlnRetVal <> "-1" Then
+            Dim ObjRetVal As Object = FnGetHistoryValues()
+            If ObjRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -77,8 +77,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcGetDraftAction()
         Try
-            Dim BlnDrftRetVal As Object = FnGetDraftValues()
-            If BlnDrftRetVal <> "-1" Then
+            Dim ObjDrftRetVal As Object = FnGetDraftValues()
+            If ObjDrftRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -94,8 +94,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcGetUnauthorised()
         Try
-            Dim BlnGetUnAutRetVal As Object = FnGetUnauthorised()
-            If BlnGetUnAutRetVal <> "-1" Then
+            Dim ObjGetUnAutRetVal As Object = FnGetUnauthorised()
+            If ObjGetUnAutRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -115,8 +115,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcApprovalAction()
         Try
-            Dim BlnAprRetVal As Object = FnSaveValues()
-            If BlnAprRetVal <> "-1" Then
+            Dim ObjAprRetVal As Object = FnSaveValues()
+            If ObjAprRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -132,8 +132,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcRejectAction()
         Try
-            Dim BlnRjctRetVal As Object = FnSaveValues()
-            If BlnRjctRetVal <> "-1" Then
+            Dim ObjRjctRetVal As Object = FnSaveValues()
+            If ObjRjctRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -149,8 +149,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcConfirmAction()
         Try
-            Dim BlnCnfrmRetVal As Object = FnSaveValues()
-            If BlnCnfrmRetVal <> "-1" Then
+            Dim ObjCnfrmRetVal As Object = FnSaveValues()
+            If ObjCnfrmRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()
@@ -166,8 +166,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcExecuteAction()
         Try
-            Dim BlnRetVal As Object = FnExecuteValues()
-            If BlnRetVal <> "-1" Then
+            Dim ObjRetVal As Object = FnExecuteValues()
+            If ObjRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 ' Execute leaves the form, the dataset view and the toolbar change string
@@ -182,8 +182,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcPrintAction()
         Try
-            Dim BlnRetVal As Object = FnPrintValues()
-            If BlnRetVal <> "-1" Then
+            Dim ObjRetVal As Object = FnPrintValues()
+            If ObjRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 ' Printing needs dsFlds loaded with at least one TBLCONTROLDEF row; the URL
@@ -201,8 +201,8 @@ Partial Class UL_PayMaster_Add
 
     Private Sub ProcDeleteAction()
         Try
-            Dim BlnDelRetVal As Object = FnDeleteValues()
-            If BlnDelRetVal <> "-1" Then
+            Dim ObjDelRetVal As Object = FnDeleteValues()
+            If ObjDelRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
             Else
                 FnRetriveFromDs()

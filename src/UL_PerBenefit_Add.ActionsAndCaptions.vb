@@ -543,7 +543,7 @@ Partial Public Class UL_PerBenefit_Add
             Dim DrParent As DataRelation
             Dim IntCount, inti As Integer
             Dim strMenu, strMenuId As String
-            Dim strXml As New XmlDocument
+            Dim objXmlDoc As New XmlDocument
 
             ' A non-empty MID in the query string takes precedence over part 1 of the page query
             ' string.
@@ -605,8 +605,8 @@ Partial Public Class UL_PerBenefit_Add
             End If
             If MenuDS.Tables.Count > 0 Then
                 ' With no tables the menu control is left as it was.
-                strXml.LoadXml(strMenu)
-                Xml2.Document = strXml
+                objXmlDoc.LoadXml(strMenu)
+                Xml2.Document = objXmlDoc
                 Xml2.Visible = True
             End If
         Catch

@@ -199,10 +199,10 @@ Partial Public Class UL_PritaLixIssue_Add
                         End If
                     End If
 
-                    Dim blnChldCmbRtn As Object = FnPageInitFuncs()
+                    Dim objRetVal As Object = FnPageInitFuncs()
                     ' Any result other than "-1" shows the message page for the current operation
                     ' letter and stops before the form is filled from the dataset.
-                    If blnChldCmbRtn <> "-1" Then
+                    If objRetVal <> "-1" Then
                         ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
@@ -313,10 +313,10 @@ Partial Public Class UL_PritaLixIssue_Add
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
 
-            Dim blnChldCmbRtn As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            Dim objRetVal As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" shows the message page and reloads the task group from
             ' dsFlds instead of refreshing the form.
-            If blnChldCmbRtn <> "-1" Then
+            If objRetVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#btnHidden"
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 FnGetOMTaskGroup(dsFlds)

@@ -495,9 +495,9 @@ Partial Public Class UL_Purchase_Add
             ' values.
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnSaveValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -508,9 +508,9 @@ Partial Public Class UL_Purchase_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnRetValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnRetValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -524,9 +524,9 @@ Partial Public Class UL_Purchase_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This makes the same fetch call as FnRetValues. What comes back depends on the values
             ' already in ColnEntVar, such as evOprtnTag.
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetUnauthorised = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetUnauthorised = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -539,9 +539,9 @@ Partial Public Class UL_Purchase_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This makes the same fetch call as FnRetValues, so the result depends on the values
             ' already set in ColnEntVar.
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetHistoryValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetHistoryValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -554,9 +554,9 @@ Partial Public Class UL_Purchase_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' This makes the same fetch call as FnRetValues, so the result depends on the values
             ' already set in ColnEntVar.
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetDraftValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetDraftValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -569,9 +569,9 @@ Partial Public Class UL_Purchase_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             ' The delete request is built from the current screen values, and the returned XML
             ' replaces them before FnExecuteTask runs.
-            Dim dsTempDs() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnDeleteValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw

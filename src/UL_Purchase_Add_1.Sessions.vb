@@ -667,9 +667,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnSaveValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -679,9 +679,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnRetValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnRetValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -692,9 +692,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetUnauthorised = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetUnauthorised = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -704,9 +704,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetHistoryValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetHistoryValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -716,9 +716,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnGetDraftValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetDraftValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw
@@ -728,9 +728,9 @@ Partial Public Class UL_Purchase_Add_1
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            Dim dsTempDs() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsTempDs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnDeleteValues = dsTempDs(0)
+            Dim strRetArr() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(strRetArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = strRetArr(0)
             FnExecuteTask(False)
         Catch
             Throw

@@ -75,27 +75,27 @@ Partial Public Class UL_RefinanceClosure
             Dim Claim(2) As String
 
             If Not btnHidden.Value = "" Then
-                Dim dtNewg As DataSet
-                dtNewg = objStrManip.FnXMLToDS(btnHidden.Value, "")
-                dsNewAcDtls = dtNewg
-                dtAcctDetls = dtNewg.Tables.Item(0)
+                Dim dsNewg As DataSet
+                dsNewg = objStrManip.FnXMLToDS(btnHidden.Value, "")
+                dsNewAcDtls = dsNewg
+                dtAcctDetls = dsNewg.Tables.Item(0)
                 For i = 0 To gridclaimDet.Items.Count - 1
-                    If Not dtNewg.Tables.Item("Table1").Rows(i).Item("Claimed").ToString = CType(gridclaimDet.Items(i).Cells(7).FindControl("drpdwnclaim"), DropDownList).SelectedValue Then
-                        dtNewg.Tables.Item("Table1").Rows(i).Item("Claimed") = CType(gridclaimDet.Items(i).Cells(7).FindControl("drpdwnclaim"), DropDownList).SelectedValue
+                    If Not dsNewg.Tables.Item("Table1").Rows(i).Item("Claimed").ToString = CType(gridclaimDet.Items(i).Cells(7).FindControl("drpdwnclaim"), DropDownList).SelectedValue Then
+                        dsNewg.Tables.Item("Table1").Rows(i).Item("Claimed") = CType(gridclaimDet.Items(i).Cells(7).FindControl("drpdwnclaim"), DropDownList).SelectedValue
 
                     End If
                 Next
-                btnHidden.Value = dtNewg.GetXml
-                gridclaimDet.DataSource = dtNewg.Tables.Item("Table1")
+                btnHidden.Value = dsNewg.GetXml
+                gridclaimDet.DataSource = dsNewg.Tables.Item("Table1")
                 gridclaimDet.DataBind()
 
-                Dim dtNewAccg As DataSet
-                dtNewAccg = objStrManip.FnXMLToDS(btnHidden.Value, "")
-                dsNewAcDtls = dtNewAccg
-                dtAcctDetls = dtNewAccg.Tables.Item(0)
+                Dim dsNewAccg As DataSet
+                dsNewAccg = objStrManip.FnXMLToDS(btnHidden.Value, "")
+                dsNewAcDtls = dsNewAccg
+                dtAcctDetls = dsNewAccg.Tables.Item(0)
                 For i = 0 To gridclaimDet.Items.Count - 1
-                    If dtNewAccg.Tables.Item("Table1").Rows(i).Item("Claimed") = "Yes" Then
-                        ClaimAmt = ClaimAmt + Convert.ToDouble(dtNewAccg.Tables.Item("Table1").Rows(i).Item("Totos"))
+                    If dsNewAccg.Tables.Item("Table1").Rows(i).Item("Claimed") = "Yes" Then
+                        ClaimAmt = ClaimAmt + Convert.ToDouble(dsNewAccg.Tables.Item("Table1").Rows(i).Item("Totos"))
                     End If
                 Next
                 TXTClaimAmt.Text = ClaimAmt

@@ -248,17 +248,17 @@ Partial Public Class UL_Selling_Add
         Try
             Dim blnNodeAsgned As Boolean = False
             Dim strDocElemnt As String
-            Dim strTblNode As System.Xml.XmlNodeList
-            Dim strCapnNode As System.Xml.XmlNode
+            Dim PgeCtrlCapNd As System.Xml.XmlNodeList
+            Dim CtrlIdNd As System.Xml.XmlNode
             ' In VB an empty string compares equal to Nothing, so an empty ResValue also keeps the
             ' original caption.
             If Not ResValue = Nothing Then
                 strDocElemnt = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                strCapnNode = xmlDoc.SelectSingleNode(strDocElemnt)
-                If Not IsNothing(strCapnNode) Then
-                    strTblNode = strCapnNode.ParentNode.SelectNodes("PageCtlCaption")
-                    If strTblNode.Count > 0 Then
-                        strTblNode.Item(0).InnerText = ResValue
+                CtrlIdNd = xmlDoc.SelectSingleNode(strDocElemnt)
+                If Not IsNothing(CtrlIdNd) Then
+                    PgeCtrlCapNd = CtrlIdNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If PgeCtrlCapNd.Count > 0 Then
+                        PgeCtrlCapNd.Item(0).InnerText = ResValue
                         blnNodeAsgned = True
                     End If
                 End If

@@ -258,7 +258,7 @@ Partial Public Class UL_Servtax_mst_Add
         'Here The Message will be displayed in the Message page
         'Javascript gets embedded with the parameters to Funtion "FnDispMsg".
         Try
-            Dim StrDsMsg As XmlNode
+            Dim XRoot As XmlNode
             Dim StrMsgBoxType As String
             Dim StrDefaultFocus As String
             Dim StrDefaultEvent As String
@@ -267,9 +267,9 @@ Partial Public Class UL_Servtax_mst_Add
             Dim XMLS As System.Xml.XmlDocument = New System.Xml.XmlDocument()
             XMLS.XmlResolver = Nothing
             XMLS.LoadXml(StrRtnErrMsg)
-            StrDsMsg = XMLS.SelectSingleNode("ERRMSG")
+            XRoot = XMLS.SelectSingleNode("ERRMSG")
 
-            If StrDsMsg.SelectNodes("MSGBOXSET").Count > 0 Then
+            If XRoot.SelectNodes("MSGBOXSET").Count > 0 Then
                 ''MSGBOXSET  tag in XML file contains the 
                 ''settings of the MsgBox to be shown. ie Buttons to displayed and Focus button
                 FnMsgBoxSettings(XMLS, StrMsgBoxType, StrDefaultFocus, StrDefaultEvent)

@@ -217,8 +217,8 @@ Partial Public Class UL_Servtax_mst_Add
 
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim StrCapResults As System.Xml.XmlNodeList
-            Dim StrCap As System.Xml.XmlNode
+            Dim PgeCtrlCapNd As System.Xml.XmlNodeList
+            Dim CtrlIdNd As System.Xml.XmlNode
             Dim StrQry As String
             Dim chekCap As Boolean = False
 
@@ -228,11 +228,11 @@ Partial Public Class UL_Servtax_mst_Add
                 ' Only the first PageCtlCaption beside the matching PageCtlName is overwritten,
                 ' and ResValue is returned only when that happened.
                 StrQry = "DETAIL/Table" & "[PageCtlName='" & StrName & "']/PageCtlName"
-                StrCap = xmlDoc.SelectSingleNode(StrQry)
-                If Not IsNothing(StrCap) Then
-                    StrCapResults = StrCap.ParentNode.SelectNodes("PageCtlCaption")
-                    If StrCapResults.Count > 0 Then
-                        StrCapResults.Item(0).InnerText = ResValue
+                CtrlIdNd = xmlDoc.SelectSingleNode(StrQry)
+                If Not IsNothing(CtrlIdNd) Then
+                    PgeCtrlCapNd = CtrlIdNd.ParentNode.SelectNodes("PageCtlCaption")
+                    If PgeCtrlCapNd.Count > 0 Then
+                        PgeCtrlCapNd.Item(0).InnerText = ResValue
                         chekCap = True
                     End If
                 End If

@@ -176,7 +176,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         'This subroutine will replace the dafault captions wiith resource file values
         Dim Objnode As XmlNode, StrPath As String
-        Dim StrNodeNam As XmlNodeList, blnNodefound As Boolean
+        Dim PgeCtrlCapNd As XmlNodeList, blnNodefound As Boolean
         Try
             blnNodefound = False
             ' The caption in xmlDoc is changed in place and ResValue returned only when ResValue
@@ -186,9 +186,9 @@ Partial Public Class UL_SuplBillUpdation_Add
                 StrPath = "DETAIL/Table[PageCtlName='" + StrName + "']/PageCtlName"
                 Objnode = xmlDoc.SelectSingleNode(StrPath)
                 If Not IsNothing(Objnode) Then
-                    StrNodeNam = Objnode.ParentNode.SelectNodes("PageCtlCaption")
-                    If StrNodeNam.Count > 0 Then
-                        StrNodeNam.Item(0).InnerText = ResValue
+                    PgeCtrlCapNd = Objnode.ParentNode.SelectNodes("PageCtlCaption")
+                    If PgeCtrlCapNd.Count > 0 Then
+                        PgeCtrlCapNd.Item(0).InnerText = ResValue
                         blnNodefound = True
                     End If
                 End If

@@ -542,9 +542,9 @@ Partial Class UL_Transfer_Add
                         ' Cnt equals the index of the row just added, because rows are only ever
                         ' appended here. TxnType comes from the first row seen for that currency.
                         If isFound = False Then
-                            Dim dsNewRow As DataRow
-                            dsNewRow = dsCyUnq.Tables(0).NewRow
-                            dsCyUnq.Tables(0).Rows.Add(dsNewRow)
+                            Dim drNewRow As DataRow
+                            drNewRow = dsCyUnq.Tables(0).NewRow
+                            dsCyUnq.Tables(0).Rows.Add(drNewRow)
                             With dsCyUnq.Tables(0).Rows(Cnt)
                                 .Item("CyID") = dsCol.Tables(0).Rows(i).Item("CyID")
                                 .Item("Amount") = curTotalAmt

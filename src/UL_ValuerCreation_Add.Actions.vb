@@ -104,11 +104,11 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcDraftAction()
         Try
-            Dim dsSaveConfirm As Object
-            dsSaveConfirm = FnSaveValues()
+            Dim objSaveConfirm As Object
+            objSaveConfirm = FnSaveValues()
             ' The save call returns "-1" on success, so any other value is an error. The same
             ' convention applies to every toolbar action below.
-            If dsSaveConfirm <> "-1" Then  'if error occurs
+            If objSaveConfirm <> "-1" Then  'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s) 
             Else
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -133,9 +133,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcGetHistoryAction()
         Try
-            Dim dsRes As Object
-            dsRes = FnGetHistoryValues() 'Retrive Data For A Key Record
-            If dsRes <> "-1" Then 'if error occurs
+            Dim objRes As Object
+            objRes = FnGetHistoryValues() 'Retrive Data For A Key Record
+            If objRes <> "-1" Then 'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s)
             Else 'Data For A Valid Key Record
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -159,9 +159,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcGetDraftAction()
         Try
-            Dim dsRes As Object
-            dsRes = FnGetDraftValues() 'Retrive Data For A Key Record
-            If dsRes <> "-1" Then 'if error occurs
+            Dim objRes As Object
+            objRes = FnGetDraftValues() 'Retrive Data For A Key Record
+            If objRes <> "-1" Then 'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s)
             Else 'Data For A Valid Key Record
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -182,9 +182,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcGetUnauthorised()
         Try
-            Dim dsRes As Object
-            dsRes = FnGetUnauthorised()
-            If dsRes <> "-1" Then
+            Dim objRes As Object
+            objRes = FnGetUnauthorised()
+            If objRes <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -210,9 +210,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcApprovalAction()
         Try
-            Dim dsSaveConfirm As Object
-            dsSaveConfirm = FnSaveValues()
-            If dsSaveConfirm <> "-1" Then  'if error occurs
+            Dim objSaveConfirm As Object
+            objSaveConfirm = FnSaveValues()
+            If objSaveConfirm <> "-1" Then  'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s) 
             Else
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -233,9 +233,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcRejectAction()
         Try
-            Dim dsSaveConfirm As Object
-            dsSaveConfirm = FnSaveValues()
-            If dsSaveConfirm <> "-1" Then  'if error occurs
+            Dim objSaveConfirm As Object
+            objSaveConfirm = FnSaveValues()
+            If objSaveConfirm <> "-1" Then  'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s) 
             Else
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -256,9 +256,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcConfirmAction()
         Try
-            Dim dsSaveConfirm As Object
-            dsSaveConfirm = FnSaveValues()
-            If dsSaveConfirm <> "-1" Then  'if error occurs
+            Dim objSaveConfirm As Object
+            objSaveConfirm = FnSaveValues()
+            If objSaveConfirm <> "-1" Then  'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False) 'Procedure To Fetch Error Msgs(s) 
             Else
                 FnRetriveFromDs() 'Retrive Values From DataSet For Display
@@ -279,11 +279,11 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcExecuteAction()
         Try
-            Dim dsExecuteConfirm As Object
+            Dim objExecuteConfirm As Object
             ' Execute changes neither the displayed values, the toolbar history nor the clear
             ' flags. It only reports the result.
-            dsExecuteConfirm = FnExecuteValues()
-            If dsExecuteConfirm <> "-1" Then 'if error occurs
+            objExecuteConfirm = FnExecuteValues()
+            If objExecuteConfirm <> "-1" Then 'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 HdnErrMsgTxt.Value = "-1"
@@ -300,9 +300,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcPrintAction()
         Try
-            Dim dsPrint As Object
-            dsPrint = FnPrintValues()
-            If dsPrint <> "-1" Then 'if error occurs
+            Dim objPrint As Object
+            objPrint = FnPrintValues()
+            If objPrint <> "-1" Then 'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 ' Takes the report URL from the first row of TBLCONTROLDEF. An empty table throws
@@ -323,9 +323,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcDeleteAction()
         Try
-            Dim dsRes As Object
-            dsRes = FnDeleteValues()
-            If dsRes <> "-1" Then 'if error occurs
+            Dim objRes As Object
+            objRes = FnDeleteValues()
+            If objRes <> "-1" Then 'if error occurs
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 ' Delete leaves the clear flags as they were set by the previous action.
@@ -409,9 +409,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcEditAction()
         Try
-            Dim dsRes As Object
-            dsRes = FnRetValues()
-            If dsRes <> "-1" Then
+            Dim objRes As Object
+            objRes = FnRetValues()
+            If objRes <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -439,9 +439,9 @@ Partial Public Class UL_ValuerCreation_Add
 
     Private Sub ProcAddAction()
         Try
-            Dim dsRes As Object
-            dsRes = FnRetValues()
-            If dsRes <> "-1" Then
+            Dim objRes As Object
+            objRes = FnRetValues()
+            If objRes <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
