@@ -677,7 +677,7 @@ Partial Public Class UL_Purchase_Add
         Try
             Dim ds As New DataSet
             Dim intCount As Integer
-            Dim StrMID, Data1 As String
+            Dim StrMID, strMenuXml As String
             Dim objXmlDoc As New XmlDocument()
 
             'Assign MID Into Sesssion
@@ -736,7 +736,7 @@ Partial Public Class UL_Purchase_Add
                 End If
             Next
             'Get the Xml tree
-            Data1 = ds.GetXml
+            strMenuXml = ds.GetXml
             'In First Table ReName Table Name To Table Instead of Menus Bcoz 2nd table Talbe Relationship
             'In Second Table ReName Table Name To Table Instead of Itemsx
             If ds.Tables.Count > 1 Then
@@ -744,8 +744,8 @@ Partial Public Class UL_Purchase_Add
                 ' the same tag. For example, <items2>…</items2> becomes <items>…</items>.
                 For intCount = 1 To ds.Tables.Count - 1
 
-                    Data1 = Replace(Data1, "<items" & intCount & ">", "<items>")
-                    Data1 = Replace(Data1, "</items" & intCount & ">", "</items>")
+                    strMenuXml = Replace(strMenuXml, "<items" & intCount & ">", "<items>")
+                    strMenuXml = Replace(strMenuXml, "</items" & intCount & ">", "</items>")
 
                 Next
 
@@ -753,7 +753,7 @@ Partial Public Class UL_Purchase_Add
             End If
             ' With no tables at all, the XML control keeps whatever visibility it had before.
             If ds.Tables.Count > 0 Then
-                objXmlDoc.LoadXml(Data1)
+                objXmlDoc.LoadXml(strMenuXml)
                 Xml2.Document = objXmlDoc
                 Xml2.Visible = True
             End If

@@ -22,27 +22,27 @@ Partial Public Class UL_Purchase_View
     'This function stores the Query String received into Hidden Variable which is separated by Pipe "|".
     Private Function FnInitScrSessions()
         Try
-            Dim FirstTime As String
+            Dim StrOldPageQryStrVal As String
             ' Keep the previous hidden value before it is overwritten; on a postback the query
             ' string may be empty, and each part then falls back to the same position in this
             ' earlier value.
-            FirstTime = HdnPageQryStrVal.Value
+            StrOldPageQryStrVal = HdnPageQryStrVal.Value
             'Here the Parameters of page are stored in hidden filed page. This is page independent.
             If Request.QueryString("MID") <> "" Then  'store application mid coming in query string
                 HdnPageQryStrVal.Value = Request.QueryString("MID") + "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(FirstTime, 1) + "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrOldPageQryStrVal, 1) + "|"
             End If
             If Request.QueryString("SCR") <> "" Then ' store screen id coming in query string
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") + "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(FirstTime, 2) + "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 2) + "|"
             End If
             'Get  and store the Page Type(Single/MultiPart) from Query String
             If Request.QueryString("MPT") <> "" Then ' store page type (multi-part /single page) coming in query string
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") + "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(FirstTime, 3) + "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 3) + "|"
             End If
             'Get  and store the Account Number from the  Query String
             If Request.QueryString("ACR") <> "" Then ' store Account Number coming in query string
@@ -50,7 +50,7 @@ Partial Public Class UL_Purchase_View
                 ' finished value reads "MID|SCR|MPT|ACR".
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(FirstTime, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(StrOldPageQryStrVal, 4)
             End If
             ' HdnStrTag changes only when the fourth part is non-empty; otherwise it keeps its
             ' earlier value.

@@ -313,9 +313,9 @@ Partial Public Class UL_RefinanceAcCrtn
             Dim StrBtnType, StrDefFocus, StrDefEvent As String
 
             XDoc.LoadXml(StrRtnErrMsg)
-            Dim pnlNode As XmlNode
-            pnlNode = XDoc.SelectSingleNode("ERRMSG")
-            If pnlNode.SelectNodes("MSGBOXSET").Count > 0 Then
+            Dim XRoot As XmlNode
+            XRoot = XDoc.SelectSingleNode("ERRMSG")
+            If XRoot.SelectNodes("MSGBOXSET").Count > 0 Then
                 FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action

@@ -161,17 +161,17 @@ Partial Public Class UL_SharePurchase_Add
         Try
             Dim MaxCount As Integer
             Dim MinCount As Integer
-            Dim NameStr As Object
+            Dim InnerValue As Object
             MaxCount = UBound(ColnEntVar)
 
             For MinCount = 0 To MaxCount
                 If ColnEntVar(MinCount)("NAME") = ItemName Then
-                    NameStr = ColnEntVar(MinCount)("INNERTEXT")
+                    InnerValue = ColnEntVar(MinCount)("INNERTEXT")
                     ' A Collection key can be held only once, so INNERTEXT is removed before being
                     ' added again; Remove throws if the entry has no INNERTEXT.
                     ColnEntVar(MinCount).Remove("INNERTEXT")
                     If Append Then
-                        ColnEntVar(MinCount).Add(NameStr + ItemValue, "INNERTEXT")
+                        ColnEntVar(MinCount).Add(InnerValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(MinCount).Add(ItemValue, "INNERTEXT")
                     End If

@@ -126,48 +126,48 @@ Partial Public Class UL_ShareSales_Add
     Private Function FnGetIt()
         Try
             Dim StrTxtGetIt As String = Request.Form("txtGetIt").ToUpper
-            Dim PassedStr As New Collection
-            PassedStr = objUIFunctions.FnGetItCommon(StrTxtGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CType(Session("evUsrId"), String), CType(Session("evJobRole"), String))
+            Dim colGetItResults As New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(StrTxtGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CType(Session("evUsrId"), String), CType(Session("evJobRole"), String))
             ' Nothing means the typed code did not resolve to a screen. Focus goes back to the
             ' text box and nothing else changes.
-            If IsNothing(PassedStr) Then
+            If IsNothing(colGetItResults) Then
                 SetFocus("txtGetIt")
                 Exit Function
             Else
                 Session("BtnTriggered") = "btnGetIt"
                 ' Navigation happens only when HasValues equals -1. Otherwise only BtnTriggered is
                 ' set.
-                If PassedStr("HasValues") = -1 Then
+                If colGetItResults("HasValues") = -1 Then
                     Dim HldPQSVal As String
                     ' The hidden value is swapped for the target screen's menu|screen|path|rights
                     ' only while the navigation is set up. It is put back at the end, so this page
                     ' keeps its own values.
                     HldPQSVal = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = PassedStr.Item("MnuId") + "|"
-                    HdnPageQryStrVal.Value += PassedStr.Item("ScreenId") + "|"
-                    HdnPageQryStrVal.Value += PassedStr.Item("MenuPath") + "|"
-                    HdnPageQryStrVal.Value += PassedStr.Item("AccessRights")
+                    HdnPageQryStrVal.Value = colGetItResults.Item("MnuId") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults.Item("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults.Item("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults.Item("AccessRights")
                     ' The target screen reads acronym, type, mode and key fields from this session
                     ' entry, joined by StrSeperator.
-                    Session.Item(PassedStr.Item("ScreenId") & "CALLED") = PassedStr.Item("ScrAcronym") + StrSeperator
-                    Session.Item(PassedStr.Item("ScreenId") & "CALLED") += PassedStr.Item("ScrType") + StrSeperator
-                    Session.Item(PassedStr.Item("ScreenId") & "CALLED") += PassedStr.Item("Mode") + StrSeperator
-                    Session.Item(PassedStr.Item("ScreenId") & "CALLED") += PassedStr.Item("KeyFields")
-                    Session.Item(PassedStr.Item("ScreenId") & "PrntTlBarAXN") = PassedStr.Item("Mode")
+                    Session.Item(colGetItResults.Item("ScreenId") & "CALLED") = colGetItResults.Item("ScrAcronym") + StrSeperator
+                    Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("ScrType") + StrSeperator
+                    Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("Mode") + StrSeperator
+                    Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("KeyFields")
+                    Session.Item(colGetItResults.Item("ScreenId") & "PrntTlBarAXN") = colGetItResults.Item("Mode")
                     ' With more than one part, EV and N screens open in a new window through a
                     ' startup script. Every other case redirects this window.
-                    If PassedStr.Item("SplitLength") > 1 Then
-                        Select Case UCase(PassedStr.Item("ScrType"))
+                    If colGetItResults.Item("SplitLength") > 1 Then
+                        Select Case UCase(colGetItResults.Item("ScrType"))
                             Case "EV"
                                 Session("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", PassedStr.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults.Item("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", PassedStr.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults.Item("PageType"))
                             Case Else
-                                Response.Redirect(PassedStr.Item("PageType"), False)
+                                Response.Redirect(colGetItResults.Item("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(PassedStr.Item("PageType"), False)
+                        Response.Redirect(colGetItResults.Item("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = HldPQSVal
                 End If

@@ -273,7 +273,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         End Try
     End Function
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
-        Dim ld1 As DataSet
+        Dim dsLstItem As DataSet
         Dim lCount As Integer, lRow As Integer
         Dim DDOrdValue As String, DDCode As String
         Try
@@ -282,7 +282,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             ' The timestamp is written as the formatted date, two spaces, then TimeOfDay, for
             ' example "...  14:05:09.1234567".
             FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
-            ld1 = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
+            dsLstItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before the list is cleared so it can be reselected by
             ' value afterwards.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -293,9 +293,9 @@ Partial Public Class UL_SuplBillUpdation_Add
             ' The leading "<Select>" item has an empty value. When nothing was selected before,
             ' FindByValue("") finds this item.
             ctrlName.Items.Add(New ListItem("<Select>", ""))
-            If ld1.Tables.Count > 0 Then
+            If dsLstItem.Tables.Count > 0 Then
                 Dim dtTab As DataTable, introw As Integer
-                dtTab = ld1.Tables(0)
+                dtTab = dsLstItem.Tables(0)
                 If dtTab.Rows.Count > 0 Then
                     For lRow = 0 To dtTab.Rows.Count - 1
                         ' With two or more columns, column 0 is the text and column 1 the value.

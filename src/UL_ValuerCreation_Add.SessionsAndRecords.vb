@@ -177,7 +177,7 @@ Partial Public Class UL_ValuerCreation_Add
         Try
             Dim TotalCtls As Integer = dsFlds.Tables("TBLOMTASK").Rows.Count - 1
             Dim Srno As Integer, StrCtlID As String
-            Dim StrEnable As String, StrVisible As String, StrReadOnly As String, StrRowHide As String, Preserve As String
+            Dim StrEnable As String, StrVisible As String, StrReadOnly As String, StrRowHide As String, StrClearCtl As String
             Dim FocusToCtrl As String
 
             Dim OMTaskGrp As String
@@ -192,7 +192,7 @@ Partial Public Class UL_ValuerCreation_Add
                     StrVisible = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
                     StrReadOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
                     StrRowHide = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
-                    Preserve = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
+                    StrClearCtl = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
                     FocusToCtrl = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
 
                     ' Rows with a blank CTLID are skipped entirely, including their FOCUSTOCTRL.
@@ -200,7 +200,7 @@ Partial Public Class UL_ValuerCreation_Add
                     If Not StrCtlID = "" Then
                         ' The flag columns are lower-cased but CTLID keeps its case. CTLID
                         ' "TXTBrID" with ENABLE "N" yields FnTaskGroupsProp('TXTBrID','n',...).
-                        OMTaskGrp += "FnTaskGroupsProp('" + StrCtlID + "','" + StrEnable + "','" + StrVisible + "','" + StrReadOnly + "','" + StrRowHide + "','" + Preserve + "')" & vbCrLf
+                        OMTaskGrp += "FnTaskGroupsProp('" + StrCtlID + "','" + StrEnable + "','" + StrVisible + "','" + StrReadOnly + "','" + StrRowHide + "','" + StrClearCtl + "')" & vbCrLf
                         If Not FocusToCtrl = "" Then ViewState("FocusToCtrl") = FocusToCtrl
                     End If
 
