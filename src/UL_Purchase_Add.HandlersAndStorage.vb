@@ -264,12 +264,12 @@ Partial Class UL_Purchase_Add
         Dim strSource As String
         Dim drAllMnu As DataRow
         Dim strScripts As String
-        Dim strChildRnk As String
+        Dim strHdnValue As String
         Try
             dsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsMenu.Tables.Count > 0 Then
                 drAllMnu = dsMenu.Tables(0).Rows(0)
-                strChildRnk = Me.HdnPageQryStrVal.Value
+                strHdnValue = Me.HdnPageQryStrVal.Value
                 'set the page mid, scrid, menu path and accessrights on the hdn var on the page
                 Me.HdnPageQryStrVal.Value = FnChkDBNull(drAllMnu.Item("MId").Trim(), "String") + "|"
                 Me.HdnPageQryStrVal.Value += FnChkDBNull(drAllMnu.Item("ScrId").Trim(), "String") + "|"
@@ -285,7 +285,7 @@ Partial Class UL_Purchase_Add
                             FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) + "&MPT=" + _
                             FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
                 End If
-                Me.HdnPageQryStrVal.Value = strChildRnk
+                Me.HdnPageQryStrVal.Value = strHdnValue
                 drAllMnu = Nothing
                 strScripts = "<SCRIPT language='javascript'>FnLinkUp('" + strSource + "')</SCRIPT>"
                 Me.RegisterStartupScript("UpMenu", strScripts)
@@ -301,13 +301,13 @@ Partial Class UL_Purchase_Add
         Dim strSource As String
         Dim drAllMnu As DataRow
         Dim strScripts As String
-        Dim strChildRnk As String
+        Dim strHdnValue As String
 
         Try
             dsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsMenu.Tables.Count > 0 Then
                 drAllMnu = dsMenu.Tables(0).Rows(0)
-                strChildRnk = Me.HdnPageQryStrVal.Value
+                strHdnValue = Me.HdnPageQryStrVal.Value
                 'set the page mid, scrid, menu path and accessrights on the hdn var on the page
                 Me.HdnPageQryStrVal.Value = FnChkDBNull(drAllMnu.Item("MId").Trim(), "String") + "|"
                 Me.HdnPageQryStrVal.Value += FnChkDBNull(drAllMnu.Item("ScrId").Trim(), "String") + "|"
@@ -324,7 +324,7 @@ Partial Class UL_Purchase_Add
                             FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
                 End If
                 'restore the previous page values
-                Me.HdnPageQryStrVal.Value = strChildRnk
+                Me.HdnPageQryStrVal.Value = strHdnValue
                 drAllMnu = Nothing
                 strScripts = "<SCRIPT language='javascript'>FnLinkUp('" + strSource + "')</SCRIPT>"
                 Me.RegisterStartupScript("CloseMenu", strScripts)

@@ -124,7 +124,7 @@ Partial Public Class UL_Purchase_Add_1
     Private Sub ProcBtnUp()
         Dim rowUpMenu As DataRow
         Dim ds As DataSet
-        Dim strHostName As String
+        Dim strLink As String
         Dim strLinkUrl As String
         Dim strScript As String
         Dim MnuType As String
@@ -139,12 +139,12 @@ Partial Public Class UL_Purchase_Add_1
                 HdnPageQryStrVal.Value += FnChkDBNull(rowUpMenu.Item("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(rowUpMenu.Item("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(rowUpMenu.Item("AccessRights").Trim, "String")
-                strHostName = FnChkDBNull(rowUpMenu.Item("link").Trim, "String")
+                strLink = FnChkDBNull(rowUpMenu.Item("link").Trim, "String")
                 MnuType = FnChkDBNull(rowUpMenu.Item("MnuType").Trim, "String")
                 If MnuType = "M" Then
-                    strLinkUrl = strHostName
+                    strLinkUrl = strLink
                 Else
-                    strLinkUrl = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strTemp
                 rowUpMenu = Nothing
@@ -160,7 +160,7 @@ Partial Public Class UL_Purchase_Add_1
     Private Sub ProcBtnClose()
         Dim rowCloseMenu As DataRow
         Dim ds As DataSet
-        Dim strHostName As String
+        Dim strLink As String
         Dim strLinkUrl As String
         Dim strScript As String
         Dim MnuType As String
@@ -175,12 +175,12 @@ Partial Public Class UL_Purchase_Add_1
                 HdnPageQryStrVal.Value += FnChkDBNull(rowCloseMenu.Item("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(rowCloseMenu.Item("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(rowCloseMenu.Item("AccessRights").Trim, "String")
-                strHostName = FnChkDBNull(rowCloseMenu.Item("link").Trim, "String")
+                strLink = FnChkDBNull(rowCloseMenu.Item("link").Trim, "String")
                 MnuType = FnChkDBNull(rowCloseMenu.Item("MnuType").Trim, "String")
                 If MnuType = "M" Then
-                    strLinkUrl = strHostName
+                    strLinkUrl = strLink
                 Else
-                    strLinkUrl = strHostName & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strTemp
                 rowCloseMenu = Nothing

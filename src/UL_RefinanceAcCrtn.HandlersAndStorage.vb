@@ -230,7 +230,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
     Private Sub ProcBtnUp()
         Dim drwMnuRow As DataRow
-        Dim strMnuCatCode As String
+        Dim strLink As String
         Dim dstPth As New DataSet
         Dim strLinkUrl As String
         Dim strScript As String
@@ -245,12 +245,12 @@ Partial Public Class UL_RefinanceAcCrtn
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("AccessRights").Trim, "String")
-                strMnuCatCode = FnChkDBNull(drwMnuRow("link").Trim, "String")
+                strLink = FnChkDBNull(drwMnuRow("link").Trim, "String")
                 strMnuType = FnChkDBNull(drwMnuRow("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strLinkUrl = strMnuCatCode
+                    strLinkUrl = strLink
                 Else
-                    strLinkUrl = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = TempStr
                 drwMnuRow = Nothing
@@ -265,7 +265,7 @@ Partial Public Class UL_RefinanceAcCrtn
 
     Private Sub ProcBtnClose()
         Dim drwMnuRow As DataRow
-        Dim strMnuCatCode As String
+        Dim strLink As String
         Dim dstPth As New DataSet
         Dim strLinkUrl As String
         Dim strScript As String
@@ -281,12 +281,12 @@ Partial Public Class UL_RefinanceAcCrtn
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwMnuRow("AccessRights").Trim, "String")
-                strMnuCatCode = FnChkDBNull(drwMnuRow("link").Trim, "String")
+                strLink = FnChkDBNull(drwMnuRow("link").Trim, "String")
                 strMnuType = FnChkDBNull(drwMnuRow("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strLinkUrl = strMnuCatCode
+                    strLinkUrl = strLink
                 Else
-                    strLinkUrl = strMnuCatCode + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = TempStr
                 drwMnuRow = Nothing

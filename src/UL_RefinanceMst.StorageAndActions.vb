@@ -133,10 +133,10 @@ Partial Public Class UL_RefinanceMst
         Dim dsBtnUp As DataSet
         Dim DrBtnUp As DataRow
         Dim strMnuType As String
-        Dim straUrlScrID As String
+        Dim strLink As String
         Dim strscript As String
         Dim strUrl As String
-        Dim strGetInit As String
+        Dim strHdnValue As String
         Dim ex As Exception
         Try
             dsBtnUp = New DataSet
@@ -145,27 +145,27 @@ Partial Public Class UL_RefinanceMst
 
             If dsBtnUp.Tables.Count > 0 Then
                 DrBtnUp = dsBtnUp.Tables(0).Rows(0)
-                strGetInit = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(DrBtnUp("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnUp("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnUp("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnUp("AccessRights").Trim, "String")
 
-                straUrlScrID = FnChkDBNull(DrBtnUp("link").Trim, "String")
+                strLink = FnChkDBNull(DrBtnUp("link").Trim, "String")
                 strMnuType = FnChkDBNull(DrBtnUp("MnuType").Trim, "String")
 
                 If strMnuType = "M" Then
                     'If menu is selected
-                    strUrl = straUrlScrID
+                    strUrl = strLink
                 Else
                     'If screen is selected
-                    strUrl = straUrlScrID & _
+                    strUrl = strLink & _
                              "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
                              "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & _
                              "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & _
                              "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strGetInit
+                HdnPageQryStrVal.Value = strHdnValue
                 DrBtnUp = Nothing
 
                 strscript = "<SCRIPT language='javascript'>FnLinkUp('" + strUrl + "')</SCRIPT>"
@@ -182,10 +182,10 @@ Partial Public Class UL_RefinanceMst
         Dim dsBtnClose As DataSet
         Dim DrBtnClose As DataRow
         Dim strMnuType As String
-        Dim straUrlScrID As String
+        Dim strLink As String
         Dim strscript As String
         Dim strUrl As String
-        Dim strGetInit As String
+        Dim strHdnValue As String
         Dim ex As Exception
         Try
             dsBtnClose = New DataSet
@@ -195,27 +195,27 @@ Partial Public Class UL_RefinanceMst
             If dsBtnClose.Tables.Count > 0 Then
                 DrBtnClose = dsBtnClose.Tables(0).Rows(0)
 
-                strGetInit = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(DrBtnClose("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnClose("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnClose("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrBtnClose("AccessRights").Trim, "String")
 
-                straUrlScrID = FnChkDBNull(DrBtnClose("link").Trim, "String")
+                strLink = FnChkDBNull(DrBtnClose("link").Trim, "String")
                 strMnuType = FnChkDBNull(DrBtnClose("MnuType").Trim, "String")
 
                 If strMnuType = "M" Then
                     'If menu is selected
-                    strUrl = straUrlScrID
+                    strUrl = strLink
                 Else
                     'If screen is selected
-                    strUrl = straUrlScrID & _
+                    strUrl = strLink & _
                              "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
                              "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & _
                              "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & _
                              "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strGetInit
+                HdnPageQryStrVal.Value = strHdnValue
                 DrBtnClose = Nothing
 
                 strscript = "<SCRIPT language='javascript'>FnLinkUp('" + strUrl + "')</SCRIPT>"

@@ -151,8 +151,8 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
         Dim dsUpMenu As DataSet
         Dim strLinkPath As String
         Dim strLinkQryPathTrg As String
-        Dim strScrStrtPath As String
-        Dim strRefresh As String
+        Dim strMnuType As String
+        Dim strHdnValue As String
         Dim strScript As String
 
         Try
@@ -161,7 +161,7 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
             If dsUpMenu.Tables.Count > 0 Then
                 With dsUpMenu.Tables(0).Rows(0)
 
-                    strRefresh = HdnPageQryStrVal.Value
+                    strHdnValue = HdnPageQryStrVal.Value
                     'link 
                     HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
                     'scr
@@ -173,15 +173,15 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
 
 
                     strLinkPath = FnChkDBNull(.Item("link").Trim, "String")
-                    strScrStrtPath = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
 
-                    If strScrStrtPath = "M" Then
+                    If strMnuType = "M" Then
                         strLinkQryPathTrg = strLinkPath
                     Else
                         strLinkQryPathTrg = strLinkPath + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
 
-                    HdnPageQryStrVal.Value = strRefresh
+                    HdnPageQryStrVal.Value = strHdnValue
 
                 End With
 
@@ -200,8 +200,8 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
         Dim dsCloseMenu As DataSet
         Dim strLinkPath As String
         Dim strLinkQryPathTrg As String
-        Dim strScrStrtPath As String
-        Dim strRefresh As String
+        Dim strMnuType As String
+        Dim strHdnValue As String
         Dim strScript As String
 
         Try
@@ -210,7 +210,7 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
             If dsCloseMenu.Tables.Count > 0 Then
                 With dsCloseMenu.Tables(0).Rows(0)
 
-                    strRefresh = HdnPageQryStrVal.Value
+                    strHdnValue = HdnPageQryStrVal.Value
                     'link 
                     HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
                     'scr
@@ -222,15 +222,15 @@ Partial Public Class UL_Servtax_mst_Add : Inherits System.Web.UI.Page
 
 
                     strLinkPath = FnChkDBNull(.Item("link").Trim, "String")
-                    strScrStrtPath = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
 
-                    If strScrStrtPath = "M" Then
+                    If strMnuType = "M" Then
                         strLinkQryPathTrg = strLinkPath
                     Else
                         strLinkQryPathTrg = strLinkPath + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
 
-                    HdnPageQryStrVal.Value = strRefresh
+                    HdnPageQryStrVal.Value = strHdnValue
 
                 End With
 
