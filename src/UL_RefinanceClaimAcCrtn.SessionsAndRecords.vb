@@ -143,8 +143,8 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     'Call each of the Task functions for group task based on a task property value
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
-            Dim StrTskFuncNm, StrCtlNm, StrClrCtl, strCtlID As String
-            Dim StrCtlReadOnly, StrCtlRowHide, strFoucusToCtrl, strEnable As String
+            Dim StrTskFuncNm, StrCtlNm, StrClrCtl, StrCtlRowHide As String
+            Dim StrCtlVisible, StrCtlReadOnly, strFoucusToCtrl, strEnable As String
             Dim intLoopCntr As Integer
             Dim drFlds As DataRow
             For intLoopCntr = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
@@ -152,9 +152,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 StrCtlNm = ""
                 StrCtlNm = Trim(FnChkDBNull(drFlds("CTLID"), "String"))
                 strEnable = LCase(Trim(FnChkDBNull(drFlds("ENABLE"), "String")))
-                StrCtlReadOnly = LCase(Trim(FnChkDBNull(drFlds("VISIBLE"), "String")))
-                StrCtlRowHide = LCase(Trim(FnChkDBNull(drFlds("READONLY"), "String")))
-                strCtlID = LCase(Trim(FnChkDBNull(drFlds("ROWHIDE"), "String")))
+                StrCtlVisible = LCase(Trim(FnChkDBNull(drFlds("VISIBLE"), "String")))
+                StrCtlReadOnly = LCase(Trim(FnChkDBNull(drFlds("READONLY"), "String")))
+                StrCtlRowHide = LCase(Trim(FnChkDBNull(drFlds("ROWHIDE"), "String")))
 
                 StrClrCtl = LCase(Trim(FnChkDBNull(drFlds("CLEARCTL"), "String")))
                 strFoucusToCtrl = Trim(FnChkDBNull(drFlds("FOCUSTOCTRL"), "String"))
@@ -162,9 +162,9 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                 ' Rows with an empty CTLID add no call. Each call goes on its own line.
                 If StrCtlNm <> "" Then
                     ' The script call passes the columns in the order ENABLE, VISIBLE, READONLY,
-                    ' ROWHIDE, CLEARCTL, whatever the local variable names say. Keep this order in
-                    ' step with the parameters of FnTaskGroupsProp.
-                    StrTskFuncNm = StrTskFuncNm & "FnTaskGroupsProp('" & StrCtlNm & "','" & strEnable & "','" & StrCtlReadOnly & "','" & StrCtlRowHide & "','" & strCtlID & "','" & StrClrCtl & "')" & vbCrLf
+                    ' ROWHIDE, CLEARCTL. Keep this order in step with the parameters of
+                    ' FnTaskGroupsProp.
+                    StrTskFuncNm = StrTskFuncNm & "FnTaskGroupsProp('" & StrCtlNm & "','" & strEnable & "','" & StrCtlVisible & "','" & StrCtlReadOnly & "','" & StrCtlRowHide & "','" & StrClrCtl & "')" & vbCrLf
                     If strFoucusToCtrl <> "" Then
                         ' When several rows name a focus control, the last one is kept in
                         ' ViewState.

@@ -119,7 +119,7 @@ Partial Public Class UL_SuplBillUpdation_Add
     End Function
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
-            Dim StrTaskType As String, StrCCtlID As String, StrVisibleProp As String, StrEnableProp As String, StrReadOnlyProp As String, StrRowHide As String
+            Dim StrClearCtl As String, StrCCtlID As String, StrVisibleProp As String, StrEnableProp As String, StrReadOnlyProp As String, StrRowHide As String
             Dim StrTaskGroupCode As String
             'Common: CtlID-Control ID, Enable,Visible,Editable,RowHide
             Dim IntCtlCount As Integer, intFoucsCount As Integer
@@ -133,7 +133,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                     StrVisibleProp = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
                     StrReadOnlyProp = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
                     StrRowHide = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
-                    StrTaskType = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
+                    StrClearCtl = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
                     StrFocusToCtlID = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
                     If StrCCtlID <> "" Then
                         ' One client call is emitted per row that has a CTLID, separated by
@@ -141,7 +141,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                         ' target. When several rows name a focus control, the last one wins. With
                         ' no usable rows the result stays Nothing, which VB compares equal to "",
                         ' so the caller registers nothing.
-                        FnOMTaskGroupsProp = FnOMTaskGroupsProp + "FnTaskGroupsProp('" + StrCCtlID + "','" + StrEnableProp + "','" + StrVisibleProp + "','" + StrReadOnlyProp + "','" + StrRowHide + "','" + StrTaskType + "')" + vbNewLine
+                        FnOMTaskGroupsProp = FnOMTaskGroupsProp + "FnTaskGroupsProp('" + StrCCtlID + "','" + StrEnableProp + "','" + StrVisibleProp + "','" + StrReadOnlyProp + "','" + StrRowHide + "','" + StrClearCtl + "')" + vbNewLine
                         If StrFocusToCtlID <> "" Then ViewState("FocusToCtrl") = StrFocusToCtlID
                     End If
                 End With

@@ -199,23 +199,23 @@ Partial Public Class UL_TransferDetl_Add
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
             Dim IntCnt As Integer
-            Dim StrTempStr, StrTempStr2 As String
+            Dim StrTempStr, StrCtlID As String
             For IntCnt = 0 To dsFlds.Tables.Item("TBLOMTASK").Rows.Count - 1
                 With dsFlds.Tables("TBLOMTASK").Rows(IntCnt)
-                    StrTempStr2 = ""
-                    StrTempStr2 = Trim(FnChkDBNull(.Item("CTLID"), "String"))
-                    Dim StrCntrlVsbl As String = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
+                    StrCtlID = ""
+                    StrCtlID = Trim(FnChkDBNull(.Item("CTLID"), "String"))
+                    Dim StrCntrlEnbl As String = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
                     Dim bVisible As String = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
                     Dim strReadonly As String = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
-                    Dim StrAllwZero As String = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
+                    Dim StrRowHide As String = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
                     Dim StrClear As String = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
                     Dim strFocus As String = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
-                    If StrTempStr2 <> "" Then
+                    If StrCtlID <> "" Then
                         ' Each row with a non-empty CTLID adds one script line. For example, CTLID
                         ' "TXTEmpNo" with ENABLE "Y" and the other flags "N" gives
                         ' FnTaskGroupsProp('TXTEmpNo','y','n','n','n','n'). The flag values are
                         ' lowercased, but the control id is not.
-                        StrTempStr = StrTempStr & "FnTaskGroupsProp('" & StrTempStr2 & "','" & StrCntrlVsbl & "','" & bVisible & "','" & strReadonly & "','" & StrAllwZero & "','" & StrClear & "')" & vbCrLf
+                        StrTempStr = StrTempStr & "FnTaskGroupsProp('" & StrCtlID & "','" & StrCntrlEnbl & "','" & bVisible & "','" & strReadonly & "','" & StrRowHide & "','" & StrClear & "')" & vbCrLf
                         ' When several rows name a focus control, the last one wins.
                         If (strFocus <> "") Then ViewState("FocusToCtrl") = strFocus
                     End If
