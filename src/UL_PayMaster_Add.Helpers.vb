@@ -246,7 +246,7 @@ Partial Public Class UL_PayMaster_Add
         Try
             Dim VarXMLNde As Xml.XmlNode
             Dim asgnScript As String
-            Dim StrBtnType, StrDefFocus, StrDefEvent, StrSecResMsg, StrScrCall As String
+            Dim StrBtnType, StrDefFocus, StrDefEvent, StrSecResMsg, StrScrType As String
             Dim XMLDoc As New Xml.XmlDocument
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrRtnErrMsg)
@@ -305,32 +305,32 @@ Partial Public Class UL_PayMaster_Add
             ' A Process message takes precedence over Validations when both are present.
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Me.ViewState("ScrType") <> Nothing Then
-                    StrScrCall = CStr(Me.ViewState("ScrType"))
+                    StrScrType = CStr(Me.ViewState("ScrType"))
                 Else
                     If blnHasChildPage = True Then
-                        StrScrCall = "Y"
+                        StrScrType = "Y"
                     Else
-                        StrScrCall = "N"
+                        StrScrType = "N"
                     End If
                 End If
-                Me.HdnScrType.Value = Trim(StrScrCall)
-                asgnScript = asgnScript & "FnAfterTBaction('" & Trim(StrScrCall) & "');"
+                Me.HdnScrType.Value = Trim(StrScrType)
+                asgnScript = asgnScript & "FnAfterTBaction('" & Trim(StrScrType) & "');"
             ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ' After a failed validation, the toolbar state goes back to the action saved
                 ' before this one.
                 ToolTxt.Value = CStr(Me.ViewState("PreTBAction"))
                 If Me.ViewState("ScrType") <> Nothing Then
-                    StrScrCall = CStr(Me.ViewState("ScrType"))
+                    StrScrType = CStr(Me.ViewState("ScrType"))
                 Else
                     If blnHasChildPage = True Then
-                        StrScrCall = "Y"
+                        StrScrType = "Y"
                     Else
-                        StrScrCall = "N"
+                        StrScrType = "N"
                     End If
                 End If
-                Me.HdnScrType.Value = Trim(StrScrCall)
+                Me.HdnScrType.Value = Trim(StrScrType)
 
-                asgnScript = asgnScript & "objTB.Build('" & Trim(StrScrCall) & "');objTB.fnChangeTBBtn('" & Trim(StrScrCall) & "');"
+                asgnScript = asgnScript & "objTB.Build('" & Trim(StrScrType) & "');objTB.fnChangeTBBtn('" & Trim(StrScrType) & "');"
             End If
 
             asgnScript = asgnScript & "</SCRIPT>"

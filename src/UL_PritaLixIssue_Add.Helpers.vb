@@ -386,9 +386,9 @@ Partial Public Class UL_PritaLixIssue_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthFldsval(2) As String
-            Dim StrUser As String
-            StrUser = CStr(Session("UNQID"))
-            StrUnAuthFldsval = objUIFunctions.FnGetUnAuthorizedId(StrUser, ScrId, KeyFields)
+            Dim StrUnqId As String
+            StrUnqId = CStr(Session("UNQID"))
+            StrUnAuthFldsval = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
             Return StrUnAuthFldsval
         Catch
             Throw

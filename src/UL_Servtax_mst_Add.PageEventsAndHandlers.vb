@@ -412,7 +412,7 @@ Partial Public Class UL_Servtax_mst_Add
             Dim RetVal As Boolean = False
             Dim RetMsg As String
 
-            Dim strBRErrFlg() As String
+            Dim IsFrmEventarr() As String
             RetMsg = HdnErrMsgvalue.Value
             'In case the Hidden Field for the UI Error Message is "Y" it means, the user presses ok. 
             'In case the Hidden Field for the UI Error Message is "N" it means, the user presses Cancel. 
@@ -442,15 +442,15 @@ Partial Public Class UL_Servtax_mst_Add
                     Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 ElseIf Not IsNothing(ViewState("IsFromEvent")) Then
-                    strBRErrFlg = ViewState("IsFromEvent").Split("#")
-                    Select Case strBRErrFlg.Length
+                    IsFrmEventarr = ViewState("IsFromEvent").Split("#")
+                    Select Case IsFrmEventarr.Length
                         Case 0
                             ViewState("IsFromEvent") = "False"
                         Case 1
-                            ViewState("IsFromEvent") = strBRErrFlg(0)
+                            ViewState("IsFromEvent") = IsFrmEventarr(0)
                         Case 2
-                            ViewState("IsFromEvent") = strBRErrFlg(0)
-                            SetFocus(strBRErrFlg(1))
+                            ViewState("IsFromEvent") = IsFrmEventarr(0)
+                            SetFocus(IsFrmEventarr(1))
                     End Select
 
                 End If

@@ -628,13 +628,13 @@ Partial Public Class UL_ValuerCreation_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim CtlCaptions As XmlNodeList
-        Dim XmlStr As String
+        Dim StrXpath As String
         Dim XmlNod As XmlNode
         Dim i As Integer
         Try
             For i = 0 To DView.Count - 1
-                XmlStr = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
-                XmlNod = xmlDoc.SelectSingleNode(XmlStr)
+                StrXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
+                XmlNod = xmlDoc.SelectSingleNode(StrXpath)
                 ' Names with no matching PageCtlName node are skipped. Only the first
                 ' PageCtlCaption under a match is changed.
                 If Not IsNothing(XmlNod) Then
