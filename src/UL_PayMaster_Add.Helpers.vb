@@ -104,7 +104,7 @@ Partial Public Class UL_PayMaster_Add
         Try
             Dim strTxtGetIt As String
             Dim ColTabDets As Collection
-            Dim StrScrPath As String
+            Dim StrHdnValue As String
             ' Request.Form returns Nothing when the field was not posted, and ToUpper then throws.
             strTxtGetIt = Me.Request.Form("txtGetIt").ToUpper
             ColTabDets = New Collection
@@ -117,8 +117,8 @@ Partial Public Class UL_PayMaster_Add
             ' -1 is the value of VB True.
             If ColTabDets.Item("HasValues") = -1 Then
                 ' The hidden field is overwritten only while the target screen's values are built,
-                ' then restored from StrScrPath after the redirect or script is queued.
-                StrScrPath = HdnPageQryStrVal.Value
+                ' then restored from StrHdnValue after the redirect or script is queued.
+                StrHdnValue = HdnPageQryStrVal.Value
                 Me.HdnPageQryStrVal.Value = ColTabDets.Item("MnuId") + "|"
                 Me.HdnPageQryStrVal.Value += ColTabDets.Item("ScreenId") + "|"
                 Me.HdnPageQryStrVal.Value += ColTabDets.Item("MenuPath") + "|"
@@ -145,7 +145,7 @@ Partial Public Class UL_PayMaster_Add
                 Else
                     Response.Redirect(ColTabDets.Item("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = StrScrPath
+                HdnPageQryStrVal.Value = StrHdnValue
             End If
         Catch
             Throw

@@ -121,8 +121,8 @@ Partial Public Class UL_PritaLixIssue_Add
             Else
                 Session.Item("BtnTriggered") = "btnGetIt"
                 If ClnRoleScrOprtn("HasValues") = -1 Then
-                    Dim strPgHdnSplitCnt As String
-                    strPgHdnSplitCnt = HdnPageQryStrVal.Value
+                    Dim strHdnValue As String
+                    strHdnValue = HdnPageQryStrVal.Value
 
                     HdnPageQryStrVal.Value = ClnRoleScrOprtn("MnuId") + "|"
                     HdnPageQryStrVal.Value += ClnRoleScrOprtn("ScreenId") + "|"
@@ -147,7 +147,7 @@ Partial Public Class UL_PritaLixIssue_Add
                     Else
                         Response.Redirect(ClnRoleScrOprtn("PageType"), False)
                     End If
-                    HdnPageQryStrVal.Value = strPgHdnSplitCnt
+                    HdnPageQryStrVal.Value = strHdnValue
                 End If
             End If
         Catch

@@ -137,7 +137,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
             Session("BtnTriggered") = "btnGetIt"
             If ReturnCollection("HasValues") = -1 Then
 
-                Dim MenuPathValue As String = HdnPageQryStrVal.Value
+                Dim strHdnValue As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = ReturnCollection("MnuId") + "|"
                 HdnPageQryStrVal.Value += ReturnCollection("ScreenId") + "|"
                 HdnPageQryStrVal.Value += ReturnCollection("MenuPath") + "|"
@@ -164,7 +164,7 @@ Partial Public Class UL_RefinanceClaimAcCrtn
                     Response.Redirect(ReturnCollection("PageType"), False)
                 End If
 
-                HdnPageQryStrVal.Value = MenuPathValue
+                HdnPageQryStrVal.Value = strHdnValue
 
             End If
         Catch ex As Exception

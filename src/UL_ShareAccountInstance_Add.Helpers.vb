@@ -123,7 +123,7 @@ Partial Public Class UL_ShareAccountInstance_Add
             ' A post without a txtGetIt field makes ToUpper throw.
             Dim StrTxtGetIt As String = Request.Form("txtGetIt").ToUpper       'Get values from Getit Text box and Converting to UpperCase 
             Dim ResultCollection As Collection = New Collection 'Create Collobj object to collect the values from DB
-            Dim CurrentPath As String
+            Dim strHdnValue As String
 
             ResultCollection = objUIFunctions.FnGetItCommon(StrTxtGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' A Nothing result means the code did not resolve, so focus returns to the box and no
@@ -137,7 +137,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 ' The hidden field holds the target screen's values only while its session keys
                 ' are written and the redirect or script is queued. It is restored at the end,
                 ' because a Redirect with False lets the page keep running.
-                CurrentPath = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = ResultCollection("MnuId") + "|"
                 HdnPageQryStrVal.Value += ResultCollection("ScreenId") + "|"
                 HdnPageQryStrVal.Value += ResultCollection("MenuPath") + "|"
@@ -166,7 +166,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 Else
                     Response.Redirect(ResultCollection("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = CurrentPath
+                HdnPageQryStrVal.Value = strHdnValue
 
             End If
         Catch

@@ -20,7 +20,7 @@ Partial Class UL_ShareOpening_Add
             Dim dsMenuDetl As New DataSet
             Dim strFnCall As String
             Dim strLink As String
-            Dim strUnEncpwd As String
+            Dim strHdnValue As String
             Dim strLnkPth As String
 
             ' Only the first row of the first table is used. The time of day makes the first
@@ -33,7 +33,7 @@ Partial Class UL_ShareOpening_Add
                 ' The current value is saved here and restored below. In between, the hidden field
                 ' is rewritten in its own pipe layout so FnRetPageHdnVal can read the menu row's
                 ' fields by position.
-                strUnEncpwd = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
 
                 ' Field order must stay MId|ScrId|MenuPath|AccessRights. Positions 1 to 4 are read
                 ' back below as MID, SCR, MPT and ACR. For "M1|S1|P|R", ACR=R, MID=M1, SCR=S1,
@@ -57,7 +57,7 @@ Partial Class UL_ShareOpening_Add
 
                 ' This must run after the link is built and before anything else reads the hidden
                 ' field, or the page keeps the target menu's values.
-                HdnPageQryStrVal.Value = strUnEncpwd
+                HdnPageQryStrVal.Value = strHdnValue
                 dRow = Nothing
 
                 strFnCall = "<SCRIPT language='javascript'>FnLinkUp('" & strLnkPth & "')</SCRIPT>"

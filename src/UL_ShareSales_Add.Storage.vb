@@ -514,7 +514,7 @@ Partial Public Class UL_ShareSales_Add
             Dim dsMenuDetl As New DataSet
             Dim strFnCall As String
             Dim strLink As String
-            Dim strUnEncpwd As String
+            Dim strHdnValue As String
             Dim strLnkPth As String
 
             dsMenuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -522,7 +522,7 @@ Partial Public Class UL_ShareSales_Add
             If dsMenuDetl.Tables.Count > 0 Then
                 Dim dRow As DataRow
                 dRow = dsMenuDetl.Tables(0).Rows(0)
-                strUnEncpwd = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
 
                 HdnPageQryStrVal.Value = FnChkDBNull(dRow("MId").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dRow("ScrId").Trim(), "String") + "|"
@@ -539,7 +539,7 @@ Partial Public Class UL_ShareSales_Add
                     strLnkPth = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
-                HdnPageQryStrVal.Value = strUnEncpwd
+                HdnPageQryStrVal.Value = strHdnValue
                 dRow = Nothing
 
                 strFnCall = "<SCRIPT language='javascript'>FnLinkUp('" & strLnkPth & "')</SCRIPT>"

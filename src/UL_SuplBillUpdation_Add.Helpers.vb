@@ -98,7 +98,7 @@ Partial Public Class UL_SuplBillUpdation_Add
         Try
             Dim StrGetIt As String
             Dim CollCtlVal As Collection
-            Dim strmenuid As String
+            Dim strHdnValue As String
             ' The code is upper-cased before lookup, so the typed case does not matter.
             StrGetIt = Request.Form("txtGetIt").ToUpper
             CollCtlVal = New Collection
@@ -117,7 +117,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                 ' The hidden value is swapped to the target menu's fields only while the jump is
                 ' set up, then restored further down. Redirect is called with False, so the
                 ' response is not ended and the restore still runs.
-                strmenuid = HdnPageQryStrVal.Value
+                strHdnValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = CollCtlVal("MnuId") + "|"
                 HdnPageQryStrVal.Value += CollCtlVal("ScreenId") + "|"
                 HdnPageQryStrVal.Value += CollCtlVal("MenuPath") + "|"
@@ -144,7 +144,7 @@ Partial Public Class UL_SuplBillUpdation_Add
                 Else
                     Response.Redirect(CollCtlVal("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strmenuid
+                HdnPageQryStrVal.Value = strHdnValue
             End If
         Catch
             Throw

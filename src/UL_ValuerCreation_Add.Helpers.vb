@@ -86,14 +86,14 @@ Partial Public Class UL_ValuerCreation_Add
             Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
             Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim GetColn As Collection = New Collection
-            Dim strPagePath As String
+            Dim strHdnValue As String
             GetColn = objUIFunctions.FnGetItCommon(StrGetIt, strScrId, Session("evUsrId"), Session("evJobRole"))
             If IsNothing(GetColn) Then
                 SetFocus("txtGetIt")
             Else
                 Session.Item("BtnTriggered") = "btnGetIt"
                 If GetColn.Item("HasValues") = -1 Then
-                    strPagePath = HdnPageQryStrVal.Value
+                    strHdnValue = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = GetColn.Item("MnuId") + "|"
                     HdnPageQryStrVal.Value += GetColn.Item("ScreenId") + "|"
                     HdnPageQryStrVal.Value += GetColn.Item("MenuPath") + "|"
@@ -116,7 +116,7 @@ Partial Public Class UL_ValuerCreation_Add
                     Else
                         Response.Redirect(GetColn.Item("PageType"), False)
                     End If
-                    HdnPageQryStrVal.Value = strPagePath
+                    HdnPageQryStrVal.Value = strHdnValue
                 End If
             End If
         Catch oExcp As Exception
