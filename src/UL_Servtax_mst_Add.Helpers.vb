@@ -35,7 +35,7 @@ Partial Public Class UL_Servtax_mst_Add
             Dim StrScrPath As String
             Dim StrScrRit As String
 
-            Dim strSettings As String = ToolTxt.Value.Trim
+            Dim strTbAction As String = ToolTxt.Value.Trim
 
 
             StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
@@ -43,7 +43,7 @@ Partial Public Class UL_Servtax_mst_Add
             StrScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrScrRit = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
-            If strSettings = "G" Then
+            If strTbAction = "G" Then
                 If blnFrmShowMsg = False Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
@@ -65,7 +65,7 @@ Partial Public Class UL_Servtax_mst_Add
                     AsgnDsfldsintoSession()
                 End If
 
-            ElseIf strSettings = "H" Then
+            ElseIf strTbAction = "H" Then
                 If blnFrmShowMsg = False Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
@@ -86,7 +86,7 @@ Partial Public Class UL_Servtax_mst_Add
                     AsgnDsfldsintoSession()
                 End If
 
-            ElseIf strSettings = "U" Then
+            ElseIf strTbAction = "U" Then
                 If blnFrmShowMsg = False Then
                     objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
