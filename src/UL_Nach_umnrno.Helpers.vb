@@ -240,9 +240,9 @@ Partial Public Class UL_Nach_umnrno
     End Function
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
 
-        ' These locals hide the class fields StrScrType and StrAddPageName. Values set here reach
+        ' The local StrScrType hides the class field of that name. Values set here reach
         ' only the script built below, never the redirects in FnGHUToolBarAction.
-        Dim StrScript As String, StrScrType As String, StrBtnType As String, StrDefFocus As String, StrDefEvent As String, StrAddPageName As String
+        Dim StrScript As String, StrScrType As String, StrBtnType As String, StrDefFocus As String, StrDefEvent As String, StrChildMsg As String
         Try
             Dim xDoc As New System.Xml.XmlDocument
             Dim xRtNode As System.Xml.XmlNode
@@ -280,7 +280,7 @@ Partial Public Class UL_Nach_umnrno
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrAddPageName = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -300,7 +300,7 @@ Partial Public Class UL_Nach_umnrno
                 ' Every value goes through JavaScriptStringEncode so quotes in the message cannot
                 ' end the single-quoted literals. The script tag stays open until the optional
                 ' calls below are appended.
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) + "', 'Alert',true,'" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) + "','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) + "','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrAddPageName) + "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) + "', 'Alert',true,'" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) + "','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) + "','" + Global.System.Web.HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
 
                 ' A Process message takes precedence over Validations. When ViewState("ScrType")
                 ' holds an empty string it compares equal to Nothing in Visual Basic, so the code

@@ -246,7 +246,7 @@ Partial Public Class UL_PayMaster_Add
         Try
             Dim VarXMLNde As Xml.XmlNode
             Dim asgnScript As String
-            Dim StrBtnType, StrDefFocus, StrDefEvent, StrSecResMsg, StrScrType As String
+            Dim StrBtnType, StrDefFocus, StrDefEvent, StrChildMsg, StrScrType As String
             Dim XMLDoc As New Xml.XmlDocument
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrRtnErrMsg)
@@ -279,10 +279,10 @@ Partial Public Class UL_PayMaster_Add
                             StrDefEvent = "ok"
                         End If
                     Case "CN"
-                        ' StrSecResMsg stays Nothing for every other path and goes into the script
+                        ' StrChildMsg stays Nothing for every other path and goes into the script
                         ' as an empty argument.
                         If blnHasChildPage = True Then ' We should show this message only when the Screen has HasChildScreens= 'Y'
-                            StrSecResMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -300,7 +300,7 @@ Partial Public Class UL_PayMaster_Add
                 Me.FnRetriveFromDs()
                 Exit Function
             End If
-            asgnScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrSecResMsg) & "');"
+            asgnScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
 
             ' A Process message takes precedence over Validations when both are present.
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then

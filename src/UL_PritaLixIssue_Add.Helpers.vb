@@ -242,7 +242,7 @@ Partial Public Class UL_PritaLixIssue_Add
             Dim StrBtnType As String
             Dim StrDefFocus As String
             Dim StrDefEvent As String
-            Dim StrConfWeblink As String
+            Dim StrChildMsg As String
 
             Dim xmlDoc As New XmlDocument
             xmlDoc.XmlResolver = Nothing
@@ -272,7 +272,7 @@ Partial Public Class UL_PritaLixIssue_Add
 
                     Case "CN"
                         If blnHasChildPage Then
-                            StrConfWeblink = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -289,7 +289,7 @@ Partial Public Class UL_PritaLixIssue_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrConfWeblink) + "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
 
                 'v2.2 Change #11 Starts
 

@@ -229,7 +229,7 @@ Partial Public Class UL_Purchase_Add
             XElt = XDoc.SelectSingleNode("ERRMSG")
 
             'MsgBox Settings (For Warning Messages)
-            Dim StrBtnType, StrDefFocus, StrDefEvent, StrLinkTxt As String
+            Dim StrBtnType, StrDefFocus, StrDefEvent, StrChildMsg As String
             If XElt.SelectNodes("MSGBOXSET").Count > 0 Then
                 'Get the MsgBox settings
                 FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
@@ -246,7 +246,7 @@ Partial Public Class UL_Purchase_Add
                         End If
                     Case "CN"        'Confirmation
                         If blnHasChildPage Then
-                            StrLinkTxt = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
@@ -261,7 +261,7 @@ Partial Public Class UL_Purchase_Add
             Else
                 Dim StrScript As String
                 StrScript = "<SCRIPT language='javascript'>" & _
-                    "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrLinkTxt) & "');"
+                    "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 '--- If Tb action has occured , then set the current tb action state again, becuase in postbackaction the defualt state will be set
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim TbState As String

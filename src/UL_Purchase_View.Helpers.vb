@@ -297,7 +297,7 @@ Partial Class UL_Purchase_View
             Dim StrDefEvent As String
             Dim StrDefFocus As String
             Dim StrMsgVal As String
-            Dim StrNxtTrigger As String
+            Dim StrChildMsg As String
             Dim blnIsMsgTypeExist As Boolean
             Dim ScrType As String
             XDoc = New XmlDocument
@@ -327,7 +327,7 @@ Partial Class UL_Purchase_View
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            StrNxtTrigger = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrDefEvent = "yesno"
                             StrDefFocus = "yes"
                             StrBtnType = "yes"
@@ -344,7 +344,7 @@ Partial Class UL_Purchase_View
             End If
             StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
             "','','','" & StrDefEvent & "', 'Alert',true,'" & StrDefFocus & _
-            "','" & StrBtnType & "','" & HttpUtility.JavaScriptStringEncode(StrNxtTrigger) & "');"
+            "','" & StrBtnType & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     ScrType = ViewState("ScrType")

@@ -263,7 +263,7 @@ Partial Public Class UL_Servtax_mst_Add
             Dim StrDefaultFocus As String
             Dim StrDefaultEvent As String
             Dim strBuildBar As String
-            Dim strProperty As String
+            Dim strChildMsg As String
             Dim XMLS As System.Xml.XmlDocument = New System.Xml.XmlDocument()
             XMLS.XmlResolver = Nothing
             XMLS.LoadXml(StrRtnErrMsg)
@@ -297,7 +297,7 @@ Partial Public Class UL_Servtax_mst_Add
                     Case "CN"
                         ''Show MsgBox for Confirm Navigation
                         If blnHasChildPage Then
-                            strProperty = objTdll.FNReadResource("P039", strlang, "MSG")
+                            strChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrMsgBoxType = "yesno"
                             StrDefaultFocus = "yes"
                             StrDefaultEvent = "yes"
@@ -317,7 +317,7 @@ Partial Public Class UL_Servtax_mst_Add
                 Dim strScript As String = "<SCRIPT language='javascript'>" & _
                                 "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
                                 StrMsgBoxType & "', 'Alert',true,'" & StrDefaultFocus & _
-                                "','" & StrDefaultEvent & "','" & HttpUtility.JavaScriptStringEncode(strProperty) & "');"
+                                "','" & StrDefaultEvent & "','" & HttpUtility.JavaScriptStringEncode(strChildMsg) & "');"
 
                 ''To Call a function "FnAfterTBaction" after processall action for Error message
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then

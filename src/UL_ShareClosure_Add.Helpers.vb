@@ -254,7 +254,7 @@ Partial Public Class UL_ShareClosure_Add
             Dim StrDefEvent As String
             Dim StrScrType As String
             Dim blnIsMsgTypeExist As Boolean
-            Dim MsgParm As String
+            Dim StrChildMsg As String
 
             Xdoc = New System.Xml.XmlDocument
             Xdoc.XmlResolver = Nothing
@@ -291,7 +291,7 @@ Partial Public Class UL_ShareClosure_Add
                         ' When child pages exist, resource P039 is passed as the message parameter
                         ' for a yes/no prompt.
                         If blnHasChildPage = True Then
-                            MsgParm = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -306,7 +306,7 @@ Partial Public Class UL_ShareClosure_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrErrScipt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(MsgParm) & "');"
+                StrErrScipt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 ' Screen type is taken from ViewState first, then "Y" if child pages exist,
                 ' otherwise "N". This local hides the field of the same name.
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then

@@ -277,7 +277,7 @@ Partial Public Class UL_ShareSales_Add
 
         Try
 
-            Dim BtnType, DefFocus, DefEvent, BtnTxt As String
+            Dim BtnType, DefFocus, DefEvent, ChildMsg As String
             Dim xErrNode As XmlNode
             Dim dispValue As String
             Dim XDoc As New XmlDocument
@@ -310,7 +310,7 @@ Partial Public Class UL_ShareSales_Add
                         ' Yes/no with resource P039 as the button text is offered only when the
                         ' page has a child page. Otherwise the message has only OK.
                         If blnHasChildPage Then
-                            BtnTxt = objTdll.FNReadResource("P039", strlang, "MSG")
+                            ChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnType = "yesno"
                             DefEvent = "yes"
                             DefFocus = "yes"
@@ -330,7 +330,7 @@ Partial Public Class UL_ShareSales_Add
                 ' JavaScriptStringEncode escapes quotes and line breaks in the message XML so it
                 ' can sit inside the single-quoted FnDispMsg argument without ending the script
                 ' string.
-                dispValue = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefEvent & "','" & DefFocus & "','" & BtnTxt & "');"
+                dispValue = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefEvent & "','" & DefFocus & "','" & ChildMsg & "');"
                 ' Only a Process message after a toolbar action calls FnAfterTBaction. The screen
                 ' type comes from ViewState, or is Y or N depending on whether the page has a
                 ' child page.

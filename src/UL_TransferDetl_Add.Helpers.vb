@@ -232,7 +232,7 @@ Partial Public Class UL_TransferDetl_Add
             Dim xnErr As XmlNode
             XDoc.LoadXml(StrRtnErrMsg)
             xnErr = XDoc.SelectSingleNode("ERRMSG")
-            Dim MsgBtnType, MsgDefFocus, MsgDefEvent, StrScrType, StrMsgPageName As String
+            Dim MsgBtnType, MsgDefFocus, MsgDefEvent, StrScrType, StrChildMsg As String
             If xnErr.SelectNodes("MSGBOXSET").Count > 0 Then
                 FnMsgBoxSettings(XDoc, MsgBtnType, MsgDefFocus, MsgDefEvent)
             Else
@@ -257,7 +257,7 @@ Partial Public Class UL_TransferDetl_Add
 
                     Case "CN"
                         If blnHasChildPage Then
-                            StrMsgPageName = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             MsgBtnType = "yesno"
                             MsgDefFocus = "yes"
                             MsgDefEvent = "yes"
@@ -279,7 +279,7 @@ Partial Public Class UL_TransferDetl_Add
                                     MsgBtnType & "', 'Alert',true,'" & _
                                     MsgDefFocus & "','" & _
                                     MsgDefEvent & "','" & _
-                                    HttpUtility.JavaScriptStringEncode(StrMsgPageName) & "');"
+                                    HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")
