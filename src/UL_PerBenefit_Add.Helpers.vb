@@ -254,7 +254,7 @@ Partial Public Class UL_PerBenefit_Add
         Dim XDoc As XmlDocument
         Dim XRoot As XmlNode
         Dim StrMsgBox As String, StrScrType As String
-        Dim strBtnType As String, StrDefFocus As String, StrDefEvent As String, StrChildMsg As String
+        Dim StrDefEvent As String, StrDefFocus As String, StrBtnType As String, StrChildMsg As String
         Dim blnHasValidations As Boolean
         Try
             '''Displays the Error/Information/Validation/Confirmation message and raises the required events
@@ -265,40 +265,40 @@ Partial Public Class UL_PerBenefit_Add
 
             If XRoot.SelectNodes("MSGBOXSET").Count > 0 Then
                 'If Msg Box Setting Tag is Available In Xml Then, pick Button Type, Default Focus,Default Event From The Xml  
-                FnMsgBoxSettings(XDoc, StrDefEvent, StrDefFocus, strBtnType)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 'if message box setting not available in XML then set the default values
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrDefEvent = "ok"
+                        StrBtnType = "ok"
                         StrDefFocus = "ok"
-                        strBtnType = "ok"
+                        StrDefEvent = "ok"
                     ' When business-rule exceptions are present, the P038 text is appended to the
                     ' message and the user is asked yes or no.
                     Case "C", "A", "E"
                         blnHasValidations = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnHasValidations = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            strBtnType = "no"
+                            StrDefEvent = "no"
                         Else
-                            StrDefEvent = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
-                            strBtnType = "ok"
+                            StrDefEvent = "ok"
                         End If
                     ' Only a page with a child page gets the P039 child message and a yes/no
                     ' prompt.
                     Case "CN"
                         If blnHasChildPage Then
                             StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            strBtnType = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            StrDefEvent = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
-                            strBtnType = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -310,7 +310,7 @@ Partial Public Class UL_PerBenefit_Add
             Else
                 ' Each value is JavaScript-encoded, so quotes or line breaks in the message cannot
                 ' end the single-quoted literals early.
-                StrMsgBox = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(strBtnType) & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
+                StrMsgBox = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 ' A Process message after a toolbar action hands the screen type to
                 ' FnAfterTBaction. Otherwise, a Validations message puts back the earlier toolbar
                 ' action and rebuilds the toolbar.

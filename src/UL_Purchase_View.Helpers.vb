@@ -293,8 +293,8 @@ Partial Class UL_Purchase_View
             Dim XDoc As XmlDocument
             Dim XmlNde As XmlNode
             Dim StrScript As String
-            Dim StrBtnType As String
             Dim StrDefEvent As String
+            Dim StrBtnType As String
             Dim StrDefFocus As String
             Dim StrMsgVal As String
             Dim StrChildMsg As String
@@ -305,36 +305,36 @@ Partial Class UL_Purchase_View
             XDoc.LoadXml(StrRtnErrMsg)
             XmlNde = XDoc.SelectSingleNode("ERRMSG")
             If XmlNde.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrDefEvent, StrDefFocus, StrBtnType)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrDefEvent = "ok"
-                        StrDefFocus = "ok"
                         StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIsMsgTypeExist = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrBtnType = "no"
+                            StrDefEvent = "no"
 
                         Else
-                            StrDefEvent = "ok"
-                            StrDefFocus = "ok"
                             StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrBtnType = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            StrDefEvent = "ok"
-                            StrDefFocus = "ok"
                             StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -343,8 +343,8 @@ Partial Class UL_Purchase_View
                 Exit Function
             End If
             StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
-            "','','','" & StrDefEvent & "', 'Alert',true,'" & StrDefFocus & _
-            "','" & StrBtnType & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
+            "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & _
+            "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 If ViewState("ScrType") <> Nothing Then
                     ScrType = ViewState("ScrType")

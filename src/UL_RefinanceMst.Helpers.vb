@@ -231,33 +231,33 @@ Partial Public Class UL_RefinanceMst
         Dim XDoc As New XmlDocument
         Dim XNd As XmlNode
         Dim StrExecStr As String
-        Dim StrDefBtn, StrBtnTyp, StrDefEvent As String
+        Dim StrDefEvent, StrBtnTyp, StrDefFocus As String
         Dim StrScrTyp As String
         Try
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrRtnErrMsg)
             XNd = XDoc.SelectSingleNode("ERRMSG")
             If XNd.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefEvent, StrDefBtn)
+                FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "CN", "AP"
 
                         StrBtnTyp = "ok"
+                        StrDefFocus = "ok"
                         StrDefEvent = "ok"
-                        StrDefBtn = "ok"
 
                     Case "C", "A", "E"
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
 
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             StrBtnTyp = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefBtn = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnTyp = "ok"
+                            StrDefFocus = "ok"
                             StrDefEvent = "ok"
-                            StrDefBtn = "ok"
                         End If
                 End Select
             End If
@@ -265,7 +265,7 @@ Partial Public Class UL_RefinanceMst
                 FnRetriveFromDs()
                 Exit Function
             End If
-            StrExecStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefBtn & "');"
+            StrExecStr = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "');"
             If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrTyp = ViewState("ScrType")

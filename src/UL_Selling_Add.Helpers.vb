@@ -273,18 +273,18 @@ Partial Public Class UL_Selling_Add
             Dim blnIsExptnExist As Boolean
             Dim StrCustmsg As String
             Dim StrBtnType As String
-            Dim StrDefFocus As String
             Dim StrDefEvent As String
+            Dim StrDefFocus As String
             ' A MSGBOXSET block in the message overrides the defaults chosen from Action below.
             ' Actions not listed leave all three settings empty.
             If xmlRootNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XMLDoc, StrBtnType, StrDefEvent, StrDefFocus)
+                FnMsgBoxSettings(XMLDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P" 'Process result, no records found, form value modified, required fields left blank, page back on error
                         StrBtnType = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
 
                     Case "C", "A", "E" 'Confirm record/Authorize/Validation
                         '-----Exceptions-----
@@ -293,23 +293,23 @@ Partial Public Class UL_Selling_Add
                             ' Appends the P038 resource text to the existing MSGVALUE.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrCustmsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -321,7 +321,7 @@ Partial Public Class UL_Selling_Add
                 ' Each argument is JavaScript-encoded because it sits inside single quotes. The
                 ' script tag stays open so the branches below can append calls before it is
                 ' closed.
-                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrCustmsg) & "');"
+                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrCustmsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' In VB, an empty string compares equal to Nothing. So an empty ScrType also
                     ' falls back to "Y" or "N" from blnHasChildPage.

@@ -277,7 +277,7 @@ Partial Public Class UL_ShareSales_Add
 
         Try
 
-            Dim BtnType, DefFocus, DefEvent, ChildMsg As String
+            Dim BtnType, DefEvent, DefFocus, ChildMsg As String
             Dim xErrNode As XmlNode
             Dim dispValue As String
             Dim XDoc As New XmlDocument
@@ -286,25 +286,25 @@ Partial Public Class UL_ShareSales_Add
             xErrNode = XDoc.SelectSingleNode("ERRMSG")
             ' A MSGBOXSET element in the message overrides the per-action button defaults below.
             If xErrNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, BtnType, DefEvent, DefFocus)
+                FnMsgBoxSettings(XDoc, BtnType, DefFocus, DefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         BtnType = "ok"
-                        DefEvent = "ok"
                         DefFocus = "ok"
+                        DefEvent = "ok"
                     Case "C", "A", "E"
                         ' For these actions, a business-rule exception adds resource P038 to the
                         ' message and asks yes/no, with focus on no.
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno"
-                            DefEvent = "yes"
-                            DefFocus = "no"
+                            DefFocus = "yes"
+                            DefEvent = "no"
                         Else
                             BtnType = "ok"
-                            DefEvent = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                     Case "CN"
                         ' Yes/no with resource P039 as the button text is offered only when the
@@ -312,13 +312,13 @@ Partial Public Class UL_ShareSales_Add
                         If blnHasChildPage Then
                             ChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnType = "yesno"
-                            DefEvent = "yes"
                             DefFocus = "yes"
+                            DefEvent = "yes"
 
                         Else
                             BtnType = "ok"
-                            DefEvent = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                 End Select
             End If
@@ -330,7 +330,7 @@ Partial Public Class UL_ShareSales_Add
                 ' JavaScriptStringEncode escapes quotes and line breaks in the message XML so it
                 ' can sit inside the single-quoted FnDispMsg argument without ending the script
                 ' string.
-                dispValue = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefEvent & "','" & DefFocus & "','" & ChildMsg & "');"
+                dispValue = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & ChildMsg & "');"
                 ' Only a Process message after a toolbar action calls FnAfterTBaction. The screen
                 ' type comes from ViewState, or is Y or N depending on whether the page has a
                 ' child page.

@@ -237,7 +237,7 @@ Partial Public Class UL_SuplBillUpdation_Add
 #Region "To Check Validation end"
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False) As Object
         Try
-            Dim StrYesOnclick, StrNoOnclick, btnvalue, strScrtyp, Childmsg As String
+            Dim StrDefEvent, StrDefFocus, StrBtnType, strScrtyp, Childmsg As String
             'sets the button in messagebox
             Dim XDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument
             Dim xNode As System.Xml.XmlNode
@@ -247,35 +247,35 @@ Partial Public Class UL_SuplBillUpdation_Add
 
             ' A MSGBOXSET element in the reply overrides the per-action defaults below.
             If xNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, btnvalue, StrNoOnclick, StrYesOnclick)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        btnvalue = "ok"
-                        StrNoOnclick = "ok"
-                        StrYesOnclick = "ok"
+                        StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' The tag match ignores case. Business-rule exceptions append resource P038
                         ' and switch to a yes/no box.
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then 'if same message type come for on form load version validation and BR also then branch priority is less so less priority message will display
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            btnvalue = "yesno"
-                            StrNoOnclick = "yes" : StrYesOnclick = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
-                            btnvalue = "ok"
-                            StrNoOnclick = "ok"
-                            StrYesOnclick = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     ' With child pages, resource P039 is passed as a separate child message rather
                     ' than merged into MSGVALUE.
                     Case "CN" 'Show Yes Or No Button When Childs Exists
                         If blnHasChildPage = True Then
                             Childmsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            btnvalue = "yesno"
-                            StrNoOnclick = "yes" : StrYesOnclick = "yes"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
-                            btnvalue = "ok"
-                            StrNoOnclick = "ok" : StrYesOnclick = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -288,7 +288,7 @@ Partial Public Class UL_SuplBillUpdation_Add
             Else
 
                 Dim StrScript As String 'to call message function in html page
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & btnvalue & "', 'Alert',true,'" & StrNoOnclick & "','" & StrYesOnclick & "','" & HttpUtility.JavaScriptStringEncode(Childmsg) & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(Childmsg) & "');"
                 ' Process replies after a toolbar action hand the screen type to FnAfterTBaction.
                 ' Validations replies restore the previous toolbar action and rebuild the toolbar.
                 ' Screen type comes from ViewState, else "Y" when child pages exist, else "N".

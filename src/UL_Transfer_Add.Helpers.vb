@@ -278,21 +278,21 @@ Partial Public Class UL_Transfer_Add
             XMLDoc.LoadXml(StrRtnErrMsg)
             Dim Xelement As System.Xml.XmlNode
             Dim Xscript As String
-            Dim StrBtnType As String
-            Dim StrScrType As String
             Dim StrDefFocus As String
+            Dim StrScrType As String
             Dim StrDefEvent As String
+            Dim StrBtnType As String
             Dim StrChildMsg As String
             Dim blnHasMsgExist As Boolean
             Xelement = XMLDoc.SelectSingleNode("ERRMSG")
             If Xelement.SelectNodes("MSGBOXSET").Count > 0 Then
-                Call FnMsgBoxSettings(XMLDoc, StrDefEvent, StrBtnType, StrDefFocus)
+                Call FnMsgBoxSettings(XMLDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrDefEvent = "ok"
                         StrBtnType = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' The tag lookup matches any casing of the message type.
                         blnHasMsgExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
@@ -300,26 +300,26 @@ Partial Public Class UL_Transfer_Add
                         If blnHasMsgExist = True Then
                             ' The resource text is appended to the message.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrDefEvent = "yesno"
-                            StrBtnType = "yes"
-                            StrDefFocus = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
-                            StrDefEvent = "ok"
                             StrBtnType = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             ' The child-page question is passed to FnDispMsg as its own
                             ' argument. In every other case StrChildMsg stays empty.
                             StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrDefEvent = "yesno"
-                            StrBtnType = "yes"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            StrDefEvent = "ok"
                             StrBtnType = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -331,7 +331,7 @@ Partial Public Class UL_Transfer_Add
                 Call FnRetriveFromDs()
                 Exit Function
             Else
-                Xscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefEvent & "', 'Alert',true,'" & StrBtnType & "','" & StrDefFocus & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
+                Xscript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             End If
             'although action is completed but some warnings are generated after updation is completed
             If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
