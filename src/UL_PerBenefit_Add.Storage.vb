@@ -45,11 +45,11 @@ Partial Public Class UL_PerBenefit_Add
                     Session("BtnTriggered") = "BtnUp"
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
-                Dim strXmlPageLvl As String
-                strXmlPageLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
+                Dim strScrId As String
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
                 'Remove the user Collection Object form the memory
-                Session(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString) = Nothing
-                Session(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString) = Nothing
+                Session(strScrId & Enums.SessnVariables.EntColl.ToString) = Nothing
+                Session(strScrId & Enums.SessnVariables.Dsflds.ToString) = Nothing
                 Exit Sub
             End If
             If Not IsNothing(Me.ViewState("IsFromEvent")) Then
@@ -327,14 +327,14 @@ Partial Public Class UL_PerBenefit_Add
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim strXmlPageLvl As String
-            strXmlPageLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
 
 
-            If Session(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString) Is Nothing Then
-                Session.Add(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString, ColnEntVar)
+            If Session(strScrId & Enums.SessnVariables.EntColl.ToString) Is Nothing Then
+                Session.Add(strScrId & Enums.SessnVariables.EntColl.ToString, ColnEntVar)
             Else
-                Session(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString) = ColnEntVar
+                Session(strScrId & Enums.SessnVariables.EntColl.ToString) = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -343,11 +343,11 @@ Partial Public Class UL_PerBenefit_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim strXmlPageLvl As String
-            strXmlPageLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
 
-            If Not Session(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString) Is Nothing Then
-                ColnEntVar = Session(strXmlPageLvl & Enums.SessnVariables.EntColl.ToString)
+            If Not Session(strScrId & Enums.SessnVariables.EntColl.ToString) Is Nothing Then
+                ColnEntVar = Session(strScrId & Enums.SessnVariables.EntColl.ToString)
             Else
                 procInitEntVar()
             End If
@@ -358,13 +358,13 @@ Partial Public Class UL_PerBenefit_Add
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim strXmlPageLvl As String
-            strXmlPageLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
 
-            If Session(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString) Is Nothing Then
-                Session.Add(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString, dsFlds)
+            If Session(strScrId & Enums.SessnVariables.Dsflds.ToString) Is Nothing Then
+                Session.Add(strScrId & Enums.SessnVariables.Dsflds.ToString, dsFlds)
             Else
-                Session(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString) = dsFlds
+                Session(strScrId & Enums.SessnVariables.Dsflds.ToString) = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -373,11 +373,11 @@ Partial Public Class UL_PerBenefit_Add
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim strXmlPageLvl As String
-            strXmlPageLvl = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Screen)
 
-            If Session(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString) IsNot Nothing Then
-                dsFlds = Session(strXmlPageLvl & Enums.SessnVariables.Dsflds.ToString)
+            If Session(strScrId & Enums.SessnVariables.Dsflds.ToString) IsNot Nothing Then
+                dsFlds = Session(strScrId & Enums.SessnVariables.Dsflds.ToString)
             End If
         Catch ex As Exception
             Throw
