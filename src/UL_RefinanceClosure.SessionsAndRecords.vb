@@ -432,11 +432,11 @@ Partial Public Class UL_RefinanceClosure
 
     Public Function FuncGetXMLStringnew(ByVal strXMLString As String)
         Try
-            Dim StrBank As String
-            Dim StrTransNo As String
-            StrTransNo = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - InStr(strXMLString, "<SAM_tClaim>") + Len("</SAM_tClaim>"))
-            StrBank = Mid(strXMLString, 1, InStr(strXMLString, "<TBLCONTROL>") + 15)
-            strXMLHeader1 = StrTransNo
+            Dim StrXmlStart As String
+            Dim StrXmlDet As String
+            StrXmlDet = Mid(strXMLString, InStr(strXMLString, "<SAM_tClaim>"), InStr(strXMLString, "</SAM_tClaim>") - InStr(strXMLString, "<SAM_tClaim>") + Len("</SAM_tClaim>"))
+            StrXmlStart = Mid(strXMLString, 1, InStr(strXMLString, "<TBLCONTROL>") + 15)
+            strXMLHeader1 = StrXmlDet
         Catch ex As Exception
             Throw
         End Try
@@ -444,11 +444,11 @@ Partial Public Class UL_RefinanceClosure
 
     Public Function FuncGetXMLString(ByVal strXMLString As String)
         Try
-            Dim StrBank As String
-            Dim StrTransNo As String
-            StrBank = Mid(strXMLString, 1, InStr(strXMLString, "<datagrid_claim>") + 15)
-            StrTransNo = Mid(strXMLString, InStr(strXMLString, "<GRID>"), InStr(strXMLString, "</GRID>") - Len(StrBank) - 2)
-            strXMLHeader1 = StrTransNo
+            Dim StrXmlStart As String
+            Dim StrXmlDet As String
+            StrXmlStart = Mid(strXMLString, 1, InStr(strXMLString, "<datagrid_claim>") + 15)
+            StrXmlDet = Mid(strXMLString, InStr(strXMLString, "<GRID>"), InStr(strXMLString, "</GRID>") - Len(StrXmlStart) - 2)
+            strXMLHeader1 = StrXmlDet
         Catch ex As Exception
             Throw
         End Try
