@@ -409,7 +409,7 @@ Partial Public Class UL_Servtax_mst_Add
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
-            Dim RetVal As Boolean = False
+            Dim blnCancel As Boolean = False
             Dim RetMsg As String
 
             Dim IsFrmEventarr() As String
@@ -465,7 +465,7 @@ Partial Public Class UL_Servtax_mst_Add
                             ' "N" on a process message after toolbar action "C" means the user
                             ' declined, so the record is cancelled to the "Z" state.
                             If RetMsg = "N" Then
-                                RetVal = True
+                                blnCancel = True
                             Else
                                 If blnHasChildPage = True Then
                                     ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag") 'As there are multiple return messages
@@ -475,7 +475,7 @@ Partial Public Class UL_Servtax_mst_Add
                         End If
                     End If
                     FnRetriveFromDs()
-                    If RetVal = True Then
+                    If blnCancel = True Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then

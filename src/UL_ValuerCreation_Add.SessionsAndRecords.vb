@@ -367,26 +367,26 @@ Partial Public Class UL_ValuerCreation_Add
     ''' </summary>
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
-            Dim tblCboItem As DataSet
+            Dim dsCboItem As DataSet
             Dim varI As Integer
-            Dim strOldIndex As String = "<Select>"
+            Dim strOldText As String = "<Select>"
             Dim StrOldValue As String = ""
 
             ' The stamp is the formatted date, two spaces, then TimeOfDay, e.g. "<date>
             ' 14:05:09.1234567". It is set before the request XML is built so it travels with it.
             Call FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            tblCboItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
+            dsCboItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             If Not IsNothing(ctrlName.SelectedItem) Then
-                strOldIndex = ctrlName.SelectedItem.Text
+                strOldText = ctrlName.SelectedItem.Text
                 StrOldValue = ctrlName.SelectedItem.Value
             End If
             ctrlName.Items.Clear()
 
             ctrlName.Items.Add(New ListItem("<Select>", ""))
 
-            If tblCboItem.Tables.Count > 0 Then
-                With tblCboItem.Tables(0)
+            If dsCboItem.Tables.Count > 0 Then
+                With dsCboItem.Tables(0)
                     If .Rows.Count > 0 Then
                         For varI = 0 To .Rows.Count - 1
                             If .Columns.Count > 1 Then
