@@ -376,11 +376,11 @@ Partial Public Class UL_Nach_mst_Add
 #Region "Control Events"
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
-        Dim blnAllowMsgOverride As Boolean
+        Dim blnCancel As Boolean
         Dim StrBtnActionValue As String
         Dim StrScrId As String
         Try
-            blnAllowMsgOverride = False
+            blnCancel = False
             StrBtnActionValue = HdnErrMsgvalue.Value
 
             If (StrBtnActionValue = "Y") And (FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("BRExceptions"))) Then
@@ -418,7 +418,7 @@ Partial Public Class UL_Nach_mst_Add
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState.Item("StrRtnErrMsg"), UCase("Process")) Then
                             If StrBtnActionValue = "N" Then
-                                blnAllowMsgOverride = True
+                                blnCancel = True
                             ElseIf blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 ViewState("PreTBAction") = "M"
@@ -428,7 +428,7 @@ Partial Public Class UL_Nach_mst_Add
 
                     FnRetriveFromDs()
 
-                    If blnAllowMsgOverride Then
+                    If blnCancel Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf ((StrScrType = "V") And (ViewState("PreTBAction") = "V")) Then

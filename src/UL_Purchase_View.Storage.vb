@@ -6,7 +6,7 @@ Partial Public Class UL_Purchase_View
 #Region "Unload Event"
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim blnReturnVal As Boolean = False
+            Dim blnCancel As Boolean = False
             Dim StrConfirm As String = HdnErrMsgvalue.Value
             If StrConfirm = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
@@ -40,7 +40,7 @@ Partial Public Class UL_Purchase_View
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrConfirm = "N" Then
-                                blnReturnVal = True
+                                blnCancel = True
                             Else
                                 If blnHasChildPage Then
                                     ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -50,7 +50,7 @@ Partial Public Class UL_Purchase_View
                         End If
                     End If
                     FnRetriveFromDs()
-                    If blnReturnVal Then
+                    If blnCancel Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then

@@ -377,8 +377,8 @@ Partial Public Class UL_Selling_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
             Dim strSplit() As String
-            Dim blnIsFrmPstBck As Boolean
-            blnIsFrmPstBck = False
+            Dim blnCancel As Boolean
+            blnCancel = False
             Dim StrQryStr As String
             ' "Y" on a BRExceptions message allows an override. The toolbar action from before the
             ' message is re-run with the tag restored.
@@ -419,7 +419,7 @@ Partial Public Class UL_Selling_Add
                             ' cancel path below. A page with children instead keeps the current
                             ' tag and switches the previous action to "M".
                             If HdnErrMsgvalue.Value = "N" Then
-                                blnIsFrmPstBck = True
+                                blnCancel = True
                             ElseIf blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"
@@ -427,7 +427,7 @@ Partial Public Class UL_Selling_Add
                         End If
                     End If
                     FnRetriveFromDs()
-                    If blnIsFrmPstBck = True Then
+                    If blnCancel = True Then
                         Me.ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                         'from audit InqueryView

@@ -266,7 +266,7 @@ Partial Public Class UL_ShareAccountInstance_Add
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
-            Dim blnNavigate As Boolean = False
+            Dim blnCancel As Boolean = False
             Dim ErrState As String = HdnErrMsgvalue.Value
             If ErrState = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
@@ -298,7 +298,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                 If ToolTxt.Value = "C" Then
                     If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If ErrState = "N" Then
-                            blnNavigate = True
+                            blnCancel = True
                         ElseIf blnHasChildPage Then
                             ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                             ViewState("PreTBAction") = "M"
@@ -306,7 +306,7 @@ Partial Public Class UL_ShareAccountInstance_Add
                     End If
                 End If
                 FnRetriveFromDs()
-                If blnNavigate Then
+                If blnCancel Then
                     ViewState("PreTBAction") = "Z"
                     ProcCancelAction()
                 End If

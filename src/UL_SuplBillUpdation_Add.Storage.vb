@@ -12,12 +12,12 @@ Partial Class UL_SuplBillUpdation_Add
         Try
             'Code to display Premier Warnings / Cross Sell Messages...
 
-            Dim blnChckAll As Boolean
+            Dim blnCancel As Boolean
             Dim StrChkErrMsg As String
             Dim arrScripts() As String
 
 
-            blnChckAll = False
+            blnCancel = False
             StrChkErrMsg = HdnErrMsgvalue.Value
 
             If StrChkErrMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
@@ -65,7 +65,7 @@ Partial Class UL_SuplBillUpdation_Add
                     If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
                         If StrChkErrMsg = "N" Then
-                            blnChckAll = True
+                            blnCancel = True
                         Else
                             If blnHasChildPage Then ' If page is opened as a child page of another page(say search page)
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -77,7 +77,7 @@ Partial Class UL_SuplBillUpdation_Add
                 End If
                 FnRetriveFromDs()
 
-                If blnChckAll Then
+                If blnCancel Then
                     ViewState("PreTBAction") = "Z"
                     ProcCancelAction()
                 ElseIf (StrScrType = "V" And ViewState("PreTBAction") = "V") Then

@@ -468,7 +468,7 @@ Partial Public Class UL_Transfer_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
 
-            Dim blnFrmOk As Boolean = False
+            Dim blnCancel As Boolean = False
             Dim strErrMsgCmd As String
             Dim strPgIndx As String
             Dim strRtnValChkEvent() As String
@@ -519,7 +519,7 @@ Partial Public Class UL_Transfer_Add
                         ' Any other answer on a page with a child page keeps the tag and falls
                         ' back to "M".
                         If strErrMsgCmd = "N" Then
-                            blnFrmOk = True
+                            blnCancel = True
                         Else
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -529,7 +529,7 @@ Partial Public Class UL_Transfer_Add
                     End If
                 End If
                 FnRetriveFromDs()
-                If blnFrmOk Then
+                If blnCancel Then
                     Me.ViewState("PreTBAction") = "Z"
                     ProcCancelAction()
                 ElseIf StrScrType = "V" And Me.ViewState("PreTBAction") = "V" Then
