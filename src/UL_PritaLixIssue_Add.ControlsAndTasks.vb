@@ -345,15 +345,15 @@ Partial Public Class UL_PritaLixIssue_Add
         Try
             ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
             If ViewState("ScrTaskName") <> "" Then
-                Dim ScrTaskName As String = "<SCRIPT language='javascript'>" & _
+                Dim StrScript As String = "<SCRIPT language='javascript'>" & _
                 FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & _
                 "</SCRIPT>"
                 ' Using separate script keys lets both the normal and the IsFromPB task scripts be
                 ' registered in one request; a second registration under the same key is ignored.
                 If IsFromPB = False Then
-                    RegisterStartupScript("ExecuteTask", ScrTaskName)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", ScrTaskName)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
                 ' The same task list is then run on the server, after the client script has been
                 ' registered.

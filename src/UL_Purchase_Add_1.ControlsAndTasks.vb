@@ -438,7 +438,7 @@ Partial Public Class UL_Purchase_Add_1
     ''' one.
     ''' </summary>
     Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
-        Dim ScrCtlWindow As String
+        Dim StrScript As String
         Try
 
             'Check whether Execute task found in evtaskName & Call FnExecuteTasks function with unique Key identity
@@ -448,14 +448,14 @@ Partial Public Class UL_Purchase_Add_1
                 ' Each task name lands inside single quotes with no escaping, so a name must not
                 ' contain a quote or a "|". With "A|B" the script body is
                 ' "FnExecuteTasks('A');FnExecuteTasks('B');".
-                ScrCtlWindow = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                StrScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 ' ASP.NET keeps only the first startup script per key in a request. A postback
                 ' call uses its own key so it does not clash with a script already registered
                 ' under "ExecuteTask".
                 If Not IsFromPB Then
-                    RegisterStartupScript("ExecuteTask", ScrCtlWindow)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", ScrCtlWindow)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
                 ' An empty FnName makes the same split run each task on the server instead of
                 ' building script text. This happens after the client script is registered, so

@@ -458,7 +458,7 @@ Partial Public Class UL_ShareClosure_Add
     End Function
 
     Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
-        Dim StrClientFnName As String
+        Dim StrScript As String
         Try
             ' Task names come from the evTaskName column that the last server call filled in. They
             ' are kept in ViewState so they are still available on the next postback.
@@ -466,14 +466,14 @@ Partial Public Class UL_ShareClosure_Add
             If ViewState("ScrTaskName") <> "" Then
                 ' A value of "A|B" becomes the script FnExecuteTasks('A');FnExecuteTasks('B'); and
                 ' it runs in the browser after the page loads.
-                StrClientFnName = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                StrScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 ' The two keys are different, so a normal call and a postback call can both emit a
                 ' task script in one response. A second registration under the same key in one
                 ' request is ignored.
                 If Not IsFromPB Then
-                    RegisterStartupScript("ExecuteTask", StrClientFnName)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", StrClientFnName)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
 
                 ' An empty function name sends each task name to the server-side dispatcher

@@ -311,13 +311,13 @@ Partial Public Class UL_Transfer_Add
             ' server tasks.
             ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
             If Me.ViewState("ScrTaskName") <> "" Then
-                Dim ScrTaskName As String = "<SCRIPT language='javascript'>" + FnSplitTaskGrp(Me.ViewState("ScrTaskName"), "FnExecuteTasks") + "</SCRIPT>"
+                Dim StrScript As String = "<SCRIPT language='javascript'>" + FnSplitTaskGrp(Me.ViewState("ScrTaskName"), "FnExecuteTasks") + "</SCRIPT>"
                 ' Postback and non-postback calls use different script keys, so both registrations
                 ' can exist in one request.
                 If IsFromPB = False Then
-                    RegisterStartupScript("ExecuteTask", ScrTaskName)
+                    RegisterStartupScript("ExecuteTask", StrScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", ScrTaskName)
+                    RegisterStartupScript("DefaultExecuteTask", StrScript)
                 End If
 
                 ' The same task list is run a second time as server tasks, after the browser
