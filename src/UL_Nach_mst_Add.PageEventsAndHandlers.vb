@@ -218,7 +218,7 @@ Partial Public Class UL_Nach_mst_Add
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim StrErrScript, StrScrId As String
+            Dim StrScript, StrScrId As String
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack() Then
                 ' Page_Load runs before PreRender and has already used the parent's entries, so
@@ -232,10 +232,10 @@ Partial Public Class UL_Nach_mst_Add
             If Me.ViewState("OMTaskGroup") <> Nothing Then
                 ProcRegStartOMTask(Me.ViewState("OMTaskGroup"))
             End If
-            StrErrScript = "<script language=JavaScript>"
-            StrErrScript = StrErrScript & "fnOnProcessEnd();<"
-            StrErrScript = StrErrScript & "/script>"
-            RegisterStartupScript("OnProcessEnd", StrErrScript)
+            StrScript = "<script language=JavaScript>"
+            StrScript = StrScript & "fnOnProcessEnd();<"
+            StrScript = StrScript & "/script>"
+            RegisterStartupScript("OnProcessEnd", StrScript)
         Catch ex As Exception
             '   ''Publishing the exception
             FRW.TTErrorHandler.ExceptionManager.Publish(ex)

@@ -208,8 +208,8 @@ Partial Public Class UL_Purchase_View
                 End If
                 HdnPageQryStrVal.Value = StrTempHdnPageQryStrVal
                 dtRow = Nothing
-                Dim strval As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrUpLnk & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strval)
+                Dim strScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrUpLnk & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch
             Throw
@@ -237,8 +237,8 @@ Partial Public Class UL_Purchase_View
                 HdnPageQryStrVal.Value = StrTempHdnPageQryStrVal
                 dtRow = Nothing
 
-                Dim StrVal As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrTopLnk & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", StrVal)
+                Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrTopLnk & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", StrScript)
             End If
         Catch
             Throw

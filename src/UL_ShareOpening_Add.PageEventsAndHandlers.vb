@@ -205,7 +205,7 @@ Partial Public Class UL_ShareOpening_Add
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim TaskString As String
+            Dim StrScript As String
             Dim ScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If (Not IsPostBack) Then
                 ' The parent toolbar action and the called marker are read during the first load,
@@ -223,11 +223,11 @@ Partial Public Class UL_ShareOpening_Add
                 ProcRegStartOMTask(Me.ViewState("OMTaskGroup"), False)
             End If
 
-            TaskString = "<script language=JavaScript>"
-            TaskString = TaskString & "fnOnProcessEnd();<"
-            TaskString = TaskString & "/script>"
+            StrScript = "<script language=JavaScript>"
+            StrScript = StrScript & "fnOnProcessEnd();<"
+            StrScript = StrScript & "/script>"
             ' fnOnProcessEnd is registered on every render, including postbacks.
-            RegisterStartupScript("OnProcessEnd", TaskString)
+            RegisterStartupScript("OnProcessEnd", StrScript)
         Catch ex As Exception
             TTErrorHandler.ExceptionManager.Publish(ex)
             Session("TTErrMsg") = TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
