@@ -314,12 +314,12 @@ Partial Public Class UL_Sales_Add
             StrAry = Split(Value, "|")
             intLimit = StrAry.Length() - 1
 
-            Dim strServerCode As String
+            Dim strScript As String
 
             For intLoop = 0 To intLimit
 
                 If FnName <> "" Then
-                    strServerCode = strServerCode + FnName + "('" + StrAry(intLoop) + "');"
+                    strScript = strScript + FnName + "('" + StrAry(intLoop) + "');"
 
                 Else
                     FnExeCuteServerTasks(StrAry(intLoop))
@@ -328,7 +328,7 @@ Partial Public Class UL_Sales_Add
 
             Next
 
-            Return (strServerCode)
+            Return (strScript)
 
         Catch
             Throw

@@ -223,15 +223,15 @@ Partial Public Class UL_TransferDetl_Add
     ''' </summary>
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim StrCon() As String
+            Dim strTask() As String
             Dim I As Integer
             Dim strvalue As String
-            StrCon = Split(Value, "|")
-            For I = 0 To StrCon.Length - 1
+            strTask = Split(Value, "|")
+            For I = 0 To strTask.Length - 1
                 If Not FnName = "" Then
-                    strvalue = strvalue & FnName & "('" & StrCon(I) & "');"
+                    strvalue = strvalue & FnName & "('" & strTask(I) & "');"
                 Else
-                    FnExeCuteServerTasks(StrCon(I))
+                    FnExeCuteServerTasks(strTask(I))
                 End If
             Next
             Return strvalue

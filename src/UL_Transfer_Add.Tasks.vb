@@ -288,19 +288,19 @@ Partial Public Class UL_Transfer_Add
     ''' </summary>
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim richString As String
+            Dim strScript As String
             Dim strTask As String()
             Dim MaxAry, idx As Integer
             strTask = Split(Value, "|")
             MaxAry = strTask.Length - 1
             For idx = 0 To MaxAry
                 If FnName <> "" Then
-                    richString += FnName + "('" + strTask(idx) + "');"
+                    strScript += FnName + "('" + strTask(idx) + "');"
                 Else
                     FnExeCuteServerTasks(strTask(idx))
                 End If
             Next
-            Return richString
+            Return strScript
         Catch
             Throw
         End Try
