@@ -86,10 +86,10 @@ Partial Class UL_Purchase_Add
                     ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
-                        Dim BtnIdSes As String
-                        BtnIdSes = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
-                        If BtnIdSes = "" Then Exit Sub
-                        FnChangeColValues("evOprtnTag", BtnIdSes, False)
+                        Dim StrPrntTlBarAXN As String
+                        StrPrntTlBarAXN = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrPrntTlBarAXN = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrPrntTlBarAXN, False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
                         Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")

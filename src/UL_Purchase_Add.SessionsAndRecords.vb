@@ -403,14 +403,14 @@ Partial Public Class UL_Purchase_Add
     Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
 
-            Dim IntCrore As Integer
+            Dim intLoop As Integer
             Dim StrArrKeyValuePair() As String
             ' The segments are read by position: 2 is the toolbar action, 3 goes to TXTBrID, 4 to
             ' TXTPrdID and 5 to TXTAccountID. Each box is set only when its segment exists, so a
             ' shorter list leaves the later boxes unchanged.
             StrArrKeyValuePair = Split(KeyWords, StrSeperator)
-            For IntCrore = 3 To StrArrKeyValuePair.Length - 1
-                Select Case IntCrore
+            For intLoop = 3 To StrArrKeyValuePair.Length - 1
+                Select Case intLoop
                     Case 3
                         TXTBrID.Text = StrArrKeyValuePair(3).ToString
                     Case 4

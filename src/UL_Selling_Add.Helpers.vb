@@ -184,7 +184,7 @@ Partial Public Class UL_Selling_Add
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Try
             Dim intlp, intUbound As Integer
-            Dim hidValue As Object
+            Dim InnerValue As Object
             ' ColnEntVar must be assigned first, because UBound of Nothing throws. This differs
             ' from FnRtnColValue, which returns "".
             intUbound = UBound(ColnEntVar)
@@ -192,13 +192,13 @@ Partial Public Class UL_Selling_Add
                 ' Every entry with this NAME is updated, not just the first. An entry without an
                 ' INNERTEXT key makes Remove throw.
                 If ColnEntVar(intlp)("NAME") = ItemName Then
-                    hidValue = ColnEntVar(intlp)("INNERTEXT")
+                    InnerValue = ColnEntVar(intlp)("INNERTEXT")
                     ' Collection items cannot be replaced in place, so INNERTEXT is removed and
                     ' added again with the new value.
                     ColnEntVar(intlp).Remove("INNERTEXT")
                     If Append Then
                         ' Append puts ItemValue after the text already stored.
-                        ColnEntVar(intlp).Add(hidValue + ItemValue, "INNERTEXT")
+                        ColnEntVar(intlp).Add(InnerValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(intlp).Add(ItemValue, "INNERTEXT")
                     End If

@@ -343,15 +343,15 @@ Partial Public Class UL_SharePurchase_Add
 #Region "Execute Push Button Events"
     Public Function FnExecuteValues()
         'Executing Values
-        Dim arrInputPrms(), IsErrReq As String
+        Dim arrInputPrms(), strOMReqXml As String
         Try
             FnAssignToDataset()
             'To replace with the current Date time
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            IsErrReq = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            strOMReqXml = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             ' Element 0 of the reply is this function's result, and element 1 is the XML merged
             ' back into dsFlds.
-            arrInputPrms = objOMan.FnSetToDB(IsErrReq, blnAllowOverride)
+            arrInputPrms = objOMan.FnSetToDB(strOMReqXml, blnAllowOverride)
             'Function to append XML values into DataSet object
             StrErrMsg = objXmlMsg.FuncGetXMLString(arrInputPrms(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = arrInputPrms(0)

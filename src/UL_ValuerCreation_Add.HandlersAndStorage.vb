@@ -87,16 +87,16 @@ Partial Public Class UL_ValuerCreation_Add
                     Exit Sub
                 End If
                 If Not IsNothing(ViewState.Item("IsFromEvent")) Then
-                    Dim StrComaDeliVal() As String
-                    StrComaDeliVal = ViewState.Item("IsFromEvent").Split("#")
-                    Select Case StrComaDeliVal.Length
+                    Dim IsFrmEventarr() As String
+                    IsFrmEventarr = ViewState.Item("IsFromEvent").Split("#")
+                    Select Case IsFrmEventarr.Length
                         Case 0
                             ViewState.Item("IsFromEvent") = "False"
                         Case 1
-                            ViewState.Item("IsFromEvent") = StrComaDeliVal(0)
+                            ViewState.Item("IsFromEvent") = IsFrmEventarr(0)
                         Case 2
-                            ViewState.Item("IsFromEvent") = StrComaDeliVal(0)
-                            SetFocus(StrComaDeliVal(1))
+                            ViewState.Item("IsFromEvent") = IsFrmEventarr(0)
+                            SetFocus(IsFrmEventarr(1))
                     End Select
                 End If
 
