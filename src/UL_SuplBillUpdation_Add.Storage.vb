@@ -14,7 +14,7 @@ Partial Class UL_SuplBillUpdation_Add
 
             Dim blnCancel As Boolean
             Dim StrChkErrMsg As String
-            Dim arrScripts() As String
+            Dim IsFrmEventarr() As String
 
 
             blnCancel = False
@@ -47,15 +47,15 @@ Partial Class UL_SuplBillUpdation_Add
                 Exit Sub
 
             ElseIf Not IsNothing(ViewState("IsFromEvent")) Then
-                arrScripts = ViewState("IsFromEvent").Split("#")
-                Select Case arrScripts.Length
+                IsFrmEventarr = ViewState("IsFromEvent").Split("#")
+                Select Case IsFrmEventarr.Length
                     Case 0
                         ViewState("IsFromEvent") = "False"
                     Case 1
-                        ViewState("IsFromEvent") = arrScripts(0)
+                        ViewState("IsFromEvent") = IsFrmEventarr(0)
                     Case 2
-                        ViewState("IsFromEvent") = arrScripts(0)
-                        SetFocus(arrScripts(1))
+                        ViewState("IsFromEvent") = IsFrmEventarr(0)
+                        SetFocus(IsFrmEventarr(1))
                 End Select
             End If
 

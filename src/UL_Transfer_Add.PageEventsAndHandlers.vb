@@ -471,7 +471,7 @@ Partial Public Class UL_Transfer_Add
             Dim blnCancel As Boolean = False
             Dim strErrMsgCmd As String
             Dim strPgIndx As String
-            Dim strRtnValChkEvent() As String
+            Dim IsFrmEventarr() As String
 
             strErrMsgCmd = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows an override. It restores the
@@ -498,14 +498,14 @@ Partial Public Class UL_Transfer_Add
             ElseIf Not IsNothing(Me.ViewState("IsFromEvent")) Then
                 ' "True#TXTAcctID" splits into "True" and "TXTAcctID". The flag becomes "True"
                 ' and focus returns to TXTAcctID.
-                strRtnValChkEvent = Me.ViewState("IsFromEvent").Split("#")
-                If strRtnValChkEvent.Length = 0 Then
+                IsFrmEventarr = Me.ViewState("IsFromEvent").Split("#")
+                If IsFrmEventarr.Length = 0 Then
                     Me.ViewState("IsFromEvent") = "False"
-                ElseIf strRtnValChkEvent.Length = 1 Then
-                    Me.ViewState("IsFromEvent") = strRtnValChkEvent(0)
-                ElseIf strRtnValChkEvent.Length = 2 Then
-                    Me.ViewState("IsFromEvent") = strRtnValChkEvent(0)
-                    SetFocus(strRtnValChkEvent(1))
+                ElseIf IsFrmEventarr.Length = 1 Then
+                    Me.ViewState("IsFromEvent") = IsFrmEventarr(0)
+                ElseIf IsFrmEventarr.Length = 2 Then
+                    Me.ViewState("IsFromEvent") = IsFrmEventarr(0)
+                    SetFocus(IsFrmEventarr(1))
                 End If
 
             End If
