@@ -103,47 +103,47 @@ Partial Public Class UL_PayMaster_Add
     Private Function FnGetIt()
         Try
             Dim strTxtGetIt As String
-            Dim ColTabDets As Collection
+            Dim colGetItResults As Collection
             Dim StrHdnValue As String
             ' Request.Form returns Nothing when the field was not posted, and ToUpper then throws.
             strTxtGetIt = Me.Request.Form("txtGetIt").ToUpper
-            ColTabDets = New Collection
-            ColTabDets = objUIFunctions.FnGetItCommon(strTxtGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
-            If IsNothing(ColTabDets) Then
+            colGetItResults = New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(strTxtGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(colGetItResults) Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
             Session("BtnTriggered") = "btnGetIt"
             ' -1 is the value of VB True.
-            If ColTabDets.Item("HasValues") = -1 Then
+            If colGetItResults.Item("HasValues") = -1 Then
                 ' The hidden field is overwritten only while the target screen's values are built,
                 ' then restored from StrHdnValue after the redirect or script is queued.
                 StrHdnValue = HdnPageQryStrVal.Value
-                Me.HdnPageQryStrVal.Value = ColTabDets.Item("MnuId") + "|"
-                Me.HdnPageQryStrVal.Value += ColTabDets.Item("ScreenId") + "|"
-                Me.HdnPageQryStrVal.Value += ColTabDets.Item("MenuPath") + "|"
-                Me.HdnPageQryStrVal.Value += ColTabDets.Item("AccessRights")     'Access Rights
+                Me.HdnPageQryStrVal.Value = colGetItResults.Item("MnuId") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults.Item("ScreenId") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults.Item("MenuPath") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults.Item("AccessRights")     'Access Rights
                 ' Stored as acronym, type, mode and key fields joined by StrSeperator, under
                 ' "<ScreenId>CALLED".
-                Session.Item(ColTabDets.Item("ScreenId") & "CALLED") = ColTabDets.Item("ScrAcronym") + StrSeperator
-                Session.Item(ColTabDets.Item("ScreenId") & "CALLED") += ColTabDets.Item("ScrType") + StrSeperator
-                Session.Item(ColTabDets.Item("ScreenId") & "CALLED") += ColTabDets.Item("Mode") + StrSeperator
-                Session.Item(ColTabDets.Item("ScreenId") & "CALLED") += ColTabDets.Item("KeyFields")
-                Session.Item(ColTabDets.Item("ScreenId") & "PrntTlBarAXN") = ColTabDets.Item("Mode")
-                If ColTabDets.Item("SplitLength") > 1 Then
+                Session.Item(colGetItResults.Item("ScreenId") & "CALLED") = colGetItResults.Item("ScrAcronym") + StrSeperator
+                Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("ScrType") + StrSeperator
+                Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("Mode") + StrSeperator
+                Session.Item(colGetItResults.Item("ScreenId") & "CALLED") += colGetItResults.Item("KeyFields")
+                Session.Item(colGetItResults.Item("ScreenId") & "PrntTlBarAXN") = colGetItResults.Item("Mode")
+                If colGetItResults.Item("SplitLength") > 1 Then
                     ' Types EV and N open in a new window through a startup script; any other type
                     ' replaces this page.
-                    Select Case UCase(ColTabDets.Item("ScrType"))
+                    Select Case UCase(colGetItResults.Item("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", ColTabDets.Item("PageType"))
+                            RegisterStartupScript("OpenNewWindow", colGetItResults.Item("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", ColTabDets.Item("PageType"))
+                            RegisterStartupScript("OpenNewWindow", colGetItResults.Item("PageType"))
                         Case Else
-                            Response.Redirect(ColTabDets.Item("PageType"), False)
+                            Response.Redirect(colGetItResults.Item("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(ColTabDets.Item("PageType"), False)
+                    Response.Redirect(colGetItResults.Item("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = StrHdnValue
             End If

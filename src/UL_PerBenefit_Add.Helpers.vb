@@ -106,53 +106,53 @@ Partial Public Class UL_PerBenefit_Add
     Private Function FnGetIt()
         Try
             Dim StrSrc As String
-            Dim ColRecordKeys As Collection
+            Dim colGetItResults As Collection
             StrSrc = Request.Form("txtGetIt").ToUpper()
-            ColRecordKeys = New Collection
-            ColRecordKeys = objUIFunctions.FnGetItCommon(StrSrc, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            colGetItResults = New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(StrSrc, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             ' Nothing means no match: focus goes back to the box and no state changes.
-            If IsNothing(ColRecordKeys) Then
+            If IsNothing(colGetItResults) Then
                 Call SetFocus("txtGetIt")
                 Exit Function
             End If
 
             Session("BtnTriggered") = "btnGetIt"
             ' -1 is the integer value of VB True.
-            If ColRecordKeys("HasValues") = -1 Then
+            If colGetItResults("HasValues") = -1 Then
                 Dim ScrVal As String
                 ' The hidden field is rewritten only while the jump is set up and restored at the
                 ' end, so this page keeps its own menu, screen, path and rights.
                 ScrVal = Me.HdnPageQryStrVal.Value
 
-                Me.HdnPageQryStrVal.Value = ColRecordKeys("MnuId") + "|"
-                Me.HdnPageQryStrVal.Value += ColRecordKeys("ScreenId") + "|"
-                Me.HdnPageQryStrVal.Value += ColRecordKeys("MenuPath") + "|"
-                Me.HdnPageQryStrVal.Value += ColRecordKeys("AccessRights")
+                Me.HdnPageQryStrVal.Value = colGetItResults("MnuId") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults("ScreenId") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults("MenuPath") + "|"
+                Me.HdnPageQryStrVal.Value += colGetItResults("AccessRights")
 
                 ' Builds acronym, sep, type, sep, mode, sep, keys. For example, "AB", "N", "M" and
                 ' "K1" give "AB" & sep & "N" & sep & "M" & sep & "K1".
-                Session.Item(ColRecordKeys("ScreenId") & "CALLED") = ColRecordKeys("ScrAcronym") + StrSeperator
-                Session.Item(ColRecordKeys("ScreenId") & "CALLED") = Session.Item(ColRecordKeys("ScreenId") & "CALLED") + (ColRecordKeys("ScrType") + StrSeperator)
-                Session.Item(ColRecordKeys("ScreenId") & "CALLED") = Session.Item(ColRecordKeys("ScreenId") & "CALLED") + (ColRecordKeys("Mode") + StrSeperator)
-                Session.Item(ColRecordKeys("ScreenId") & "CALLED") = Session.Item(ColRecordKeys("ScreenId") & "CALLED") + ColRecordKeys("KeyFields")
-                Session.Item(ColRecordKeys("ScreenId") & "PrntTlBarAXN") = ColRecordKeys("Mode")
+                Session.Item(colGetItResults("ScreenId") & "CALLED") = colGetItResults("ScrAcronym") + StrSeperator
+                Session.Item(colGetItResults("ScreenId") & "CALLED") = Session.Item(colGetItResults("ScreenId") & "CALLED") + (colGetItResults("ScrType") + StrSeperator)
+                Session.Item(colGetItResults("ScreenId") & "CALLED") = Session.Item(colGetItResults("ScreenId") & "CALLED") + (colGetItResults("Mode") + StrSeperator)
+                Session.Item(colGetItResults("ScreenId") & "CALLED") = Session.Item(colGetItResults("ScreenId") & "CALLED") + colGetItResults("KeyFields")
+                Session.Item(colGetItResults("ScreenId") & "PrntTlBarAXN") = colGetItResults("Mode")
                 ' With more than one part, EV and N types open PageType in a new window through a
                 ' startup script. Any other type, or a single part, redirects in place.
-                If ColRecordKeys("SplitLength") > 1 Then
-                    Select Case UCase(ColRecordKeys("ScrType"))
+                If colGetItResults("SplitLength") > 1 Then
+                    Select Case UCase(colGetItResults("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            Call RegisterStartupScript("OpenNewWindow", ColRecordKeys("PageType"))
+                            Call RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                         Case "N"
-                            Call RegisterStartupScript("OpenNewWindow", ColRecordKeys("PageType"))
+                            Call RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                         Case Else
                             ' Passing False lets the request continue, so the hidden field is
                             ' still restored below.
-                            Response.Redirect(ColRecordKeys("PageType"), False)
+                            Response.Redirect(colGetItResults("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(ColRecordKeys("PageType"), False)
+                    Response.Redirect(colGetItResults("PageType"), False)
                 End If
                 Me.HdnPageQryStrVal.Value = ScrVal
             End If

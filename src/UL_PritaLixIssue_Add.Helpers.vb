@@ -110,42 +110,42 @@ Partial Public Class UL_PritaLixIssue_Add
         Try
             Dim StrIdVal As String
             StrIdVal = Request.Form.Item("txtGetIt").ToUpper
-            Dim ClnRoleScrOprtn As Collection
+            Dim colGetItResults As Collection
 
-            ClnRoleScrOprtn = New Collection
-            ClnRoleScrOprtn = objUIFunctions.FnGetItCommon(StrIdVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
+            colGetItResults = New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(StrIdVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
 
-            If IsNothing(ClnRoleScrOprtn) Then
+            If IsNothing(colGetItResults) Then
                 SetFocus("txtGetIt")
                 Exit Function
             Else
                 Session.Item("BtnTriggered") = "btnGetIt"
-                If ClnRoleScrOprtn("HasValues") = -1 Then
+                If colGetItResults("HasValues") = -1 Then
                     Dim strHdnValue As String
                     strHdnValue = HdnPageQryStrVal.Value
 
-                    HdnPageQryStrVal.Value = ClnRoleScrOprtn("MnuId") + "|"
-                    HdnPageQryStrVal.Value += ClnRoleScrOprtn("ScreenId") + "|"
-                    HdnPageQryStrVal.Value += ClnRoleScrOprtn("MenuPath") + "|"
-                    HdnPageQryStrVal.Value += ClnRoleScrOprtn("AccessRights")
+                    HdnPageQryStrVal.Value = colGetItResults("MnuId") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += colGetItResults("AccessRights")
 
-                    Session.Item(ClnRoleScrOprtn("ScreenId") & "CALLED") = ClnRoleScrOprtn("ScrAcronym") + StrSeperator
-                    Session.Item(ClnRoleScrOprtn("ScreenId") & "CALLED") += ClnRoleScrOprtn("ScrType") + StrSeperator
-                    Session.Item(ClnRoleScrOprtn("ScreenId") & "CALLED") += ClnRoleScrOprtn("Mode") + StrSeperator
-                    Session.Item(ClnRoleScrOprtn("ScreenId") & "CALLED") += ClnRoleScrOprtn("KeyFields")
-                    Session.Item(ClnRoleScrOprtn("ScreenId") & "PrntTlBarAXN") = ClnRoleScrOprtn("Mode")
-                    If ClnRoleScrOprtn("SplitLength") > 1 Then
-                        Select Case UCase(ClnRoleScrOprtn("ScrType"))
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") = colGetItResults("ScrAcronym") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("ScrType") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("Mode") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("KeyFields")
+                    Session.Item(colGetItResults("ScreenId") & "PrntTlBarAXN") = colGetItResults("Mode")
+                    If colGetItResults("SplitLength") > 1 Then
+                        Select Case UCase(colGetItResults("ScrType"))
                             Case "EV"    'EV means new window
                                 Session.Item("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", ClnRoleScrOprtn("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                             Case "N" 'N means New window
-                                RegisterStartupScript("OpenNewWindow", ClnRoleScrOprtn("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                             Case Else
-                                Response.Redirect(ClnRoleScrOprtn("PageType"), False)
+                                Response.Redirect(colGetItResults("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(ClnRoleScrOprtn("PageType"), False)
+                        Response.Redirect(colGetItResults("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = strHdnValue
                 End If

@@ -103,43 +103,43 @@ Partial Public Class UL_Purchase_Add
     Private Function FnGetIt()
         Try
             Dim inp As String = Request.Form("txtGetIt").ToUpper
-            Dim hash As Collection
-            hash = New Collection
-            hash = objUIFunctions.FnGetItCommon(inp, FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
-            If IsNothing(hash) = True Then
+            Dim colGetItResults As Collection
+            colGetItResults = New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(inp, FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(colGetItResults) = True Then
                 SetFocus("txtGetIt")
             Else
                 Session("BtnTriggered") = "btnGetIt"
-                If hash("HasValues") = -1 Then
+                If colGetItResults("HasValues") = -1 Then
                     Dim StrTemp As String
                     StrTemp = Me.HdnPageQryStrVal.Value
-                    Me.HdnPageQryStrVal.Value = (hash("MnuId") + "|")
-                    Me.HdnPageQryStrVal.Value += (hash("ScreenId") + "|")
-                    Me.HdnPageQryStrVal.Value += (hash("MenuPath") + "|")
-                    Me.HdnPageQryStrVal.Value += hash("AccessRights")
+                    Me.HdnPageQryStrVal.Value = (colGetItResults("MnuId") + "|")
+                    Me.HdnPageQryStrVal.Value += (colGetItResults("ScreenId") + "|")
+                    Me.HdnPageQryStrVal.Value += (colGetItResults("MenuPath") + "|")
+                    Me.HdnPageQryStrVal.Value += colGetItResults("AccessRights")
 
-                    Session.Item(hash("ScreenId") & "CALLED") = hash("ScrAcronym") + StrSeperator
-                    Session.Item(hash("ScreenId") & "CALLED") += hash("ScrType") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") = colGetItResults("ScrAcronym") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("ScrType") + StrSeperator
                     ' The mode tells whether the page is called for update, to show the proper tool tip message to the user
-                    Session.Item(hash("ScreenId") & "CALLED") += hash("Mode") + StrSeperator
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("Mode") + StrSeperator
 
-                    Session.Item(hash("ScreenId") & "CALLED") = Session.Item(hash("ScreenId") & "CALLED") + hash("KeyFields")
+                    Session.Item(colGetItResults("ScreenId") & "CALLED") = Session.Item(colGetItResults("ScreenId") & "CALLED") + colGetItResults("KeyFields")
 
 
-                    Session(hash("ScreenId") & "PrntTlBarAXN") = hash("Mode")
+                    Session(colGetItResults("ScreenId") & "PrntTlBarAXN") = colGetItResults("Mode")
 
-                    If hash("SplitLength") > 1 Then
-                        Select Case UCase(hash("ScrType"))
+                    If colGetItResults("SplitLength") > 1 Then
+                        Select Case UCase(colGetItResults("ScrType"))
                             Case "EV" ' If it is EV - open in a new window
                                 Session("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", hash("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", hash("PageType"))
+                                RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                             Case Else
-                                Response.Redirect(hash("PageType"), False)
+                                Response.Redirect(colGetItResults("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(hash("PageType"), False)
+                        Response.Redirect(colGetItResults("PageType"), False)
                     End If
                     Me.HdnPageQryStrVal.Value = StrTemp
                 End If

@@ -97,52 +97,52 @@ Partial Public Class UL_SuplBillUpdation_Add
     Private Function FnGetIt()
         Try
             Dim StrGetIt As String
-            Dim CollCtlVal As Collection
+            Dim colGetItResults As Collection
             Dim strHdnValue As String
             ' The code is upper-cased before lookup, so the typed case does not matter.
             StrGetIt = Request.Form("txtGetIt").ToUpper
-            CollCtlVal = New Collection
-            CollCtlVal = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            colGetItResults = New Collection
+            colGetItResults = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             ' Nothing means no screen matched the code. Focus goes back to the box and nothing
             ' else changes.
-            If IsNothing(CollCtlVal) Then
+            If IsNothing(colGetItResults) Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
             'Session Value used in DS asp page for browser close. 
             Session("BtnTriggered") = "btnGetIt"
             ' -1 is the numeric value of True in VB.
-            If CollCtlVal("HasValues") = -1 Then
+            If colGetItResults("HasValues") = -1 Then
                 ' The hidden value is swapped to the target menu's fields only while the jump is
                 ' set up, then restored further down. Redirect is called with False, so the
                 ' response is not ended and the restore still runs.
                 strHdnValue = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = CollCtlVal("MnuId") + "|"
-                HdnPageQryStrVal.Value += CollCtlVal("ScreenId") + "|"
-                HdnPageQryStrVal.Value += CollCtlVal("MenuPath") + "|"
-                HdnPageQryStrVal.Value += CollCtlVal("AccessRights")
+                HdnPageQryStrVal.Value = colGetItResults("MnuId") + "|"
+                HdnPageQryStrVal.Value += colGetItResults("ScreenId") + "|"
+                HdnPageQryStrVal.Value += colGetItResults("MenuPath") + "|"
+                HdnPageQryStrVal.Value += colGetItResults("AccessRights")
                 ' This stores acronym, type, mode and key fields joined by StrSeperator. With "~"
                 ' as separator it reads "ACR~EV~A~K1".
-                Session.Item(CollCtlVal("ScreenId") & "CALLED") = CollCtlVal("ScrAcronym") + StrSeperator
-                Session.Item(CollCtlVal("ScreenId") & "CALLED") += CollCtlVal("ScrType") + StrSeperator
-                Session.Item(CollCtlVal("ScreenId") & "CALLED") += CollCtlVal("Mode") + StrSeperator
-                Session.Item(CollCtlVal("ScreenId") & "CALLED") += CollCtlVal("KeyFields")
-                Session.Item(CollCtlVal("ScreenId") & "PrntTlBarAXN") = CollCtlVal("Mode")
+                Session.Item(colGetItResults("ScreenId") & "CALLED") = colGetItResults("ScrAcronym") + StrSeperator
+                Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("ScrType") + StrSeperator
+                Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("Mode") + StrSeperator
+                Session.Item(colGetItResults("ScreenId") & "CALLED") += colGetItResults("KeyFields")
+                Session.Item(colGetItResults("ScreenId") & "PrntTlBarAXN") = colGetItResults("Mode")
                 ' EV and N screens with more than one part open in a new window through a startup
                 ' script. Every other case redirects this page.
-                If CollCtlVal("SplitLength") > 1 Then
-                    Select Case UCase(CollCtlVal("ScrType"))
+                If colGetItResults("SplitLength") > 1 Then
+                    Select Case UCase(colGetItResults("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", CollCtlVal("PageType"))
+                            RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", CollCtlVal("PageType"))
+                            RegisterStartupScript("OpenNewWindow", colGetItResults("PageType"))
                         Case Else
-                            Response.Redirect(CollCtlVal("PageType"), False)
+                            Response.Redirect(colGetItResults("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(CollCtlVal("PageType"), False)
+                    Response.Redirect(colGetItResults("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = strHdnValue
             End If
