@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The toolbar steps, captions, task groups and page/field event round trips of the form 15G/H
-''' screen, as the NACH mandate screen (whose data set it shares) has them.
+''' screen, which shares the NACH mandate screen's data set.
 ''' </summary>
 Partial Public Class UL_15GH_mst_Add
     Inherits System.Web.UI.Page

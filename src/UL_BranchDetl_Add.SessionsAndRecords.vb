@@ -1,5 +1,5 @@
 ''' <summary>
-''' The page events and record round trips of the branch details screen, as the other master screens have them.
+''' The page events and record round trips of the branch details screen.
 ''' </summary>
 Partial Public Class UL_BranchDetl_Add
     Inherits System.Web.UI.Page

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The page events and template members of the mobile number update that none of its other files
-''' holds, after the same members of the customer master pages.
+''' The page events and button handlers of the mobile number update, and the functions its other files
+''' call: save, DBNull check, task groups, captions, control tasks and toolbar change.
 ''' </summary>
 Partial Public Class UL_CustomerMob_Upt
     Inherits System.Web.UI.Page

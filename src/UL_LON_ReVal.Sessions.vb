@@ -1,5 +1,5 @@
 ''' <summary>
-''' The page events, toolbar steps, data set and record round trips of the loan re-validation screen, as its data screen has them.
+''' The page events, toolbar steps, data set and record round trips of the loan re-validation screen.
 ''' </summary>
 Partial Public Class UL_LON_ReVal
     Inherits System.Web.UI.Page
