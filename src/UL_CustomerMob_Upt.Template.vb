@@ -264,7 +264,7 @@ Partial Public Class UL_CustomerMob_Upt
 
 #End Region
 
-#Region "Template Functions"
+#Region "Page Functions"
 
     Public Function FnSaveValues()
         Dim StrResArr() As String

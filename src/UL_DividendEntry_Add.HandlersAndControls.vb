@@ -289,7 +289,7 @@ Partial Public Class UL_DividendEntry_Add
 
 #End Region
 
-#Region "Template members"
+#Region "Page Functions"
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try

@@ -292,7 +292,7 @@ Partial Public Class UL_ShareClosure_Add
 
 #End Region
 
-#Region "Template members"
+#Region "Page Functions"
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
