@@ -58,10 +58,10 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 End If
                 ProcAsgnEntValues()
                 StrXmlCaption = FnXMLforCaption()
-                Dim xDComp As New System.Xml.XmlDocument
-                xDComp.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(xDComp)
-                StrXmlCaption = xDComp.InnerXml()
+                Dim docCaption As New System.Xml.XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml()
                 objOMan.ScrXmlCaption = StrXmlCaption
                 Me.ViewState("StrXmlCaption") = StrXmlCaption
                 StrDetXmlSchema = dsFlds.GetXmlSchema()
@@ -79,9 +79,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                     ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
-                        Dim strmsg As String = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
-                        If strmsg = "" Then Exit Sub
-                        FnChangeColValues("evOprtnTag", strmsg, False)
+                        Dim StrPrntAction As String = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrPrntAction = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrPrntAction, False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
                         Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")

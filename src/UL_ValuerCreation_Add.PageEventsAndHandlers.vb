@@ -167,9 +167,9 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                         'Session Initialisation that happens only once per Customer
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
-                        Dim strmsg As String = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
-                        If strmsg = "" Then Exit Sub
-                        FnChangeColValues("evOprtnTag", strmsg, False)
+                        Dim StrPrntAction As String = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrPrntAction = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", StrPrntAction, False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
                         Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
