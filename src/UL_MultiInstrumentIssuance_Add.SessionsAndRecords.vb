@@ -103,8 +103,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         BtnClose.Visible = True
                         If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then ProcCancelAction()
                     End If
-                    Dim result As Object = FnPageInitFuncs()
-                    If result <> "-1" Then
+                    If FnPageInitFuncs() <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub

@@ -149,8 +149,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                 StrDetXmlSchema = dsFlds.GetXmlSchema()
                 objOMan.ScrXmlSchema = StrDetXmlSchema
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
-                Dim auditTrail As DAL_AuditTrial = objAudTrl
-                auditTrail.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat), "PageLoad")
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date(), Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOAgentStatus, "DSAStatus")
                 FnFillcombo(CBOResidential, "DSAResiPrf")
                 If IsDate(TTDJoinDate.Text) Then TTDJoinDate.Text = Format(CDate(TTDJoinDate.Text), Global_asax.DateFormat)
@@ -191,8 +190,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
                         BtnClose.Visible = True
                         If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then ProcCancelAction()
                     End If
-                    Dim result As Object = FnPageInitFuncs()
-                    If result <> "-1" Then
+                    If FnPageInitFuncs() <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
@@ -244,10 +242,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             End If
             If Not IsStartupScriptRegistered("ExecuteTask") Then FnExecuteTask(True)
             If Me.ViewState("OMTaskGroup") <> Nothing Then ProcRegStartOMTask(Me.ViewState("OMTaskGroup"), False)
-            Dim strOMProcess As String = "<script language=JavaScript>"
-            strOMProcess = strOMProcess + "fnOnProcessEnd();<"
-            strOMProcess = strOMProcess + "/script>"
-            RegisterStartupScript("OnProcessEnd", strOMProcess)
+            RegisterStartupScript("OnProcessEnd", "<script language=JavaScript>fnOnProcessEnd();</script>")
         Catch ex As Exception
             ExceptionManager.Publish(ex)
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
@@ -283,8 +278,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-            Dim strRemotingMsg As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
-            If strRemotingMsg <> "-1" Then
+            If FnUIEventRtnFuncs("btnHidden", "ServerClick") <> "-1" Then
                 Me.ViewState("IsFromEvent") = "True#btnHidden"
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 FnGetOMTaskGroup(dsFlds)
@@ -293,8 +287,7 @@ Partial Public Class UL_ValuerCreation_Add : Inherits System.Web.UI.Page
             FnRetriveFromDs()
             FnAssgnSessValFrmOM()
             If FnRtnColValue("evOMSplValue") <> "" Then
-                Dim strloadAft As String = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", strloadAft)
+                RegisterStartupScript("btnHidden", FnRtnColValue("evOMSplValue"))
             End If
         Catch ex As Exception
             ExceptionManager.Publish(ex)
