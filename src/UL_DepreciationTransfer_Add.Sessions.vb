@@ -399,17 +399,14 @@ Partial Public Class UL_DepreciationTransfer_Add
 
     Public Function FnAsgnSessionVar()
         Try
-            Dim blnIsSessionIsNothing As Boolean
             If ViewState("OprtnTagTemp") <> Nothing Then
-                blnIsSessionIsNothing = Left(ViewState("OprtnTagTemp"), 1) = "G"
-                If blnIsSessionIsNothing = True Then
+                If Left(ViewState("OprtnTagTemp"), 1) = "G" Then
                     Session("ParentPgAction") = "N"
                 Else
                     Session("ParentPgAction") = Left(ViewState("OprtnTagTemp"), 1)
                 End If
             Else
-                blnIsSessionIsNothing = Left(FnRtnColValue("evOprtnTag"), 1) = "G"
-                If blnIsSessionIsNothing = True Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "G" Then
                     Session("ParentPgAction") = "N"
                 Else
                     Session("ParentPgAction") = Left(FnRtnColValue("evOprtnTag"), 1)
