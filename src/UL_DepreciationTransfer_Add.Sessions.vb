@@ -121,22 +121,22 @@ Partial Public Class UL_DepreciationTransfer_Add
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
             Dim strReturn As String
-            Dim strCtlId, StrEnb, StrVsbl, StrOprtnRdOnly, strRowHide, strClearCtrl, strForcusToCtrl As String
+            Dim strCtlId, StrEnb, StrVsbl, StrOprtnRdOnly, strRowHide, strClearCtrl, strFocusToCtrl As String
             Dim RowIndex As Integer
             For RowIndex = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
                 With dsFlds.Tables("TBLOMTASK").Rows(RowIndex)
                     strCtlId = Trim(FnChkDBNull(.Item("CTLID"), "String"))
                     strClearCtrl = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
-                    strForcusToCtrl = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
+                    strFocusToCtrl = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
                     StrEnb = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
                     StrVsbl = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
                     StrOprtnRdOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
                     strRowHide = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
                     If (strCtlId <> "") Then
                         strReturn += "FnTaskGroupsProp('" & strCtlId & "','" & StrEnb & "','" & StrVsbl & "','" & StrOprtnRdOnly & "','" & strRowHide & "','" & strClearCtrl & "')" & vbNewLine
-                        If (strForcusToCtrl <> "") Then
-                            ViewState("FocusToCtrl") = strForcusToCtrl
-                            SetFocus(strForcusToCtrl)
+                        If (strFocusToCtrl <> "") Then
+                            ViewState("FocusToCtrl") = strFocusToCtrl
+                            SetFocus(strFocusToCtrl)
                         End If
                     End If
                 End With
