@@ -1246,7 +1246,6 @@ Partial Public Class UL_LON_ReVal
         Dim strScreenType As String
         Try
 
-            'Fix for TT-1717 >>
             'If screen contains Tabs means, then SCRTYPE = Y and does tabs related actions. Otherwise SCRTYPE = N and does rest of actions
 
             'If Screen Property is not null then it overrides the screen type
@@ -1266,7 +1265,6 @@ Partial Public Class UL_LON_ReVal
             'Passing the necessary actions to the clientside function which actually builds the toolbar
             strToRun = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScreenType) & "');objTB.fnChangeTBBtn('" & Trim(strScreenType) & "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", strToRun)
-            'Fix for TT-1717 <<
         Catch
             Throw
         End Try
