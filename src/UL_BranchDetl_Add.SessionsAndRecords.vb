@@ -62,7 +62,6 @@ Partial Public Class UL_BranchDetl_Add
                 End If
                 Exit Sub
             End If
-            ''''.................... Upto here
             If ((Session("evScrType") <> Nothing) And (Trim(Session("evScrType")) <> "")) Then
                 Me.ViewState("ScrType") = Trim(Session("evScrType"))
                 Session("evScrType") = ""
@@ -101,8 +100,6 @@ Partial Public Class UL_BranchDetl_Add
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
-                'Changes created to call executeTask Method because after LoanAcctSearch share window close Page InitTask is not inkoving 
-                'On 10-Sep-2011
                 If Not Session("BtnTriggered") Is Nothing Then
                     If Session("BtnTriggered") = "btnGetIt" Then
                         Session.Remove("BtnTriggered")
@@ -132,7 +129,6 @@ Partial Public Class UL_BranchDetl_Add
                         FnRetriveFromDs()
                     End If
                 End If
-                ''''''*Changes end here*'''''
                 If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                     If IsChildPage Then
                         BtnParent.Visible = True
