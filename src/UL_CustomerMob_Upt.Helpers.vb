@@ -228,7 +228,7 @@ Partial Public Class UL_CustomerMob_Upt
             Xdoc.LoadXml(StrRtnErrMsg)
             Dim xNdDoc As XmlNode
             xNdDoc = Xdoc.SelectSingleNode("ERRMSG")
-            Dim StrBtnTye, StrDefFocus, StrDefEvent, MsgTitle, StrHdnScrTyp As String
+            Dim StrBtnTye, StrDefFocus, StrDefEvent, StrChildMsg, StrHdnScrTyp As String
             Dim blnExcepType As Boolean
             If xNdDoc.SelectNodes("MSGBOXSET").Count > 0 Then
                 FnMsgBoxSettings(Xdoc, StrBtnTye, StrDefFocus, StrDefEvent)
@@ -260,7 +260,7 @@ Partial Public Class UL_CustomerMob_Upt
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            MsgTitle = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnTye = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -276,7 +276,7 @@ Partial Public Class UL_CustomerMob_Upt
                 Exit Function
             End If
 
-            StrRtnMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnTye) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(MsgTitle) & "');"
+            StrRtnMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnTye) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
 
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 

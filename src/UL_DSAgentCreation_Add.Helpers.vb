@@ -223,7 +223,7 @@ Partial Public Class UL_DSAgentCreation_Add
         End Try
     End Function
     ''' <summary>
-    ''' The values are assigned by position. The caller passes (shwCan, shwNo, shwOk), so BTNTYPE,
+    ''' The values are assigned by position. The caller passes (StrBtnType, StrDefFocus, StrDefEvent), so BTNTYPE,
     ''' DEFFOCUS and DEFEVENT land in those variables in that order.
     ''' </summary>
     Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
@@ -248,7 +248,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
 
             Dim msg As String
-            Dim shwCan, shwOk, shwNo As String
+            Dim StrBtnType, StrDefEvent, StrDefFocus As String
             Dim XDoc As New System.Xml.XmlDocument
             Dim XEle As System.Xml.XmlNode
             ' This local hides the class field of the same name, so the field is not changed here.
@@ -258,36 +258,36 @@ Partial Public Class UL_DSAgentCreation_Add
             XEle = XDoc.SelectSingleNode("ERRMSG")
             Dim ConfirmMsg As String
             If XEle.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, shwCan, shwNo, shwOk)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        shwCan = "ok"
-                        shwNo = "ok"
-                        shwOk = "ok"
+                        StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' For C, A and E, a BRExceptions message gets resource text P038 appended
                         ' and is shown with yes/no buttons.
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            shwCan = "yesno"
-                            shwNo = "yes"
-                            shwOk = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
-                            shwCan = "ok"
-                            shwNo = "ok"
-                            shwOk = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             ConfirmMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            shwCan = "yesno"
-                            shwNo = "yes"
-                            shwOk = "yes"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            shwCan = "ok"
-                            shwNo = "ok"
-                            shwOk = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
                 End Select
@@ -298,7 +298,7 @@ Partial Public Class UL_DSAgentCreation_Add
             Else
                 ' Every value is placed inside single-quoted JavaScript literals, so it is encoded
                 ' first.
-                msg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & shwCan & "', 'Alert',true,'" & shwNo & "','" & shwOk & "','" & HttpUtility.JavaScriptStringEncode(ConfirmMsg) & "');"
+                msg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(ConfirmMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState.Item("ScrType") <> Nothing Then
                         StrScrType = CStr(ViewState.Item("ScrType"))

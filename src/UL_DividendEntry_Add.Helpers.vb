@@ -208,7 +208,7 @@ Partial Public Class UL_DividendEntry_Add
         Try
             Dim xNode As XmlNode
             Dim StrMsg, StrScrType As String
-            Dim StrBtnType, StrDefFocus, StrDefEvent, StrChildPage As String
+            Dim StrBtnType, StrDefFocus, StrDefEvent, StrChildMsg As String
             Dim xDoc As New XmlDocument
             xDoc.LoadXml(StrRtnErrMsg)
             xNode = xDoc.SelectSingleNode("ERRMSG")
@@ -233,7 +233,7 @@ Partial Public Class UL_DividendEntry_Add
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            StrChildPage = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -250,7 +250,7 @@ Partial Public Class UL_DividendEntry_Add
             End If
             StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & _
              HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & _
-             StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPage) & "');"
+             StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If ViewState("ScrType") <> Nothing Then
                     StrScrType = ViewState("ScrType")

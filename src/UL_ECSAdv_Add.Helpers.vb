@@ -236,17 +236,17 @@ Partial Public Class UL_ECSAdv_Add
             Dim objRoot As XmlNode
             objRoot = Xdoc.SelectSingleNode("ERRMSG")
             Dim strActn As String
-            Dim StrAfterTbAction As String
-            Dim FncStr As String
+            Dim StrChildMsg As String
+            Dim StrBtnType As String
             Dim StrDefFocus As String
             Dim StrDefEvent As String
 
             If objRoot.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(Xdoc, FncStr, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(Xdoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        FncStr = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
+                        StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
 
                     Case "C", "A", "E"
 
@@ -254,17 +254,17 @@ Partial Public Class UL_ECSAdv_Add
 
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
 
-                            FncStr = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
+                            StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
-                            FncStr = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
+                            StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
 
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrAfterTbAction = objTdll.FNReadResource("P039", strlang, "MSG")
-                            FncStr = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
-                            FncStr = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
+                            StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
 
                 End Select
@@ -275,7 +275,7 @@ Partial Public Class UL_ECSAdv_Add
             Else
                 Dim StrScr As String
                 StrScr = "<SCRIPT language='javascript'>" _
-                      & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & FncStr & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrAfterTbAction) & "');"
+                      & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If ViewState("ScrType") <> Nothing Then
                         strActn = ViewState("ScrType")

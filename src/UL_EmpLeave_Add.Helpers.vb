@@ -245,7 +245,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
 
         Dim StrScript As String
         Dim BtnsType, DefFocus, DefEvent As String
-        Dim strMsgTableOfTitle As String
+        Dim StrChildMsg As String
         Dim strPgScrType As String
         Try
             Dim xdoc As New System.Xml.XmlDocument
@@ -278,7 +278,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            strMsgTableOfTitle = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnsType = "yesno"
                             DefFocus = "yes"
                             DefEvent = "yes"
@@ -293,7 +293,7 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
                 FnRetriveFromDs()
             Else
 
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnsType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsgTableOfTitle) & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnsType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 Dim blnIsProcessMsg As Boolean
                 blnIsProcessMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
                 If AfterTbAction = True And blnIsProcessMsg = True Then

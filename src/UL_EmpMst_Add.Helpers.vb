@@ -224,45 +224,45 @@ Partial Public Class UL_EmpMst_Add
 
             Dim XDoc As XmlDocument
             Dim XNode As XmlNode
-            Dim StrDefFocus As String
             Dim StrDefEvent As String
+            Dim StrDefFocus As String
             Dim StrBtnType As String
-            Dim strChildTBHelpTxt As String
+            Dim StrChildMsg As String
             XDoc = New XmlDocument
             XDoc.LoadXml(StrRtnErrMsg)
             XNode = XDoc.SelectSingleNode("ERRMSG")
             'Fn below uses xdoc for loadxml that need not be used again
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrBtnType, StrDefEvent, StrDefFocus)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         Dim IsMsgType As Boolean
                         IsMsgType = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If IsMsgType Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            strChildTBHelpTxt = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -273,7 +273,7 @@ Partial Public Class UL_EmpMst_Add
                 Dim StrScript As String
 
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & _
-                StrDefEvent & "','" & StrDefFocus & "','" & System.Web.HttpUtility.JavaScriptStringEncode(strChildTBHelpTxt) & "');"
+                StrDefFocus & "','" & StrDefEvent & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
 
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim strAftrTbScrType As String

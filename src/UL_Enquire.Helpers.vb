@@ -224,7 +224,7 @@ Partial Public Class UL_Enquire
             Dim DefFocus As String
             Dim StrURL As String
             Dim DocType As String
-            Dim StrErrMsg As String
+            Dim StrChildMsg As String
 
             ErrorDOM = New XmlDocument
             ErrorDOM.XmlResolver = Nothing
@@ -252,7 +252,7 @@ Partial Public Class UL_Enquire
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            StrErrMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnType = "yesno"
                             DefFocus = "yes"
                             DefEvnt = "yes"
@@ -266,7 +266,7 @@ Partial Public Class UL_Enquire
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrErrMsg) + "');"
+                StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         DocType = ViewState("ScrType")

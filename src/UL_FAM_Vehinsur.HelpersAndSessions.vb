@@ -13,10 +13,10 @@ Partial Public Class UL_FAM_Vehinsur
     Inherits System.Web.UI.Page
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
-        Dim yesOption As String
-        Dim NoOption As String
-        Dim CnclOption As String
-        Dim strButtons As String
+        Dim StrBtnType As String
+        Dim StrDefFocus As String
+        Dim StrDefEvent As String
+        Dim StrChildMsg As String
         Try
             Dim xmlDoc As New XmlDocument()
             xmlDoc.LoadXml(StrRtnErrMsg)
@@ -27,39 +27,39 @@ Partial Public Class UL_FAM_Vehinsur
             ' A MSGBOXSET node in the message overrides the action-based buttons below.
             IsProcMsg = xmlNode.SelectNodes("MSGBOXSET").Count > 0
             If IsProcMsg Then
-                FnMsgBoxSettings(xmlDoc, yesOption, NoOption, CnclOption)
+                FnMsgBoxSettings(xmlDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        yesOption = "ok"
-                        NoOption = "ok"
-                        CnclOption = "ok"
+                        StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' On create, amend or edit, a BRExceptions message gets Yes/No buttons,
                         ' with the P038 text added after the existing message.
                         blnYesOrNo = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnYesOrNo = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            yesOption = "yesno"
-                            NoOption = "yes"
-                            CnclOption = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
-                            yesOption = "ok"
-                            NoOption = "ok"
-                            CnclOption = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
-                        ' With child pages, CN asks Yes/No and passes the P039 text as button
-                        ' labels. strButtons stays unset on every other path.
+                        ' With child pages, CN asks Yes/No and passes the P039 text as the
+                        ' child-page message. StrChildMsg stays unset on every other path.
                         If blnHasChildPage = True Then
-                            strButtons = objTdll.FNReadResource("P039", strlang, "MSG")
-                            yesOption = "yesno"
-                            NoOption = "yes"
-                            CnclOption = "yes"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            yesOption = "ok"
-                            NoOption = "ok"
-                            CnclOption = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -68,7 +68,7 @@ Partial Public Class UL_FAM_Vehinsur
                 FnRetriveFromDs()
             Else
                 ' The message is escaped because it goes into a single-quoted JavaScript literal.
-                Dim strScript As String = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & yesOption & "', 'Alert',true,'" & NoOption & "','" & CnclOption & "','" & HttpUtility.JavaScriptStringEncode(strButtons) & "');"
+                Dim strScript As String = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 Dim blnProcessMsg As Boolean = AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
 
                 If blnProcessMsg Then 'This is done because CloseMsgBox is not executed when it is a Process Message.

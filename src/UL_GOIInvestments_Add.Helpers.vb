@@ -219,8 +219,8 @@ Partial Class UL_GOIInvestments_Add
             Dim xnode As XmlNode
             Dim XDoc As XmlDocument
             Dim strToolTxtValue As String
-            Dim Yesevent As String
-            Dim NoEvent As String
+            Dim StrDefFocus As String
+            Dim StrDefEvent As String
             Dim StrBtnType As String
             Dim StrConfirmMsg As String
 
@@ -229,41 +229,41 @@ Partial Class UL_GOIInvestments_Add
             XDoc.LoadXml(StrRtnErrMsg)
             xnode = XDoc.SelectSingleNode("ERRMSG")
             If xnode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrBtnType, Yesevent, NoEvent)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok"
-                        Yesevent = "ok"
-                        NoEvent = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         If (FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
-                            Yesevent = "yes"
-                            NoEvent = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnType = "ok"
-                            Yesevent = "ok"
-                            NoEvent = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrConfirmMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
-                            Yesevent = "yes"
-                            NoEvent = "yes"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok"
-                            Yesevent = "ok"
-                            NoEvent = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & Yesevent & "','" & NoEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmMsg) & "');"
+                StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         strToolTxtValue = Me.ViewState("ScrType")

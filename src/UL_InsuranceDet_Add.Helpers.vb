@@ -183,7 +183,7 @@ Partial Public Class UL_InsuranceDet_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False) 'AfterTbAction is to handle Pre Process validations i.e if errors are thrown for Validations after corresponding Tb action click
         Try
             Dim XDoc As New XmlDocument, XNode As XmlNode, StrShowErrWin As String
-            Dim StrBtnType As String, StrDefFocus As String, StrDefEvent As String, strScriptType As String
+            Dim StrDefEvent As String, StrDefFocus As String, StrBtnType As String, strScriptType As String
             Dim StrMsg As String, kk As Boolean
 
             XDoc.XmlResolver = Nothing
@@ -191,25 +191,25 @@ Partial Public Class UL_InsuranceDet_Add
             XNode = XDoc.SelectSingleNode("ERRMSG")
 
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrDefEvent, StrDefFocus, StrBtnType)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrDefEvent = "ok" : StrDefFocus = "ok" : StrBtnType = "ok"
+                        StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
                         kk = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If kk = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrDefEvent = "yesno" : StrDefFocus = "yes" : StrBtnType = "no"
+                            StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
-                            StrDefEvent = "ok" : StrDefFocus = "ok" : StrBtnType = "ok"
+                            StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             StrMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrDefEvent = "yesno" : StrDefFocus = "yes" : StrBtnType = "yes"
+                            StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
-                            StrDefEvent = "ok" : StrDefFocus = "ok" : StrBtnType = "ok"
+                            StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -218,7 +218,7 @@ Partial Public Class UL_InsuranceDet_Add
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrShowErrWin = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsg) & "');"
+                StrShowErrWin = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsg) & "');"
             End If
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Not (Me.ViewState("ScrType") = Nothing) Then

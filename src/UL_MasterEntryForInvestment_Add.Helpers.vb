@@ -246,10 +246,10 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Dim StrScriptMsg As String
             Dim XMLDoc As New System.Xml.XmlDocument
             Dim XMLNde As System.Xml.XmlNode
-            Dim StrShowControls As String
+            Dim StrBtnType As String
             Dim StrDefFocus As String
             Dim StrDefEvent As String
-            Dim StrNextAction As String
+            Dim StrChildMsg As String
             Dim StrHidenDopAction As String
             Dim strTbActName As String
             XMLDoc.XmlResolver = Nothing
@@ -258,11 +258,11 @@ Partial Public Class UL_MasterEntryForInvestment_Add
 
             ' An explicit MSGBOXSET in the message overrides the defaults chosen per action below.
             If XMLNde.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XMLDoc, StrShowControls, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(XMLDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrShowControls = "ok"
+                        StrBtnType = "ok"
                         StrDefFocus = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A", "E"
@@ -271,22 +271,22 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                         ' and no as the default event.
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrShowControls = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "no"
                         Else
-                            StrShowControls = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
                             StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            StrNextAction = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrShowControls = "yesno"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
                         Else
-                            StrShowControls = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
                             StrDefEvent = "ok"
                         End If
@@ -300,7 +300,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Else
                 ' Each value is encoded because it sits inside a single-quoted JavaScript literal,
                 ' and a quote in the message would otherwise break the script.
-                StrScriptMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrShowControls) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrNextAction) & "');"
+                StrScriptMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' Screen-type priority is ViewState ScrType first, then Y for pages with a
                     ' child, then N.

@@ -251,7 +251,7 @@ Partial Public Class UL_MonBenefit_Add
         Dim StrBtnType As String
         Dim StrDefFocus As String
         Dim StrDefEvent As String
-        Dim StrChildPageName As String
+        Dim StrChildMsg As String
         Try
             Dim strScript As String
             Dim StrTBActionToBeFired As String
@@ -285,7 +285,7 @@ Partial Public Class UL_MonBenefit_Add
                         End If
                     Case "CN" 'Child Page Implementation
                         If blnHasChildPage Then
-                            StrChildPageName = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -301,7 +301,7 @@ Partial Public Class UL_MonBenefit_Add
             Else
                 strScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "'," & _
                     "'','','" & StrBtnType & "', 'Alert',true,'" & _
-                    StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildPageName) & "');"
+                    StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrTBActionToBeFired = Me.ViewState("ScrType")

@@ -214,10 +214,10 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Dim objMsgBoxScript As String
-        Dim StrBtnType As String
-        Dim StrDefFocus As String
         Dim StrDefEvent As String
-        Dim StrJustificationTxt As String
+        Dim StrDefFocus As String
+        Dim StrBtnType As String
+        Dim StrChildMsg As String
         Dim blnShow As Boolean
         Try
             Dim objXMlRead As New System.Xml.XmlDocument
@@ -227,36 +227,36 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             Dim cntNode As Integer
             cntNode = objXMlNode.SelectNodes("MSGBOXSET").Count()
             If cntNode > 0 Then
-                FnMsgBoxSettings(objXMlRead, StrDefEvent, StrDefFocus, StrBtnType)
+                FnMsgBoxSettings(objXMlRead, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrDefEvent = "ok"
-                        StrDefFocus = "ok"
                         StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
 
                     Case "C", "A", "E"
                         blnShow = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If (blnShow = True) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrBtnType = "no"
+                            StrDefEvent = "no"
                         Else
-                            StrDefEvent = "ok"
-                            StrDefFocus = "ok"
                             StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrJustificationTxt = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrDefEvent = "yesno"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrBtnType = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            StrDefEvent = "ok"
-                            StrDefFocus = "ok"
                             StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
 
@@ -266,7 +266,7 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                 FnRetriveFromDs()
                 Exit Function
             End If
-            objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrDefEvent + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrBtnType + "','" + HttpUtility.JavaScriptStringEncode(StrJustificationTxt) + "');"
+            objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                 Dim StrsrcTyp As String
                 If ViewState("ScrType") <> Nothing Then

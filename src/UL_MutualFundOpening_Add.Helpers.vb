@@ -242,19 +242,19 @@ Partial Public Class UL_MutualFundOpening_Add
             XDoc = New System.Xml.XmlDocument
             XDoc.LoadXml(StrRtnErrMsg)
             ErrNode = XDoc.SelectSingleNode("ERRMSG")
-            Dim StrFunParam1, StrFunParam2, StrFunParam3, StrFunParam4, StrFunParam5 As String
+            Dim StrDefEvent, StrDefFocus, StrChildMsg, StrBtnType, StrFunParam5 As String
             ' A MSGBOXSET in the message overrides all the action-based defaults below.
-            ' StrFunParam4 is the button type, 2 the default focus, 1 the default event and 3
+            ' StrBtnType is the button type, 2 the default focus, 1 the default event and 3
             ' extra text. An action not listed leaves them all Nothing, which concatenates as
             ' empty.
             If ErrNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, StrFunParam4, StrFunParam2, StrFunParam1)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrFunParam4 = "ok"
-                        StrFunParam2 = "ok"
-                        StrFunParam1 = "ok"
+                        StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' Element names are matched regardless of case.
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
@@ -262,24 +262,24 @@ Partial Public Class UL_MutualFundOpening_Add
                             ' chosen, and this changed message is what gets shown and kept in
                             ' ViewState.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrFunParam4 = "yesno"
-                            StrFunParam2 = "yes"
-                            StrFunParam1 = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
-                            StrFunParam4 = "ok"
-                            StrFunParam2 = "ok"
-                            StrFunParam1 = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrFunParam3 = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrFunParam4 = "yesno"
-                            StrFunParam2 = "yes"
-                            StrFunParam1 = "yes"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            StrFunParam4 = "ok"
-                            StrFunParam2 = "ok"
-                            StrFunParam1 = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -288,7 +288,7 @@ Partial Public Class UL_MutualFundOpening_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrFunParam4 & "', 'Alert',true,'" & StrFunParam2 & "','" & StrFunParam1 & "','" & HttpUtility.JavaScriptStringEncode(StrFunParam3) & "');"
+                ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 ' Process takes precedence over Validations. The Validations branch also runs when
                 ' AfterTbAction is False.
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
