@@ -220,7 +220,7 @@ Partial Public Class UL_DivPayment_Add
     End Function
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
-        Dim StrScript, ButtonType, DefFocus, DefEvent, ChildMsg, ShowPage As String
+        Dim StrScript, ButtonType, DefFocus, DefEvent, ChildMsg, strCurScrType As String
         Try
             Dim Xdoc As New XmlDocument
             Xdoc.XmlResolver = Nothing
@@ -271,25 +271,25 @@ Partial Public Class UL_DivPayment_Add
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + ButtonType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "','" + HttpUtility.JavaScriptStringEncode(ChildMsg) + "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
-                        ShowPage = ViewState("ScrType")
+                        strCurScrType = ViewState("ScrType")
                     ElseIf (blnHasChildPage = True) Then
-                        ShowPage = "Y"
+                        strCurScrType = "Y"
                     Else
-                        ShowPage = "N"
+                        strCurScrType = "N"
                     End If
-                    Me.HdnScrType.Value = Trim(ShowPage)
-                    StrScript = StrScript + "FnAfterTBaction('" & Trim(ShowPage) & "');"
+                    Me.HdnScrType.Value = Trim(strCurScrType)
+                    StrScript = StrScript + "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 ElseIf (FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations"))) Then
                     Me.ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
-                        ShowPage = ViewState("ScrType")
+                        strCurScrType = ViewState("ScrType")
                     ElseIf (blnHasChildPage = True) Then
-                        ShowPage = "Y"
+                        strCurScrType = "Y"
                     Else
-                        ShowPage = "N"
+                        strCurScrType = "N"
                     End If
-                    Me.HdnScrType.Value = Trim(ShowPage)
-                    StrScript = StrScript + "objTB.Build('" & Trim(ShowPage) & "');" + "objTB.fnChangeTBBtn('" & Trim(ShowPage) & "');"
+                    Me.HdnScrType.Value = Trim(strCurScrType)
+                    StrScript = StrScript + "objTB.Build('" & Trim(strCurScrType) & "');" + "objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                 End If
                 StrScript = StrScript + "</SCRIPT>"
                 RegisterStartupScript("ErrorMsg", StrScript)

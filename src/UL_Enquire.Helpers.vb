@@ -223,7 +223,7 @@ Partial Public Class UL_Enquire
             Dim DefEvnt As String
             Dim DefFocus As String
             Dim StrURL As String
-            Dim DocType As String
+            Dim strCurScrType As String
             Dim StrChildMsg As String
 
             ErrorDOM = New XmlDocument
@@ -269,30 +269,30 @@ Partial Public Class UL_Enquire
                 StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
-                        DocType = ViewState("ScrType")
+                        strCurScrType = ViewState("ScrType")
                     Else
                         If blnHasChildPage Then
-                            DocType = "Y"
+                            strCurScrType = "Y"
                         Else
-                            DocType = "N"
+                            strCurScrType = "N"
                         End If
                     End If
-                    HdnScrType.Value = Trim(DocType)
-                    StrURL = StrURL + "FnAfterTBaction('" & Trim(DocType) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrURL = StrURL + "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 Else
                     If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         If ViewState("ScrType") <> Nothing Then
-                            DocType = ViewState("ScrType")
+                            strCurScrType = ViewState("ScrType")
                         Else
                             If blnHasChildPage Then
-                                DocType = "Y"
+                                strCurScrType = "Y"
                             Else
-                                DocType = "N"
+                                strCurScrType = "N"
                             End If
                         End If
-                        HdnScrType.Value = Trim(DocType)
-                        StrURL = StrURL + "objTB.Build('" & Trim(DocType) & "');objTB.fnChangeTBBtn('" & Trim(DocType) & "');"
+                        HdnScrType.Value = Trim(strCurScrType)
+                        StrURL = StrURL + "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                     End If
                 End If
                 StrURL = StrURL + "</SCRIPT>"

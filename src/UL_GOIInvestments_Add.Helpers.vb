@@ -218,7 +218,7 @@ Partial Class UL_GOIInvestments_Add
             Dim StrMsg As String
             Dim xnode As XmlNode
             Dim XDoc As XmlDocument
-            Dim strToolTxtValue As String
+            Dim strCurScrType As String
             Dim StrDefFocus As String
             Dim StrDefEvent As String
             Dim StrBtnType As String
@@ -266,29 +266,29 @@ Partial Class UL_GOIInvestments_Add
                 StrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrConfirmMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
-                        strToolTxtValue = Me.ViewState("ScrType")
+                        strCurScrType = Me.ViewState("ScrType")
                     Else
                         If blnHasChildPage Then
-                            strToolTxtValue = "Y"
+                            strCurScrType = "Y"
                         Else
-                            strToolTxtValue = "N"
+                            strCurScrType = "N"
                         End If
                     End If
-                    HdnScrType.Value = Trim(strToolTxtValue)
-                    StrMsg += "FnAfterTBaction('" & Trim(strToolTxtValue) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrMsg += "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
-                        strToolTxtValue = Me.ViewState("ScrType")
+                        strCurScrType = Me.ViewState("ScrType")
                     Else
                         If blnHasChildPage Then
-                            strToolTxtValue = "Y"
+                            strCurScrType = "Y"
                         Else
-                            strToolTxtValue = "N"
+                            strCurScrType = "N"
                         End If
                     End If
-                    HdnScrType.Value = Trim(strToolTxtValue)
-                    StrMsg += "objTB.Build('" & Trim(strToolTxtValue) & "');objTB.fnChangeTBBtn('" & Trim(strToolTxtValue) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrMsg += "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                 End If
                 StrMsg += "</SCRIPT>"
                 RegisterStartupScript("ErrorMsg", StrMsg)

@@ -183,7 +183,7 @@ Partial Public Class UL_InsuranceDet_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False) 'AfterTbAction is to handle Pre Process validations i.e if errors are thrown for Validations after corresponding Tb action click
         Try
             Dim XDoc As New XmlDocument, XNode As XmlNode, StrShowErrWin As String
-            Dim StrDefEvent As String, StrDefFocus As String, StrBtnType As String, strScriptType As String
+            Dim StrDefEvent As String, StrDefFocus As String, StrBtnType As String, strCurScrType As String
             Dim StrMsg As String, kk As Boolean
 
             XDoc.XmlResolver = Nothing
@@ -222,30 +222,30 @@ Partial Public Class UL_InsuranceDet_Add
             End If
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 If Not (Me.ViewState("ScrType") = Nothing) Then
-                    strScriptType = Me.ViewState("ScrType")
+                    strCurScrType = Me.ViewState("ScrType")
                 Else
                     If blnHasChildPage = True Then
-                        strScriptType = "Y"
+                        strCurScrType = "Y"
                     Else
-                        strScriptType = "N"
+                        strCurScrType = "N"
                     End If
                 End If
-                HdnScrType.Value = Trim(strScriptType)
-                StrShowErrWin = StrShowErrWin & "FnAfterTBaction('" & Trim(strScriptType) & "');"
+                HdnScrType.Value = Trim(strCurScrType)
+                StrShowErrWin = StrShowErrWin & "FnAfterTBaction('" & Trim(strCurScrType) & "');"
             Else
                 If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction") 'IF THERE ARE VALIDATIONS THEN SET THE TOOLTXT.VALUE(pREVIOUSLY CLICKED TB BTN) WITH "PREVIOUSLY CLICKED TB BTN" VIEW STATE VALUE
                     If Not (Me.ViewState("ScrType") = Nothing) Then
-                        strScriptType = Me.ViewState("ScrType")
+                        strCurScrType = Me.ViewState("ScrType")
                     Else
                         If blnHasChildPage = True Then
-                            strScriptType = "Y"
+                            strCurScrType = "Y"
                         Else
-                            strScriptType = "N"
+                            strCurScrType = "N"
                         End If
                     End If
-                    HdnScrType.Value = Trim(strScriptType)
-                    StrShowErrWin = StrShowErrWin & "objTB.Build('" & Trim(strScriptType) & "');objTB.fnChangeTBBtn('" & Trim(strScriptType) & "');" 'IF THERE ARE VALIDATIONS 
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrShowErrWin = StrShowErrWin & "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');" 'IF THERE ARE VALIDATIONS 
                 End If
             End If
             StrShowErrWin = StrShowErrWin & "</SCRIPT>"

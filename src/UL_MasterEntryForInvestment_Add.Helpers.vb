@@ -250,7 +250,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Dim StrDefFocus As String
             Dim StrDefEvent As String
             Dim StrChildMsg As String
-            Dim StrHidenDopAction As String
+            Dim strCurScrType As String
             Dim strTbActName As String
             XMLDoc.XmlResolver = Nothing
             XMLDoc.LoadXml(StrRtnErrMsg)
@@ -305,28 +305,28 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                     ' Screen-type priority is ViewState ScrType first, then Y for pages with a
                     ' child, then N.
                     If ViewState("ScrType") <> Nothing Then
-                        StrHidenDopAction = ViewState("ScrType")
+                        strCurScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
-                        StrHidenDopAction = "Y"
+                        strCurScrType = "Y"
                     Else
-                        StrHidenDopAction = "N"
+                        strCurScrType = "N"
                     End If
-                    HdnScrType.Value = Trim(StrHidenDopAction)
-                    StrScriptMsg += "FnAfterTBaction('" & Trim(StrHidenDopAction) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrScriptMsg += "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' A validation failure puts ToolTxt back to the action before the toolbar
                     ' click, so the toolbar is rebuilt in its earlier state.
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
-                        StrHidenDopAction = ViewState("ScrType")
+                        strCurScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
-                        StrHidenDopAction = "Y"
+                        strCurScrType = "Y"
                     Else
-                        StrHidenDopAction = "N"
+                        strCurScrType = "N"
                     End If
-                    HdnScrType.Value = Trim(StrHidenDopAction)
-                    StrScriptMsg &= "objTB.Build('" & Trim(StrHidenDopAction) & "');"
-                    StrScriptMsg &= "objTB.fnChangeTBBtn('" & Trim(StrHidenDopAction) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    StrScriptMsg &= "objTB.Build('" & Trim(strCurScrType) & "');"
+                    StrScriptMsg &= "objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                 End If
                 StrScriptMsg += "</SCRIPT>"
                 ' Only one script per key is registered in a request, so a second "ErrorMsg" in

@@ -254,7 +254,7 @@ Partial Public Class UL_MonBenefit_Add
         Dim StrChildMsg As String
         Try
             Dim strScript As String
-            Dim StrTBActionToBeFired As String
+            Dim strCurScrType As String
             Dim xyDoc As New XmlDocument()
             Dim xyNode As XmlNode
             xyDoc.XmlResolver = Nothing
@@ -304,30 +304,30 @@ Partial Public Class UL_MonBenefit_Add
                     StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
-                        StrTBActionToBeFired = Me.ViewState("ScrType")
+                        strCurScrType = Me.ViewState("ScrType")
                     Else
                         If blnHasChildPage Then
-                            StrTBActionToBeFired = "Y"
+                            strCurScrType = "Y"
                         Else
-                            StrTBActionToBeFired = "N"
+                            strCurScrType = "N"
                         End If
                     End If
-                    HdnScrType.Value = Trim(StrTBActionToBeFired)
-                    strScript = strScript & "FnAfterTBaction('" & Trim(StrTBActionToBeFired) & "');"
+                    HdnScrType.Value = Trim(strCurScrType)
+                    strScript = strScript & "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 Else
                     If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
                         If Me.ViewState("ScrType") <> Nothing Then
-                            StrTBActionToBeFired = Me.ViewState("ScrType")
+                            strCurScrType = Me.ViewState("ScrType")
                         Else
                             If blnHasChildPage Then
-                                StrTBActionToBeFired = "Y"
+                                strCurScrType = "Y"
                             Else
-                                StrTBActionToBeFired = "N"
+                                strCurScrType = "N"
                             End If
                         End If
-                        HdnScrType.Value = Trim(StrTBActionToBeFired)
-                        strScript = strScript & "objTB.Build('" & Trim(StrTBActionToBeFired) & "');objTB.fnChangeTBBtn('" & Trim(StrTBActionToBeFired) & "');"
+                        HdnScrType.Value = Trim(strCurScrType)
+                        strScript = strScript & "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                     End If
                 End If
                 strScript = strScript & "</SCRIPT>"

@@ -268,28 +268,28 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
             End If
             objMsgBoxScript = "<SCRIPT language='javascript'>" + "FnDispMsg(" + "'" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnType + "', " + "'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
             If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
-                Dim StrsrcTyp As String
+                Dim strCurScrType As String
                 If ViewState("ScrType") <> Nothing Then
-                    StrsrcTyp = ViewState("ScrType")
+                    strCurScrType = ViewState("ScrType")
                 ElseIf blnHasChildPage = True Then
-                    StrsrcTyp = "Y"
+                    strCurScrType = "Y"
                 Else
-                    StrsrcTyp = "N"
+                    strCurScrType = "N"
                 End If
-                HdnScrType.Value = Trim(StrsrcTyp)
-                objMsgBoxScript += "FnAfterTBaction('" + Trim(StrsrcTyp) + "');"
+                HdnScrType.Value = Trim(strCurScrType)
+                objMsgBoxScript += "FnAfterTBaction('" + Trim(strCurScrType) + "');"
             ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                 ToolTxt.Value = ViewState("PreTBAction")
-                Dim StrsrcTyp As String
+                Dim strCurScrType As String
                 If ViewState("ScrType") <> Nothing Then
-                    StrsrcTyp = ViewState("ScrType")
+                    strCurScrType = ViewState("ScrType")
                 ElseIf blnHasChildPage = True Then
-                    StrsrcTyp = "Y"
+                    strCurScrType = "Y"
                 Else
-                    StrsrcTyp = "N"
+                    strCurScrType = "N"
                 End If
-                HdnScrType.Value = Trim(StrsrcTyp)
-                objMsgBoxScript += "objTB.Build('" + Trim(StrsrcTyp) + "');" + "objTB.fnChangeTBBtn('" + Trim(StrsrcTyp) + "');"
+                HdnScrType.Value = Trim(strCurScrType)
+                objMsgBoxScript += "objTB.Build('" + Trim(strCurScrType) + "');" + "objTB.fnChangeTBBtn('" + Trim(strCurScrType) + "');"
             End If
             objMsgBoxScript += "</SCRIPT>"
             RegisterStartupScript("ErrorMsg", objMsgBoxScript)
