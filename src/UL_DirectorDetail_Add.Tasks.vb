@@ -46,14 +46,14 @@ Partial Class UL_DirectorDetail_Add
             ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
             ' A missing or empty task name emits no script and leaves storage untouched.
             If ViewState("ScrTaskName") <> "" Then
-                Dim csname As String
-                csname = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                Dim strScript As String
+                strScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 ' Separate keys keep a postback call and a normal call from blocking each other,
                 ' since a startup script key is registered only once per page.
                 If IsFromPB = False Then
-                    RegisterStartupScript("ExecuteTask", csname)
+                    RegisterStartupScript("ExecuteTask", strScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", csname)
+                    RegisterStartupScript("DefaultExecuteTask", strScript)
                 End If
                 FnSplitTaskGrp(ViewState("ScrTaskName"), "")
                 AsgnEntColintoStorage()

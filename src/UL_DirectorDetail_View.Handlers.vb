@@ -88,7 +88,7 @@ Partial Public Class UL_DirectorDetail_View
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
 
         Dim lbLeave As Object
-        Dim lbFocusLeave As String
+        Dim strOMSplValue As String
         Try
             ''Making hidden button server click disabling
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
@@ -115,8 +115,8 @@ Partial Public Class UL_DirectorDetail_View
             ' A non-empty value is script text. It is registered under the key "btnHidden" and
             ' ends the handler.
             If FnRtnColValue("evOMSplValue") <> "" Then
-                lbFocusLeave = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", lbFocusLeave)
+                strOMSplValue = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strOMSplValue)
                 Exit Sub
             End If
         Catch ex As Exception

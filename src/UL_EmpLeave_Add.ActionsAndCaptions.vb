@@ -462,10 +462,10 @@ Partial Class UL_EmpLeave_Add
             ' reads back with single backslashes.
             StrReportPath = StrReportPath.Replace("\", "\\")    'To Replace the "\" with "\\" if the Rpt Path has "\"
             'Open the Report form in another window
-            Dim sbUtil As String
+            Dim strScript As String
             ' The fixed window name "OpenReport" makes later reports load into the same window.
-            sbUtil = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
-            RegisterStartupScript("OpenReport", sbUtil)
+            strScript = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

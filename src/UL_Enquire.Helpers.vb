@@ -222,7 +222,7 @@ Partial Public Class UL_Enquire
             Dim BtnType As String
             Dim DefEvnt As String
             Dim DefFocus As String
-            Dim StrURL As String
+            Dim StrScript As String
             Dim strCurScrType As String
             Dim StrChildMsg As String
 
@@ -266,7 +266,7 @@ Partial Public Class UL_Enquire
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrURL = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
+                StrScript = "<SCRIPT language='javascript'>" + "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvnt & "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         strCurScrType = ViewState("ScrType")
@@ -278,7 +278,7 @@ Partial Public Class UL_Enquire
                         End If
                     End If
                     HdnScrType.Value = Trim(strCurScrType)
-                    StrURL = StrURL + "FnAfterTBaction('" & Trim(strCurScrType) & "');"
+                    StrScript = StrScript + "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 Else
                     If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = ViewState("PreTBAction")
@@ -292,11 +292,11 @@ Partial Public Class UL_Enquire
                             End If
                         End If
                         HdnScrType.Value = Trim(strCurScrType)
-                        StrURL = StrURL + "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
+                        StrScript = StrScript + "objTB.Build('" & Trim(strCurScrType) & "');objTB.fnChangeTBBtn('" & Trim(strCurScrType) & "');"
                     End If
                 End If
-                StrURL = StrURL + "</SCRIPT>"
-                Page.RegisterStartupScript("ErrorMsg", StrURL)
+                StrScript = StrScript + "</SCRIPT>"
+                Page.RegisterStartupScript("ErrorMsg", StrScript)
                 ViewState("StrRtnErrMsg") = StrRtnErrMsg
             End If
         Catch

@@ -423,14 +423,14 @@ Partial Public Class UL_MasterEntryForInvestment_View
 
     Private Sub ProcGenerateRpt(ByVal StrReportPath As String)
         Try
-            Dim myPager As String
+            Dim strScript As String
             ' Backslashes are doubled so the path survives inside the single-quoted JavaScript
             ' string, e.g. Rpt\A.pdf becomes Rpt\\A.pdf.
             StrReportPath = StrReportPath.Replace("\", "\\")
             ' Using the fixed window name OpenReport means a later report reuses the same window
             ' instead of opening another.
-            myPager = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
-            RegisterStartupScript("OpenReport", myPager)
+            strScript = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

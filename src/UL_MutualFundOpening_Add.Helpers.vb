@@ -236,7 +236,7 @@ Partial Public Class UL_MutualFundOpening_Add
     ''Function to show message after get action,add,mod,del
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim ErrMsgPath
+            Dim StrScript
             Dim XDoc As System.Xml.XmlDocument
             Dim ErrNode As System.Xml.XmlNode
             XDoc = New System.Xml.XmlDocument
@@ -288,7 +288,7 @@ Partial Public Class UL_MutualFundOpening_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ErrMsgPath = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 ' Process takes precedence over Validations. The Validations branch also runs when
                 ' AfterTbAction is False.
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
@@ -306,7 +306,7 @@ Partial Public Class UL_MutualFundOpening_Add
                         End If
                     End If
                     HdnScrType.Value = Trim(ScrType)
-                    ErrMsgPath = ErrMsgPath & "FnAfterTBaction('" & Trim(ScrType) & "');"
+                    StrScript = StrScript & "FnAfterTBaction('" & Trim(ScrType) & "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                     ' On validation messages the toolbar action goes back to the one saved before
                     ' this action, and the toolbar is rebuilt for the screen type.
@@ -322,10 +322,10 @@ Partial Public Class UL_MutualFundOpening_Add
                         End If
                     End If
                     HdnScrType.Value = Trim(ScrType)
-                    ErrMsgPath = ErrMsgPath & "objTB.Build('" & Trim(ScrType) & "');objTB.fnChangeTBBtn('" & Trim(ScrType) & "');"
+                    StrScript = StrScript & "objTB.Build('" & Trim(ScrType) & "');objTB.fnChangeTBBtn('" & Trim(ScrType) & "');"
                 End If
-                ErrMsgPath = ErrMsgPath & "</SCRIPT>"
-                RegisterStartupScript("ErrorMsg", ErrMsgPath)
+                StrScript = StrScript & "</SCRIPT>"
+                RegisterStartupScript("ErrorMsg", StrScript)
                 ' The final message is kept in ViewState for later postbacks.
                 Me.ViewState("StrRtnErrMsg") = StrRtnErrMsg
             End If
