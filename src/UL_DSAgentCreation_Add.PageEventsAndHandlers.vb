@@ -233,11 +233,11 @@ Partial Public Class UL_DSAgentCreation_Add
                     End If
 
                     '/---- Function to load the Method Initially ----/'
-                    Dim MyMod
-                    MyMod = FnPageInitFuncs()
+                    Dim objRtnVal
+                    objRtnVal = FnPageInitFuncs()
                     ' Any result other than "-1" shows a message for the current operation and
                     ' stops the load.
-                    If MyMod <> "-1" Then
+                    If objRtnVal <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub

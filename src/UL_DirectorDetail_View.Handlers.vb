@@ -87,7 +87,7 @@ Partial Public Class UL_DirectorDetail_View
     '******************************************************************************
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
 
-        Dim lbLeave As Object
+        Dim objRtnVal As Object
         Dim strOMSplValue As String
         Try
             ''Making hidden button server click disabling
@@ -95,10 +95,10 @@ Partial Public Class UL_DirectorDetail_View
 
 
             ''Added for checking cyclomatic complexities
-            lbLeave = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            objRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Only "-1" lets processing go on to the DB values. Any other result shows the message
             ' page and leaves the handler.
-            If lbLeave <> "-1" Then
+            If objRtnVal <> "-1" Then
                 ' The part after '#' names the control that btnHdnErrMsg_ServerClick gives focus
                 ' to.
                 Me.ViewState("IsFromEvent") = "True#btnHidden"

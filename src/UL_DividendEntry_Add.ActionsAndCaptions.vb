@@ -74,11 +74,11 @@ Partial Public Class UL_DividendEntry_Add
     End Sub
     Private Sub ProcEditAction()
         Try
-            Dim makerChecker As Object
-            makerChecker = FnRetValues()
+            Dim objRtnVal As Object
+            objRtnVal = FnRetValues()
             ' FnRetValues returning "-1" means the action may proceed; any other value shows a
             ' message for the current toolbar action and stops.
-            If makerChecker <> "-1" Then
+            If objRtnVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             End If
@@ -110,9 +110,9 @@ Partial Public Class UL_DividendEntry_Add
     End Sub
     Private Sub ProcAddAction()
         Try
-            Dim makerChecker As Object
-            makerChecker = FnRetValues()
-            If makerChecker <> "-1" Then
+            Dim objRtnVal As Object
+            objRtnVal = FnRetValues()
+            If objRtnVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             End If
@@ -137,9 +137,9 @@ Partial Public Class UL_DividendEntry_Add
             ScreenType = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
             strBrId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
             strHasChildPage = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
-            Dim makerChecker As Object
-            makerChecker = FnRetValues()
-            If makerChecker <> "-1" Then
+            Dim objRtnVal As Object
+            objRtnVal = FnRetValues()
+            If objRtnVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 ' DoLdCMenu stays "N" when the open is refused and becomes "Y" only after storage
                 ' and session setup succeed.

@@ -38,7 +38,7 @@ Partial Public Class UL_ECSAdv_Add
    Dim StrRegStartupScript As String
    Dim objXml As XmlDocument
    Dim strTextPurpose As String
-   Dim stException As Object
+   Dim objRtnVal As Object
    Dim ef As Exception
    Try
      ' Session.Timeout is in minutes, so it is converted to milliseconds for the client timer; 20
@@ -174,9 +174,9 @@ Partial Public Class UL_ECSAdv_Add
          End If
 
 
-         stException = FnPageInitFuncs()
+         objRtnVal = FnPageInitFuncs()
          ' Any result other than "-1" shows the message page and stops the load.
-         If stException <> "-1" Then
+         If objRtnVal <> "-1" Then
            ViewState("IsFromPostBack") = "True"
            FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
            Exit Sub
@@ -270,17 +270,17 @@ Partial Public Class UL_ECSAdv_Add
  End Sub
 
  Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
-   Dim stException As Object
+   Dim objRtnVal As Object
    Dim StrSplRtnVal As String
    Dim sef As Exception
    Try
 
      btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-     stException = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+     objRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
 
      ' On failure the message page is shown and the task group is read again. The dataset is not
      ' copied back to the fields.
-     If stException <> "-1" Then
+     If objRtnVal <> "-1" Then
        ViewState("IsFromEvent") = "True#btnHidden"
        FnShowMsgPage(ToolTxt.Value.Trim, False)
 

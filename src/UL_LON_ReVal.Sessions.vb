@@ -248,11 +248,11 @@ Partial Public Class UL_LON_ReVal
 
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            Dim ObjException
+            Dim objRtnVal
             Dim strPostScript As String
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-            ObjException = FnUIEventRtnFuncs("btnHidden", "ServerClick")
-            If ObjException <> "-1" Then
+            objRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            If objRtnVal <> "-1" Then
                 ' Recording "True#btnHidden" lets the error confirmation restore the event flag
                 ' and return focus to btnHidden.
                 ViewState("IsFromEvent") = "True" & "#" & "btnHidden"

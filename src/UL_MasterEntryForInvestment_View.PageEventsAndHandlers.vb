@@ -182,14 +182,14 @@ Partial Public Class UL_MasterEntryForInvestment_View
 
                     End If
 
-                    Dim objAddresstout As Object
+                    Dim objRtnVal As Object
 
-                    objAddresstout = FnPageInitFuncs()
+                    objRtnVal = FnPageInitFuncs()
 
                     ' FnPageInitFuncs returns "-1" when no message is needed. Otherwise the
                     ' message is shown for the current mode, and IsFromPostBack is set so
                     ' acknowledging it takes the page up.
-                    If Not objAddresstout = "-1" Then
+                    If Not objRtnVal = "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub

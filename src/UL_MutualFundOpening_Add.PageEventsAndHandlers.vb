@@ -15,7 +15,7 @@ Partial Class UL_MutualFundOpening_Add
             Dim StrScript As String
             Dim xmlDoc As XmlDocument
             Dim StrPrntAxn As String
-            Dim StrScreenRefresh As Object
+            Dim objRtnVal As Object
 
             ' Session.Timeout is in minutes, so it is converted to milliseconds. For example, 20
             ' minutes gives 20 * 60 * 1000 = 1200000.
@@ -171,10 +171,10 @@ Partial Class UL_MutualFundOpening_Add
                         End If
                     End If
 
-                    StrScreenRefresh = FnPageInitFuncs()
+                    objRtnVal = FnPageInitFuncs()
 
                     ' Any result other than "-1" shows the message page and stops the load.
-                    If StrScreenRefresh <> "-1" Then
+                    If objRtnVal <> "-1" Then
                         ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
@@ -277,14 +277,14 @@ Partial Class UL_MutualFundOpening_Add
 
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            Dim ArrIsErr As Object
+            Dim objRtnVal As Object
             Dim StrJS As String
 
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-            ArrIsErr = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            objRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' On an error, "True#btnHidden" records the control to refocus once the message is
             ' answered.
-            If ArrIsErr <> "-1" Then
+            If objRtnVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#btnHidden"
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 FnGetOMTaskGroup(dsFlds)
@@ -494,12 +494,12 @@ Partial Class UL_MutualFundOpening_Add
 
     Private Sub TXTAcctID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXTAcctID.TextChanged
         Try
-            Dim ArrIsErr As Object
+            Dim objRtnVal As Object
             Dim StrJS As String
             DirectCast(TXTAcctID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
-            ArrIsErr = FnUIEventRtnFuncs("TXTAcctID", "TextChanged")
+            objRtnVal = FnUIEventRtnFuncs("TXTAcctID", "TextChanged")
 
-            If ArrIsErr <> "-1" Then
+            If objRtnVal <> "-1" Then
                 ' On an error, "True#TXTAcctID" records the control to refocus once the message is
                 ' answered.
                 ViewState("IsFromEvent") = "True#TXTAcctID"
