@@ -78,38 +78,38 @@ Partial Class UL_CustomerMaster_View
     Private Function FnGetIt()
         Try
             Dim StrGetItnumOrText As String = Request.Form("txtGetIt").ToUpper
-            Dim StrGetItColl As New Collection
-            StrGetItColl = objUIFunctions.FnGetItCommon(StrGetItnumOrText, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session.Item("evUsrId"), Session.Item("evJobRole"))
-            If IsNothing(StrGetItColl) Then  'To set Focus
+            Dim ColGetIt As New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(StrGetItnumOrText, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session.Item("evUsrId"), Session.Item("evJobRole"))
+            If IsNothing(ColGetIt) Then  'To set Focus
                 SetFocus("txtGetIt")
                 Exit Function
             End If
             Session.Item("BtnTriggered") = "btnGetIt"
-            If StrGetItColl("HasValues") = -1 Then 'true
+            If ColGetIt("HasValues") = -1 Then 'true
                 Dim StrMenuId As String = ""
                 StrMenuId = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = StrGetItColl("MnuId") + "|"
-                HdnPageQryStrVal.Value += StrGetItColl("ScreenId") + "|" 'Used in Document Id
-                HdnPageQryStrVal.Value += StrGetItColl("MenuPath") + "|"
-                HdnPageQryStrVal.Value += StrGetItColl("AccessRights")
-                Session.Item(StrGetItColl("ScreenId") & "CALLED") = StrGetItColl("ScrAcronym") + StrSeperator
-                Session.Item(StrGetItColl("ScreenId") & "CALLED") += StrGetItColl("ScrType") + StrSeperator
-                Session.Item(StrGetItColl("ScreenId") & "CALLED") += StrGetItColl("Mode") + StrSeperator
-                Session.Item(StrGetItColl("ScreenId") & "CALLED") += StrGetItColl("KeyFields")
-                Session.Item(StrGetItColl("ScreenId") & "PrntTlBarAXN") = StrGetItColl("Mode") 'for Print Switch Case
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|" 'Used in Document Id
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode") 'for Print Switch Case
 
-                If StrGetItColl("SplitLength") > 1 Then
-                    Select Case UCase(StrGetItColl("ScrType"))
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV"
                             Session.Item("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", StrGetItColl("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", StrGetItColl("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case Else
-                            Response.Redirect(StrGetItColl("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(StrGetItColl("PageType"), False)
+                    Response.Redirect(ColGetIt("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = StrMenuId
             End If

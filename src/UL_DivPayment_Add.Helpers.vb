@@ -94,43 +94,43 @@ Partial Public Class UL_DivPayment_Add
     Private Function FnGetIt()
         Try
             Dim StrValue As String = Request.Form("txtGetIt").ToUpper()
-            Dim htModuleIds As New Collection
+            Dim ColGetIt As New Collection
             Dim HdnValPath As String = ""
 
-            htModuleIds = objUIFunctions.FnGetItCommon(StrValue, FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = objUIFunctions.FnGetItCommon(StrValue, FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
-            If IsNothing(htModuleIds) = True Then
+            If IsNothing(ColGetIt) = True Then
                 SetFocus("txtGetIt")
                 Exit Function
             Else
                 Session("BtnTriggered") = "btnGetIt"
 
-                If htModuleIds("HasValues") = -1 Then
+                If ColGetIt("HasValues") = -1 Then
 
                     HdnValPath = Me.HdnPageQryStrVal.Value
-                    Me.HdnPageQryStrVal.Value = htModuleIds("MnuId") + "|"
-                    Me.HdnPageQryStrVal.Value += htModuleIds("ScreenId") + "|"
-                    Me.HdnPageQryStrVal.Value += htModuleIds("MenuPath") + "|"
-                    Me.HdnPageQryStrVal.Value += htModuleIds("AccessRights")
+                    Me.HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                    Me.HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                    Me.HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                    Me.HdnPageQryStrVal.Value += ColGetIt("AccessRights")
 
-                    Session(htModuleIds("ScreenId") & "CALLED") = htModuleIds("ScrAcronym") + StrSeperator
-                    Session(htModuleIds("ScreenId") & "CALLED") += htModuleIds("ScrType") + StrSeperator
-                    Session(htModuleIds("ScreenId") & "CALLED") += htModuleIds("Mode") + StrSeperator
-                    Session(htModuleIds("ScreenId") & "CALLED") += htModuleIds("KeyFields")
-                    Session(htModuleIds("ScreenId") & "PrntTlBarAXN") = htModuleIds("Mode")
+                    Session(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                    Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                    Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                    Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                    Session(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
 
-                    If htModuleIds("SplitLength") > 1 Then
-                        Select Case UCase(htModuleIds("ScrType"))
+                    If ColGetIt("SplitLength") > 1 Then
+                        Select Case UCase(ColGetIt("ScrType"))
                             Case "EV"
                                 Session("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", htModuleIds("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", htModuleIds("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                             Case Else
-                                Response.Redirect(htModuleIds("PageType"), False)
+                                Response.Redirect(ColGetIt("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(htModuleIds("PageType"), False)
+                        Response.Redirect(ColGetIt("PageType"), False)
                     End If
                     Me.HdnPageQryStrVal.Value = HdnValPath
                 End If

@@ -116,45 +116,45 @@ Partial Public Class UL_ECSAdv_Add
 
         Try
             Dim strItemID As String = Request.Form("txtGetIt").ToUpper
-            Dim ColOnjCol As Collection
+            Dim ColGetIt As Collection
 
-            ColOnjCol = New Collection
-            ColOnjCol = objUIFunctions.FnGetItCommon(strItemID, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(strItemID, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
-            If IsNothing(ColOnjCol) Then
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt") : Exit Function
             End If
 
             Session("BtnTriggered") = "btnGetIt"
 
-            If ColOnjCol("HasValues") = -1 Then
+            If ColGetIt("HasValues") = -1 Then
                 Dim StrMnuHdnValBck As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = ColOnjCol("MnuId") + "|"
-                HdnPageQryStrVal.Value += ColOnjCol("ScreenId") + "|"
-                HdnPageQryStrVal.Value += ColOnjCol("MenuPath") + "|"
-                HdnPageQryStrVal.Value += ColOnjCol("AccessRights")
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
                 'SInce we are calling directly by set control function so save the acronym 
                 'in the session and then use during shifting controls
 
-                Session(ColOnjCol("ScreenId") & "CALLED") = ColOnjCol("ScrAcronym") + StrSeperator
-                Session(ColOnjCol("ScreenId") & "CALLED") += ColOnjCol("ScrType") + StrSeperator
-                Session(ColOnjCol("ScreenId") & "CALLED") += ColOnjCol("Mode") + StrSeperator
-                Session(ColOnjCol("ScreenId") & "CALLED") += ColOnjCol("KeyFields")
-                Session(ColOnjCol("ScreenId") & "PrntTlBarAXN") = ColOnjCol("Mode")
+                Session(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                Session(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
 
-                If ColOnjCol("SplitLength") > 1 Then
+                If ColGetIt("SplitLength") > 1 Then
 
-                    Select Case UCase(ColOnjCol("ScrType"))
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", ColOnjCol("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", ColOnjCol("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case Else
-                            Response.Redirect(ColOnjCol("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(ColOnjCol("PageType"), False)
+                    Response.Redirect(ColGetIt("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = StrMnuHdnValBck
             End If

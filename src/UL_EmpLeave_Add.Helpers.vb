@@ -116,36 +116,36 @@ Partial Public Class UL_EmpLeave_Add
     Private Function FnGetIt()
         Try
             Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
-            Dim ArrGetIt As New Collection
-            ArrGetIt = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
-            If IsNothing(ArrGetIt) Then
+            Dim ColGetIt As New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
                 Exit Function
             Else
                 Session("BtnTriggered") = "btnGetIt"
-                If ArrGetIt.Item("HasValues") = -1 Then
+                If ColGetIt.Item("HasValues") = -1 Then
                     Dim PathVal As String = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = ArrGetIt("MnuId") + "|"
-                    HdnPageQryStrVal.Value += ArrGetIt("ScreenId") + "|"
-                    HdnPageQryStrVal.Value += ArrGetIt("MenuPath") + "|"
-                    HdnPageQryStrVal.Value += ArrGetIt("AccessRights")
-                    Session.Item(ArrGetIt("ScreenId") & "CALLED") = ArrGetIt("ScrAcronym") + StrSeperator
-                    Session.Item(ArrGetIt("ScreenId") & "CALLED") += ArrGetIt("ScrType") + StrSeperator
-                    Session.Item(ArrGetIt("ScreenId") & "CALLED") += ArrGetIt("Mode") + StrSeperator
-                    Session.Item(ArrGetIt("ScreenId") & "CALLED") += ArrGetIt("KeyFields")
-                    Session.Item(ArrGetIt("ScreenId") & "PrntTlBarAXN") = ArrGetIt("Mode")
-                    If ArrGetIt("SplitLength") > 1 Then
-                        Select Case UCase(ArrGetIt("ScrType"))
+                    HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("AccessRights")
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                    Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
+                    If ColGetIt("SplitLength") > 1 Then
+                        Select Case UCase(ColGetIt("ScrType"))
                             Case "EV"
                                 Session.Item("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", ArrGetIt("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", ArrGetIt("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                             Case Else
-                                Response.Redirect(ArrGetIt("PageType"), False)
+                                Response.Redirect(ColGetIt("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(ArrGetIt("PageType"), False)
+                        Response.Redirect(ColGetIt("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = PathVal
                 End If

@@ -103,42 +103,42 @@ Partial Public Class UL_LON_ReVal_Data
     Private Function FnGetIt()
         Try
             Dim StrUCaseVal As String = Request.Form("txtGetIt").ToUpper
-            Dim btnGetIt_Val As Collection
-            btnGetIt_Val = New Collection
-            btnGetIt_Val = objUIFunctions.FnGetItCommon(StrUCaseVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
-            If IsNothing(btnGetIt_Val) Then
+            Dim ColGetIt As Collection
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(StrUCaseVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
             Session("BtnTriggered") = "btnGetIt"
 
-            If btnGetIt_Val("HasValues") = -1 Then
+            If ColGetIt("HasValues") = -1 Then
                 Dim StrOldPageQryStrVal As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = btnGetIt_Val("MnuId") + "|"
-                HdnPageQryStrVal.Value += btnGetIt_Val("ScreenId") + "|"
-                HdnPageQryStrVal.Value += btnGetIt_Val("MenuPath") + "|"
-                HdnPageQryStrVal.Value += btnGetIt_Val("AccessRights")
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
 
-                Session.Item(btnGetIt_Val("ScreenId") & "CALLED") = btnGetIt_Val("ScrAcronym") + StrSeperator
-                Session.Item(btnGetIt_Val("ScreenId") & "CALLED") = Session.Item(btnGetIt_Val("ScreenId") & "CALLED") + (btnGetIt_Val("ScrType") + StrSeperator)
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = Session.Item(ColGetIt("ScreenId") & "CALLED") + (ColGetIt("ScrType") + StrSeperator)
 
-                Session.Item(btnGetIt_Val("ScreenId") & "CALLED") = Session.Item(btnGetIt_Val("ScreenId") & "CALLED") + (btnGetIt_Val("Mode") + StrSeperator)
-                Session.Item(btnGetIt_Val("ScreenId") & "CALLED") = Session.Item(btnGetIt_Val("ScreenId") & "CALLED") + btnGetIt_Val("KeyFields")
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = Session.Item(ColGetIt("ScreenId") & "CALLED") + (ColGetIt("Mode") + StrSeperator)
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = Session.Item(ColGetIt("ScreenId") & "CALLED") + ColGetIt("KeyFields")
 
-                Session.Item(btnGetIt_Val("ScreenId") & "PrntTlBarAXN") = btnGetIt_Val("Mode")
+                Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
 
-                If btnGetIt_Val("SplitLength") > 1 Then
-                    Select Case UCase(btnGetIt_Val("ScrType"))
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV" 'Code for New PopUp Window
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", CStr(btnGetIt_Val("PageType")))
+                            RegisterStartupScript("OpenNewWindow", CStr(ColGetIt("PageType")))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", CStr(btnGetIt_Val("PageType")))
+                            RegisterStartupScript("OpenNewWindow", CStr(ColGetIt("PageType")))
                         Case Else
-                            Response.Redirect(CStr(btnGetIt_Val("PageType")), False)
+                            Response.Redirect(CStr(ColGetIt("PageType")), False)
                     End Select
                 Else
-                    Response.Redirect(CStr(btnGetIt_Val("PageType")), False)
+                    Response.Redirect(CStr(ColGetIt("PageType")), False)
                 End If
                 HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If

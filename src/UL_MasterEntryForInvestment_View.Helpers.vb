@@ -119,45 +119,45 @@ Partial Public Class UL_MasterEntryForInvestment_View
         Try
             Dim StrGetItCont As String
             StrGetItCont = Request.Form("txtGetIt").ToUpper
-            Dim strRetVal As Collection
-            strRetVal = New Collection
-            strRetVal = objUIFunctions.FnGetItCommon(StrGetItCont, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            Dim ColGetIt As Collection
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(StrGetItCont, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             'GET IT CONTROL WORK ONE2ONE REDIRECTION ANDSPLITTER AND AD HOC REDIRECTION
-            If IsNothing(strRetVal) Then
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
             Else
                 Session("BtnTriggered") = "btnGetIt"
                 Dim StrStrQryStr As String
-                If strRetVal.Item("HasValues") = -1 Then
+                If ColGetIt.Item("HasValues") = -1 Then
 
                     StrStrQryStr = HdnPageQryStrVal.Value
 
-                    HdnPageQryStrVal.Value = strRetVal.Item("MnuId") + "|"
+                    HdnPageQryStrVal.Value = ColGetIt.Item("MnuId") + "|"
 
-                    HdnPageQryStrVal.Value += strRetVal.Item("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt.Item("ScreenId") + "|"
 
-                    HdnPageQryStrVal.Value += strRetVal.Item("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt.Item("MenuPath") + "|"
 
-                    HdnPageQryStrVal.Value += strRetVal.Item("AccessRights")
+                    HdnPageQryStrVal.Value += ColGetIt.Item("AccessRights")
 
-                    Session.Item(strRetVal.Item("ScreenId") & "CALLED") = strRetVal.Item("ScrAcronym") + StrSeperator
-                    Session.Item(strRetVal.Item("ScreenId") & "CALLED") += strRetVal.Item("ScrType") + StrSeperator
-                    Session.Item(strRetVal.Item("ScreenId") & "CALLED") += strRetVal.Item("Mode") + StrSeperator
-                    Session.Item(strRetVal.Item("ScreenId") & "CALLED") += strRetVal.Item("KeyFields")
-                    Session.Item(strRetVal.Item("ScreenId") & "PrntTlBarAXN") = strRetVal.Item("Mode")
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") = ColGetIt.Item("ScrAcronym") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("ScrType") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("Mode") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("KeyFields")
+                    Session.Item(ColGetIt.Item("ScreenId") & "PrntTlBarAXN") = ColGetIt.Item("Mode")
 
-                    If strRetVal.Item("SplitLength") > 1 Then
-                        Select Case UCase(strRetVal.Item("ScrType"))
+                    If ColGetIt.Item("SplitLength") > 1 Then
+                        Select Case UCase(ColGetIt.Item("ScrType"))
                             Case "EV"
                                 Session.Item("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", strRetVal.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", strRetVal.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                             Case Else
-                                Response.Redirect(strRetVal.Item("PageType"), False)
+                                Response.Redirect(ColGetIt.Item("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(strRetVal.Item("PageType"), False)
+                        Response.Redirect(ColGetIt.Item("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = StrStrQryStr
                 End If
