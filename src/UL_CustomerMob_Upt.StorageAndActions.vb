@@ -144,7 +144,7 @@ Partial Public Class UL_CustomerMob_Upt
         Dim strMnuType As String
         Dim strClScript As String
         Dim stOldPgQryStringValue As String
-        Dim strHdnPageQryStrVal As HtmlInputHidden
+        Dim HdnCtrl As HtmlInputHidden
 
         Try
             dsUpMenu = New DataSet()
@@ -153,12 +153,12 @@ Partial Public Class UL_CustomerMob_Upt
                 DrUpMenu = dsUpMenu.Tables(0).Rows(0)
                 stOldPgQryStringValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(DrUpMenu("MId").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(DrUpMenu("ScrId").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(DrUpMenu("MenuPath").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(DrUpMenu("AccessRights").Trim(), "String")
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(DrUpMenu("ScrId").Trim(), "String") + "|"
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(DrUpMenu("MenuPath").Trim(), "String") + "|"
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(DrUpMenu("AccessRights").Trim(), "String")
                 strEntQueryString = FnChkDBNull(DrUpMenu("link").Trim(), "String")
                 strMnuType = FnChkDBNull(DrUpMenu("MnuType").Trim(), "String")
                 If strMnuType = "M" Then
@@ -186,7 +186,7 @@ Partial Public Class UL_CustomerMob_Upt
         Dim strMnuType As String
         Dim strClScript As String
         Dim stOldPgQryStringValue As String
-        Dim strHdnPageQryStrVal As HtmlInputHidden
+        Dim HdnCtrl As HtmlInputHidden
 
         Try
             dsUpMenu = New DataSet()
@@ -195,12 +195,12 @@ Partial Public Class UL_CustomerMob_Upt
                 drUpMenu = dsUpMenu.Tables(0).Rows(0)
                 stOldPgQryStringValue = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drUpMenu("MId").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("ScrId").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("MenuPath").Trim(), "String") + "|"
-                strHdnPageQryStrVal = HdnPageQryStrVal
-                strHdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("AccessRights").Trim(), "String")
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(drUpMenu("ScrId").Trim(), "String") + "|"
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(drUpMenu("MenuPath").Trim(), "String") + "|"
+                HdnCtrl = HdnPageQryStrVal
+                HdnCtrl.Value += FnChkDBNull(drUpMenu("AccessRights").Trim(), "String")
                 strEntQueryString = FnChkDBNull(drUpMenu("link").Trim(), "String")
                 strMnuType = FnChkDBNull(drUpMenu("MnuType").Trim(), "String")
                 If strMnuType = "M" Then

@@ -483,18 +483,18 @@ Partial Public Class UL_DirectorDetail_View
 #Region "Change COL Item Values"
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Dim intCnt As Integer
-        Dim IntInnerCnt As Object
+        Dim StrOldVal As Object
         Try
             ' Microsoft.VisualBasic.Collection items cannot be assigned in place, so INNERTEXT is
             ' removed and added again. The loop does not stop at the first match, so every entry
             ' with this NAME is updated, and a name with no match changes nothing.
             For intCnt = 0 To UBound(ColnEntVar)
                 If ColnEntVar(intCnt)("NAME") = ItemName Then
-                    IntInnerCnt = ColnEntVar(intCnt)("INNERTEXT")
+                    StrOldVal = ColnEntVar(intCnt)("INNERTEXT")
                     ColnEntVar(intCnt).Remove("INNERTEXT")
                     If Append Then
                         ' Append joins the old and new text, so "AB" with "C" gives "ABC".
-                        ColnEntVar(intCnt).Add(IntInnerCnt + ItemValue, "INNERTEXT")
+                        ColnEntVar(intCnt).Add(StrOldVal + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(intCnt).Add(ItemValue, "INNERTEXT")
                     End If

@@ -550,12 +550,12 @@ Partial Public Class UL_DirectorDetail_View
     Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
         Try
             If Not Trim(HdnCtlName) = "" Then
-                Dim strControlDataSet As New DataSet()
-                strControlDataSet = objTdll.FnXMLToDS(HdnCtlName, "")
-                For Each DC As DataColumn In strControlDataSet.Tables(0).Columns
+                Dim dsAttr As New DataSet()
+                dsAttr = objTdll.FnXMLToDS(HdnCtlName, "")
+                For Each DC As DataColumn In dsAttr.Tables(0).Columns
                     DC.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = strControlDataSet.Tables(0).DataSet.GetXml()
+                HdnCtlName = dsAttr.Tables(0).DataSet.GetXml()
             Else
                 HdnCtlName = ""
 

@@ -147,10 +147,10 @@ Partial Public Class UL_DirectorDetail_View
                         End If
                     End If
 
-                    Dim IntResult As Object = FnPageInitFuncs()
+                    Dim objRtnVal As Object = FnPageInitFuncs()
                     ' As with the menu check, only "-1" lets the load continue. Any other result
                     ' shows the message page for the current operation tag.
-                    If IntResult <> "-1" Then
+                    If objRtnVal <> "-1" Then
                         ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub

@@ -186,8 +186,8 @@ Partial Public Class UL_ECSAdv_Add
         Try
             FnRtnColValue = ""
             If IsNothing(ColnEntVar) = False Then
-                Dim StrLen As Integer = UBound(ColnEntVar)
-                For intCnt As Integer = 0 To StrLen
+                Dim intUBound As Integer = UBound(ColnEntVar)
+                For intCnt As Integer = 0 To intUBound
                     If ColnEntVar(intCnt)("NAME") = ItemName Then
                         Return ColnEntVar(intCnt)("INNERTEXT")
                     End If

@@ -292,7 +292,7 @@ Partial Public Class UL_GOIInvestments_Add
             Dim StrMenuId As String
             Dim StrData As String
             Dim xmlDoc As New XmlDocument
-            Dim xmlRelations As DataRelation
+            Dim objRel As DataRelation
             If Request.QueryString("MID") <> "" Then
                 StrMenuId = Request.QueryString("MID")
             Else
@@ -314,17 +314,17 @@ Partial Public Class UL_GOIInvestments_Add
                     Exit Sub
                 End If
                 dsMenu.Tables(1).TableName = "items"
-                xmlRelations = New DataRelation("items", dsMenu.Tables(0).Columns(0), dsMenu.Tables(1).Columns(0), True)
-                dsMenu.Relations.Add(xmlRelations)
-                xmlRelations.Nested = True
+                objRel = New DataRelation("items", dsMenu.Tables(0).Columns(0), dsMenu.Tables(1).Columns(0), True)
+                dsMenu.Relations.Add(objRel)
+                objRel.Nested = True
             End If
             intTbCount = dsMenu.Tables.Count - 1
             For i = 1 To intTbCount
                 dsMenu.Tables(i).TableName = "items" & i
                 If i + 1 <= dsMenu.Tables.Count - 1 Then
-                    xmlRelations = New DataRelation("items" & i, dsMenu.Tables(i).Columns(1), dsMenu.Tables(i + 1).Columns(0), True)
-                    dsMenu.Relations.Add(xmlRelations)
-                    xmlRelations.Nested = True
+                    objRel = New DataRelation("items" & i, dsMenu.Tables(i).Columns(1), dsMenu.Tables(i + 1).Columns(0), True)
+                    dsMenu.Relations.Add(objRel)
+                    objRel.Nested = True
                 End If
             Next
             StrData = dsMenu.GetXml

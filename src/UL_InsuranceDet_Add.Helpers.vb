@@ -289,11 +289,11 @@ Partial Public Class UL_InsuranceDet_Add
 
     Private Function FnRetPageHdnVal(ByVal Value As String, ByVal ForMenuOrScreenOrPathOrRights As Integer) As String
         Try
-            Dim FnSplitVal() As String
-            ReDim FnSplitVal(4)
-            FnSplitVal = Split(Value, "|")
-            If FnSplitVal.Length >= ForMenuOrScreenOrPathOrRights Then
-                Return FnSplitVal(ForMenuOrScreenOrPathOrRights - 1)
+            Dim StrSplitVal() As String
+            ReDim StrSplitVal(4)
+            StrSplitVal = Split(Value, "|")
+            If StrSplitVal.Length >= ForMenuOrScreenOrPathOrRights Then
+                Return StrSplitVal(ForMenuOrScreenOrPathOrRights - 1)
             Else
                 Return ""
             End If
@@ -304,11 +304,11 @@ Partial Public Class UL_InsuranceDet_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim FnStrOut() As String, UserId As String
-            ReDim FnStrOut(2)
+            Dim StrUnAuthId() As String, UserId As String
+            ReDim StrUnAuthId(2)
             UserId = Session("UNQID")
-            FnStrOut = objUIFunctions.FnGetUnAuthorizedId(UserId, ScrId, KeyFields)
-            Return FnStrOut
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UserId, ScrId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

@@ -199,18 +199,18 @@ Partial Public Class UL_LFC_Add
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
 
-            Dim i As Integer, FnSplit() As String, MaxrowCount As Integer
+            Dim i As Integer, StrTaskArr() As String, MaxrowCount As Integer
             ' Entries are separated by "|"; for "A|B" with FnName "FnExecuteTasks" this returns
             ' "FnExecuteTasks('A');FnExecuteTasks('B');".
-            FnSplit = Split(Value, "|")
-            MaxrowCount = FnSplit.Length - 1
+            StrTaskArr = Split(Value, "|")
+            MaxrowCount = StrTaskArr.Length - 1
             For i = 0 To MaxrowCount
                 ' With a FnName the tasks become client script calls; with an empty FnName each
                 ' task is run on the server instead, and the function then returns Nothing.
                 If FnName <> "" Then
-                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & FnSplit(i) & "');"
+                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & StrTaskArr(i) & "');"
                 Else
-                    FnExeCuteServerTasks(FnSplit(i))
+                    FnExeCuteServerTasks(StrTaskArr(i))
                 End If
             Next
         Catch

@@ -285,14 +285,14 @@ Partial Public Class UL_LFC_Add
         Try
             If Not FnRtnColValue("evOMSessionValue") = "" Then
                 Dim StrVariables() As String
-                Dim StrCnt As Integer
+                Dim intUBound As Integer
                 Dim j As Integer
                 Dim StrNameValue(2) As String
 
                 StrVariables = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
-                StrCnt = StrVariables.Length - 1
+                intUBound = StrVariables.Length - 1
 
-                For j = 0 To StrCnt
+                For j = 0 To intUBound
                     If Not StrVariables(j) = "" Then
                         StrNameValue = FnSplit(StrVariables(j), "|")
                         If Not StrNameValue(0) = "" AndAlso StrNameValue.Length > 1 Then Session(StrNameValue(0)) = StrNameValue(1)
@@ -427,12 +427,12 @@ Partial Public Class UL_LFC_Add
 
             Dim StrSplitValues() As String
             StrSplitValues = Split(KeyWords, StrSeperator)
-            Dim StrLingCnt As Integer
-            Dim StrCounter As Integer
-            StrLingCnt = StrSplitValues.Length - 1           ' Split function returns 1 greater than no. of splits
+            Dim intUBound As Integer
+            Dim intCounter As Integer
+            intUBound = StrSplitValues.Length - 1           ' Split function returns 1 greater than no. of splits
 
-            For StrCounter = 3 To StrLingCnt
-                Select Case StrCounter
+            For intCounter = 3 To intUBound
+                Select Case intCounter
                     Case 3
                         CType(TXTEmpNo, TTtext.FRW.TTtext).Text = StrSplitValues(3).ToString
                     Case 4

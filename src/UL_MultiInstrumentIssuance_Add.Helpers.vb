@@ -13,14 +13,14 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Dim strMnuId As String
         Dim StrScrId As String
         Dim strMPT As String
-        Dim intAccRgt As String
+        Dim strAccRgt As String
         Try
 
 
             strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            intAccRgt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strAccRgt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case ToolTxt.Value.Trim
                 Case "G"
                     If blnFrmShowMsg = False Then
@@ -32,9 +32,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G", False)
@@ -52,9 +52,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H", False)
@@ -73,9 +73,9 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRgt & "&MID=" & strMnuId & "&SCR=" & StrScrId & "&MPT=" & strMPT & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U", False)
