@@ -362,9 +362,9 @@ Partial Public Class UL_DSAgentCreation_Add
             Dim objRel As DataRelation
             Dim NoOfTabls As Integer
             Dim j As Integer
-            Dim StrKey2 As String
+            Dim StrMenuXml As String
             Dim MenuId As String
-            Dim StrXmlNew As XmlDocument = New XmlDocument()
+            Dim XmlMenuDoc As XmlDocument = New XmlDocument()
             ' The MID query value wins. The menu id from the hidden page value is used only when
             ' MID is missing or empty.
             If Request.QueryString("MID") <> "" Then
@@ -413,7 +413,7 @@ Partial Public Class UL_DSAgentCreation_Add
                 End If
             Next
 
-            StrKey2 = objDs.GetXml()
+            StrMenuXml = objDs.GetXml()
             If objDs.Tables.Count > 1 Then
                 NoOfTabls = objDs.Tables.Count - 1
                 For j = 1 To NoOfTabls
@@ -421,16 +421,16 @@ Partial Public Class UL_DSAgentCreation_Add
                     ' items1, items2 and so on. Here every level's tags are turned back into plain
                     ' items elements. With three tables, both <items1> and <items2> become
                     ' <items>.
-                    StrKey2 = Replace(StrKey2, "<items" & j & ">", "<items>")
-                    StrKey2 = Replace(StrKey2, "</items" & j & ">", "</items>")
+                    StrMenuXml = Replace(StrMenuXml, "<items" & j & ">", "<items>")
+                    StrMenuXml = Replace(StrMenuXml, "</items" & j & ">", "</items>")
                 Next
             End If
 
             ' With no tables at all, the document is left unset and Xml2 keeps its current
             ' visibility.
             If objDs.Tables.Count > 0 Then
-                StrXmlNew.LoadXml(StrKey2)
-                Xml2.Document = StrXmlNew
+                XmlMenuDoc.LoadXml(StrMenuXml)
+                Xml2.Document = XmlMenuDoc
                 Xml2.Visible = True
             End If
 

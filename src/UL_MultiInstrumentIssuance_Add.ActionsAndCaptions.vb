@@ -501,7 +501,7 @@ Partial Class UL_MultiInstrumentIssuance_Add
 
             Dim strMID As String
             Dim xmlreqdocnew As New XmlDocument
-            Dim strBatPath As String
+            Dim strMenuXml As String
             Dim iCou As Integer
             ' A MID in the query string takes precedence over position 1 of HdnPageQryStrVal.
             If Request.QueryString("MID") <> "" Then
@@ -543,18 +543,18 @@ Partial Class UL_MultiInstrumentIssuance_Add
                     relation.Nested = True
                 End If
             Next
-            strBatPath = dsMenu.GetXml
+            strMenuXml = dsMenu.GetXml
             If dsMenu.Tables.Count > 1 Then
                 For iCou = 1 To dsMenu.Tables.Count - 1
                     ' Every level is renamed back to a single "items" element, so the XML uses one
                     ' element name at every depth. Only tags written exactly as "<itemsN>" and
                     ' "</itemsN>" are matched, case-sensitively.
-                    strBatPath = Replace(strBatPath, "<items" & iCou & ">", "<items>", , , CompareMethod.Binary)
-                    strBatPath = Replace(strBatPath, "</items" & iCou & ">", "</items>", , , CompareMethod.Binary)
+                    strMenuXml = Replace(strMenuXml, "<items" & iCou & ">", "<items>", , , CompareMethod.Binary)
+                    strMenuXml = Replace(strMenuXml, "</items" & iCou & ">", "</items>", , , CompareMethod.Binary)
                 Next
             End If
             If dsMenu.Tables.Count > 0 Then
-                xmlreqdocnew.LoadXml(strBatPath)
+                xmlreqdocnew.LoadXml(strMenuXml)
                 Xml2.Document = xmlreqdocnew
                 Xml2.Visible = True
             End If
