@@ -287,10 +287,10 @@ Partial Public Class UL_CustomerMob_Upt
                 itmNode = xmlDoc.SelectSingleNode(CtrlName)
 
                 If Not IsNothing(itmNode) Then
-                    Dim ParentNo As XmlNodeList
-                    ParentNo = itmNode.ParentNode.SelectNodes("PageCtlCaption")
-                    If ParentNo.Count > 0 Then
-                        ParentNo.Item(0).InnerText = DView(iLoop)("Value")
+                    Dim xmlCaptnNodes As XmlNodeList
+                    xmlCaptnNodes = itmNode.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlCaptnNodes.Count > 0 Then
+                        xmlCaptnNodes.Item(0).InnerText = DView(iLoop)("Value")
                     End If
                 End If
             Next

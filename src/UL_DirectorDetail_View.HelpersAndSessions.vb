@@ -442,7 +442,7 @@ Partial Public Class UL_DirectorDetail_View
             Dim ElemName As String
             Dim NList As XmlNodeList
             Dim RetNode As XmlNode
-            Dim Madeanattempt As Boolean = False
+            Dim blnCaptionFound As Boolean = False
 
             ' In VB an empty string equals Nothing, so an empty ResValue leaves the caption
             ' untouched.
@@ -453,13 +453,13 @@ Partial Public Class UL_DirectorDetail_View
                     NList = RetNode.ParentNode().SelectNodes("PageCtlCaption")
                     If NList.Count > 0 Then
                         NList.Item(0).InnerText = ResValue
-                        Madeanattempt = True
+                        blnCaptionFound = True
                     End If
                 End If
             End If
             ' ResValue is returned only when a matching PageCtlCaption was actually overwritten in
             ' xmlDoc. Otherwise the passed caption comes back.
-            If Madeanattempt Then
+            If blnCaptionFound Then
                 Return ResValue
             Else
                 Return strCaptn

@@ -65,19 +65,19 @@ Partial Public Class UL_ECSAdv_Add
                     Session("filename") = filename
                     Session("filelocation") = fileLocation
                     flag = Session("flag")
-                    Dim objeconnxl As New System.Data.OleDb.OleDbConnection(connectionString)
+                    Dim OleExcelConn As New System.Data.OleDb.OleDbConnection(connectionString)
                     cmd.CommandType = CommandType.Text
                     cmd1.CommandType = CommandType.Text
-                    cmd.Connection = objeconnxl
-                    cmd1.Connection = objeconnxl
+                    cmd.Connection = OleExcelConn
+                    cmd1.Connection = OleExcelConn
                     Dim da As New OleDbDataAdapter(cmd)
                     CycleId = CBOPurpose.SelectedItem.Value.ToString()
 
                     Try
-                        objeconnxl.Open()
+                        OleExcelConn.Open()
                         DCBOPurpose.Text = fileLocation
                         Dim path As String = DCBOPurpose.Text
-                        Dim dt As DataTable = objeconnxl.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
+                        Dim dt As DataTable = OleExcelConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                         Dim sTableName As String
                         sTableName = dt.Rows(0)("Table_Name").ToString()
                         ''-- code to read the data from excel file--------------------------- 
@@ -107,18 +107,18 @@ Partial Public Class UL_ECSAdv_Add
                             HdnErrMsgTxt.Value = "-1"
                             FnShowMsgPage("E", True)
                         End If
-                        objeconnxl.Close()
+                        OleExcelConn.Close()
                     Catch ex As Exception
                         ''   'error message in a false flag--------------
 
-                        objeconnxl.Close()
+                        OleExcelConn.Close()
                         fileflag = "1"
                         If Not TypeOf ex Is System.Threading.ThreadAbortException Then ExceptionManager.Publish(ex)
                         Dim Script1 As String
                         Script1 = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                         RegisterStartupScript("CloseMenu", Script1)
                     Finally
-                        objeconnxl.Close()
+                        OleExcelConn.Close()
                         If fileflag = "1" Then
                             FileToDelete = fileLocation
                             If File.Exists(FileToDelete) Then

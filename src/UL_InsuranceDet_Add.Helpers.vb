@@ -184,7 +184,7 @@ Partial Public Class UL_InsuranceDet_Add
         Try
             Dim XDoc As New XmlDocument, XNode As XmlNode, StrShowErrWin As String
             Dim StrDefEvent As String, StrDefFocus As String, StrBtnType As String, strCurScrType As String
-            Dim StrMsg As String, kk As Boolean
+            Dim StrMsg As String, blnIsBRExp As Boolean
 
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrRtnErrMsg)
@@ -197,8 +197,8 @@ Partial Public Class UL_InsuranceDet_Add
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
-                        kk = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
-                        If kk = True Then
+                        blnIsBRExp = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
+                        If blnIsBRExp = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else

@@ -484,7 +484,7 @@ Partial Public Class UL_LFC_Add
         Try
             Dim rowCnt As Integer
             Dim strXpath As String
-            Dim prcc As XmlNodeList
+            Dim xmlCaptnNodes As XmlNodeList
             Dim nd As XmlNode
 
             For rowCnt = 0 To DView.Count - 1
@@ -493,10 +493,10 @@ Partial Public Class UL_LFC_Add
                 strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(rowCnt)("Name"), strCtlPrefix.Length + 2) & "']/PageCtlName"
                 nd = xmlDoc.SelectSingleNode(strXpath)
                 If Not IsNothing(nd) Then
-                    prcc = nd.ParentNode.SelectNodes("PageCtlCaption")
-                    If prcc.Count > 0 Then
+                    xmlCaptnNodes = nd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlCaptnNodes.Count > 0 Then
                         ' Only the first PageCtlCaption under the matched node is replaced.
-                        prcc.Item(0).InnerText = DView(rowCnt)("Value")
+                        xmlCaptnNodes.Item(0).InnerText = DView(rowCnt)("Value")
                     End If
                 End If
             Next

@@ -229,12 +229,12 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Dim s As String
         Dim UpLink As String
         Dim mScript As String
-        Dim Strtag As String
+        Dim StrPrevHdnVal As String
         Try
             mdsCat = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If mdsCat.Tables.Count > 0 Then
                 Dim mdrCat As DataRow = mdsCat.Tables(0).Rows(0)
-                Strtag = HdnPageQryStrVal.Value
+                StrPrevHdnVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(mdrCat.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + (FnChkDBNull(mdrCat.Item("ScrId").Trim, "String") + "|")
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + (FnChkDBNull(mdrCat.Item("MenuPath").Trim, "String") + "|")
@@ -247,7 +247,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 Else
                     UpLink = s + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = Strtag
+                HdnPageQryStrVal.Value = StrPrevHdnVal
                 mdrCat = Nothing
                 mScript = "<SCRIPT language='javascript'>" & "FnLinkUp('" & UpLink & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", mScript)
@@ -261,12 +261,12 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         Dim s As String
         Dim CloseLink As String
         Dim mScript As String
-        Dim Strtag As String
+        Dim StrPrevHdnVal As String
         Try
             mdsCat = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If mdsCat.Tables.Count > 0 Then
                 Dim mdrCat As DataRow = mdsCat.Tables(0).Rows(0)
-                Strtag = HdnPageQryStrVal.Value
+                StrPrevHdnVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(mdrCat.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + (FnChkDBNull(mdrCat.Item("ScrId").Trim, "String") + "|")
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + (FnChkDBNull(mdrCat.Item("MenuPath").Trim, "String") + "|")
@@ -279,7 +279,7 @@ Partial Public Class UL_MasterEntryForInvestment_Add
                 Else
                     CloseLink = s + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = Strtag
+                HdnPageQryStrVal.Value = StrPrevHdnVal
                 mdrCat = Nothing
                 mScript = "<SCRIPT language='javascript'>" & "FnLinkUp('" & CloseLink & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", mScript)

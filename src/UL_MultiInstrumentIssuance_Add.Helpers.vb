@@ -304,12 +304,12 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         Try
             Dim objXMlRead As New System.Xml.XmlDocument
             objXMlRead.LoadXml(XMLStr)
-            Dim MYELEMENTlINK As System.Xml.XmlElement
+            Dim TagElmt As System.Xml.XmlElement
             Dim elementList As System.Xml.XmlNodeList
             elementList = objXMlRead.GetElementsByTagName(TagName)
-            MYELEMENTlINK = elementList.Item(0)
+            TagElmt = elementList.Item(0)
 
-            MYELEMENTlINK.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
+            TagElmt.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
             Return objXMlRead.InnerXml
         Catch
             Throw

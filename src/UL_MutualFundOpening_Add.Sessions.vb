@@ -449,25 +449,25 @@ Partial Public Class UL_MutualFundOpening_Add
     ''' </summary>
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
-            Dim ChrVr() As String = Split(KeyWords, StrSeperator)
-            For I_Count As Integer = 3 To ChrVr.Length - 1
+            Dim StrKeyVals() As String = Split(KeyWords, StrSeperator)
+            For I_Count As Integer = 3 To StrKeyVals.Length - 1
                 Select Case I_Count
-                    Case 3 : HDNOprBrID.Value = ChrVr(3).ToString()
-                    Case 4 : FnSetBlnValue(CHKCHKForIDH, ChrVr(4).ToString())
-                    Case 5 : TXTOprID.Text = ChrVr(5).ToString()
-                    Case 6 : LBLBusnDt.Text = ChrVr(6).ToString
-                    Case 7 : TTNInsGrpID.Text = ChrVr(7).ToString()
+                    Case 3 : HDNOprBrID.Value = StrKeyVals(3).ToString()
+                    Case 4 : FnSetBlnValue(CHKCHKForIDH, StrKeyVals(4).ToString())
+                    Case 5 : TXTOprID.Text = StrKeyVals(5).ToString()
+                    Case 6 : LBLBusnDt.Text = StrKeyVals(6).ToString
+                    Case 7 : TTNInsGrpID.Text = StrKeyVals(7).ToString()
                 End Select
             Next
-            If ChrVr.Length > 2 Then
+            If StrKeyVals.Length > 2 Then
                 ' The mode from part 2 is mapped: "C" becomes "M" and empty becomes "Z"; any other
                 ' value is used as given.
-                Select Case ChrVr(2)
+                Select Case StrKeyVals(2)
                     Case "C"
                         ToolTxt.Value = "M"
                     Case "" : ToolTxt.Value = "Z"
                     Case Else
-                        ToolTxt.Value = ChrVr(2)
+                        ToolTxt.Value = StrKeyVals(2)
                 End Select
                 If Not Session("PRIMARYKEY") Is Nothing Then
                     HDN_HDU_PK_ID.Value = Session("PRIMARYKEY")
