@@ -50,14 +50,14 @@ Partial Public Class UL_DepreciationTransfer_Add
             ' is kept. Moving this below the Select would store the new action instead.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim strMID As String, strSID As String, strFID As String, strACR As String
+            Dim strMID As String, strSID As String, strMPT As String, strACR As String
 
             ' The four positions of HdnPageQryStrVal become the redirect parameters: position 1
             ' goes to MID, 2 to SCR, 3 to MPT and 4 to ACR. Keep this mapping if the order of the
             ' hidden value changes.
             strMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strSID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strFID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
@@ -87,9 +87,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                             ' With endResponse set to False the request is not ended. Execution
                             ' leaves the Select and still runs the storage calls at the end of the
                             ' function after the redirect is queued.
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -128,9 +128,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -156,9 +156,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -183,9 +183,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -213,7 +213,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                         ' On a child page in view mode, the tag is already Z and storage already
                         ' done before control falls through to the child-page step below.
                         If Not (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
 
@@ -248,9 +248,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -273,9 +273,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -297,9 +297,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -323,9 +323,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -360,9 +360,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -383,9 +383,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -407,9 +407,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -431,9 +431,9 @@ Partial Public Class UL_DepreciationTransfer_Add
                         AsgnDsfldsintoSession()
 
                         If (IsChildPage) Then
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType & "&" & "CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strFID & "&" & "SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?" & "ACR=" & strACR & "&" & "MID=" & strMID & "&" & "SCR=" & strSID & "&" & "MPT=" & strMPT & "&" & "SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -179,7 +179,7 @@ Partial Public Class UL_DirectorDetail_View
     'Procedure which sets the Menu hyperlinks in the up panel
     Private Sub ProcBtnUp()
         Dim DsUpParent As DataSet
-        Dim StrUH As String
+        Dim StrLink As String
         Dim StrActLink As String
         Dim strMnuTyp As String
         Dim StrStartupScript As String
@@ -198,12 +198,12 @@ Partial Public Class UL_DirectorDetail_View
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
 
-                    StrUH = FnChkDBNull(.Item("link").Trim, "String")
+                    StrLink = FnChkDBNull(.Item("link").Trim, "String")
                     strMnuTyp = FnChkDBNull(.Item("MnuType").Trim, "String")
                     If strMnuTyp = "M" Then
-                        StrActLink = StrUH
+                        StrActLink = StrLink
                     Else
-                        StrActLink = StrUH & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
+                        StrActLink = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
                                                       "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & _
                                                       "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & _
                                                        "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
@@ -224,7 +224,7 @@ Partial Public Class UL_DirectorDetail_View
     'Procedure which sets the Menu hyperlinks in the up panel and when close botton is clicked
     Private Sub ProcBtnClose()
         Dim DsTopMenu As DataSet
-        Dim StrUH As String
+        Dim StrLink As String
         Dim StrActLink As String
         Dim strMnuTyp As String
         Dim StrStartupScript As String
@@ -242,12 +242,12 @@ Partial Public Class UL_DirectorDetail_View
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
 
-                    StrUH = FnChkDBNull(.Item("link").Trim, "String")
+                    StrLink = FnChkDBNull(.Item("link").Trim, "String")
                     strMnuTyp = FnChkDBNull(.Item("MnuType").Trim, "String")
                     If strMnuTyp = "M" Then
-                        StrActLink = StrUH
+                        StrActLink = StrLink
                     Else
-                        StrActLink = StrUH & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
+                        StrActLink = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & _
                                                       "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & _
                                                       "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & _
                                                        "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)

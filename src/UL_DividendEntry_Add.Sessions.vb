@@ -395,15 +395,15 @@ Partial Public Class UL_DividendEntry_Add
     Private Function FnFillcombo(ByVal ctrlName As System.Web.UI.WebControls.DropDownList, ByVal strPurpose As String) As Object
         'Purpose :           To fill country Name,City Name,State Name
         Dim iCount As Integer
-        Dim strGrp As String = "<Select>"
-        Dim strGrpDg As String = ""
+        Dim strSelText As String = "<Select>"
+        Dim strSelValue As String = ""
         Try
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             Dim dsCombo As DataSet = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The selection must be read before Items.Clear, which discards it.
             If Not IsNothing(ctrlName.SelectedItem) Then
-                strGrp = ctrlName.SelectedItem.Text
-                strGrpDg = ctrlName.SelectedItem.Value
+                strSelText = ctrlName.SelectedItem.Text
+                strSelValue = ctrlName.SelectedItem.Value
             End If
             ctrlName.Items.Clear()
             ctrlName.Items.Add(New ListItem("<Select>", ""))
@@ -424,10 +424,10 @@ Partial Public Class UL_DividendEntry_Add
                 End If
                 dtCapt = Nothing
             End If
-            ' The earlier selection is restored by value. With no earlier selection, strGrpDg is
+            ' The earlier selection is restored by value. With no earlier selection, strSelValue is
             ' "" and matches the "<Select>" item. A value no longer in the list makes FindByValue
             ' return Nothing, and nothing is selected again.
-            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(strGrpDg, "String"))).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(CStr(FnChkDBNull(strSelValue, "String")))) Then ctrlName.Items.FindByValue(CStr(FnChkDBNull(strSelValue, "String"))).Selected = True
         Catch
             Throw
         End Try

@@ -122,7 +122,7 @@ Partial Public Class UL_EmpMst_Add
     '************************************ Menubutton related procedures ******************************************************
     Private Sub ProcBtnUp() 'Validated
         Dim dsOMContDt As DataSet
-        Dim StrAttrib As String
+        Dim StrLink As String
         Dim StrHref As String
         Dim StrMnuTyp As String
         Dim StrScript As String
@@ -140,14 +140,14 @@ Partial Public Class UL_EmpMst_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drOMContDt("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drOMContDt("AccessRights").Trim, "String")
 
-                StrAttrib = FnChkDBNull(drOMContDt("link").Trim, "String")
+                StrLink = FnChkDBNull(drOMContDt("link").Trim, "String")
                 StrMnuTyp = FnChkDBNull(drOMContDt("MnuType").Trim, "String")
 
                 If StrMnuTyp = "M" Then
-                    StrHref = StrAttrib
+                    StrHref = StrLink
 
                 Else
-                    StrHref = StrAttrib & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrHref = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 
                 End If
 
@@ -164,7 +164,7 @@ Partial Public Class UL_EmpMst_Add
 
     Private Sub ProcBtnClose() 'Validated
         Dim dsOMContDt As DataSet
-        Dim StrAttrib As String
+        Dim StrLink As String
         Dim StrHref As String
         Dim StrMnuTyp As String
         Dim StrScript As String
@@ -182,14 +182,14 @@ Partial Public Class UL_EmpMst_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drOMContDt("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drOMContDt("AccessRights").Trim, "String")
 
-                StrAttrib = FnChkDBNull(drOMContDt("link").Trim, "String")
+                StrLink = FnChkDBNull(drOMContDt("link").Trim, "String")
                 StrMnuTyp = FnChkDBNull(drOMContDt("MnuType").Trim, "String")
 
                 If StrMnuTyp = "M" Then
-                    StrHref = StrAttrib
+                    StrHref = StrLink
 
                 Else
-                    StrHref = StrAttrib & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrHref = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 
                 End If
 

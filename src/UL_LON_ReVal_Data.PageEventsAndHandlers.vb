@@ -33,7 +33,7 @@ Partial Public Class UL_LON_ReVal_Data
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Dim strAction As String
+            Dim strFileNo As String
             Dim strSessExp As String
             Dim strSessioMsg As String
             ' Session.Timeout is in minutes, so it is scaled to milliseconds for setTimeout. For
@@ -42,7 +42,7 @@ Partial Public Class UL_LON_ReVal_Data
             RegisterStartupScript("SessionExp", strSessioMsg)
             Txtupdated.Text = Session("evUsrId")
             Txtupdatedon.Text = Session("evBusnsDt")
-            strAction = Request.QueryString("File")
+            strFileNo = Request.QueryString("File")
             ' The key joins the user id, "ReValData" and the current date-time as text. It is only
             ' handed to FnGetDetl at the end of a load that runs through completely.
             Dim UserId As String = Session("evUsrId") + "ReValData" + System.DateTime.Now
@@ -217,7 +217,7 @@ Partial Public Class UL_LON_ReVal_Data
             ' live only in storage and session between requests.
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
-            FnGetDetl(UserId, NewBrID, strAction)
+            FnGetDetl(UserId, NewBrID, strFileNo)
         Catch ex As Exception
             WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
             Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
