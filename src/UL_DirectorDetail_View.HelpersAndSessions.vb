@@ -516,15 +516,15 @@ Partial Public Class UL_DirectorDetail_View
     Private Function FnRecModifyStatus(Optional ByVal IsFrmErrMsg As Boolean = False)
         Try
 
-            Dim FnTlBar() As String
+            Dim ArrTlBar() As String
             Dim ArrAction() As String
 
             ' Normal pass: a pending toolbar change ("action#...") for a different action than the
             ' current one is moved into ViewState and the hidden field is cleared.
             If IsFrmErrMsg = False Then
                 If Not HdnDynTlBrChange.Value = "" Then
-                    FnTlBar = Split(HdnDynTlBrChange.Value, "#")
-                    If Not FnTlBar(0) = ToolTxt.Value Then
+                    ArrTlBar = Split(HdnDynTlBrChange.Value, "#")
+                    If Not ArrTlBar(0) = ToolTxt.Value Then
                         ViewState("DynTlBar") = HdnDynTlBrChange.Value
                         HdnDynTlBrChange.Value = ""
                     End If
