@@ -62,10 +62,10 @@ Partial Public Class UL_DepreciationTransfer_Add
                 ProcAsgnEntValues()
 
                 StrXmlCaption = FnXMLforCaption()
-                Dim documents As New XmlDocument
-                documents.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(documents)
-                StrXmlCaption = CType(documents.InnerXml, String)
+                Dim docCaption As New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = CType(docCaption.InnerXml, String)
                 objOMan.ScrXmlCaption = StrXmlCaption
                 Me.ViewState("StrXmlCaption") = StrXmlCaption
 

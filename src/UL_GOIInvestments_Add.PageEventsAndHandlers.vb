@@ -98,10 +98,10 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
                 ' The caption XML is loaded so ProcAsgnValToCaptn can edit it. The edited text is
                 ' kept in ViewState and reused on postbacks instead of being rebuilt.
                 StrXmlCaption = FnXMLforCaption()
-                Dim StrXmlDoc As New XmlDocument
-                StrXmlDoc.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(StrXmlDoc)
-                StrXmlCaption = StrXmlDoc.InnerXml
+                Dim docCaption As New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml
                 objOMan.ScrXmlCaption = StrXmlCaption
                 ViewState("StrXmlCaption") = StrXmlCaption
                 '***********************************--- Start of Code for Audit Trial ---***********************************

@@ -84,12 +84,12 @@ Partial Public Class UL_LON_ReVal
                 ProcAsgnEntValues()
 
                 StrXmlCaption = FnXMLforCaption()
-                Dim xmlDocCustomer As New XmlDocument
-                xmlDocCustomer.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(xmlDocCustomer)
+                Dim docCaption As New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
                 ' The caption XML is serialized after values are assigned and kept in ViewState,
                 ' so postbacks reuse it without rebuilding it.
-                StrXmlCaption = xmlDocCustomer.InnerXml
+                StrXmlCaption = docCaption.InnerXml
                 objOMan.ScrXmlCaption = StrXmlCaption
                 ViewState("StrXmlCaption") = StrXmlCaption
 

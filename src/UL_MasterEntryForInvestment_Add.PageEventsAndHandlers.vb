@@ -122,19 +122,19 @@ Partial Public Class UL_MasterEntryForInvestment_Add
 
                 'We Need to Gather The Language Specific Captions for the Screen
                 StrXmlCaption = FnXMLforCaption()
-                Dim m_xmld As XmlDocument
+                Dim docCaption As XmlDocument
 
                 'Create the XML Document
-                m_xmld = New XmlDocument()
+                docCaption = New XmlDocument()
 
                 'Load the Xml
-                m_xmld.LoadXml(StrXmlCaption)
+                docCaption.LoadXml(StrXmlCaption)
 
                 'Assign the Captions to the Varialbles
-                ProcAsgnValToCaptn(m_xmld)
+                ProcAsgnValToCaptn(docCaption)
                 ' The caption XML is read back from the document after the captions are assigned,
                 ' and it is this text that is stored.
-                StrXmlCaption = m_xmld.InnerXml
+                StrXmlCaption = docCaption.InnerXml
 
                 'Push the Values of ScrXmlCaption for Page Render through Internal Component
                 objOMan.ScrXmlCaption = StrXmlCaption
