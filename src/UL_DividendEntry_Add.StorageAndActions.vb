@@ -99,32 +99,32 @@ Partial Public Class UL_DividendEntry_Add
 #Region " Procedures for Control Actions "
 	'*********Proc to Handle Up ***************
 	Private Sub ProcBtnUp()
-		Dim DrTmp As DataSet
+		Dim DsMenu As DataSet
 		Dim StrMLink As String
 		Dim StrMTarget As String
 		Dim StrMType As String
 		Dim strScript As String
 		Try
-			DrTmp = New DataSet()
-			DrTmp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-			If DrTmp.Tables.Count > 0 Then
-				Dim DrTmp1 As DataRow
+			DsMenu = New DataSet()
+			DsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+			If DsMenu.Tables.Count > 0 Then
+				Dim DrMenu As DataRow
 				Dim StrPrevPageQueryStrValue As String
-				DrTmp1 = DrTmp.Tables(0).Rows(0)
+				DrMenu = DsMenu.Tables(0).Rows(0)
 				StrPrevPageQueryStrValue = HdnPageQryStrVal.Value
-				HdnPageQryStrVal.Value = FnChkDBNull(DrTmp1("MId").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("ScrId").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("MenuPath").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("AccessRights").Trim, "String")
-				StrMLink = FnChkDBNull(DrTmp1("link").Trim, "String")
-				StrMType = FnChkDBNull(DrTmp1("MnuType").Trim, "String")
+				HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
+				StrMLink = FnChkDBNull(DrMenu("link").Trim, "String")
+				StrMType = FnChkDBNull(DrMenu("MnuType").Trim, "String")
 				If StrMType = "M" Then
 					StrMTarget = StrMLink
 				Else
 					StrMTarget = StrMLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 				End If
 				HdnPageQryStrVal.Value = StrPrevPageQueryStrValue
-				DrTmp1 = Nothing
+				DrMenu = Nothing
 				strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
 				Me.RegisterStartupScript("UpMenu", strScript)
 			End If
@@ -134,32 +134,32 @@ Partial Public Class UL_DividendEntry_Add
 	End Sub
 	'*********** PROC FOR CLOSE ******************
 	Private Sub ProcBtnClose()
-		Dim DrTmp As DataSet
+		Dim DsMenu As DataSet
 		Dim StrMLink As String
 		Dim StrMTarget As String
 		Dim StrMType As String
 		Dim strScript As String
 		Try
-			DrTmp = New DataSet()
-			DrTmp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-			If DrTmp.Tables.Count > 0 Then
-				Dim DrTmp1 As DataRow
+			DsMenu = New DataSet()
+			DsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+			If DsMenu.Tables.Count > 0 Then
+				Dim DrMenu As DataRow
 				Dim StrPrevPageQueryStrValue As String
-				DrTmp1 = DrTmp.Tables(0).Rows(0)
+				DrMenu = DsMenu.Tables(0).Rows(0)
 				StrPrevPageQueryStrValue = HdnPageQryStrVal.Value
-				HdnPageQryStrVal.Value = FnChkDBNull(DrTmp1("MId").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("ScrId").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("MenuPath").Trim, "String") + "|"
-				HdnPageQryStrVal.Value += FnChkDBNull(DrTmp1("AccessRights").Trim, "String")
-				StrMLink = FnChkDBNull(DrTmp1("link").Trim, "String")
-				StrMType = FnChkDBNull(DrTmp1("MnuType").Trim, "String")
+				HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
+				HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
+				StrMLink = FnChkDBNull(DrMenu("link").Trim, "String")
+				StrMType = FnChkDBNull(DrMenu("MnuType").Trim, "String")
 				If StrMType = "M" Then
 					StrMTarget = StrMLink
 				Else
 					StrMTarget = StrMLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
 				End If
 				HdnPageQryStrVal.Value = StrPrevPageQueryStrValue
-				DrTmp1 = Nothing
+				DrMenu = Nothing
 				strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrMTarget & "')</SCRIPT>"
 				Me.RegisterStartupScript("CloseMenu", strScript)
 			End If

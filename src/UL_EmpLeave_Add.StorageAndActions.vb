@@ -118,38 +118,38 @@ Partial Public Class UL_EmpLeave_Add
 
     Private Sub ProcBtnUp()
         Dim script As String
-        Dim rwarray As DataSet
-        Dim rwarrayData As DataRow
+        Dim DsMenu As DataSet
+        Dim DrMenu As DataRow
         Dim strPrevMenuLink, strPrevMenuType As String
 
         Try
-            rwarray = New DataSet
-            rwarray = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            DsMenu = New DataSet
+            DsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If rwarray.Tables.Count > 0 Then
+            If DsMenu.Tables.Count > 0 Then
                 Dim strPassThrgrecpath As String
 
-                rwarrayData = rwarray.Tables(0).Rows(0)
+                DrMenu = DsMenu.Tables(0).Rows(0)
                 strPassThrgrecpath = HdnPageQryStrVal.Value
 
                 'Parent Query string ID to the Link
-                HdnPageQryStrVal.Value = FnChkDBNull(rwarrayData("MId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
 
                 'Parent Screen ID to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("ScrId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
 
                 'Parent Menu Path to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("MenuPath").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
 
                 'Parent Screen access rights to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
 
                 ' Gets the previous menu link
-                strPrevMenuLink = CType(FnChkDBNull(rwarrayData("link").Trim, "String"), String)
+                strPrevMenuLink = CType(FnChkDBNull(DrMenu("link").Trim, "String"), String)
 
                 ' Gets the previous menu type 
 
-                strPrevMenuType = CType(FnChkDBNull(rwarrayData("MnuType").Trim, "String"), String)
+                strPrevMenuType = CType(FnChkDBNull(DrMenu("MnuType").Trim, "String"), String)
                 If strPrevMenuType = "M" Then  'If the Previous Menu is a Main Menu
 
                     strPrevMenuLink = strPrevMenuLink
@@ -160,7 +160,7 @@ Partial Public Class UL_EmpLeave_Add
                 End If
 
                 HdnPageQryStrVal.Value = strPassThrgrecpath
-                rwarrayData = Nothing
+                DrMenu = Nothing
                 script = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
                 Page.RegisterStartupScript("UpMenu", script)
             End If
@@ -172,38 +172,38 @@ Partial Public Class UL_EmpLeave_Add
 
     Private Sub ProcBtnClose()
         Dim script As String
-        Dim rwarray As DataSet
-        Dim rwarrayData As DataRow
+        Dim DsMenu As DataSet
+        Dim DrMenu As DataRow
         Dim strPrevMenuLink, strPrevMenuType As String
 
         Try
-            rwarray = New DataSet
-            rwarray = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            DsMenu = New DataSet
+            DsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If rwarray.Tables.Count > 0 Then
+            If DsMenu.Tables.Count > 0 Then
                 Dim strPassThrgrecpath As String
 
-                rwarrayData = rwarray.Tables(0).Rows(0)
+                DrMenu = DsMenu.Tables(0).Rows(0)
                 strPassThrgrecpath = HdnPageQryStrVal.Value
 
                 'Parent Query string ID to the Link
-                HdnPageQryStrVal.Value = FnChkDBNull(rwarrayData("MId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
 
                 'Parent Screen ID to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("ScrId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
 
                 'Parent Menu Path to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("MenuPath").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
 
                 'Parent Screen access rights to the Link
-                HdnPageQryStrVal.Value += FnChkDBNull(rwarrayData("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
 
                 ' Gets the previous menu link
-                strPrevMenuLink = CType(FnChkDBNull(rwarrayData("link").Trim, "String"), String)
+                strPrevMenuLink = CType(FnChkDBNull(DrMenu("link").Trim, "String"), String)
 
                 ' Gets the previous menu type 
 
-                strPrevMenuType = CType(FnChkDBNull(rwarrayData("MnuType").Trim, "String"), String)
+                strPrevMenuType = CType(FnChkDBNull(DrMenu("MnuType").Trim, "String"), String)
                 If strPrevMenuType = "M" Then  'If the Previous Menu is a Main Menu
 
                     strPrevMenuLink = strPrevMenuLink
@@ -214,7 +214,7 @@ Partial Public Class UL_EmpLeave_Add
                 End If
 
                 HdnPageQryStrVal.Value = strPassThrgrecpath
-                rwarrayData = Nothing
+                DrMenu = Nothing
                 script = "<SCRIPT language='javascript'>FnLinkUp('" & strPrevMenuLink & "')</SCRIPT>"
                 Page.RegisterStartupScript("CloseMenu", script)
             End If

@@ -122,13 +122,13 @@ Partial Public Class UL_GOIInvestments_View
     End Sub
     'Process Update Button "Link" Up for Menu Navigation
     Private Sub ProcBtnUp()
-        Dim dtMnu As DataSet, dtrow As DataRow
+        Dim dsMnu As DataSet, dtrow As DataRow
         Dim uplink, upagename, upmenutype, ActUplink, uplinkscript As String
         Try
-            dtMnu = New DataSet
-            dtMnu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dtMnu.Tables.Count > 0 Then
-                dtrow = dtMnu.Tables(0).Rows(0)
+            dsMnu = New DataSet
+            dsMnu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsMnu.Tables.Count > 0 Then
+                dtrow = dsMnu.Tables(0).Rows(0)
                 Dim strPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(dtrow("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow("ScrId").Trim, "String") + "|"
@@ -153,13 +153,13 @@ Partial Public Class UL_GOIInvestments_View
     End Sub
     'Process Close Button "Link" Up for Menu Navigation
     Private Sub ProcBtnClose()
-        Dim dtMnu As DataSet, dtrow As DataRow
+        Dim dsMnu As DataSet, dtrow As DataRow
         Dim uplink, upagename, upmenutype, ActUplink, uplinkscript As String
         Try
-            dtMnu = New DataSet
-            dtMnu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dtMnu.Tables.Count > 0 Then
-                dtrow = dtMnu.Tables(0).Rows(0)
+            dsMnu = New DataSet
+            dsMnu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsMnu.Tables.Count > 0 Then
+                dtrow = dsMnu.Tables(0).Rows(0)
                 Dim strPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(dtrow("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow("ScrId").Trim, "String") + "|"
