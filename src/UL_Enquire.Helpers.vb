@@ -218,7 +218,7 @@ Partial Public Class UL_Enquire
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
             Dim ErrorDOM As XmlDocument
-            Dim ErrFile As XmlNode
+            Dim ErrNode As XmlNode
             Dim BtnType As String
             Dim DefEvnt As String
             Dim DefFocus As String
@@ -230,8 +230,8 @@ Partial Public Class UL_Enquire
             ErrorDOM.XmlResolver = Nothing
             ErrorDOM.LoadXml(StrRtnErrMsg)
 
-            ErrFile = ErrorDOM.SelectSingleNode("ERRMSG")
-            If ErrFile.SelectNodes("MSGBOXSET").Count > 0 Then
+            ErrNode = ErrorDOM.SelectSingleNode("ERRMSG")
+            If ErrNode.SelectNodes("MSGBOXSET").Count > 0 Then
                 FnMsgBoxSettings(ErrorDOM, BtnType, DefFocus, DefEvnt)
             Else
                 Select Case Action
