@@ -326,20 +326,20 @@ Partial Public Class UL_DepreciationTransfer_Add
         Dim daRel As DataRelation
         Try
             Dim ds As New DataSet
-            Dim StrScreenCode As String
+            Dim StrMenuId As String
             Dim IntMaxTbl, IntThisTbl As Integer
             Dim strGetXml As String
             Dim DocMenu As New XmlDocument
 
-            ' A "MID" query string value takes precedence over the screen code held in position 1
+            ' A "MID" query string value takes precedence over the menu id held in position 1
             ' of the hidden page value.
             If Not Request.QueryString("MID") = "" Then
-                StrScreenCode = Request.QueryString("MID")
+                StrMenuId = Request.QueryString("MID")
             Else
-                StrScreenCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + _
-                FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrScreenCode, Session("evJobRole"))
+                FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

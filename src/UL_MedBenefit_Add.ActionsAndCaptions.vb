@@ -308,19 +308,19 @@ Partial Public Class UL_MedBenefit_Add
             Dim dtRel As DataRelation
             Dim lXml As XmlDocument = New XmlDocument
             Dim strOMTaskGroup As String
-            Dim strPageName As String
+            Dim strMenuId As String
             ' A non-empty MID query value takes precedence over the page name held in the
             ' hidden field.
             If Not Request.QueryString("MID") = "" Then
-                strPageName = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
             ' The first argument is one string made of the user id, the screen name, today's
             ' date, two spaces and the time of day.
             dsOmTask = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + _
-            FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strPageName, Session("evJobRole"))
+            FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
 
             dsOmTask.DataSetName = "menubars"
             If dsOmTask.Tables.Count > 0 Then

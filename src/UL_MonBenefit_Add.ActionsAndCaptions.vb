@@ -297,19 +297,19 @@ Partial Public Class UL_MonBenefit_Add
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
         Try
             Dim ds As New DataSet
-            Dim intLoopCount As Integer, strMnuFrmPageId As String, strpagefromid As String, strXMLstr As String
+            Dim intLoopCount As Integer, strMnuFrmPageId As String, strMenuId As String, strXMLstr As String
             Dim objXMLDoc As New XmlDocument()
             Dim rel As DataRelation
             ' A non-empty MID query-string value takes precedence over the form ID in the hidden
             ' field.
             If Request.QueryString("MID") <> "" Then
-                strpagefromid = Request.QueryString("MID")
+                strMenuId = Request.QueryString("MID")
             Else
-                strpagefromid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ' The first argument is the user ID, then menu ID, then the date in
             ' Global_asax.DateFormat, then two spaces, then the time of day.
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strpagefromid, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), strMenuId, Session("evJobRole"))
             ds.DataSetName = "menubars"
             If ds.Tables.Count > 0 Then
                 ds.Tables(0).TableName = "menus"

@@ -384,17 +384,17 @@ Partial Public Class UL_MutualFundOpening_Add
             Dim intCount As Integer
             Dim intTableCount As Integer
             Dim StrXMLString As String
-            Dim StrPageName As String
+            Dim StrMenuId As String
             Dim xmlDoc As New System.Xml.XmlDocument
             If Request.QueryString("MID") <> "" Then
-                StrPageName = Request.QueryString("MID")
+                StrMenuId = Request.QueryString("MID")
             Else
-                StrPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             ' The first argument joins the user id, the page mode (field 2 of HdnPageQryStrVal),
             ' the date in Global_asax.DateFormat, two spaces and the time of day, so it changes on
             ' every call.
-            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrPageName, Session("evJobRole"))
+            DsXml = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat), StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
             DsXml.DataSetName = "menubars"
 
             If DsXml.Tables.Count > 0 Then
