@@ -228,7 +228,7 @@ Partial Public Class UL_DSAgentCreation_Add
 
     Private Sub FnChangeToPreTBAction()
         Try
-        Dim StrToolBarJsFile As String
+        Dim strScript As String
         Dim PreToolbar As String
         ' A stored ScrType takes precedence. Nothing or an empty string counts as unset, and the
         ' toolbar type then follows blnHasChildPage, Y or N.
@@ -243,8 +243,8 @@ Partial Public Class UL_DSAgentCreation_Add
         End If
         HdnScrType.Value = Trim(PreToolbar)
         ' The same trimmed type builds the toolbar, sets its buttons and is kept in HdnScrType.
-        StrToolBarJsFile = "<SCRIPT language='javascript'>" & "objTB.Build('" & Trim(PreToolbar) & "');" & "objTB.fnChangeTBBtn('" & Trim(PreToolbar) & "');" & "</SCRIPT>"
-        RegisterStartupScript("ChangeToPreTBAction", StrToolBarJsFile)
+        strScript = "<SCRIPT language='javascript'>" & "objTB.Build('" & Trim(PreToolbar) & "');" & "objTB.fnChangeTBBtn('" & Trim(PreToolbar) & "');" & "</SCRIPT>"
+        RegisterStartupScript("ChangeToPreTBAction", strScript)
 
         Catch ex As Exception
 

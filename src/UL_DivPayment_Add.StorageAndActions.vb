@@ -734,7 +734,7 @@ Partial Public Class UL_DivPayment_Add
     ''*******************************************************************
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim strToolBarControl, strScrType As String
+            Dim strScript, strScrType As String
             ' ScrType held in ViewState takes priority. An empty string compares equal to Nothing
             ' here, so it falls back like a missing value: "Y" when the page has a child page, "N"
             ' otherwise.
@@ -750,8 +750,8 @@ Partial Public Class UL_DivPayment_Add
             HdnScrType.Value = Trim(strScrType)
             ' The same trimmed screen type goes to the hidden field and to both client toolbar
             ' calls, so server and browser agree.
-            strToolBarControl = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');objTB.fnChangeTBBtn('" & Trim(strScrType) & "');</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", strToolBarControl)
+            strScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrType) & "');objTB.fnChangeTBBtn('" & Trim(strScrType) & "');</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch
             Throw
         End Try

@@ -184,7 +184,7 @@ Partial Public Class UL_EmpMst_Add
 #Region "Process (Tool Bar) To change the screen view top undock position"
     Private Sub FnChangeToPreTBAction()
         Try
-            Dim TlBActn As String, ScrType As String
+            Dim strScript As String, ScrType As String
             If (ViewState("ScrType") <> Nothing) Then
                 ScrType = ViewState("ScrType")
             ElseIf blnHasChildPage Then
@@ -193,8 +193,8 @@ Partial Public Class UL_EmpMst_Add
                 ScrType = "N"
             End If
             HdnScrType.Value = Trim(ScrType)
-            TlBActn = "<SCRIPT language='javascript'>objTB.Build('" & Trim(ScrType) & "');objTB.fnChangeTBBtn('" & Trim(ScrType) & "');</SCRIPT>"
-            RegisterStartupScript("ChangeToPreTBAction", TlBActn)
+            strScript = "<SCRIPT language='javascript'>objTB.Build('" & Trim(ScrType) & "');objTB.fnChangeTBBtn('" & Trim(ScrType) & "');</SCRIPT>"
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch
             Throw
         End Try

@@ -189,7 +189,7 @@ Partial Public Class UL_GOIInvestments_Add
     Private Sub FnChangeToPreTBAction()
         Try
             Const CHANGETB As String = "<SCRIPT language='javascript'>objTB.Build('%1');objTB.fnChangeTBBtn('%1');</SCRIPT>"
-            Dim StrHandlePostBk As String
+            Dim strScript As String
             Dim strCurScrType As String
             If ViewState("ScrType") <> Nothing Then
                 strCurScrType = ViewState("ScrType")
@@ -202,8 +202,8 @@ Partial Public Class UL_GOIInvestments_Add
             'Creating hidden variable for dynamically changing toolbar which calls function every time in Page_Load
             HdnScrType.Value = Trim(strCurScrType)
 
-            StrHandlePostBk = CHANGETB.Replace("%1", Trim(strCurScrType))
-            RegisterStartupScript("ChangeToPreTBAction", StrHandlePostBk)
+            strScript = CHANGETB.Replace("%1", Trim(strCurScrType))
+            RegisterStartupScript("ChangeToPreTBAction", strScript)
         Catch ex As Exception
             Throw
         End Try
