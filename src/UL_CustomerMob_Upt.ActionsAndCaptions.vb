@@ -388,11 +388,11 @@ Partial Public Class UL_CustomerMob_Upt
             '------------------------
             StrReportPath = StrReportPath.Replace("\", "\\")
             '------------------------
-            Dim strFocus As String
-            strFocus = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400" & _
+            Dim strScript As String
+            strScript = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400" & _
                         ",menubar=yes,resizable=yes" & _
                         ",status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
-            RegisterStartupScript("OpenReport", strFocus)
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

@@ -429,14 +429,14 @@ Partial Public Class UL_EmpLeave_Add
                 Me.HdnFrcdays.Value = dsRateAnnlLv.Tables(0).Rows(0)(1)
                 SetFocus("TTDFrmDt_TEXT")
             End If
-            Dim Strflg As String
+            Dim strScript As String
             ' The second call reuses dsRateAnnlLv. Its table and row are read without a count
             ' check, so an empty reply ends in the Catch below and the warning is skipped.
             strBuilder = objOMan.FnLvCheck(EmpNo, LevTyp, BalDt)
             dsRateAnnlLv = objTdll.FnXMLToDS(strBuilder(1), "")
             If dsRateAnnlLv.Tables(0).Rows(0)(0) = "Y" Then
-                Strflg = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
-                RegisterStartupScript("OMTask", Strflg)
+                strScript = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
+                RegisterStartupScript("OMTask", strScript)
             End If
         Catch ex As Exception
         End Try
@@ -466,12 +466,12 @@ Partial Public Class UL_EmpLeave_Add
                 Me.HdnFrcdays.Value = dsRateAnnlLv.Tables(0).Rows(0)(1)
                 SetFocus("TTDFrmDt_TEXT")
             End If
-            Dim Strflg As String
+            Dim strScript As String
             strBuilder = objOMan.FnLvCheck(EmpNo, LevTyp, BalDt)
             dsRateAnnlLv = objTdll.FnXMLToDS(strBuilder(1), "")
             If dsRateAnnlLv.Tables(0).Rows(0)(0) = "Y" Then
-                Strflg = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
-                RegisterStartupScript("OMTask", Strflg)
+                strScript = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
+                RegisterStartupScript("OMTask", strScript)
                 SetFocus("TTDFrmDt_TEXT")
             End If
         Catch ex As Exception
@@ -499,15 +499,15 @@ Partial Public Class UL_EmpLeave_Add
             If strBuilder(0) = "-1" Then
                 dsLvCheck = objTdll.FnXMLToDS(strBuilder(1), "")
                 If dsLvCheck.Tables(0).Rows(0)(0) = "Y" Then
-                    Dim Strflg As String
-                    Strflg = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
+                    Dim strScript As String
+                    strScript = "<SCRIPT language='javascript'>alert('Already Availed Three or More Occasions')</SCRIPT>"
                     ' This shares the "OMTask" key with the other alerts. If a script is already
                     ' registered under that key in the same request, this one is not shown.
-                    RegisterStartupScript("OMTask", Strflg)
+                    RegisterStartupScript("OMTask", strScript)
                 ElseIf dsLvCheck.Tables(0).Rows(0)(0) = "N" Then
-                    Dim Strflg As String
-                    Strflg = "<SCRIPT language='javascript'>alert('You Are Not Eligible')</SCRIPT>"
-                    RegisterStartupScript("OMTask", Strflg)
+                    Dim strScript As String
+                    strScript = "<SCRIPT language='javascript'>alert('You Are Not Eligible')</SCRIPT>"
+                    RegisterStartupScript("OMTask", strScript)
                     Me.TTDBalDt.Text = ""
                     Me.CBOLevTyp.ClearSelection()
                     CType(Me.TXTBranchID, TextBox).Text = ""

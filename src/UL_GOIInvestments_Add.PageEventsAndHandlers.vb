@@ -267,7 +267,7 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
             Dim RetValue
-            Dim strBtnValue As String
+            Dim strOMSplValue As String
             RetValue = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any value other than "-1" shows a message. IsFromEvent records "True#btnHidden" so
             ' that confirming it returns focus to btnHidden.
@@ -281,8 +281,8 @@ Partial Public Class UL_GOIInvestments_Add : Inherits System.Web.UI.Page
             FnAssgnSessValFrmOM() '32 for OnServerCLick from client
             ' evOMSplValue is registered exactly as given, so it must hold complete script markup.
             If FnRtnColValue("evOMSplValue") <> "" Then
-                strBtnValue = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", strBtnValue)
+                strOMSplValue = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strOMSplValue)
             End If
 
         Catch ex As Exception

@@ -337,7 +337,7 @@ Partial Public Class UL_LFC_Add
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
             Dim ErrNo As Object
-            Dim strToolTxt As String
+            Dim strOMSplValue As String
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
             'Call the UIEvent Function 
             ErrNo = FnUIEventRtnFuncs("btnHidden", "ServerClick")
@@ -351,10 +351,10 @@ Partial Public Class UL_LFC_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If Not FnRtnColValue("evOMSplValue") = "" Then
-                    strToolTxt = FnRtnColValue("evOMSplValue")
+                    strOMSplValue = FnRtnColValue("evOMSplValue")
                     ' The special value is registered as a startup script exactly as it stands, so
                     ' it must already be a complete script block.
-                    RegisterStartupScript("btnHidden", strToolTxt)
+                    RegisterStartupScript("btnHidden", strOMSplValue)
                 End If
             End If
         Catch ex As Exception

@@ -1349,14 +1349,14 @@ Partial Public Class UL_LON_ReVal
     End Sub
 
     Private Sub ProcGenerateRpt(ByVal StrReportPath As String)
-        Dim sbStart As String
+        Dim strScript As String
         Try
             ' Backslashes are doubled so they survive inside the single-quoted JavaScript string.
             ' For example, "a\b" becomes "a\\b".
             StrReportPath = StrReportPath.Replace("\", "\\")
-            sbStart = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            strScript = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
             ' Only one report window script is registered per request under "OpenReport".
-            RegisterStartupScript("OpenReport", sbStart)
+            RegisterStartupScript("OpenReport", strScript)
         Catch
             Throw
         End Try

@@ -222,13 +222,13 @@ Partial Public Class UL_MonBenefit_Add
         Try
             ' strTaskGroup is emitted as the script body unchanged, so it must already be valid
             ' JavaScript.
-            Dim strTaskFnName As String = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
+            Dim strScript As String = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
             ' Separate keys let a toolbar task and a default task both be registered in one
             ' response. Each key still runs only once per response.
             If Not IsFromPB Then
-                RegisterStartupScript("OMTask", strTaskFnName)
+                RegisterStartupScript("OMTask", strScript)
             Else
-                RegisterStartupScript("DefaultOMTask", strTaskFnName)
+                RegisterStartupScript("DefaultOMTask", strScript)
             End If
         Catch
             Throw
