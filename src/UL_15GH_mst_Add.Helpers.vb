@@ -406,12 +406,12 @@ Partial Public Class UL_15GH_mst_Add
 
 
 #Region "- Get UnAuthorized Id -"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthQuery(2) As String
             Dim StrUnqId As String
             StrUnqId = Session("UNQID")
-            StrUnAuthQuery = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthQuery = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return StrUnAuthQuery
         Catch
             Throw

@@ -432,13 +432,13 @@ Partial Public Class UL_AcctEnq_Add
     End Function
 
     'START: MOD_004_071104
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim UnAuthRowId() As String, StrUnq As String
         Try
             ReDim UnAuthRowId(2)
             StrUnq = CType(Session("UNQID"), String)
             ' The array from FnGetUnAuthorizedId replaces the one sized by ReDim.
-            UnAuthRowId = objUIFunctions.FnGetUnAuthorizedId(StrUnq, ScrId, KeyFields)
+            UnAuthRowId = objUIFunctions.FnGetUnAuthorizedId(StrUnq, MenuId, KeyFields)
             Return UnAuthRowId
         Catch
             Throw

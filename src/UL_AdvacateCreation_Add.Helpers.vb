@@ -336,13 +336,13 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
     End Function
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Try
             Dim StrArrUnAuthId(2) As String
             Dim strUnqId As String = Session("UNQID")
 
-            StrArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrArrUnAuthId
         Catch ex As Exception
             Throw

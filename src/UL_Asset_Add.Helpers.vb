@@ -486,13 +486,13 @@ Partial Public Class UL_Asset_Add
 
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim ArrUnAuth(2) As String
         Dim StrSesnId As String
 
         Try
             StrSesnId = Session("UNQID")
-            ArrUnAuth = objUIFunctions.FnGetUnAuthorizedId(StrSesnId, ScrId, KeyFields)
+            ArrUnAuth = objUIFunctions.FnGetUnAuthorizedId(StrSesnId, MenuId, KeyFields)
 
             Return ArrUnAuth
 

@@ -306,12 +306,12 @@ Partial Public Class UL_AssetsLiablities_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrRtn(2) As String
         Dim UID As String
         Try
             UID = Session("UNQID")
-            StrRtn = objUIFunctions.FnGetUnAuthorizedId(UID, ScrId, KeyFields)
+            StrRtn = objUIFunctions.FnGetUnAuthorizedId(UID, MenuId, KeyFields)
             Return StrRtn
         Catch
             Throw

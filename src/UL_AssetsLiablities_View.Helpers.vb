@@ -368,13 +368,13 @@ Partial Public Class UL_AssetsLiablities_View
 
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
 
 
             Dim StrUnAuthId(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
 
             Return StrUnAuthId
         Catch

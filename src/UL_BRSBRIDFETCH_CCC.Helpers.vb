@@ -330,11 +330,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch
             Throw

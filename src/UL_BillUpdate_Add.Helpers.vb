@@ -356,10 +356,10 @@ Partial Public Class UL_BillUpdate_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim ArrUnAuthorizeId(2) As String
-            ArrUnAuthorizeId = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), ScrId, KeyFields)
+            ArrUnAuthorizeId = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), MenuId, KeyFields)
             Return ArrUnAuthorizeId
         Catch
             Throw

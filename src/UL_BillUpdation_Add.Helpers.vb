@@ -415,13 +415,13 @@ Partial Public Class UL_BillUpdation_Add
 #End Region
 
 #Region "Screen Global Function"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Dim StrUnAuthId(2) As String
 
         Try
             Dim strUnqId As String = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch
             Throw

@@ -350,13 +350,13 @@ Partial Class UL_BranchDetl_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
 
             Dim UnAuth(2) As String
             Dim UNQID As String
             UNQID = Session("UNQID")
-            UnAuth = objUIFunctions.FnGetUnAuthorizedId(UNQID, ScrId, KeyFields)
+            UnAuth = objUIFunctions.FnGetUnAuthorizedId(UNQID, MenuId, KeyFields)
             Return UnAuth
         Catch
             Throw

@@ -301,11 +301,11 @@ Partial Public Class UL_BuyingEntry_Add
         End Try
     End Function
 #End Region
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim stUnAuth(2) As String, strUnqSsnId As String
             strUnqSsnId = Session("UNQID")
-            stUnAuth = objUIFunctions.FnGetUnAuthorizedId(strUnqSsnId, ScrId, KeyFields)
+            stUnAuth = objUIFunctions.FnGetUnAuthorizedId(strUnqSsnId, MenuId, KeyFields)
             Return stUnAuth
         Catch
             Throw

@@ -354,7 +354,7 @@ Partial Class UL_BuyingEntry_View
     End Function
 #End Region
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Try
 
@@ -362,7 +362,7 @@ Partial Class UL_BuyingEntry_View
 
             Dim UNQID As String = Session.Item("UNQID")
 
-            RtnArr = objUIFunctions.FnGetUnAuthorizedId(UNQID, ScrId, KeyFields)
+            RtnArr = objUIFunctions.FnGetUnAuthorizedId(UNQID, MenuId, KeyFields)
 
             Return RtnArr
 

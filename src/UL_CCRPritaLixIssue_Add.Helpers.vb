@@ -428,12 +428,12 @@ Partial Public Class UL_CCRPritaLixIssue_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuthRecExists(2) As String
             Dim StrEvUnqId As String
             StrEvUnqId = Session("UNQID")
-            UnAuthRecExists = objUIFunctions.FnGetUnAuthorizedId(StrEvUnqId, ScrId, KeyFields)
+            UnAuthRecExists = objUIFunctions.FnGetUnAuthorizedId(StrEvUnqId, MenuId, KeyFields)
             Return UnAuthRecExists
         Catch
             Throw

@@ -462,12 +462,12 @@ Partial Public Class UL_CDSCRecon
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim strUnAuthId(2) As String
         Dim UnqId As String
         Try
             UnqId = Session("UNQID")
-            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return strUnAuthId
         Catch ex As Exception
             Throw

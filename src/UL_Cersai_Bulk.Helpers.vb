@@ -683,7 +683,7 @@ Partial Public Class UL_Cersai_Bulk
     '                       Id Common Function , And Returns UnAuthorized Id for Tag
     '* USAGES            :   Usage Reading the UnAuthorized Values for Tagging the Hlink
     '******************************************************************************
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim LstrRtnVal() As String
             Dim StrUnqSmId As String
@@ -691,7 +691,7 @@ Partial Public Class UL_Cersai_Bulk
             ' session's UNQID is passed as the key.
             ReDim LstrRtnVal(2)
             StrUnqSmId = Session("UNQID")
-            LstrRtnVal = objUIFunctions.FnGetUnAuthorizedId(StrUnqSmId, ScrId, KeyFields)
+            LstrRtnVal = objUIFunctions.FnGetUnAuthorizedId(StrUnqSmId, MenuId, KeyFields)
             Return LstrRtnVal
 
         Catch

@@ -352,10 +352,10 @@ Partial Public Class UL_Claim
     End Function
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrAuthID(2) As String
-            StrAuthID = objUIFunctions.FnGetUnAuthorizedId(CType(Session.Item("UNQID"), String), ScrId, KeyFields)
+            StrAuthID = objUIFunctions.FnGetUnAuthorizedId(CType(Session.Item("UNQID"), String), MenuId, KeyFields)
             Return StrAuthID
 
         Catch

@@ -437,17 +437,17 @@ Partial Class UL_Claim_Excess
     ''' <summary>
     ''' It Returns the Unauthorized Id
     ''' </summary>
-    ''' <param name="ScrId">ScrId</param>
+    ''' <param name="MenuId">MenuId</param>
     ''' <param name="KeyFields">KeyFields</param>
     ''' <returns>string array having Id and Unauthorized flag along with Unauthorized ID</returns>
     ''' <remarks></remarks>
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrResult(2) As String
 
             Dim UserId As String
             UserId = Session("UNQID")
-            StrResult = objUIFunctions.FnGetUnAuthorizedId(UserId, ScrId, KeyFields)
+            StrResult = objUIFunctions.FnGetUnAuthorizedId(UserId, MenuId, KeyFields)
             'StrResult(Index of KeyFields,While Getting UnAuth Id,If UnAuth ID Exists the Corresponding Id
 
             Return StrResult

@@ -333,12 +333,12 @@ Partial Public Class UL_Claim_Reject
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthFields(2) As String
             Dim UnqstSsnID As String
             UnqstSsnID = Session("UNQID")
-            StrUnAuthFields = objUIFunctions.FnGetUnAuthorizedId(UnqstSsnID, ScrId, KeyFields)
+            StrUnAuthFields = objUIFunctions.FnGetUnAuthorizedId(UnqstSsnID, MenuId, KeyFields)
             Return StrUnAuthFields
         Catch
             Throw

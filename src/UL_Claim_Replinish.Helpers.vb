@@ -395,13 +395,13 @@ Partial Public Class UL_Claim_Replinish
     End Function
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim strData(2) As String
             Dim UnqId As String
 
             UnqId = Session("UNQID")
-            strData = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            strData = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return strData
         Catch
             Throw

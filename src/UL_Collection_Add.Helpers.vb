@@ -368,11 +368,11 @@ Partial Public Class UL_Collection_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim ValArray(2) As String
             Dim UserId As String = Session("UNQID")
-            ValArray = objUIFunctions.FnGetUnAuthorizedId(UserId, ScrId, KeyFields)
+            ValArray = objUIFunctions.FnGetUnAuthorizedId(UserId, MenuId, KeyFields)
             Return ValArray
         Catch
             Throw

@@ -437,12 +437,12 @@ Partial Public Class UL_CrDetail_Add
     ''' <summary>
     ''' UNQID comes from the session, so the lookup is tied to the current user session.
     ''' </summary>
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String) As Object
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String) As Object
         Try
             Dim StrUnAuthVari(2) As String
             Dim StrUnQId As String
             StrUnQId = Session("UNQID")
-            StrUnAuthVari = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, ScrId, KeyFields)
+            StrUnAuthVari = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, MenuId, KeyFields)
             Return StrUnAuthVari
         Catch
             Throw

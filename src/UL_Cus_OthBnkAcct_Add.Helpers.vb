@@ -338,12 +338,12 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Try
             Dim StrUnAuthorizedId(2) As String
             Dim uniqueid As String = Session("UNQID")
-            StrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(uniqueid, ScrId, KeyFields)
+            StrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(uniqueid, MenuId, KeyFields)
             Return StrUnAuthorizedId
         Catch
             Throw

@@ -391,13 +391,13 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim UnAuthKeys(2) As String
         Dim TrackId As String
         Try
             ' Unauthorised keys are looked up per session through the UNQID tracking id.
             TrackId = Session.Item("UNQID")
-            UnAuthKeys = objUIFunctions.FnGetUnAuthorizedId(TrackId, ScrId, KeyFields)
+            UnAuthKeys = objUIFunctions.FnGetUnAuthorizedId(TrackId, MenuId, KeyFields)
             Return UnAuthKeys
         Catch
             Throw

@@ -336,13 +336,13 @@ Partial Public Class UL_CustomerMaster_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuthorisedWhere(2) As String
             Dim StrUnQId As String
 
             StrUnQId = CStr(Session("UNQID"))
-            UnAuthorisedWhere = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, ScrId, KeyFields)
+            UnAuthorisedWhere = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, MenuId, KeyFields)
             Return UnAuthorisedWhere
         Catch
             Throw

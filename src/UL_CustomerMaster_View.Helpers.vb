@@ -270,11 +270,11 @@ Partial Class UL_CustomerMaster_View
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuth() As String = New String(2) {}
             Dim unqid As String = Session("UNQID")
-            StrUnAuth = objUIFunctions.FnGetUnAuthorizedId(unqid, ScrId, KeyFields)
+            StrUnAuth = objUIFunctions.FnGetUnAuthorizedId(unqid, MenuId, KeyFields)
             Return StrUnAuth
         Catch
             Throw

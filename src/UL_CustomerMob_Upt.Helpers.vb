@@ -431,13 +431,13 @@ Partial Public Class UL_CustomerMob_Upt
 #Region "GetUnAuthorized"
 #End Region
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim ArrTemp() As String
         Dim StrUnqId As String
         Try
             ArrTemp = New String(2) {}
             StrUnqId = Session("UNQID")
-            ArrTemp = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            ArrTemp = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
 
             Return ArrTemp
         Catch

@@ -391,10 +391,10 @@ Partial Public Class UL_DSAgentCreation_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrArr(2) As String
-            StrArr = objUIFunctions.FnGetUnAuthorizedId(CStr(Session("UNQID")), ScrId, KeyFields)
+            StrArr = objUIFunctions.FnGetUnAuthorizedId(CStr(Session("UNQID")), MenuId, KeyFields)
             Return StrArr
         Catch
             Throw

@@ -355,12 +355,12 @@ Partial Public Class UL_DepreciationTransfer_Add
 
 #End Region
 #Region " Unauthorized Fumctions "
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId(2) As String
             Dim StrUnqId As String
             StrUnqId = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch ex As Exception
             Throw

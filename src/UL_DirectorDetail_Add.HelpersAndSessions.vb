@@ -274,11 +274,11 @@ Partial Class UL_DirectorDetail_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnArr(2) As String
             Dim UnqId As String = Session("UNQID")
-            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrRtnArr
 
         Catch

@@ -223,12 +223,12 @@ Partial Public Class UL_DirectorDetail_View
     End Function
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim strArrUnAuthKeys(2) As String
             ' The unauthorised keys are looked up for the current session's UNQID.
             Dim strUnqId As String = Session("UNQID")
-            strArrUnAuthKeys = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            strArrUnAuthKeys = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             FnGetUnAuthorizedId = strArrUnAuthKeys
         Catch ex As Exception
             Throw

@@ -346,12 +346,12 @@ Partial Public Class UL_DivPayment_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnInfo(2) As String
             Dim UnqId As String
             UnqId = Session("UNQID")
-            StrRtnInfo = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrRtnInfo = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrRtnInfo
         Catch
             Throw

@@ -326,11 +326,11 @@ Partial Public Class UL_DividendEntry_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthFlds(2) As String
             Dim UnqId As String = Session.Item("UNQID")
-            StrUnAuthFlds = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrUnAuthFlds = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrUnAuthFlds
         Catch
             Throw

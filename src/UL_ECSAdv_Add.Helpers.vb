@@ -364,10 +364,10 @@ Partial Public Class UL_ECSAdv_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnVal(2) As String
-            StrRtnVal = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), ScrId, KeyFields)
+            StrRtnVal = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), MenuId, KeyFields)
             Return StrRtnVal
         Catch
             Throw

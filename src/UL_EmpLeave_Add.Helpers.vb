@@ -374,12 +374,12 @@ Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As Strin
         End Try
     End Function
 #Region "GetUA GetVersionDetailsOnly"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim strUnAuthId(2) As String
             Dim strUnqId As String
             strUnqId = CStr(Session("UNQID"))
-            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return strUnAuthId
         Catch
             Throw

@@ -365,12 +365,12 @@ Partial Public Class UL_EmpMst_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtnArr(2) As String
             Dim StrUnqId As String
             StrUnqId = CStr(Session("UNQID"))
-            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrRtnArr = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return StrRtnArr
 
         Catch

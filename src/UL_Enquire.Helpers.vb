@@ -357,11 +357,11 @@ Partial Public Class UL_Enquire
     End Function
 #End Region
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthVal(2) As String
             Dim strUnqId As String = Session("UNQID")
-            StrUnAuthVal = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrUnAuthVal = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrUnAuthVal
         Catch
             Throw

@@ -163,11 +163,11 @@ Partial Public Class UL_FAM_Vehinsur
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim Values(2) As String
             Dim UnqId As String = Session("UNQID")
-            Values = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            Values = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return Values
         Catch ex As Exception
             Throw

@@ -348,11 +348,11 @@ Partial Class UL_GOIInvestments_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return UnAuthId
         Catch
             Throw

@@ -374,11 +374,11 @@ Partial Public Class UL_GOIInvestments_View
 
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrValues(2) As String
         Try
             Dim strUnqId As String = Session("UNQID")
-            StrValues = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrValues = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrValues
 
         Catch

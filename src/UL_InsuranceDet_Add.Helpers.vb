@@ -302,12 +302,12 @@ Partial Public Class UL_InsuranceDet_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId() As String, UserId As String
             ReDim StrUnAuthId(2)
             UserId = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UserId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UserId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch
             Throw

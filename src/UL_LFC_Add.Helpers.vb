@@ -356,11 +356,11 @@ Partial Public Class UL_LFC_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRetunVal(2) As String
             Dim StrSessionId As String = Session("UNQID")
-            StrRetunVal = objUIFunctions.FnGetUnAuthorizedId(StrSessionId, ScrId, KeyFields)
+            StrRetunVal = objUIFunctions.FnGetUnAuthorizedId(StrSessionId, MenuId, KeyFields)
             Return StrRetunVal
 
         Catch ex As Exception

@@ -378,11 +378,11 @@ Partial Public Class UL_LON_ReVal
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrArray(2) As String
 
         Try
-            StrArray = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), ScrId, KeyFields)
+            StrArray = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), MenuId, KeyFields)
             Return StrArray
 
         Catch

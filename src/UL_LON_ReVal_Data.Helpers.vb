@@ -341,11 +341,11 @@ Partial Public Class UL_LON_ReVal_Data
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuthId(2) As String, UnqId As String
             UnqId = CStr(Session("UNQID"))
-            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return UnAuthId
         Catch
             Throw

@@ -401,11 +401,11 @@ Partial Public Class UL_MasterEntryForInvestment_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim strUnAuthId(2) As String
             Dim UnqId As String = Session("UNQID")
-            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            strUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return strUnAuthId
         Catch
             Throw

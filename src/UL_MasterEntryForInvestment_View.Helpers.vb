@@ -408,11 +408,11 @@ Partial Public Class UL_MasterEntryForInvestment_View
     End Function
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim arrUnAuthorizedId(2) As String
             Dim unqId As String = Session("UNQID")
-            arrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(unqId, ScrId, KeyFields)
+            arrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(unqId, MenuId, KeyFields)
             Return arrUnAuthorizedId
         Catch
             Throw

@@ -461,14 +461,14 @@ Partial Public Class UL_MedBenefit_Add
     ''' <summary>
     ''' The array made below is replaced by whatever objUIFunctions returns.
     ''' </summary>
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtrnId() As String
             Dim UnqId As String
 
             StrRtrnId = New String(2) {}
             UnqId = Session("UNQID")
-            StrRtrnId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrRtrnId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
 
             Return StrRtrnId
 

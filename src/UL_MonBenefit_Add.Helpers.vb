@@ -386,12 +386,12 @@ Partial Public Class UL_MonBenefit_Add
     End Function
 
     'Method added to call method of clsUIfunction to check if given ID has unAuthorised record or not. 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId(2) As String
             Dim strUnqId As String
             strUnqId = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch ex As Exception
             Throw

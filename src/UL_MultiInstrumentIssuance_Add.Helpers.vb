@@ -348,12 +348,12 @@ Partial Public Class UL_MultiInstrumentIssuance_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrAuthCodes(2) As String
         Dim StrUserCode As String
         Try
             StrUserCode = CType(Session("UNQID"), String)
-            StrAuthCodes = objUIFunctions.FnGetUnAuthorizedId(StrUserCode, ScrId, KeyFields)
+            StrAuthCodes = objUIFunctions.FnGetUnAuthorizedId(StrUserCode, MenuId, KeyFields)
             Return StrAuthCodes
         Catch
             Throw

@@ -394,11 +394,11 @@ Partial Public Class UL_MutualFundOpening_Add
 
 
 #Region "FnGetUnAuthorizedId"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim authId(2) As String
             Dim UnqId As String = Session("UNQID")
-            authId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            authId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return authId
         Catch ex As Exception
             Throw

@@ -329,12 +329,12 @@ Partial Public Class UL_Nach_mst_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrUnAuthId(2) As String
         Try
             Dim StrUnq As String
             StrUnq = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnq, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnq, MenuId, KeyFields)
             Return StrUnAuthId
         Catch
             Throw

@@ -396,11 +396,11 @@ Partial Public Class UL_Nach_umnrno
     ''' <summary>
     ''' Returns the array produced by objUIFunctions for the current session's UNQID.
     ''' </summary>
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim LastUnauthRecDtlsforScreen(2) As String
             Dim Unqid As String = CStr(Session("UNQID"))
-            LastUnauthRecDtlsforScreen = objUIFunctions.FnGetUnAuthorizedId(Unqid, ScrId, KeyFields)
+            LastUnauthRecDtlsforScreen = objUIFunctions.FnGetUnAuthorizedId(Unqid, MenuId, KeyFields)
             Return LastUnauthRecDtlsforScreen
 
         Catch

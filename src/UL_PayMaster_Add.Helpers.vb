@@ -383,13 +383,13 @@ Partial Public Class UL_PayMaster_Add
     '================ Custom Function===============================
 
 #Region "Get UnAuthorized Item Ids"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim ArrUnAuthId(2) As String
             Dim UnqId As String
             UnqId = Session("UNQID")
             ' The fixed-size array above is replaced by whatever this call returns.
-            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return ArrUnAuthId
         Catch
             Throw

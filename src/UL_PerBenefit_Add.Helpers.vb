@@ -418,12 +418,12 @@ Partial Public Class UL_PerBenefit_Add
     ''' <summary>
     ''' The lookup is scoped to the session's UNQID. The returned array is passed back unchanged.
     ''' </summary>
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim ArrUnAuthId(2) As String
         Dim strUNQID As String
         Try
             strUNQID = Session("UNQID")
-            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
+            ArrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(strUNQID, MenuId, KeyFields)
             Return ArrUnAuthId
         Catch
             Throw

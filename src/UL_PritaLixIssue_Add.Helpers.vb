@@ -383,12 +383,12 @@ Partial Public Class UL_PritaLixIssue_Add
 
     'v2.1 Change #12 Starts
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthFldsval(2) As String
             Dim StrUnqId As String
             StrUnqId = CStr(Session("UNQID"))
-            StrUnAuthFldsval = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthFldsval = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return StrUnAuthFldsval
         Catch
             Throw

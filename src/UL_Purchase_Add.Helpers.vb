@@ -348,12 +348,12 @@ Partial Public Class UL_Purchase_Add
     End Function
 #End Region
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Try
             Dim arrStrTemp(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            arrStrTemp = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            arrStrTemp = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return arrStrTemp
 
         Catch

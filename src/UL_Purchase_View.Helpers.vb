@@ -443,12 +443,12 @@ Partial Class UL_Purchase_View
 #End Region
 
 #Region "Fn Get Unauthorized Id"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrUnAuthId(2) As String
         Dim UnqId As String
         Try
             UnqId = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch
             Throw

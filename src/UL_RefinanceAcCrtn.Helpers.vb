@@ -460,12 +460,12 @@ Partial Public Class UL_RefinanceAcCrtn
 
 #Region "Function to get the ScreenID in the UnAuthorized Mode based on the Parameters"
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthorizedId(2) As String
             '-- Unique Id is created with User Id and Date&Time 
             Dim strUnqId As String = Session("UNQID")
-            StrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
+            StrUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, MenuId, KeyFields)
             Return StrUnAuthorizedId
 
         Catch

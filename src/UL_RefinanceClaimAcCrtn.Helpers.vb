@@ -394,10 +394,10 @@ Partial Public Class UL_RefinanceClaimAcCrtn
     End Function
 
     'Function Used to Return the Unauthorised Id details
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim ReturnCollection(2) As String
-            ReturnCollection = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), ScrId, KeyFields)
+            ReturnCollection = objUIFunctions.FnGetUnAuthorizedId(Session("UNQID"), MenuId, KeyFields)
             Return ReturnCollection
         Catch ex As Exception
             Throw

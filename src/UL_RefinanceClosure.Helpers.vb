@@ -325,11 +325,11 @@ Partial Public Class UL_RefinanceClosure
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrRtn(2) As String
             Dim UNQID As String = Session("UNQID")
-            StrRtn = objUIFunctions.FnGetUnAuthorizedId(UNQID, ScrId, KeyFields)
+            StrRtn = objUIFunctions.FnGetUnAuthorizedId(UNQID, MenuId, KeyFields)
             Return StrRtn
         Catch
             Throw

@@ -348,12 +348,12 @@ Partial Public Class UL_RefinanceMst
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrRtnUnAuthId(2) As String
         Dim StrUnqID As String
         Try
             StrUnqID = Session("UNQID")
-            StrRtnUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqID, ScrId, KeyFields)
+            StrRtnUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqID, MenuId, KeyFields)
             Return StrRtnUnAuthId
         Catch
             Throw

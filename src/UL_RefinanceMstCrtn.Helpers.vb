@@ -337,11 +337,11 @@ Partial Public Class UL_RefinanceMstCrtn
 #End Region
 
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim UnAuthId(2) As String
         Try
             Dim stSession As String = Session("UNQID")
-            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(stSession, ScrId, KeyFields)
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(stSession, MenuId, KeyFields)
             Return UnAuthId
         Catch
             Throw

@@ -345,12 +345,12 @@ Partial Public Class UL_Sales_Add
   ''' <summary>
   ''' used to redirect to unauthorised screen
   ''' </summary>
-  Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+  Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
     Try
       Dim strUnAuth(2) As String
       Dim strUNQID As String
       strUNQID = Session("UNQID")
-      strUnAuth = objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
+      strUnAuth = objUIFunctions.FnGetUnAuthorizedId(strUNQID, MenuId, KeyFields)
       Return strUnAuth
     Catch Ex As Exception
       Throw

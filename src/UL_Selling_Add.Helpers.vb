@@ -414,12 +414,12 @@ Partial Public Class UL_Selling_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthVal(2) As String
             Dim StrUnqId As String
             StrUnqId = CStr(Session("UNQID"))
-            StrUnAuthVal = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
+            StrUnAuthVal = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
             Return StrUnAuthVal
         Catch
             Throw

@@ -411,14 +411,14 @@ Partial Public Class UL_Servtax_mst_Add
 #End Region
 
 #Region "Get the UnAuthorized record"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
 
         Try
             Dim StrUnAtrMaxId(2) As String
             Dim Unqid As String
             Unqid = Session("UNQID")
 
-            StrUnAtrMaxId = objUIFunctions.FnGetUnAuthorizedId(Unqid, ScrId, KeyFields)
+            StrUnAtrMaxId = objUIFunctions.FnGetUnAuthorizedId(Unqid, MenuId, KeyFields)
             Return StrUnAtrMaxId
 
         Catch

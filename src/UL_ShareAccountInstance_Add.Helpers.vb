@@ -428,14 +428,14 @@ Partial Public Class UL_ShareAccountInstance_Add
 
 #End Region
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Dim StrUnAuthId(2) As String
         Try
 
             ' The user's unique id is passed so the lookup can leave out records this user
             ' entered.
             Dim StrUsrId As String = Session("UNQID")        'Get Session of User Login Id To Avoid Self Authorization
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUsrId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUsrId, MenuId, KeyFields)
             Return StrUnAuthId
 
         Catch

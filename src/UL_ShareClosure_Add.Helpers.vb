@@ -406,13 +406,13 @@ Partial Public Class UL_ShareClosure_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthIdWithScrTyp(2) As String
             Dim StrUnqid As String
 
             StrUnqid = Session("UNQID")
-            StrUnAuthIdWithScrTyp = objUIFunctions.FnGetUnAuthorizedId(StrUnqid, ScrId, KeyFields)
+            StrUnAuthIdWithScrTyp = objUIFunctions.FnGetUnAuthorizedId(StrUnqid, MenuId, KeyFields)
             Return StrUnAuthIdWithScrTyp
 
         Catch

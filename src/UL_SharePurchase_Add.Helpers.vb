@@ -383,11 +383,11 @@ Partial Public Class UL_SharePurchase_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuthId(2) As String
             Dim UnQId As String = Session("UNQID")
-            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnQId, ScrId, KeyFields)
+            UnAuthId = objUIFunctions.FnGetUnAuthorizedId(UnQId, MenuId, KeyFields)
             Return UnAuthId
         Catch
             Throw

@@ -436,13 +436,13 @@ Partial Public Class UL_ShareSales_Add
     End Function
 #End Region
 #Region "To get list of operations under a screen "
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrArray(2) As String
             ' The unauthorised-record lookup is scoped to the session's UNQID.
             Dim UnqId As String = Session("UNQID")
 
-            StrArray = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
+            StrArray = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return StrArray
         Catch
             Throw

@@ -384,14 +384,14 @@ Partial Public Class UL_SuplBillUpdation_Add
     End Function
 #End Region
 #Region "Get unauthorized fields"
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAutId(2) As String
             Dim UnqSID As String
             UnqSID = Session.Item("UNQID")
             ' The result is the array returned by FnGetUnAuthorizedId, not the two-slot array
             ' declared above.
-            StrUnAutId = objUIFunctions.FnGetUnAuthorizedId(UnqSID, ScrId, KeyFields)
+            StrUnAutId = objUIFunctions.FnGetUnAuthorizedId(UnqSID, MenuId, KeyFields)
             Return StrUnAutId
         Catch
             Throw

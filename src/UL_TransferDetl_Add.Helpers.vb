@@ -353,11 +353,11 @@ Partial Public Class UL_TransferDetl_Add
         End Try
     End Function
 
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim UnAuth(2) As String
             Dim StrUnqID As String = Session("UNQID")
-            UnAuth = objUIFunctions.FnGetUnAuthorizedId(StrUnqID, ScrId, KeyFields)
+            UnAuth = objUIFunctions.FnGetUnAuthorizedId(StrUnqID, MenuId, KeyFields)
             Return UnAuth
         Catch
             Throw

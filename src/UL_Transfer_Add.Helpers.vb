@@ -434,13 +434,13 @@ Partial Public Class UL_Transfer_Add
 #End Region
 
 #Region "Function to Get the UnAuthorizedId..."
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId() As String
             ReDim StrUnAuthId(2)
             ' The unique id is read from the session, so it must be set before this call.
             Dim StrUserId As String = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUserId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUserId, MenuId, KeyFields)
             FnGetUnAuthorizedId = StrUnAuthId
         Catch
             Throw

@@ -316,11 +316,11 @@ Partial Public Class UL_ValuerCreation_Add
             Throw
         End Try
     End Function
-    Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
+    Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim StrUnAuthId(2) As String
             Dim StrUnqueId As String = Session("UNQID")
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqueId, ScrId, KeyFields)
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqueId, MenuId, KeyFields)
             Return StrUnAuthId
         Catch oExcp As Exception
             Throw
