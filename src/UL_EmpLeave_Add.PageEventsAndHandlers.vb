@@ -23,7 +23,7 @@ Partial Public Class UL_EmpLeave_Add
 
             Dim StrScript As String
             Dim arrRetVal() As String
-            Dim dcmXd As XmlDocument
+            Dim docCaption As XmlDocument
             Dim StrClckdButton As String
             Dim objVal As Object
 
@@ -138,10 +138,10 @@ Partial Public Class UL_EmpLeave_Add
                 ' ProcAsgnValToCaptn edits the loaded document in place, and InnerXml reads back
                 ' the edited text.
                 StrXmlCaption = FnXMLforCaption()
-                dcmXd = New XmlDocument
-                dcmXd.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(dcmXd)
-                StrXmlCaption = dcmXd.InnerXml
+                docCaption = New XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml
                 objOMan.ScrXmlCaption = StrXmlCaption
                 ' The caption and schema are cached in ViewState so postbacks can restore them
                 ' without rebuilding.

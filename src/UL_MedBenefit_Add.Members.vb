@@ -16,7 +16,7 @@ Partial Public Class UL_MedBenefit_Add
         Try
             Dim StrScript As String
             Dim arrRetVal() As String
-            Dim dcmXd As System.Xml.XmlDocument
+            Dim docCaption As System.Xml.XmlDocument
             Dim StrClckdButton As String
             Dim objVal As Object
 
@@ -74,10 +74,10 @@ Partial Public Class UL_MedBenefit_Add
 
                 ProcAsgnEntValues()
                 StrXmlCaption = FnXMLforCaption()
-                dcmXd = New System.Xml.XmlDocument
-                dcmXd.LoadXml(StrXmlCaption)
-                ProcAsgnValToCaptn(dcmXd)
-                StrXmlCaption = dcmXd.InnerXml
+                docCaption = New System.Xml.XmlDocument
+                docCaption.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(docCaption)
+                StrXmlCaption = docCaption.InnerXml
                 objOMan.ScrXmlCaption = StrXmlCaption
                 ViewState("StrXmlCaption") = StrXmlCaption
                 StrDetXmlSchema = dsFlds.GetXmlSchema
