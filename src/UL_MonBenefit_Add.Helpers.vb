@@ -255,15 +255,15 @@ Partial Public Class UL_MonBenefit_Add
         Try
             Dim strScript As String
             Dim strCurScrType As String
-            Dim xyDoc As New XmlDocument()
-            Dim xyNode As XmlNode
-            xyDoc.XmlResolver = Nothing
-            xyDoc.LoadXml(StrRtnErrMsg)
-            xyNode = xyDoc.SelectSingleNode("ERRMSG")
+            Dim xDoc As New XmlDocument()
+            Dim xErrNode As XmlNode
+            xDoc.XmlResolver = Nothing
+            xDoc.LoadXml(StrRtnErrMsg)
+            xErrNode = xDoc.SelectSingleNode("ERRMSG")
             'Custom Message Object Settings
-            If xyNode.SelectNodes("MSGBOXSET").Count > 0 Then
+            If xErrNode.SelectNodes("MSGBOXSET").Count > 0 Then
                 'changes according to the MSGBOXSET in the XML file
-                FnMsgBoxSettings(xyDoc, StrBtnType, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(xDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
@@ -341,13 +341,13 @@ Partial Public Class UL_MonBenefit_Add
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim xyDoc As New XmlDocument()
-            Dim xyElement As XmlElement
-            xyDoc.XmlResolver = Nothing
-            xyDoc.LoadXml(XMLStr)
-            xyElement = xyDoc.GetElementsByTagName(TagName).Item(0)
-            xyElement.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
-            Return xyDoc.InnerXml
+            Dim xDoc As New XmlDocument()
+            Dim xEle As XmlElement
+            xDoc.XmlResolver = Nothing
+            xDoc.LoadXml(XMLStr)
+            xEle = xDoc.GetElementsByTagName(TagName).Item(0)
+            xEle.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
+            Return xDoc.InnerXml
         Catch Ex As Exception
             Throw
         End Try
@@ -355,13 +355,13 @@ Partial Public Class UL_MonBenefit_Add
 
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
-            Dim xyDoc As New XmlDocument
-            Dim xyNodeList As XmlNodeList
-            xyDoc.XmlResolver = Nothing
-            xyDoc.LoadXml(Str)
-            xyNodeList = xyDoc.GetElementsByTagName(TagName)
-            If xyNodeList.Count > 0 Then
-                Return xyNodeList.Item(0).InnerXml
+            Dim xDoc As New XmlDocument
+            Dim xNodeList As XmlNodeList
+            xDoc.XmlResolver = Nothing
+            xDoc.LoadXml(Str)
+            xNodeList = xDoc.GetElementsByTagName(TagName)
+            If xNodeList.Count > 0 Then
+                Return xNodeList.Item(0).InnerXml
             Else
                 Return ""
             End If
