@@ -420,17 +420,17 @@ Partial Public Class UL_Asset_Add
 
     'OPEN Related
     Private Sub ProcMainPgOpenAction()
-        Dim PageName As String
-        Dim reqAction As String
-        Dim reqdays As String
+        Dim MenuId As String
+        Dim ScrId As String
+        Dim MenuPath As String
         Dim retVal As Object
         Try
-            ' The hidden query value is read by position: 1 page name, 2 action, 3 days, 4 a
-            ' further query value.
-            PageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            reqAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            reqdays = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim qrystrval1 As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            ' The hidden query value is read by position: 1 menu id, 2 screen id, 3 menu path, 4
+            ' access rights.
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim Acr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             retVal = FnRetValues()
 
             If retVal <> "-1" Then

@@ -115,14 +115,14 @@ Partial Public Class UL_BillUpdate_Add
             Dim objTDebug As WELNONOFRW.FRW.TTDeveloper.DgUsr
             Dim fnretvalue As Object
             Dim strMenuId As String
-            Dim strForPgMode As String
-            Dim strSessionId As String
-            Dim strIsChildPage As String
+            Dim strScrId As String
+            Dim strMenuPath As String
+            Dim strAcr As String
             ' Values in the hidden page field are read by position, 1 to 4.
             strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 1)
-            strForPgMode = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 2)
-            strSessionId = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 3)
-            strIsChildPage = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 4)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 4)
             fnretvalue = FnRetValues()
             ' On failure, DoLdCMenu is set to "N" and the storage and view setup below are
             ' skipped.

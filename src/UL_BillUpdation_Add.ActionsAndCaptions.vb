@@ -388,18 +388,18 @@ Partial Public Class UL_BillUpdation_Add
         ''---When Main Page Opened
         Try
             Dim MenuID As String
-            Dim ModID As String
-            Dim FormNo As String
-            Dim CTypeId As String
+            Dim ScrID As String
+            Dim MenuPath As String
+            Dim ACR As String
             Dim RetValue As Object
             Dim strAccess As String
             Dim DsOMTask As DataSet
             Dim xmldoc As XmlDocument
 
             MenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            ModID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            FormNo = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            CTypeId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            ScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            ACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             '*** Check the Initials
             RetValue = FnRetValues()

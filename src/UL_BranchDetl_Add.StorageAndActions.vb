@@ -684,13 +684,13 @@ Partial Public Class UL_BranchDetl_Add
         Dim StrCurrScrId As String
         Dim strCurrmntpth As String
         Dim retval As Object
-        Dim strMenuid As String
+        Dim StrCurrAcr As String
         Try
             'Fetching of pagedata from querystrval hiddenvariable is formatted into labels-'
             StrCurrModId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrCurrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strCurrmntpth = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strMenuid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrCurrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             'This function should be used mostly everywhere else in the screens
             retval = FnRetValues()

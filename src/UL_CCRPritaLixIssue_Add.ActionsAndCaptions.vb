@@ -168,16 +168,16 @@ Partial Class UL_CCRPritaLixIssue_Add
     Private Sub ProcMainPgOpenAction()
         Try
             Dim strUrlMenuId As String
-            Dim strUrlDepPkVal As String
-            Dim strState As String
-            Dim strUrlOpenMode As String
+            Dim strUrlScrId As String
+            Dim strUrlAcr As String
+            Dim strUrlMenuPath As String
             Dim objValue As Object
 
-            '   Get the Menu id, Dep. pk field, pk field value from the Url Query String
+            '   Get the Menu id, Screen id, Menu path and Access rights from the Url Query String
             strUrlMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strUrlDepPkVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strUrlOpenMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strState = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strUrlScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strUrlMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strUrlAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
 
             '   Check whether the record is present in the Child Grid

@@ -572,11 +572,11 @@ Partial Public Class UL_CDSCRecon
     Private Sub ProcMainPgOpenAction()
         Try
             Dim RtnVal
-            Dim strMID, strScrID, strbankName, strptmenu As String
+            Dim strMID, strScrID, strMPT, strACR As String
             strMID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strbankName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strptmenu = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             RtnVal = FnRetValues()
             ' On failure nothing is stored in the session and the child tabs stay disabled.

@@ -387,12 +387,12 @@ Partial Public Class UL_CrDetail_Add
     '*************************************************************************************************
     Private Sub ProcMainPgOpenAction()
         Dim strRtnVal As Object
-        Dim strModule, strView, strUsrId, strJobRole As String
+        Dim strModule, strScrId, strMenuPath, strAcr As String
         Try
             strModule = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strView = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strUsrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strJobRole = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strRtnVal = FnRetValues()
             ' On failure the child menu is flagged not to load. On success the flag is set to "Y"
             ' only after storage and session values are assigned.

@@ -500,11 +500,11 @@ Partial Public Class UL_CustomerMaster_Add
         End Try
     End Sub
     Private Sub ProcMainPgOpenAction()
-        Dim strSesvarName, strMainMenuPath, strMainMenuAccRights, strMainMenuId As String
+        Dim strMainScrId, strMainMenuPath, strMainMenuAccRights, strMainMenuId As String
         Dim strRetVal As Object
         Try
             strMainMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strSesvarName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMainScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMainMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strMainMenuAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 

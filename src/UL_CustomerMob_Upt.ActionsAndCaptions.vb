@@ -146,10 +146,10 @@ Partial Public Class UL_CustomerMob_Upt
     Private Sub ProcMainPgOpenAction()
         Try
             '===================================================================================================
-            Dim strEntity As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strUser As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strScrCd As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strLangCd As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Dim RetVal
             RetVal = FnRetValues()

@@ -145,17 +145,17 @@ Partial Public Class UL_DepreciationTransfer_Add
     '----------------------------------------------------------------------------------------------------
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim strAction As String
-            Dim strMode As String
-            Dim strScreenCode As String
-            Dim strRecKey As String
+            Dim strAcr As String
+            Dim strScrId As String
+            Dim strMenuId As String
+            Dim strMenuPath As String
             Dim strRetMsg As Object
-            ' The hidden page value holds, by position: 1 screen code, 2 mode, 3 record key, 4
-            ' action.
-            strScreenCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strRecKey = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            ' The hidden page value holds, by position: 1 menu id, 2 screen id, 3 menu path, 4
+            ' access rights.
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strRetMsg = FnRetValues()
             If strRetMsg <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

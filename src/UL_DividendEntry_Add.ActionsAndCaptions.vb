@@ -132,11 +132,11 @@ Partial Public Class UL_DividendEntry_Add
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim PageId, ScreenType, strBrId, strHasChildPage As String
-            PageId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
-            ScreenType = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
-            strBrId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
-            strHasChildPage = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
+            Dim MenuId, ScreenId, strMenuPath, strAcr As String
+            MenuId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+            ScreenId = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
             Dim objRtnVal As Object
             objRtnVal = FnRetValues()
             If objRtnVal <> "-1" Then

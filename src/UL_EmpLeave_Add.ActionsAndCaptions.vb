@@ -182,14 +182,14 @@ Partial Class UL_EmpLeave_Add
     ''Return Type : 
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim MainPgType As String                    'Store Mainpage Type
-            Dim SubPgType As String                     'Store Subpage Type
-            Dim strToolTxt As String                    'Store Tooltxt
-            Dim strFourthVal As String                  'Store fourth page value
-            MainPgType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            SubPgType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strToolTxt = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strFourthVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim MenuId As String                        'Store menu id
+            Dim ScrId As String                         'Store screen id
+            Dim strMenuPath As String                   'Store menu path
+            Dim strAcr As String                        'Store access rights
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim retVal As Object                        'Store Return Value 
             retVal = FnRetValues()
             If retVal <> "-1" Then                      'If retval<>-1 Then show message, and make dobuildtoolbar false

@@ -356,8 +356,8 @@ Partial Public Class UL_LFC_Add
 
             Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScreenId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrPrdMenuNAme As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strUsrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim RtrnValue As Object = FnRetValues()
             ' On failure, DoLdCMenu "N" marks the child menu as not to be loaded. Entity columns
             ' and dsFlds reach Session only on success.

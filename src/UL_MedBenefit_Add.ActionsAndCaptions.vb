@@ -147,11 +147,11 @@ Partial Public Class UL_MedBenefit_Add
 
         Try
 
-            Dim StrPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) 'Retrives Page Name
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) 'Retrives Menu Id
             Dim StrScreenName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'Retrives Screen Name
-            Dim StrKeyFields As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) 'Retrives Screen KeyFields
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) 'Retrives Menu Path
 
-            Dim StrParameters As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'Retrives Screen Values
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'Retrives Access Rights
             If FnRetValues() <> "-1" Then '//// If Not Super Access
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 ' "N" records that the child menu should not be loaded, because access was

@@ -131,12 +131,12 @@ Partial Public Class UL_MonBenefit_Add
 #Region " MainPage Private Sub <<<<<  "
     Private Sub ProcMainPgOpenAction()
         Try
-            ' The hidden field packs the form ID (1), menu ID (2), operation type (3) and query
-            ' string (4).
-            Dim StrFormID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strOprnType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim QueryStr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            ' The hidden field packs the menu ID (1), screen ID (2), menu path (3) and access
+            ' rights (4).
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim RtnVal As Object
             RtnVal = FnRetValues()
             ' On failure the context menu flag is "N" and the view setup is skipped entirely.

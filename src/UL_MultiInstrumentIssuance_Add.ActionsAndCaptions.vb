@@ -343,15 +343,15 @@ Partial Class UL_MultiInstrumentIssuance_Add
     ''' </summary>
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim strScrMode As String
-            Dim strMIDJobType As String
-            Dim strMIDTask As String
-            Dim strPageAction As String
+            Dim strMenuPath As String
+            Dim strMenuId As String
+            Dim strScrId As String
+            Dim strAcr As String
             Dim strRetVal As Object
-            strMIDJobType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strMIDTask = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strPageAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             strRetVal = FnRetValues()
             If strRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

@@ -194,11 +194,11 @@ Partial Public Class UL_MutualFundOpening_Add
     Private Sub ProcMainPgOpenAction()
         Try
             'Assign values to Captions. It is a must part incase of bi-lingual
-            Dim StrPgType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrFuncType As String
-            Dim StrPageMod As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrScrType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrDoLdPageData As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim RetVal As Object
 
             RetVal = FnRetValues()

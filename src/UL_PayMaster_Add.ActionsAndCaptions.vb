@@ -345,12 +345,12 @@ Partial Class UL_PayMaster_Add
         Try
             Dim StrMenuId As String
             Dim StrPrgmId As String
-            Dim StrTrnCd As String
-            Dim StrPageVal4 As String
+            Dim StrMenuPath As String
+            Dim StrAcr As String
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrPrgmId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrTrnCd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrPageVal4 = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim BlnRetVal As Object = FnRetValues()
             If BlnRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)

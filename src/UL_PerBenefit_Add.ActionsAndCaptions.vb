@@ -387,17 +387,17 @@ Partial Public Class UL_PerBenefit_Add
         ' (1) Get the page Id and Scr type with the help of class ( from the Hidden Ctl PageQueryStr )
         ' (2) Retrieve record(s)
         Try
-            Dim strWinTitle As String
+            Dim strAcr As String
             Dim stRetMsg As Object
-            Dim strScrType As String
+            Dim strMenuPath As String
             Dim strModuleId As String
-            Dim strEntityId As String
-            ' HdnPageQryStrVal holds the module id, entity id, screen type and window title, at
+            Dim strScrId As String
+            ' HdnPageQryStrVal holds the module id, screen id, menu path and access rights, at
             ' positions 1 to 4.
             strModuleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strEntityId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strWinTitle = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             stRetMsg = FnRetValues()
             If stRetMsg <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

@@ -469,20 +469,20 @@ Partial Public Class UL_Purchase_Add
     ''' Thie Routine Contains Code Defined To Handle Main Menu Open Action
     ''' </summary>
     Private Sub ProcMainPgOpenAction()
-        Dim strFrmndx As String
+        Dim strFrmMenuId As String
         Dim objRetVal As Object
-        Dim strFrmTitle As String
+        Dim strFrmScrId As String
         Dim strFrmMenuBarPath As String
-        Dim strFrmHostIpAdd As String
+        Dim strFrmAcr As String
 
         Try
 
             'I will SPlit the Value from Frame Page and
             'Send It To Respective Method to Assign Values 
-            strFrmndx = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strFrmTitle = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strFrmMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strFrmScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strFrmMenuBarPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strFrmHostIpAdd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strFrmAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             objRetVal = FnRetValues()
             If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

@@ -119,12 +119,12 @@ Partial Public Class UL_Sales_Add
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim StrLoginUserId, StrSession, StrSesCyID, StrSesBrID As String
+            Dim StrMenuId, StrScrId, StrMenuPath, StrAcr As String
             Dim ReadTrnvalue As Object
-            StrLoginUserId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrSession = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrSesCyID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrSesBrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             ReadTrnvalue = FnRetValues()
             If ReadTrnvalue <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

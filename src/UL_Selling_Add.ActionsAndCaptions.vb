@@ -138,17 +138,17 @@ Partial Public Class UL_Selling_Add
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim strQhdlrSesnParam As String
-            Dim strQSenderSesnParam As String
-            Dim strQActionSesnParam As String
+            Dim vStrScrID As String
+            Dim vStrMenuPath As String
+            Dim vStrACR As String
             Dim Objectvalue As Object
 
             Dim vStrMenuID As String
 
             vStrMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strQhdlrSesnParam = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strQSenderSesnParam = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strQActionSesnParam = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            vStrScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            vStrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            vStrACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Objectvalue = FnRetValues()
 
             ' On a failed lookup the child menu is flagged not to load and the view setup is

@@ -307,10 +307,10 @@ Partial Public Class UL_ShareClosure_Add
     '**
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim StrGroupId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrTaskID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrRecID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrRecStat As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Dim RetVal As Object = FnRetValues()
             If RetVal <> "-1" Then

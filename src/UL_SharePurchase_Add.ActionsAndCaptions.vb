@@ -447,15 +447,15 @@ Partial Public Class UL_SharePurchase_Add : Inherits System.Web.UI.Page
             '   Output Param.   -   None
             '   Purpose         -   Will handel the actions of MAIN Page Open
             '**********************************************************************************
-            Dim strTaskGroup As String
+            Dim StrAcr As String
             Dim strRetVal As Object
 
-            ' HdnPageQryStrVal holds, by position, the menu id, the control area, the screen
-            ' type and the task group.
+            ' HdnPageQryStrVal holds, by position, the menu id, the screen id, the menu
+            ' path and the access rights.
             Dim MainMnuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrCntrlArea As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrScrType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strTaskGroup = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             strRetVal = FnRetValues()
             ' On failure DoLdCMenu is set to N so that no context menu is built for a page

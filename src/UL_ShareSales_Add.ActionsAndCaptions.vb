@@ -260,12 +260,12 @@ Partial Public Class UL_ShareSales_Add
     Private Sub ProcMainPgOpenAction()
         Try
             Dim retval
-            Dim strTmpQryStr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strTmpTellerID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strTmpBranchID As String
-            strTmpBranchID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strTmpAppID As String
-            strTmpAppID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strTmpMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strTmpScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strTmpMenuPath As String
+            strTmpMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strTmpAcr As String
+            strTmpAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             retval = FnRetValues()
             ' On failure the child menu is not loaded, and neither storage nor session is updated.
             If retval <> "-1" Then

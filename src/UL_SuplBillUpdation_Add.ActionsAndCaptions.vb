@@ -360,16 +360,16 @@ Partial Public Class UL_SuplBillUpdation_Add
         Dim statRtn As Object
         Dim strCaptnSc As String
         Dim PageId As String
-        Dim IsSc As String
-        Dim Tagid As String
-        Dim CaptninXml As String
+        Dim MenuPath As String
+        Dim MenuId As String
+        Dim Acr As String
         Dim Child As String
 
         Try
-            Tagid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             PageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            IsSc = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            CaptninXml = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Acr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             statRtn = FnRetValues()
             If statRtn <> "-1" Then

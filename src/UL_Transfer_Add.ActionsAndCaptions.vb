@@ -132,8 +132,8 @@ Partial Public Class UL_Transfer_Add
         Try
             Dim StrModId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrPageId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrIsCtlEnbl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrIsTMEnbl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim rtnVal
             rtnVal = FnRetValues()
             ' On failure the child menu is flagged not to load ("N"), and storage and session are
