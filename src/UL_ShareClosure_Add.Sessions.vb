@@ -531,9 +531,9 @@ Partial Public Class UL_ShareClosure_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(dRow("AccessRights").Trim(), "String")
 
                 strLink = FnChkDBNull(dRow("link").Trim(), "String")
-                Dim struType As String = FnChkDBNull(dRow("MnuType").Trim(), "String")
+                Dim strMnuType As String = FnChkDBNull(dRow("MnuType").Trim(), "String")
 
-                If struType = "M" Then
+                If strMnuType = "M" Then
                     strLnkPth = strLink
                 Else
                     strLnkPth = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)

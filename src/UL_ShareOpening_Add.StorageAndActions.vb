@@ -45,11 +45,11 @@ Partial Class UL_ShareOpening_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(dRow("AccessRights").Trim(), "String")
 
                 strLink = FnChkDBNull(dRow("link").Trim(), "String")
-                Dim struType As String = FnChkDBNull(dRow("MnuType").Trim(), "String")
+                Dim strMnuType As String = FnChkDBNull(dRow("MnuType").Trim(), "String")
 
                 ' Menu type "M" links to the stored link as it is. Any other type gets the access
                 ' rights, menu id, screen id and menu path added as query values.
-                If struType = "M" Then
+                If strMnuType = "M" Then
                     strLnkPth = strLink
                 Else
                     strLnkPth = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
