@@ -218,11 +218,11 @@ Partial Class UL_InsuranceDet_Add
     Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
 
-            Dim IntCrore As Integer
+            Dim intLoop As Integer
             Dim StrArrKeyValuePair() As String
             StrArrKeyValuePair = Split(KeyWords, StrSeperator)
-            For IntCrore = 3 To StrArrKeyValuePair.Length - 1
-                Select Case IntCrore
+            For intLoop = 3 To StrArrKeyValuePair.Length - 1
+                Select Case intLoop
                     Case 3
                         TXTBrID.Text = StrArrKeyValuePair(3).ToString
                     Case 4
