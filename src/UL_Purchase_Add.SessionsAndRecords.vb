@@ -349,7 +349,7 @@ Partial Public Class UL_Purchase_Add
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
             Dim dsGen As DataSet
-            Dim staTus As Integer
+            Dim intMaxRow As Integer
             Dim strTempOptn As String = "<Select>"
             Dim intCount1 As Integer
             Dim dttable As DataTable
@@ -371,8 +371,8 @@ Partial Public Class UL_Purchase_Add
             If dsGen.Tables.Count > 0 Then
                 dttable = dsGen.Tables(0)
                 If dttable.Rows.Count > 0 Then
-                    staTus = dttable.Rows.Count - 1
-                    For intCount1 = 0 To staTus
+                    intMaxRow = dttable.Rows.Count - 1
+                    For intCount1 = 0 To intMaxRow
                         ' With two or more columns, column 0 is the text and column 1 is the
                         ' value. With a single column, the same value is used for both.
                         If dttable.Columns.Count > 1 Then

@@ -577,7 +577,7 @@ Partial Public Class UL_Purchase_Add_1
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
             Dim dsGen As DataSet
-            Dim staTus As Integer
+            Dim intMaxRow As Integer
             Dim strTempOptn As String = "<Select>"
             Dim intCount1 As Integer
             Dim dttable As DataTable
@@ -594,8 +594,8 @@ Partial Public Class UL_Purchase_Add_1
             If dsGen.Tables.Count > 0 Then
                 dttable = dsGen.Tables(0)
                 If dttable.Rows.Count > 0 Then
-                    staTus = dttable.Rows.Count - 1
-                    For intCount1 = 0 To staTus
+                    intMaxRow = dttable.Rows.Count - 1
+                    For intCount1 = 0 To intMaxRow
                         If dttable.Columns.Count > 1 Then
                             ctrlName.Items.Add(New ListItem(dttable.Rows(intCount1)(0), dttable.Rows(intCount1)(1)))
                         Else
