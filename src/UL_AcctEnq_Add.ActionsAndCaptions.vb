@@ -430,17 +430,17 @@ Partial Public Class UL_AcctEnq_Add
 	End Sub
 	Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
 		Try
-			Dim ScreenId As String
-			ScreenId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+			Dim MenuId As String
+			MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
 			' Each caption is made from the English default, the control name and the resource
 			' entry for the user's language. The resource key is field 1 of the hidden query
 			' value, then "_" and the field name.
-			LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Account Enquiry", "PGCaption", objTdll.FNReadResource(ScreenId & "_PGCaption", strlang, "CAPTION"))
-			LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(ScreenId & "_Purpose", strlang, "CAPTION"))
-			LTXTAccountId.Text = FnAsgnCaptn(xmlDoc, "Account Id", "AccountId", objTdll.FNReadResource(ScreenId & "_AccountId", strlang, "CAPTION"))
-			LTXTBranchId.Text = FnAsgnCaptn(xmlDoc, "Branch Id", "BranchId", objTdll.FNReadResource(ScreenId & "_BranchId", strlang, "CAPTION"))
-			LTXTProductId.Text = FnAsgnCaptn(xmlDoc, "Product Id", "ProductId", objTdll.FNReadResource(ScreenId & "_ProductId", strlang, "CAPTION"))
+			LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Account Enquiry", "PGCaption", objTdll.FNReadResource(MenuId & "_PGCaption", strlang, "CAPTION"))
+			LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(MenuId & "_Purpose", strlang, "CAPTION"))
+			LTXTAccountId.Text = FnAsgnCaptn(xmlDoc, "Account Id", "AccountId", objTdll.FNReadResource(MenuId & "_AccountId", strlang, "CAPTION"))
+			LTXTBranchId.Text = FnAsgnCaptn(xmlDoc, "Branch Id", "BranchId", objTdll.FNReadResource(MenuId & "_BranchId", strlang, "CAPTION"))
+			LTXTProductId.Text = FnAsgnCaptn(xmlDoc, "Product Id", "ProductId", objTdll.FNReadResource(MenuId & "_ProductId", strlang, "CAPTION"))
 		Catch
 			Throw
 		End Try

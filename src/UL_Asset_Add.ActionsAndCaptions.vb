@@ -611,7 +611,7 @@ Partial Public Class UL_Asset_Add
         Dim xmlD As New XmlDocument
 
         Try
-            ' A MID value in the query string overrides the page name taken from the hidden field.
+            ' A MID value in the query string overrides the menu id taken from the hidden field.
             If Request.QueryString("MID") <> "" Then
                 strMenuId = Request.QueryString("MID")
             Else
@@ -711,34 +711,34 @@ Partial Public Class UL_Asset_Add
     'Assigning Captions
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strScrName As String
-            strScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strMenuId As String
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
-            ' Each caption gets fallback text, the caption key, and the resource entry named page
-            ' name + "_" + key; for page name "P" the Qty entry is "P_Qty".
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Acct Transfer", "PGCaption", objTdll.FNReadResource(strScrName & "_PGCaption", strlang, "CAPTION"))
-            LTXTClosureMode.Text = FnAsgnCaptn(xmlDoc, "Closure Mode", "ClosureMode", objTdll.FNReadResource(strScrName & "_ClosureMode", strlang, "CAPTION"))
-            LTXTProvForDepre.Text = FnAsgnCaptn(xmlDoc, "Provision For Depreciation", "ProvForDepre", objTdll.FNReadResource(strScrName & "_ProvForDepre", strlang, "CAPTION"))
-            LMULSplRmk1.Text = FnAsgnCaptn(xmlDoc, "Special Remarks", "SplRmk1", objTdll.FNReadResource(strScrName & "_SplRmk1", strlang, "CAPTION"))
-            LMULSplRmk2.Text = FnAsgnCaptn(xmlDoc, "Special Remarks2", "SplRmk2", objTdll.FNReadResource(strScrName & "_SplRmk2", strlang, "CAPTION"))
-            LTTDClosureDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Closure Date", "ClosureDate", objTdll.FNReadResource(strScrName & "_ClosureDate", strlang, "CAPTION"))
-            LTXTInvoiceNo.Text = FnAsgnCaptn(xmlDoc, "Invoice No/Transfer No", "InvoiceNo", objTdll.FNReadResource(strScrName & "_InvoiceNo", strlang, "CAPTION"))
-            LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "PrdID", "PrdID", objTdll.FNReadResource(strScrName & "_PrdID", strlang, "CAPTION"))
-            LTXTAssetDesc.Text = FnAsgnCaptn(xmlDoc, "AssetDesc", "AssetDesc", objTdll.FNReadResource(strScrName & "_AssetDesc", strlang, "CAPTION"))
-            LTXTServiceProvider.Text = FnAsgnCaptn(xmlDoc, "Service Provider", "ServiceProvider", objTdll.FNReadResource(strScrName & "_ServiceProvider", strlang, "CAPTION"))
-            LCBOAssetType.Text = FnAsgnCaptn(xmlDoc, "Asset Type", "AssetType", objTdll.FNReadResource(strScrName & "_AssetType", strlang, "CAPTION"))
-            LTTDDateOfPurchase_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Purchase", "DateOfPurchase", objTdll.FNReadResource(strScrName & "_DateOfPurchase", strlang, "CAPTION"))
-            LTXTTotalPrice.Text = FnAsgnCaptn(xmlDoc, "Total Price", "TotalPrice", objTdll.FNReadResource(strScrName & "_TotalPrice", strlang, "CAPTION"))
-            LTXTGuranteePeriod.Text = FnAsgnCaptn(xmlDoc, "Gurantee Period(Months)", "GuranteePeriod", objTdll.FNReadResource(strScrName & "_GuranteePeriod", strlang, "CAPTION"))
-            LTTDGuranteeExpDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Gurantee Expiry Date", "GuranteeExpDate", objTdll.FNReadResource(strScrName & "_GuranteeExpDate", strlang, "CAPTION"))
-            LTTDDateOfInstall_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Install", "DateOfInstall", objTdll.FNReadResource(strScrName & "_DateOfInstall", strlang, "CAPTION"))
-            LTXTQty.Text = FnAsgnCaptn(xmlDoc, "Qty", "Qty", objTdll.FNReadResource(strScrName & "_Qty", strlang, "CAPTION"))
-            LTXTPriceForQty.Text = FnAsgnCaptn(xmlDoc, "Price For 1 Qty", "PriceForQty", objTdll.FNReadResource(strScrName & "_PriceForQty", strlang, "CAPTION"))
-            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strScrName & "_BrID", strlang, "CAPTION"))
-            LTXTSellerCode.Text = FnAsgnCaptn(xmlDoc, "Seller Code", "SellerCode", objTdll.FNReadResource(strScrName & "_SellerCode", strlang, "CAPTION"))
-            LTXTAccountID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AccountID", objTdll.FNReadResource(strScrName & "_AccountID", strlang, "CAPTION"))
-            LTXTGN_AssetDetails.Text = FnAsgnCaptn(xmlDoc, "AssetDetails", "AssetDetails", objTdll.FNReadResource(strScrName & "_AssetDetails", strlang, "CAPTION"))
-            LTXTGN_GuranteeDetails.Text = FnAsgnCaptn(xmlDoc, "GuranteeDetails", "GuranteeDetails", objTdll.FNReadResource(strScrName & "_GuranteeDetails", strlang, "CAPTION"))
+            ' Each caption gets fallback text, the caption key, and the resource entry named menu
+            ' id + "_" + key; for menu id "P" the Qty entry is "P_Qty".
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Acct Transfer", "PGCaption", objTdll.FNReadResource(strMenuId & "_PGCaption", strlang, "CAPTION"))
+            LTXTClosureMode.Text = FnAsgnCaptn(xmlDoc, "Closure Mode", "ClosureMode", objTdll.FNReadResource(strMenuId & "_ClosureMode", strlang, "CAPTION"))
+            LTXTProvForDepre.Text = FnAsgnCaptn(xmlDoc, "Provision For Depreciation", "ProvForDepre", objTdll.FNReadResource(strMenuId & "_ProvForDepre", strlang, "CAPTION"))
+            LMULSplRmk1.Text = FnAsgnCaptn(xmlDoc, "Special Remarks", "SplRmk1", objTdll.FNReadResource(strMenuId & "_SplRmk1", strlang, "CAPTION"))
+            LMULSplRmk2.Text = FnAsgnCaptn(xmlDoc, "Special Remarks2", "SplRmk2", objTdll.FNReadResource(strMenuId & "_SplRmk2", strlang, "CAPTION"))
+            LTTDClosureDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Closure Date", "ClosureDate", objTdll.FNReadResource(strMenuId & "_ClosureDate", strlang, "CAPTION"))
+            LTXTInvoiceNo.Text = FnAsgnCaptn(xmlDoc, "Invoice No/Transfer No", "InvoiceNo", objTdll.FNReadResource(strMenuId & "_InvoiceNo", strlang, "CAPTION"))
+            LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "PrdID", "PrdID", objTdll.FNReadResource(strMenuId & "_PrdID", strlang, "CAPTION"))
+            LTXTAssetDesc.Text = FnAsgnCaptn(xmlDoc, "AssetDesc", "AssetDesc", objTdll.FNReadResource(strMenuId & "_AssetDesc", strlang, "CAPTION"))
+            LTXTServiceProvider.Text = FnAsgnCaptn(xmlDoc, "Service Provider", "ServiceProvider", objTdll.FNReadResource(strMenuId & "_ServiceProvider", strlang, "CAPTION"))
+            LCBOAssetType.Text = FnAsgnCaptn(xmlDoc, "Asset Type", "AssetType", objTdll.FNReadResource(strMenuId & "_AssetType", strlang, "CAPTION"))
+            LTTDDateOfPurchase_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Purchase", "DateOfPurchase", objTdll.FNReadResource(strMenuId & "_DateOfPurchase", strlang, "CAPTION"))
+            LTXTTotalPrice.Text = FnAsgnCaptn(xmlDoc, "Total Price", "TotalPrice", objTdll.FNReadResource(strMenuId & "_TotalPrice", strlang, "CAPTION"))
+            LTXTGuranteePeriod.Text = FnAsgnCaptn(xmlDoc, "Gurantee Period(Months)", "GuranteePeriod", objTdll.FNReadResource(strMenuId & "_GuranteePeriod", strlang, "CAPTION"))
+            LTTDGuranteeExpDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Gurantee Expiry Date", "GuranteeExpDate", objTdll.FNReadResource(strMenuId & "_GuranteeExpDate", strlang, "CAPTION"))
+            LTTDDateOfInstall_TEXT.Text = FnAsgnCaptn(xmlDoc, "Date Of Install", "DateOfInstall", objTdll.FNReadResource(strMenuId & "_DateOfInstall", strlang, "CAPTION"))
+            LTXTQty.Text = FnAsgnCaptn(xmlDoc, "Qty", "Qty", objTdll.FNReadResource(strMenuId & "_Qty", strlang, "CAPTION"))
+            LTXTPriceForQty.Text = FnAsgnCaptn(xmlDoc, "Price For 1 Qty", "PriceForQty", objTdll.FNReadResource(strMenuId & "_PriceForQty", strlang, "CAPTION"))
+            LTXTBrID.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrID", objTdll.FNReadResource(strMenuId & "_BrID", strlang, "CAPTION"))
+            LTXTSellerCode.Text = FnAsgnCaptn(xmlDoc, "Seller Code", "SellerCode", objTdll.FNReadResource(strMenuId & "_SellerCode", strlang, "CAPTION"))
+            LTXTAccountID.Text = FnAsgnCaptn(xmlDoc, "Account ID", "AccountID", objTdll.FNReadResource(strMenuId & "_AccountID", strlang, "CAPTION"))
+            LTXTGN_AssetDetails.Text = FnAsgnCaptn(xmlDoc, "AssetDetails", "AssetDetails", objTdll.FNReadResource(strMenuId & "_AssetDetails", strlang, "CAPTION"))
+            LTXTGN_GuranteeDetails.Text = FnAsgnCaptn(xmlDoc, "GuranteeDetails", "GuranteeDetails", objTdll.FNReadResource(strMenuId & "_GuranteeDetails", strlang, "CAPTION"))
 
 
         Catch

@@ -12,7 +12,7 @@ Partial Public Class UL_Asset_Add
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
             Dim StrAcronym As String
-            Dim StrPageId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScrnName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             StrAcronym = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -37,9 +37,9 @@ Partial Public Class UL_Asset_Add
 
                     ' Child pages keep CHILD=YES so the reloaded page still knows it is a child.
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     ' The tag is changed first so that the stored entity collection carries the
@@ -67,9 +67,9 @@ Partial Public Class UL_Asset_Add
                     Call AsgnDsfldsintoSession()
 
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -95,9 +95,9 @@ Partial Public Class UL_Asset_Add
                     Call AsgnDsfldsintoSession()
 
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrPageId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" & StrAcronym & "&MID=" & StrMenuId & "&SCR=" & StrScrnName & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")

@@ -113,8 +113,8 @@ Partial Public Class UL_BranchDetl_Add
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim StrCaptn As String
-            StrCaptn = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Catch
             Throw
         End Try

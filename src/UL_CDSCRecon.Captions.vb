@@ -21,16 +21,16 @@ Partial Public Class UL_CDSCRecon
             Dim i, ctr As Integer
             Dim rstrBarArray As String
             Dim xmlDoc As XmlDocument = New XmlDocument()
-            Dim PageId, parentpgId As String
+            Dim MenuId, parentpgId As String
 
             ' The MID query value takes precedence over part 1 of the hidden field.
             If Request.QueryString("MID") <> "" Then
-                PageId = Request.QueryString("MID")
+                MenuId = Request.QueryString("MID")
             Else
-                PageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
-            dsXML = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), PageId, Session("evJobRole"))
+            dsXML = ObjOmMgr.FnGetChildMnuDetl((Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + FnDateTimeStamp(Global_asax.DateFormat)), StrToolTxt, Session("evUsrId"), MenuId, Session("evJobRole"))
             dsXML.DataSetName = "menubars"
             If dsXML.Tables.Count > 0 Then
                 dsXML.Tables(0).TableName = "menus"
@@ -107,10 +107,10 @@ Partial Public Class UL_CDSCRecon
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim strPgId As String
+            Dim strMenuId As String
             Dim strCaptnPath As String
-            strPgId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strCaptnPath = strPgId & "_"
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strCaptnPath = strMenuId & "_"
             LTXTBrId.Text = FnAsgnCaptn(xmlDoc, "Branch ID", "BrId", objTdll.FNReadResource(strCaptnPath & "BrId", strlang, "CAPTION"))
         Catch
             Throw

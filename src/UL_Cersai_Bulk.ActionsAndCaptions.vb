@@ -542,12 +542,12 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim StrScrName As String
+        Dim StrMenuId As String
         Try
-            StrScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Collection Report", "PGCaption", objTdll.FNReadResource(StrScrName & "_PGCaption", strlang, "CAPTION"))
-            LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(StrScrName & "_Purpose", strlang, "CAPTION"))
-            LFILFilePath.Text = FnAsgnCaptn(xmlDoc, "FilePath", "FilePath", objTdll.FNReadResource(StrScrName & "_FilePath", strlang, "CAPTION"))
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Collection Report", "PGCaption", objTdll.FNReadResource(StrMenuId & "_PGCaption", strlang, "CAPTION"))
+            LCBOPurpose.Text = FnAsgnCaptn(xmlDoc, "Purpose", "Purpose", objTdll.FNReadResource(StrMenuId & "_Purpose", strlang, "CAPTION"))
+            LFILFilePath.Text = FnAsgnCaptn(xmlDoc, "FilePath", "FilePath", objTdll.FNReadResource(StrMenuId & "_FilePath", strlang, "CAPTION"))
         Catch
             Throw
         End Try

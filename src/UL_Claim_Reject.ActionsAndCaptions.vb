@@ -352,7 +352,7 @@ Partial Public Class UL_Claim_Reject
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Try
-            Dim StrModPgName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Catch
             Throw
         End Try

@@ -428,11 +428,11 @@ Partial Public Class UL_Claim_Replinish
     End Sub
 
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim StrPrimaryFldcontrolname As String
+        Dim StrMenuId As String
 
         Try
-            'Get the Page control name of the Primary field and assign to local variable
-            StrPrimaryFldcontrolname = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            'Get the menu id and assign to local variable
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Catch ex As Exception
             Throw
         Finally
