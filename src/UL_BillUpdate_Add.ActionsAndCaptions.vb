@@ -247,13 +247,13 @@ Partial Public Class UL_BillUpdate_Add
         Dim xmlTabNode As XmlNode
         Dim xmlTabNodes2 As XmlNodeList
         Dim XPAth As String
-        Dim fldname As String
+        Dim Prefix As String
         Try
-            fldname = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 1)
+            Prefix = FnRetPageHdnVal(HdnPageQryStrVal.Value(), 1)
             'Select the node from xml with fname values of each row of Dview.
             'if one node is available then asigning values from dataview..
             For i = 0 To DView.Count - 1
-                XPAth = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), fldname.Length + 2) & "']/PageCtlName"
+                XPAth = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 ' A name with no matching PageCtlName node returns Nothing and that row is
                 ' skipped.
                 xmlTabNode = xmlDoc.SelectSingleNode(XPAth)

@@ -309,7 +309,7 @@ Partial Public Class UL_BuyingEntry_View
     'Assign Controls Captions to XML Page
     '**************************************
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim StrTemp As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intCnt As Integer
             Dim ChlNds As System.Xml.XmlNode
@@ -320,7 +320,7 @@ Partial Public Class UL_BuyingEntry_View
             For intCnt = 0 To DView.Count - 1
                 ' Mid drops the menu id and the "_" after it from Name. For example,
                 ' "<menu id>_Quantity" looks up PageCtlName 'Quantity'.
-                StrSrchString = "DETAIL/Table[PageCtlName='" & Mid(CType(DView(intCnt)("Name"), String), Len(StrTemp) + 2) & "']" & "/PageCtlName"
+                StrSrchString = "DETAIL/Table[PageCtlName='" & Mid(CType(DView(intCnt)("Name"), String), Len(StrPrefix) + 2) & "']" & "/PageCtlName"
                 ChlNds = xmlDoc.SelectSingleNode(StrSrchString)  '/PageCtlName
                 If Not IsNothing(ChlNds) Then
                     ChlNdLst = ChlNds.ParentNode.SelectNodes("PageCtlCaption")

@@ -571,7 +571,7 @@ Partial Public Class UL_Claim
     ''' <param name="xmlDoc"></param>
     ''' <remarks></remarks>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim strFormMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
             Dim nodeList As XmlNodeList
@@ -581,7 +581,7 @@ Partial Public Class UL_Claim
             ' A view entry with no matching PageCtlName node is skipped. When a node matches,
             ' only its first PageCtlCaption child is overwritten.
             For i = 0 To DView.Count - 1
-                StrXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), Len(strFormMode) + 2) & "']/PageCtlName"
+                StrXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), Len(strPrefix) + 2) & "']/PageCtlName"
                 PNode = xmlDoc.SelectSingleNode(StrXPath)
                 If IsNothing(PNode) = False Then
                     nodeList = PNode.ParentNode().SelectNodes("PageCtlCaption")
