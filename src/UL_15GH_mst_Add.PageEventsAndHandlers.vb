@@ -226,15 +226,15 @@ Partial Public Class UL_15GH_mst_Add
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Try
-            Dim strPgCalled As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' These keys are removed in PreRender, after Page_Load has read them, so a value
                 ' passed from the parent applies to one first load only.
-                If Not Session(strPgCalled & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strPgCalled & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strPgCalled & "CALLED") Is Nothing Then
-                    Session.Remove(strPgCalled & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
             ' This avoids running the task a second time when an earlier step already registered

@@ -126,18 +126,18 @@ Partial Public Class UL_15GH_mst_Add
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrSesParentPgIdentify As String
+            Dim StrScrId As String
             ' Session keys are prefixed with the SCR segment, so different parent screens do not
             ' share these values.
-            StrSesParentPgIdentify = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             'Populate Session Variable sent from Master
-            If Not (Session(StrSesParentPgIdentify & "PrntTlBarAXN") Is Nothing) Then
+            If Not (Session(StrScrId & "PrntTlBarAXN") Is Nothing) Then
                 ' Both session entries must exist, otherwise nothing is taken from the parent.
-                If Not (Session(StrSesParentPgIdentify & "CALLED") Is Nothing) Then
+                If Not (Session(StrScrId & "CALLED") Is Nothing) Then
                     ' The operation tag is set before the key fields are restored, because
                     ' restoring them runs the toolbar actions.
-                    FnChangeColValues("evOprtnTag", CStr(Session(StrSesParentPgIdentify & "PrntTlBarAXN")), False)
-                    ProcRetKeyFldValFrmSes(CStr(Session(StrSesParentPgIdentify & "CALLED")))
+                    FnChangeColValues("evOprtnTag", CStr(Session(StrScrId & "PrntTlBarAXN")), False)
+                    ProcRetKeyFldValFrmSes(CStr(Session(StrScrId & "CALLED")))
                 End If
             End If
         Catch

@@ -52,9 +52,9 @@ Partial Class UL_15GH_mst_Add
                     Session("BtnTriggered") = "BtnUp"
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
-                Dim strMainPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(strMainPage & "EntColl") = Nothing
-                Session(strMainPage & "Dsflds") = Nothing
+                Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId & "EntColl") = Nothing
+                Session(strScrId & "Dsflds") = Nothing
                 Exit Sub
             Else
                 If Not IsNothing(Me.ViewState("IsFromEvent")) Then
@@ -331,11 +331,11 @@ Partial Class UL_15GH_mst_Add
     ''' 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim strMainPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strMainPage & "EntColl") Is Nothing Then
-                Session.Add(strMainPage & "EntColl", ColnEntVar)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(strMainPage & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
         Catch
             Throw
@@ -347,9 +347,9 @@ Partial Class UL_15GH_mst_Add
     ''' <remarks></remarks>
     Private Sub GetEntColFrmStorage()
         Try
-            Dim strMainPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strMainPage & "EntColl") Is Nothing Then
-                ColnEntVar = Session(strMainPage & "EntColl")
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "EntColl") Is Nothing Then
+                ColnEntVar = Session(strScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -363,11 +363,11 @@ Partial Class UL_15GH_mst_Add
     ''' <remarks></remarks>
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim strMainPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strMainPage & "Dsflds") Is Nothing Then
-                Session.Add(strMainPage & "Dsflds", dsFlds)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(strMainPage & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
@@ -379,9 +379,9 @@ Partial Class UL_15GH_mst_Add
     ''' <remarks></remarks>
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim strMainPage As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strMainPage & "Dsflds") Is Nothing Then
-                dsFlds = Session(strMainPage & "Dsflds")
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "Dsflds") Is Nothing Then
+                dsFlds = Session(strScrId & "Dsflds")
             End If
         Catch
             Throw

@@ -210,13 +210,13 @@ Partial Public Class UL_AcctEnq_Add
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
             Dim strScript As String
-            Dim StrParent As String
-            StrParent = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If IsPostBack = False Then
                 ' Removing these keys on the first render makes the parent's hand-off good for one
                 ' load only. It has to be read within Page_Load, before this runs.
-                If Session(StrParent & "PrntTlBarAXN") IsNot Nothing Then Session.Remove(StrParent & "PrntTlBarAXN")
-                If Session(StrParent & "CALLED") IsNot Nothing Then Session.Remove(StrParent & "CALLED")
+                If Session(StrScrId & "PrntTlBarAXN") IsNot Nothing Then Session.Remove(StrScrId & "PrntTlBarAXN")
+                If Session(StrScrId & "CALLED") IsNot Nothing Then Session.Remove(StrScrId & "CALLED")
             End If
             ' This is skipped when a script under the key ExecuteTask is already registered in
             ' this request, so the task is not run twice.
@@ -353,10 +353,10 @@ Partial Public Class UL_AcctEnq_Add
                     ProcBtnUp()
                     If IsChildPage = True Then Session("BtnTriggered") = "BtnUp"
                     Me.ViewState("IsFromPostBack") = "False"
-                    Dim StrSessParent As String
-                    StrSessParent = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(StrSessParent & "EntColl") = Nothing
-                    Session(StrSessParent & "Dsflds") = Nothing
+                    Dim StrScrId As String
+                    StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(StrScrId & "EntColl") = Nothing
+                    Session(StrScrId & "Dsflds") = Nothing
                     Exit Sub
                 End If
 

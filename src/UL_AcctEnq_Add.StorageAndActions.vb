@@ -208,13 +208,13 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim Entcolstring As String
-            Entcolstring = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Session(Entcolstring & "EntColl") Is Nothing Then
-                Session.Add(Entcolstring & "EntColl", ColnEntVar)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(Entcolstring & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
 
         Catch
@@ -224,10 +224,10 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim Entcolstring As String
-            Entcolstring = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(Entcolstring & "EntColl") Is Nothing Then
-                ColnEntVar = CType(Session(Entcolstring & "EntColl"), Collection())
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "EntColl") Is Nothing Then
+                ColnEntVar = CType(Session(strScrId & "EntColl"), Collection())
             Else
                 procInitEntVar()
             End If
@@ -239,13 +239,13 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim BDsfldstring As String
-            BDsfldstring = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
-            If Session(BDsfldstring & "Dsflds") Is Nothing Then
-                Session.Add(BDsfldstring & "Dsflds", dsFlds)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(BDsfldstring & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
@@ -254,10 +254,10 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim BDsfldstring As String
-            BDsfldstring = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(BDsfldstring & "Dsflds") Is Nothing Then
-                dsFlds = CType(Session(BDsfldstring & "Dsflds"), DataSet)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "Dsflds") Is Nothing Then
+                dsFlds = CType(Session(strScrId & "Dsflds"), DataSet)
             End If
         Catch
             Throw

@@ -218,18 +218,18 @@ Partial Public Class UL_AdvacateCreation_Add
         Try
 
 
-            Dim strHdnVal As String, strScript As String
+            Dim strScrId As String, strScript As String
 
-            strHdnVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' On first load the parent toolbar action and call marker for this page have already
             ' been used, so they are removed.
             If IsPostBack = False Then
-                If Session(strHdnVal & "PrntTlBarAXN") IsNot Nothing Then
-                    Session.Remove(strHdnVal & "PrntTlBarAXN")
+                If Session(strScrId & "PrntTlBarAXN") IsNot Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Session(strHdnVal & "CALLED") IsNot Nothing Then
-                    Session.Remove(strHdnVal & "CALLED")
+                If Session(strScrId & "CALLED") IsNot Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
 
             End If

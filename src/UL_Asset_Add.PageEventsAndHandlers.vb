@@ -227,14 +227,14 @@ Partial Public Class UL_Asset_Add
 #Region "PreRender Event"
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript As String
-        Dim PrntQryStrID As String
+        Dim strScrId As String
         Try
-            PrntQryStrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' The parent toolbar action and CALLED keys are read during the first load and
                 ' cleared here, so they apply to one load only.
-                If Not Session(PrntQryStrID & "PrntTlBarAXN") Is Nothing Then Session.Remove(PrntQryStrID & "PrntTlBarAXN")
-                If Not Session(PrntQryStrID & "CALLED") Is Nothing Then Session.Remove(PrntQryStrID & "CALLED")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then Session.Remove(strScrId & "PrntTlBarAXN")
+                If Not Session(strScrId & "CALLED") Is Nothing Then Session.Remove(strScrId & "CALLED")
             End If
             ' The task script is registered only when no ExecuteTask script exists yet, so the
             ' same key is not registered twice.

@@ -136,15 +136,15 @@ Partial Public Class UL_Asset_Add
 
     Private Function FnGetItAction()
         Try
-            Dim strScreenLstID As String
-            strScreenLstID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' Both session keys are prefixed with the SCR position, and the parent action is
             ' applied only when both exist for this screen.
-            If Not Session(strScreenLstID & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strScreenLstID & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strScreenLstID & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strScreenLstID & "CALLED"))
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
 

@@ -110,18 +110,18 @@ Partial Public Class UL_AssetsLiablities_Add
     'Values to be Displayed and Carried for Add and Modify Operations
     Private Function FnGetItAction()
         Try
-            Dim StrPrntPgTlBarID As String
-            StrPrntPgTlBarID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            ' Session keys are prefixed with the parent toolbar ID taken from part 2 of the hidden
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ' Session keys are prefixed with the screen id taken from part 2 of the hidden
             ' query value. Both the action key and the "CALLED" key must be set before anything
             ' runs.
-            If Not Session(StrPrntPgTlBarID & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrPrntPgTlBarID & "CALLED") Is Nothing Then
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
                     ' The operation tag is set before the key fields are read, so the toolbar
                     ' action triggered from there sees the parent's action.
-                    FnChangeColValues("evOprtnTag", Session(StrPrntPgTlBarID & "PrntTlBarAXN"), False)
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
                     'Calling function to retreive the key fields from the session
-                    ProcRetKeyFldValFrmSes(Session(StrPrntPgTlBarID & "CALLED"))
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

@@ -270,18 +270,18 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
-        Dim strScript As String, strPgQryStr As String
+        Dim strScript As String, strScrId As String
         Try
-            strPgQryStr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             'Removing the Parent Toolbar Action and Parent Page Loaded Session Value If the Page is Refreshed
             If Not IsPostBack Then
                 ' Page_Load has already used the parent toolbar action, so removing it here stops
                 ' a browser refresh from replaying it.
-                If Not Session(strPgQryStr & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strPgQryStr & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strPgQryStr & "CALLED") Is Nothing Then
-                    Session.Remove(strPgQryStr & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 

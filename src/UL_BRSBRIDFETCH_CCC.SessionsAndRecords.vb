@@ -148,15 +148,15 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     ''' restored.
     ''' </summary>
     Private Function FnGetItAction()
-        Dim strPageQryStr As String
+        Dim strScrId As String
         Try
-            strPageQryStr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPageQryStr & "PrntTlBarAXN") Is Nothing Then Exit Function
-            If Session(strPageQryStr & "CALLED") Is Nothing Then Exit Function
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "PrntTlBarAXN") Is Nothing Then Exit Function
+            If Session(strScrId & "CALLED") Is Nothing Then Exit Function
             ' The operation tag is set before the key fields are restored, because that restore
             ' runs toolbar actions.
-            FnChangeColValues("evOprtnTag", Session(strPageQryStr & "PrntTlBarAXN"), False)
-            ProcRetKeyFldValFrmSes(Session(strPageQryStr & "CALLED"))
+            FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+            ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
 
         Catch Exp As Exception
             Throw

@@ -13,7 +13,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
             Dim ArrPgAct As String()
-            Dim strredirecturl, strPgActVal As String
+            Dim strredirecturl, strScrId As String
             Dim strHasDetPage As Boolean = False
             ViewState("FLAG") = "1"
             If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
@@ -29,9 +29,9 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         Session("BtnTriggered") = "BtnUp"
                     End If
                     ViewState("IsFromPostBack") = "False"
-                    strPgActVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strPgActVal & "EntColl") = Nothing
-                    Session(strPgActVal & "Dsflds") = Nothing
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 End If
                 If Not IsNothing(ViewState("IsFromEvent")) Then

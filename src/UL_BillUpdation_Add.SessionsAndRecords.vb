@@ -106,13 +106,13 @@ Partial Public Class UL_BillUpdation_Add
 
     Private Function FnGetItAction()
         Try
-            Dim strPageHdnVal As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys are prefixed with the SCR field, so only a page with the same SCR
             ' picks up the parent toolbar action.
-            If Not Session(strPageHdnVal & "PrntTlBarAXN") Is Nothing Then
-                If Session(strPageHdnVal & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strPageHdnVal & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strPageHdnVal & "CALLED"))
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Session(strScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

@@ -22,15 +22,15 @@ Partial Public Class UL_BranchDetl_Add
         'WHEN THE PAGE IS REFRESHED/SUBMITTED THESE LINES ARE EXECUTED
         Try
             Dim StrScript As String
-            Dim strHdnFldValue As String
-            strHdnFldValue = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             '----------------- Toolbar Action Handling -----------------
             If IsPostBack = False Then
-                If Not Session(strHdnFldValue & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strHdnFldValue & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strHdnFldValue & "CALLED") Is Nothing Then
-                    Session.Remove(strHdnFldValue & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
             '----------------------------------------------------------
@@ -168,10 +168,10 @@ Partial Public Class UL_BranchDetl_Add
                 End If
                 ViewState("IsFromPostBack") = "False"
 
-                Dim strHdnFldValue As String
-                strHdnFldValue = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(strHdnFldValue & "EntColl") = Nothing
-                Session(strHdnFldValue & "Dsflds") = Nothing
+                Dim strScrId As String
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId & "EntColl") = Nothing
+                Session(strScrId & "Dsflds") = Nothing
                 Exit Sub
             End If
 

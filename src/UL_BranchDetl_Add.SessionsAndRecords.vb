@@ -614,13 +614,13 @@ Partial Public Class UL_BranchDetl_Add
 
     Private Function FnGetItAction()
         Try
-            Dim FncKey As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session entries, keyed by the SCR segment, must exist. The parent's toolbar
             ' action is recorded as evOprtnTag before the key fields and toolbar are loaded.
-            If Not (Session(FncKey & "PrntTlBarAXN") Is Nothing) Then
-                If Not (Session(FncKey & "CALLED") Is Nothing) Then
-                    FnChangeColValues("evOprtnTag", Session(FncKey & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(FncKey & "CALLED"))
+            If Not (Session(StrScrId & "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(StrScrId & "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

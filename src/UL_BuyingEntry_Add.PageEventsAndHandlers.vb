@@ -241,17 +241,17 @@ Partial Public Class UL_BuyingEntry_Add
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Dim StrScriptName As String
-        Dim strPreTag As String
+        Dim strScrId As String
         Try
-            strPreTag = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' The parent hand-off keys are removed after the first render, so each is used by
                 ' one load only.
-                If Not Session(strPreTag & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strPreTag & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strPreTag & "CALLED") Is Nothing Then
-                    Session.Remove(strPreTag & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 
@@ -405,10 +405,10 @@ Partial Public Class UL_BuyingEntry_Add
                     Me.ViewState("IsFromPostBack") = "False"
 
 
-                    Dim strPrePage As String
-                    strPrePage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strPrePage & "EntColl") = Nothing
-                    Session(strPrePage & "Dsflds") = Nothing
+                    Dim strScrId As String
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 End If
                 If Not IsNothing(Me.ViewState("IsFromEvent")) Then

@@ -263,19 +263,19 @@ Partial Public Class UL_BuyingEntry_View
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         'This function is used to execute the task from Operation Manager
         Dim StrClientScript As String
-        Dim strHidVal As String
+        Dim strScrId As String
         Try
 
-            strHidVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' On first load, the parent's action and CALLED entries for this page prefix are
             ' dropped. Page_Load has already used them, and they must not be used again later.
             If Not IsPostBack Then
-                If Not Session(strHidVal & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strHidVal & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
 
-                If Not Session(strHidVal & "CALLED") Is Nothing Then
-                    Session.Remove(strHidVal & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
 
             End If
@@ -433,10 +433,10 @@ Partial Public Class UL_BuyingEntry_View
                     End If
 
                     ViewState("IsFromPostBack") = "False"
-                    Dim strHidVal As String
-                    strHidVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                    Session(strHidVal & "EntColl") = Nothing
-                    Session(strHidVal & "Dsflds") = Nothing
+                    Dim strScrId As String
+                    strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                    Session(strScrId & "EntColl") = Nothing
+                    Session(strScrId & "Dsflds") = Nothing
                     Exit Sub
                 End If
 

@@ -132,11 +132,11 @@ Partial Public Class UL_BuyingEntry_View
     ''' </summary>
     Private Function FnGetItAction()
         Try
-            Dim strSesID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strSesID & "PrntTlBarAXN") IsNot Nothing Then
-                If Session(strSesID & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(strSesID & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(strSesID & "CALLED"))
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(strScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch

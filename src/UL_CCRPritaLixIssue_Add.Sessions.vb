@@ -123,11 +123,11 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
     ''' </summary>
     Private Function FnGetItAction() As Object
         Try
-            Dim StrOurPageQS As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrOurPageQS & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrOurPageQS & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(StrOurPageQS & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(StrOurPageQS & "CALLED"))
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

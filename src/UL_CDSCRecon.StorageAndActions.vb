@@ -104,14 +104,14 @@ Partial Public Class UL_CDSCRecon
 
     Private Sub AsgnEntColintoStorage()
         Try
-            Dim strPgQryStrVal As String
-            strPgQryStrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)                             'to get ScrKey
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)                             'to get ScrKey
             ' The session key is the screen id (field 2) plus "EntColl", so each screen keeps its
             ' own copy and two windows on the same screen share it.
-            If Session(strPgQryStrVal & "EntColl") Is Nothing Then
-                Session.Add(strPgQryStrVal & "EntColl", ColnEntVar)
+            If Session(strScrId & "EntColl") Is Nothing Then
+                Session.Add(strScrId & "EntColl", ColnEntVar)
             Else
-                Session(strPgQryStrVal & "EntColl") = ColnEntVar
+                Session(strScrId & "EntColl") = ColnEntVar
             End If
         Catch ex As Exception
             Throw
@@ -120,12 +120,12 @@ Partial Public Class UL_CDSCRecon
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim strPgQryStrVal As String
-            strPgQryStrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)                             'to get ScrKey
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)                             'to get ScrKey
             ' When nothing is stored yet, procInitEntVar rebuilds the collection rather than
             ' leaving it empty.
-            If Session(strPgQryStrVal & "EntColl") IsNot Nothing Then
-                ColnEntVar = Session(strPgQryStrVal & "EntColl")
+            If Session(strScrId & "EntColl") IsNot Nothing Then
+                ColnEntVar = Session(strScrId & "EntColl")
             Else
                 procInitEntVar()
             End If
@@ -136,12 +136,12 @@ Partial Public Class UL_CDSCRecon
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim strPgQryStrVal As String
-            strPgQryStrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(strPgQryStrVal & "Dsflds") Is Nothing Then
-                Session.Add(strPgQryStrVal & "Dsflds", dsFlds)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(strScrId & "Dsflds") Is Nothing Then
+                Session.Add(strScrId & "Dsflds", dsFlds)
             Else
-                Session(strPgQryStrVal & "Dsflds") = dsFlds
+                Session(strScrId & "Dsflds") = dsFlds
             End If
         Catch ex As Exception
             Throw
@@ -150,12 +150,12 @@ Partial Public Class UL_CDSCRecon
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim strPgQryStrVal As String
-            strPgQryStrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' When nothing is stored, dsFlds keeps its current value, which is Nothing on a fresh
             ' request. Any read of its tables must therefore follow a successful store.
-            If Session(strPgQryStrVal & "Dsflds") IsNot Nothing Then
-                dsFlds = Session(strPgQryStrVal & "Dsflds")
+            If Session(strScrId & "Dsflds") IsNot Nothing Then
+                dsFlds = Session(strScrId & "Dsflds")
             End If
         Catch ex As Exception
             Throw

@@ -102,15 +102,15 @@ Partial Public Class UL_Claim
 
     Private Function FnGetItAction()
         Try
-            Dim StrPrntPgFlg As String
-            StrPrntPgFlg = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             ' Both the parent toolbar action and the CALLED keywords must be in session under the
             ' parent flag prefix before anything is copied.
-            If Session.Item(StrPrntPgFlg & "PrntTlBarAXN") Is Nothing = False Then
-                If Session.Item(StrPrntPgFlg & "CALLED") Is Nothing = False Then
-                    FnChangeColValues("evOprtnTag", Session.Item(StrPrntPgFlg & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session.Item(StrPrntPgFlg & "CALLED"))
+            If Session.Item(StrScrId & "PrntTlBarAXN") Is Nothing = False Then
+                If Session.Item(StrScrId & "CALLED") Is Nothing = False Then
+                    FnChangeColValues("evOprtnTag", Session.Item(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session.Item(StrScrId & "CALLED"))
                 End If
             End If
         Catch Err As Exception

@@ -197,16 +197,16 @@ Partial Public Class UL_Claim_Excess
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim strOprtnTagSessName, strScript As String
-            strOprtnTagSessName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId, strScript As String
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' These session keys are consumed in Page_Load on first load. Removing them here
                 ' means a later first load of the same screen does not replay the parent action.
-                If Not Session(strOprtnTagSessName & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(strOprtnTagSessName & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(strOprtnTagSessName & "CALLED") Is Nothing Then
-                    Session.Remove(strOprtnTagSessName & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 

@@ -80,17 +80,17 @@ Partial Public Class UL_Claim_Reject
         End Try
     End Function
     Private Function FnGetItAction()
-        Dim strParentPageId As String
+        Dim strScrId As String
 
         Try
-            strParentPageId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Key values are restored only when both the toolbar action and the "CALLED" entry
             ' exist for the parent page id. That id is taken from part 2 of the hidden
             ' query-string field.
-            If Not Session(strParentPageId & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strParentPageId & "CALLED") Is Nothing Then
-                    Call FnChangeColValues("evOprtnTag", Session(strParentPageId & "PrntTlBarAXN"), False)
-                    Call ProcRetKeyFldValFrmSes(Session(strParentPageId & "CALLED"))
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Call FnChangeColValues("evOprtnTag", Session(strScrId & "PrntTlBarAXN"), False)
+                    Call ProcRetKeyFldValFrmSes(Session(strScrId & "CALLED"))
                 End If
             End If
         Catch ex As Exception

@@ -104,13 +104,13 @@ Partial Public Class UL_Claim_Replinish
     '------------------------------------------------------------------------------
     Private Function FnGetItAction()
         Try
-            ' The second part of the hidden page value prefixes both session keys, so each page
-            ' index has its own action and key pair. Nothing happens unless both keys are set.
-            Dim strPageIndex As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(strPageIndex & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(strPageIndex & "CALLED") Is Nothing Then
-                    Call FnChangeColValues("evOprtnTag", Session(CType(strPageIndex & "PrntTlBarAXN", String)), False)
-                    Call ProcRetKeyFldValFrmSes(Session(CType(strPageIndex & "CALLED", String)))
+            ' The second part of the hidden page value prefixes both session keys, so each screen
+            ' has its own action and key pair. Nothing happens unless both keys are set.
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Call FnChangeColValues("evOprtnTag", Session(CType(strScrId & "PrntTlBarAXN", String)), False)
+                    Call ProcRetKeyFldValFrmSes(Session(CType(strScrId & "CALLED", String)))
                 End If
             End If
         Catch

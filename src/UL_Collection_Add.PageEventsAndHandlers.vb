@@ -284,24 +284,24 @@ Partial Public Class UL_Collection_Add
 #Region "Page_PreRender:Process Flow"
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
 
-        Dim PrePrntCaller, key, js As String
+        Dim StrScrId, key, js As String
         Try
 
-            PrePrntCaller = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             If Not IsPostBack Then
                 'Checks in the Collection for data from Parent Page Toolbar Action
                 'Removes data from Collection of Child Page which is not needed
 
-                If Session(PrePrntCaller & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(StrScrId & "PrntTlBarAXN") IsNot Nothing Then
                     ' Page_Load has already read these caller-prefixed keys, so removing them here
                     ' keeps a later initial load of this page from repeating the parent action.
-                    Session.Remove(PrePrntCaller & "PrntTlBarAXN")
+                    Session.Remove(StrScrId & "PrntTlBarAXN")
                 End If
 
                 'Chec for the Called Condition in Collection
-                If Session((PrePrntCaller) & "CALLED") IsNot Nothing Then
-                    Session.Remove((PrePrntCaller) & "CALLED")
+                If Session((StrScrId) & "CALLED") IsNot Nothing Then
+                    Session.Remove((StrScrId) & "CALLED")
                 End If
             End If
 

@@ -164,15 +164,15 @@ Partial Public Class UL_CrDetail_Add
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim StrScript As String
-        Dim StrPrntPage As String
+        Dim StrScrId As String
         Try
-            StrPrntPage = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                If Not Session(StrPrntPage & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(StrPrntPage & "PrntTlBarAXN")
+                If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(StrScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(StrPrntPage & "CALLED") Is Nothing Then
-                    Session.Remove(StrPrntPage & "CALLED")
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    Session.Remove(StrScrId & "CALLED")
                 End If
             End If
 
@@ -308,12 +308,12 @@ Partial Public Class UL_CrDetail_Add
 
     Private Function FnGetItAction()
         Try
-            Dim StrTmp As String
-            StrTmp = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not (Session(StrTmp + "PrntTlBarAXN") Is Nothing) Then
-                If Not (Session(StrTmp + "CALLED") Is Nothing) Then
-                    FnChangeColValues("evOprtnTag", Session(StrTmp + "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(StrTmp + "CALLED"))
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not (Session(StrScrId + "PrntTlBarAXN") Is Nothing) Then
+                If Not (Session(StrScrId + "CALLED") Is Nothing) Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId + "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId + "CALLED"))
                 End If
             End If
         Catch

@@ -281,17 +281,17 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             Dim strScript As String
             ' The second part of the hidden query value is the prefix for this page's session
             ' keys.
-            Dim ResetSessionValue As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' On first load the parent toolbar action and CALLED markers have already been used by
             ' Page_Load, so they are cleared.
             If Not IsPostBack Then
 
-                If Not Session(ResetSessionValue & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(ResetSessionValue & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
 
-                If Not Session(ResetSessionValue & "CALLED") Is Nothing Then
-                    Session.Remove(ResetSessionValue & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
             ' Skips the task call if a handler already registered "ExecuteTask" in this request,

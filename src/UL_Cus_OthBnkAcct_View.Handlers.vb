@@ -40,15 +40,15 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         'Purpose        :   In this event attach or assign the required functionality
         Try
             Dim strScriptStart As String
-            Dim StrCalledPageValue As String
-            StrCalledPageValue = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
 
             If Not IsPostBack Then
-                If Not Session(StrCalledPageValue & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(StrCalledPageValue & "PrntTlBarAXN")
+                If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(StrScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(StrCalledPageValue & "CALLED") Is Nothing Then
-                    Session.Remove(StrCalledPageValue & "CALLED")
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    Session.Remove(StrScrId & "CALLED")
                 End If
             End If
 

@@ -110,15 +110,15 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
     Private Function FnGetItAction()
         Try
-            Dim ls_PageHdnVal As String
-            ls_PageHdnVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim ls_ScrId As String
+            ls_ScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session keys, prefixed by FnRetPageHdnVal(..., 2), must be present. The parent
             ' toolbar action is written to evOprtnTag before the key fields and ToolTxt are
             ' loaded.
-            If Session(ls_PageHdnVal & "PrntTlBarAXN") IsNot Nothing Then
-                If Session(ls_PageHdnVal & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(ls_PageHdnVal & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(ls_PageHdnVal & "CALLED"))
+            If Session(ls_ScrId & "PrntTlBarAXN") IsNot Nothing Then
+                If Session(ls_ScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(ls_ScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(ls_ScrId & "CALLED"))
                 End If
             End If
 
