@@ -277,9 +277,9 @@ Partial Class UL_AssetsLiablities_View
 #Region "Custom Button Related Procedures"
     Private Sub ProcDraftAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnSaveValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnSaveValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -296,9 +296,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcGetHistoryAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnGetHistoryValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnGetHistoryValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -316,9 +316,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcGetDraftAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnGetDraftValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnGetDraftValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -335,9 +335,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcGetUnauthorised()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnGetUnauthorised()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnGetUnauthorised()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -357,9 +357,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcApprovalAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnSaveValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnSaveValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -376,9 +376,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcRejectAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnSaveValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnSaveValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -395,9 +395,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcConfirmAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnSaveValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnSaveValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()
@@ -414,9 +414,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcExecuteAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnExecuteValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnExecuteValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 HdnErrMsgTxt.Value = "-1"
@@ -429,9 +429,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcPrintAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnPrintValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnPrintValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 Dim dr As DataRow
@@ -447,9 +447,9 @@ Partial Class UL_AssetsLiablities_View
 
     Private Sub ProcDeleteAction()
         Try
-            Dim dsCalls As Object
-            dsCalls = FnDeleteValues()
-            If dsCalls <> "-1" Then
+            Dim retval As Object
+            retval = FnDeleteValues()
+            If retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 FnRetriveFromDs()

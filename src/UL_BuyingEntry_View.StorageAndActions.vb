@@ -317,10 +317,10 @@ Partial Class UL_BuyingEntry_View
 
     Private Sub ProcDraftAction()
 
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnSaveValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -339,11 +339,11 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcGetHistoryAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
 
-            blnReturnValue = FnGetHistoryValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnGetHistoryValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -361,10 +361,10 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcGetDraftAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnGetDraftValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnGetDraftValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -381,10 +381,10 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcGetUnauthorised()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnGetUnauthorised()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnGetUnauthorised()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -405,10 +405,10 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcApprovalAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnSaveValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -427,11 +427,11 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcRejectAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
 
-            blnReturnValue = FnSaveValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -450,11 +450,11 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcConfirmAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
 
-            blnReturnValue = FnSaveValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -472,10 +472,10 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcExecuteAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnExecuteValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnExecuteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -490,11 +490,11 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcPrintAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
 
-            blnReturnValue = FnPrintValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnPrintValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else
@@ -510,10 +510,10 @@ Partial Class UL_BuyingEntry_View
     End Sub
 
     Private Sub ProcDeleteAction()
-        Dim blnReturnValue As Object
+        Dim objRetVal As Object
         Try
-            blnReturnValue = FnDeleteValues()
-            If blnReturnValue <> "-1" Then
+            objRetVal = FnDeleteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             Else

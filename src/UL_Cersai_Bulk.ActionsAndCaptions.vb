@@ -18,10 +18,10 @@ Partial Public Class UL_Cersai_Bulk
 #Region "Private Routines & Functions"
 
     Private Sub ProcDraftAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnSaveValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -39,10 +39,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcGetHistoryAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnGetHistoryValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnGetHistoryValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -60,10 +60,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcGetDraftAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnGetDraftValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnGetDraftValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -80,10 +80,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcGetUnauthorised()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnGetUnauthorised()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnGetUnauthorised()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -103,10 +103,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcApprovalAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnSaveValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 FnClearCtls()
                 FnClearDataset()
@@ -126,10 +126,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcRejectAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnSaveValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -147,10 +147,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcConfirmAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnSaveValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -169,10 +169,10 @@ Partial Public Class UL_Cersai_Bulk
 
 
     Private Sub ProcExecuteAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnExecuteValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnExecuteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -185,10 +185,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcPrintAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnPrintValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnPrintValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -205,10 +205,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcDeleteAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnDeleteValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnDeleteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -279,10 +279,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcEditAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnRetValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -307,10 +307,10 @@ Partial Public Class UL_Cersai_Bulk
     End Sub
 
     Private Sub ProcAddAction()
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
-            strTmptxt = FnRetValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -333,14 +333,14 @@ Partial Public Class UL_Cersai_Bulk
         Dim strScrName As String
         Dim strMenuPath As String
         Dim strAccsRight As String
-        Dim strTmptxt As Object
+        Dim objRetVal As Object
         Try
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAccsRight = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            strTmptxt = FnRetValues()
-            If strTmptxt <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 ViewState("DoLdCMenu") = "N"
                 Exit Sub

@@ -41,14 +41,14 @@ Partial Public Class UL_Claim
         Dim ua As DataSet
         Try
 
-            Dim strStoredvalues As Object
+            Dim objRetVal As Object
 
-            strStoredvalues = FnGetUnauthorised()
+            objRetVal = FnGetUnauthorised()
 
             ' "-1" is the success code. Any other value shows the message page for the current
             ' toolbar task and stops before the grids or toolbar change. The variable is an
             ' Object, so this is a late-bound string comparison.
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -99,11 +99,11 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcApprovalAction()
         Try
-            Dim strStoredvalues As Object
+            Dim objRetVal As Object
 
-            strStoredvalues = FnSaveValues()
+            objRetVal = FnSaveValues()
 
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -129,10 +129,10 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcRejectAction()
         Try
-            Dim strStoredvalues As Object
-            strStoredvalues = FnSaveValues()
+            Dim objRetVal As Object
+            objRetVal = FnSaveValues()
 
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -154,10 +154,10 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcConfirmAction()
         Try
-            Dim strStoredvalues As Object
-            strStoredvalues = FnSaveValues()
+            Dim objRetVal As Object
+            objRetVal = FnSaveValues()
 
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -181,12 +181,12 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcExecuteAction()
         Try
-            Dim strStoredvalues As Object
-            strStoredvalues = FnExecuteValues()
+            Dim objRetVal As Object
+            objRetVal = FnExecuteValues()
 
             ' Unlike the other tasks, Execute does not reload from the DataSet and does not
             ' change the toolbar string or the clear flags.
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -204,9 +204,9 @@ Partial Public Class UL_Claim
     Private Sub ProcPrintAction()
         Try
 
-            Dim strStoredvalues As Object
-            strStoredvalues = FnPrintValues()
-            If strStoredvalues <> "-1" Then
+            Dim objRetVal As Object
+            objRetVal = FnPrintValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -229,10 +229,10 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcDeleteAction()
         Try
-            Dim strStoredvalues As Object
+            Dim objRetVal As Object
 
-            strStoredvalues = FnDeleteValues()
-            If strStoredvalues <> "-1" Then
+            objRetVal = FnDeleteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -339,11 +339,11 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcEditAction()
         Try
-            Dim strStoredvalues As Object
+            Dim objRetVal As Object
 
-            strStoredvalues = FnRetValues()
+            objRetVal = FnRetValues()
 
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -373,11 +373,11 @@ Partial Public Class UL_Claim
     ''' <remarks></remarks>
     Private Sub ProcAddAction()
         Try
-            Dim strStoredvalues As Object
+            Dim objRetVal As Object
 
-            strStoredvalues = FnRetValues()
+            objRetVal = FnRetValues()
 
-            If strStoredvalues <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If

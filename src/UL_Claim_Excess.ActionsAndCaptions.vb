@@ -7,11 +7,11 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
 
     Private Sub ProcPrintAction()
         Try
-            Dim StrPrintType As Object
-            StrPrintType = FnPrintValues()
+            Dim StrRetVals As Object
+            StrRetVals = FnPrintValues()
             ' Only a "-1" result goes on with the action; any other value shows the message page
             ' for the current toolbar action.
-            If StrPrintType <> "-1" Then
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
             Else
                 Dim dRowTemp As DataRow

@@ -318,10 +318,10 @@ Partial Public Class UL_Claim_Excess
     End Sub
 
     Private Sub ProcDraftAction()
-        Dim intDraftRet As Object
+        Dim StrRetVals As Object
         Try
-            intDraftRet = FnSaveValues()
-            If intDraftRet <> "-1" Then
+            StrRetVals = FnSaveValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -336,10 +336,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcGetHistoryAction()
-        Dim intGetHistoryRet As Object
+        Dim StrRetVals As Object
         Try
-            intGetHistoryRet = FnGetHistoryValues()
-            If intGetHistoryRet <> "-1" Then
+            StrRetVals = FnGetHistoryValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -355,10 +355,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcGetDraftAction()
-        Dim intGetDraftRet As Object
+        Dim StrRetVals As Object
         Try
-            intGetDraftRet = FnGetDraftValues()
-            If intGetDraftRet <> "-1" Then
+            StrRetVals = FnGetDraftValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -375,10 +375,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcGetUnauthorised()
-        Dim intGetUnauthoriseRow As Object
+        Dim StrRetVals As Object
         Try
-            intGetUnauthoriseRow = FnGetUnauthorised()
-            If intGetUnauthoriseRow <> "-1" Then
+            StrRetVals = FnGetUnauthorised()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -397,11 +397,11 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcApprovalAction()
-        Dim intApproveRet As Object
+        Dim StrRetVals As Object
         Try
 
-            intApproveRet = FnSaveValues()
-            If intApproveRet <> "-1" Then
+            StrRetVals = FnSaveValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -416,10 +416,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcRejectAction()
-        Dim intRejectRet As Object
+        Dim StrRetVals As Object
         Try
-            intRejectRet = FnSaveValues()
-            If intRejectRet <> "-1" Then
+            StrRetVals = FnSaveValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -434,10 +434,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcConfirmAction()
-        Dim intConfirmRet As Object
+        Dim StrRetVals As Object
         Try
-            intConfirmRet = FnSaveValues()
-            If intConfirmRet <> "-1" Then
+            StrRetVals = FnSaveValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 FnRetriveFromDs()
@@ -452,10 +452,10 @@ Partial Public Class UL_Claim_Excess
         End Try
     End Sub
     Private Sub ProcExecuteAction()
-        Dim intExecuteRet As Object
+        Dim StrRetVals As Object
         Try
-            intExecuteRet = FnExecuteValues()
-            If intExecuteRet <> "-1" Then
+            StrRetVals = FnExecuteValues()
+            If StrRetVals <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, 0)
             Else
                 HdnErrMsgTxt.Value = "-1"

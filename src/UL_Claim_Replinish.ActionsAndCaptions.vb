@@ -22,11 +22,11 @@ Partial Public Class UL_Claim_Replinish
         'REM ::FOR SUB SCREEN/ DISPINFO SCREEN THIS PORTION MUST BE IN CatchException-END DOING ef-set-attr-rectype.sct ::REM '
         Try
 
-            Dim BC_OBJ As Object
-            BC_OBJ = FnDeleteValues()
+            Dim objRetVal As Object
+            objRetVal = FnDeleteValues()
             ' FnDeleteValues returns "-1" on success; any other value shows the message page for
             ' the current toolbar action and leaves the screen state as it is.
-            If BC_OBJ <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(Me.ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -131,11 +131,11 @@ Partial Public Class UL_Claim_Replinish
             'Set All Controls with the Values.
             'Set all other controls as per need.
 
-            Dim BC_OBJ As Object
+            Dim objRetVal As Object
 
 
-            BC_OBJ = FnRetValues()
-            If BC_OBJ <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(Me.ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -179,11 +179,11 @@ Partial Public Class UL_Claim_Replinish
             'Set All Controls with the Values.
             'Set all other controls as per need.
 
-            Dim BC_OBJ As Object
+            Dim objRetVal As Object
 
 
-            BC_OBJ = FnRetValues()
-            If BC_OBJ <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(Me.ToolTxt.Value.Trim(), False)
                 Exit Sub
             Else
@@ -215,7 +215,7 @@ Partial Public Class UL_Claim_Replinish
         Try
             'Call the Function to retrieve the Values
 
-            Dim BC_OBJ As Object
+            Dim objRetVal As Object
             Dim ModuleId As String
             Dim PageScrName As String
             Dim PageMenuPth As String
@@ -229,8 +229,8 @@ Partial Public Class UL_Claim_Replinish
             PageMenuPth = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             PageAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
-            BC_OBJ = FnRetValues()
-            If BC_OBJ <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(Me.ToolTxt.Value.Trim(), False)
                 ' DoLdCMenu is "N" on failure and "Y" only after values were stored and the
                 ' redirect was issued.

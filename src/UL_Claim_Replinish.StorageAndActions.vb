@@ -268,10 +268,10 @@ Partial Public Class UL_Claim_Replinish
 
 #Region "Action Procedure"
     Private Sub ProcDraftAction()
-        Dim blnSave As Object
+        Dim objRetVal As Object
         Try
-            blnSave = FnSaveValues()
-            If blnSave <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -288,10 +288,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcGetHistoryAction()
-        Dim blnGet As Object
+        Dim objRetVal As Object
         Try
-            blnGet = FnGetHistoryValues()
-            If blnGet <> "-1" Then
+            objRetVal = FnGetHistoryValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -309,10 +309,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcGetDraftAction()
-        Dim blnGet As Object
+        Dim objRetVal As Object
         Try
-            blnGet = FnGetDraftValues()
-            If blnGet <> "-1" Then
+            objRetVal = FnGetDraftValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -330,10 +330,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcGetUnauthorised()
-        Dim blnGet As Object
+        Dim objRetVal As Object
         Try
-            blnGet = FnGetUnauthorised()
-            If blnGet <> "-1" Then
+            objRetVal = FnGetUnauthorised()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -353,10 +353,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcApprovalAction()
-        Dim blnApp As Object
+        Dim objRetVal As Object
         Try
-            blnApp = FnSaveValues()
-            If blnApp <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -373,10 +373,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcRejectAction()
-        Dim blnRej As Object
+        Dim objRetVal As Object
         Try
-            blnRej = FnSaveValues()
-            If blnRej <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -394,10 +394,10 @@ Partial Public Class UL_Claim_Replinish
     End Sub
 
     Private Sub ProcConfirmAction()
-        Dim blnConf As Object
+        Dim objRetVal As Object
         Try
-            blnConf = FnSaveValues()
-            If blnConf <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -414,10 +414,10 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcExecuteAction()
-        Dim blnExe As Object
+        Dim objRetVal As Object
         Try
-            blnExe = FnExecuteValues()
-            If blnExe <> "-1" Then
+            objRetVal = FnExecuteValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else
@@ -430,11 +430,11 @@ Partial Public Class UL_Claim_Replinish
         End Try
     End Sub
     Private Sub ProcPrintAction()
-        Dim blnPrint As Object
+        Dim objRetVal As Object
         Dim rowTbl As DataRow
         Try
-            blnPrint = FnPrintValues()
-            If blnPrint <> "-1" Then
+            objRetVal = FnPrintValues()
+            If objRetVal <> "-1" Then
                 'Error Occured 
                 FnShowMsgPage(CType(ToolTxt.Value.Trim, String), False)
             Else

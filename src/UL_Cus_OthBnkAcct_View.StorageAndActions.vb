@@ -151,11 +151,11 @@ Partial Public Class UL_Cus_OthBnkAcct_View
 
     Private Sub ProcDraftAction()
         Try
-            Dim strTbInvalid As Object
-            strTbInvalid = FnSaveValues()
+            Dim objRetVal As Object
+            objRetVal = FnSaveValues()
             ' "-1" means the values passed. Any other result shows the message page for the
             ' current toolbar action.
-            If strTbInvalid <> "-1" Then
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
 
@@ -174,9 +174,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     End Sub
     Private Sub ProcGetHistoryAction()
         Try
-            Dim strTbInvalid As Object
-            strTbInvalid = FnGetHistoryValues()
-            If strTbInvalid <> "-1" Then
+            Dim objRetVal As Object
+            objRetVal = FnGetHistoryValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 Exit Sub
             End If
@@ -196,9 +196,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     End Sub
     Private Sub ProcGetDraftAction()
         Try
-            Dim strTbInvalid As Object
-            strTbInvalid = FnGetDraftValues()
-            If strTbInvalid <> "-1" Then
+            Dim objRetVal As Object
+            objRetVal = FnGetDraftValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 Exit Sub
             End If
@@ -214,9 +214,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     End Sub
     Private Sub ProcGetUnauthorised()
         Try
-            Dim strTbInvalid As Object
-            strTbInvalid = FnGetUnauthorised()
-            If strTbInvalid <> "-1" Then
+            Dim objRetVal As Object
+            objRetVal = FnGetUnauthorised()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 Exit Sub
             End If
@@ -237,10 +237,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     End Sub
 
     Private Sub ProcApprovalAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
-            strTbInvalid = FnSaveValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
 
@@ -256,10 +256,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcRejectAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
-            strTbInvalid = FnSaveValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
 
@@ -275,10 +275,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcConfirmAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
-            strTbInvalid = FnSaveValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnSaveValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
 
@@ -294,12 +294,12 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcExecuteAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
             ' Unlike the save actions, execute does not reload from the dataset or update the
             ' toolbar history.
-            strTbInvalid = FnExecuteValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnExecuteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
                 HdnErrMsgTxt.Value = "-1"
@@ -312,10 +312,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     Private Sub ProcPrintAction()
 
         Try
-            Dim strTbInvalid As Object
+            Dim objRetVal As Object
             Dim drowCtlR As DataRow
-            strTbInvalid = FnPrintValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnPrintValues()
+            If objRetVal <> "-1" Then
                 'Still the validations not passed through
                 'Invalid Entries found in Textboxes
                 'Adding the custom error Message to the Messagin box control
@@ -336,10 +336,10 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcDeleteAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
-            strTbInvalid = FnDeleteValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnDeleteValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
             Else
                 ' Delete leaves the clear flags as they were set by the previous action.
@@ -423,11 +423,11 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcEditAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
 
-            strTbInvalid = FnRetValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 Exit Sub
             End If
@@ -450,11 +450,11 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         End Try
     End Sub
     Private Sub ProcAddAction()
-        Dim strTbInvalid As Object
+        Dim objRetVal As Object
         Try
 
-            strTbInvalid = FnRetValues()
-            If strTbInvalid <> "-1" Then
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 Exit Sub
             End If
@@ -482,9 +482,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             screenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'screen id
             ScrMptVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) 'menu path
             AcrVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'menu axn
-            Dim strTbInvalid As Object
-            strTbInvalid = FnRetValues()
-            If strTbInvalid <> "-1" Then
+            Dim objRetVal As Object
+            objRetVal = FnRetValues()
+            If objRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim)
                 ' "N" tells later code not to load the menu page after a failed retrieve.
                 ViewState("DoLdCMenu") = "N"
