@@ -371,7 +371,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
     ''' TxnAmount, and hands the XML to strDenom.DenomDet. Example: USD 100, EUR 50, USD 25 gives
     ''' USD 125 and EUR 50, each with DenAmt "0".
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing) As Object
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing) As Object
         Try
             Dim BlnUpdateCy As Boolean
             Dim IntRow As Integer
@@ -381,9 +381,9 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
             Dim dsDenomAmt As New DataSet
             Dim DouCyAmt As Double
             ' Nothing is built unless denomination is required and a CyDenom is passed; with
-            ' strDenom omitted the method returns without changing anything.
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
-                If Not strBOCtrl.GetXML = "" Then
+            ' objDenom omitted the method returns without changing anything.
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
+                If Not objBOCtrl.GetXML = "" Then
                     dsDenomAmt = New DataSet
                     dsDenomAmt.Tables.Add("Table")
                     Dim cols As DataColumnCollection = dsDenomAmt.Tables(0).Columns
@@ -396,7 +396,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                         .Add("DenAmt", Type.GetType("System.String"))
                         .Add("TxnType", Type.GetType("System.String"))
                     End With
-                    dsTransamt = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsTransamt = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     ' The transaction table must carry CyID, TxnAmount and Option columns.
                     For IntCnt = 0 To dsTransamt.Tables(0).Rows.Count - 1
                         If Not dsDenomAmt.Tables(0).Rows.Count() <= 0 Then
@@ -444,7 +444,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomAmt)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomAmt)
                 End If
             End If
         Catch

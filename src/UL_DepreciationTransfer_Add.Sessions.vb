@@ -289,12 +289,12 @@ Partial Public Class UL_DepreciationTransfer_Add
         End Try
     End Function
 
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim dsTxnAmt As New DataSet, dsTempParam As New DataSet, dblTotTxnAmount As Double, ColAttr As DataColumnCollection
             Dim intRCount As Integer, intIRC As Integer, MatchFound As Boolean, intCRC As Integer
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tYes And Not IsNothing(strDenom) Then
-                If strBOCtrl.GetXML <> "" Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tYes And Not IsNothing(objDenom) Then
+                If objBOCtrl.GetXML <> "" Then
                     Dim dtrNew As DataRow, dtrCur As DataRow
                     dsTxnAmt = New DataSet
                     dsTxnAmt.Tables.Add("Table")
@@ -308,7 +308,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                         .Add("DenAmt", System.Type.GetType("System.String"))
                         .Add("TxnType", System.Type.GetType("System.String"))
                     End With
-                    dsTempParam = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsTempParam = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     For intIRC = 0 To dsTempParam.Tables(0).Rows.Count - 1
                         If dsTxnAmt.Tables(0).Rows.Count > 0 Then
                             MatchFound = False
@@ -342,7 +342,7 @@ Partial Public Class UL_DepreciationTransfer_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsTxnAmt)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsTxnAmt)
                 End If
             End If
 

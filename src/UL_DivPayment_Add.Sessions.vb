@@ -710,13 +710,13 @@ Partial Public Class UL_DivPayment_Add
         End Try
     End Function
 
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim dsRtn As New DataSet
             Dim dsXML As New DataSet
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.YES And Not IsNothing(strDenom) Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.YES And Not IsNothing(objDenom) Then
 
-                If strBOCtrl.GetXML <> "" Then
+                If objBOCtrl.GetXML <> "" Then
                     Dim DS1 As DataSet = New DataSet
                     DS1.Tables.Add("Table")
                     Dim dtColl As DataColumnCollection = DS1.Tables(0).Columns
@@ -732,7 +732,7 @@ Partial Public Class UL_DivPayment_Add
                         .Add("TxnType", Type.GetType("System.String"))
                     End With
                     Dim DS As DataSet
-                    DS = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    DS = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     Dim I As Integer
                     Dim J As Integer
                     For I = 0 To DS.Tables(0).Rows.Count - 1
@@ -768,7 +768,7 @@ Partial Public Class UL_DivPayment_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DS1)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DS1)
                 End If
             End If
 

@@ -438,7 +438,7 @@ Partial Public Class UL_DividendEntry_Add
     ''' example rows USD 100, EUR 50 and USD 25 give USD 125 and EUR 50. DenAmt is always "0", and
     ''' TxnType comes from the first row seen for that currency.
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         'This will generate the multicurrnecy dataset and form the denom xml
         'Called from :FnChkBOEvents(),ProcRetKeyFldValFrmSes()
         Try
@@ -450,9 +450,9 @@ Partial Public Class UL_DividendEntry_Add
             dsDenom = New DataSet
             dsMuti = New DataSet
             ' Nothing is built unless denominations are required and a CyDenom is passed in; the
-            ' result is written only to strDenom.DenomDet.
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
-                If Not strBOCtrl.GetXML = "" Then
+            ' result is written only to objDenom.DenomDet.
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
+                If Not objBOCtrl.GetXML = "" Then
                     dsMuti = New DataSet
                     dsMuti.Tables.Add("Table")
                     dcColns = dsMuti.Tables(0).Columns
@@ -466,7 +466,7 @@ Partial Public Class UL_DividendEntry_Add
                         .Add("TxnType", Type.GetType("System.String"))
 
                     End With
-                    dsDenom = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsDenom = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     For iOld = 0 To dsDenom.Tables(0).Rows.Count - 1
                         If dsMuti.Tables(0).Rows.Count > 0 Then
                             blnExists = False
@@ -507,7 +507,7 @@ Partial Public Class UL_DividendEntry_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsMuti)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsMuti)
                 End If
             End If
         Catch

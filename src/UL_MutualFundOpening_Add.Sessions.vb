@@ -358,7 +358,7 @@ Partial Public Class UL_MutualFundOpening_Add
     ''' with the same CyID merge into one row whose Amount is their sum. For example, USD 100, EUR
     ''' 50, USD 30 give USD 130 and EUR 50. DenAmt is always "0".
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim DtstDNGrid As DataSet
             Dim DtstDenom As DataSet
@@ -367,8 +367,8 @@ Partial Public Class UL_MutualFundOpening_Add
             Dim BlnMatchFound As Boolean
             Dim MDelmtr_Amt As Double
 
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
-                If strBOCtrl.GetXML <> "" Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
+                If objBOCtrl.GetXML <> "" Then
                     Dim ItemDr As DataRow
                     Dim ItemDt As DataTable
                     Dim ItemDc As DataColumnCollection
@@ -389,7 +389,7 @@ Partial Public Class UL_MutualFundOpening_Add
                         .Add("DenAmt", System.Type.GetType("System.String"))
                         .Add("TxnType", System.Type.GetType("System.String"))
                     End With
-                    DtstDNGrid = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    DtstDNGrid = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
 
                     Dn_RNum = DtstDNGrid.Tables(0).Rows.Count - 1
                     For Cnt = 0 To Dn_RNum
@@ -434,7 +434,7 @@ Partial Public Class UL_MutualFundOpening_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DtstDenom)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DtstDenom)
                 End If
             End If
 

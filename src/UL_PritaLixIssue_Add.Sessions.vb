@@ -408,7 +408,7 @@ Partial Public Class UL_PritaLixIssue_Add
 
 #End Region
 #Region "DENOMINATION IMPLEMENTATION"
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
 
             Dim blnDenomExist As Boolean
@@ -425,8 +425,8 @@ Partial Public Class UL_PritaLixIssue_Add
             dsTxnDenom = New DataSet
             dsDenomDet = New DataSet
 
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tyesno_Yes And IsNothing(strDenom) = False Then
-                If strBOCtrl.GetXML <> "" Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tyesno_Yes And IsNothing(objDenom) = False Then
+                If objBOCtrl.GetXML <> "" Then
                     dsDenomDet = New DataSet
                     dsDenomDet.Tables.Add("Table")
                     With dsDenomDet.Tables(0).Columns
@@ -441,7 +441,7 @@ Partial Public Class UL_PritaLixIssue_Add
                         End With
                     End With
 
-                    dsTxnDenom = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsTxnDenom = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     For intRowCnt = 0 To dsTxnDenom.Tables(0).Rows.Count - 1
                         If dsDenomDet.Tables(0).Rows.Count > 0 Then
                             blnDenomExist = False
@@ -476,7 +476,7 @@ Partial Public Class UL_PritaLixIssue_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomDet)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomDet)
                 End If
             End If
         Catch Excep As Exception

@@ -391,7 +391,7 @@ Partial Public Class UL_Sales_Add
     ''' and GetXML is non-empty. Example: rows (USD 100), (EUR 50), (USD 25) give USD 125 and EUR
     ''' 50.
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim dsxml, DsDenom As DataSet
             Dim blnAmtInDiffCy As Boolean
@@ -401,9 +401,9 @@ Partial Public Class UL_Sales_Add
             dsxml = New DataSet
             DsDenom = New DataSet
 
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
 
-                If Not strBOCtrl.GetXML = "" Then
+                If Not objBOCtrl.GetXML = "" Then
 
                     DsDenom = New DataSet
                     DsDenom.Tables.Add("Table")
@@ -421,7 +421,7 @@ Partial Public Class UL_Sales_Add
                         .Add("TxnType", Type.GetType("System.String"))
                     End With
 
-                    dsxml = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsxml = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
 
                     For i = 0 To dsxml.Tables(0).Rows.Count - 1
                         If DsDenom.Tables(0).Rows.Count > 0 Then
@@ -467,7 +467,7 @@ Partial Public Class UL_Sales_Add
                         End If
                     Next
 
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DsDenom)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DsDenom)
 
                 End If
             End If

@@ -416,12 +416,12 @@ Partial Public Class UL_Selling_Add
     ''' are required, strDenom is given and GetXML is not empty; otherwise DenomDet is left as it
     ''' was. For example, rows (USD 100), (EUR 50), (USD 25) give USD 125 and EUR 50.
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim DsCalculated As DataSet = New DataSet()
             Dim Ds As DataSet = New DataSet()
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
-                If Not strBOCtrl.GetXML = "" Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
+                If Not objBOCtrl.GetXML = "" Then
                     Dim TmpRow As DataRow
                     Dim TmpCtr As Integer
                     Dim TmpCol As DataColumnCollection
@@ -441,7 +441,7 @@ Partial Public Class UL_Selling_Add
                         .Add("DenAmt", System.Type.GetType("System.String"))
                         .Add("TxnType", System.Type.GetType("System.String"))
                     End With
-                    DsCalculated = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    DsCalculated = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     For TempCtr = 0 To DsCalculated.Tables(0).Rows.Count - 1
                         If Ds.Tables(0).Rows.Count > 0 Then
                             blnFound = False
@@ -484,7 +484,7 @@ Partial Public Class UL_Selling_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(Ds)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(Ds)
                 End If
             End If
         Catch

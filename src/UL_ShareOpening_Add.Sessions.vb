@@ -364,7 +364,7 @@ Partial Public Class UL_ShareOpening_Add
     ''' the first row of that currency. For example, rows (INR,100), (USD,50), (INR,25) give INR 125
     ''' and USD 50. This runs only when denominations are required and strDenom is given.
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim blnAlreadyPresent As Boolean
             Dim intRowCtr As Integer
@@ -376,8 +376,8 @@ Partial Public Class UL_ShareOpening_Add
             Dim dsDenom As New DataSet
             Dim dsDenomComp As New DataSet
             Dim dcCol As DataColumnCollection
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(strDenom) Then
-                If strBOCtrl.GetXML <> "" Then
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.Yes And Not IsNothing(objDenom) Then
+                If objBOCtrl.GetXML <> "" Then
                     dsDenomComp = New DataSet
                     dsDenomComp.Tables.Add("Table")
                     dcCol = dsDenomComp.Tables(0).Columns
@@ -392,7 +392,7 @@ Partial Public Class UL_ShareOpening_Add
                         .Add("DenAmt", System.Type.GetType("System.String"))
                         .Add("TxnType", System.Type.GetType("System.String"))
                     End With
-                    dsDenom = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    dsDenom = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
 
                     For intRowCtr = 0 To dsDenom.Tables(0).Rows.Count - 1
                         If dsDenomComp.Tables(0).Rows.Count > 0 Then
@@ -434,7 +434,7 @@ Partial Public Class UL_ShareOpening_Add
                         End If
                     Next
                     ' DenomDet is written only when GetXML is non-empty.
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomComp)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsDenomComp)
                 End If
             End If
         Catch

@@ -319,15 +319,15 @@ Partial Public Class UL_ShareSales_Add
     ''' Option of the first row seen for that currency. For example, USD 100, EUR 50 and USD 25 give
     ''' USD 125 and EUR 50.
     ''' </summary>
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try
             Dim dsRtn As New DataSet
             Dim dsXML As New DataSet
             ' Nothing is built unless denominations are required, a CyDenom is passed and the
-            ' control returns XML. A call with Nothing for strDenom does no work.
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.YES And Not IsNothing(strDenom) Then
+            ' control returns XML. A call with Nothing for objDenom does no work.
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.YES And Not IsNothing(objDenom) Then
 
-                If strBOCtrl.GetXML <> "" Then
+                If objBOCtrl.GetXML <> "" Then
                     Dim DS1 As DataSet = New DataSet
                     DS1.Tables.Add("Table")
                     Dim dtColl As DataColumnCollection = DS1.Tables(0).Columns
@@ -343,7 +343,7 @@ Partial Public Class UL_ShareSales_Add
                         .Add("TxnType", Type.GetType("System.String"))
                     End With
                     Dim DS As DataSet
-                    DS = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")
+                    DS = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")
                     Dim I As Integer
                     Dim J As Integer
                     For I = 0 To DS.Tables(0).Rows.Count - 1
@@ -383,7 +383,7 @@ Partial Public Class UL_ShareSales_Add
                     Next
                     ' The DataSetName and TableName set above become the element names in the XML
                     ' stored on the CyDenom.
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DS1)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(DS1)
                 End If
             End If
 

@@ -480,7 +480,7 @@ Partial Class UL_Transfer_Add
     'Functionality 	: 	Form the Denomination XML to be Passed to the SetMethod of the Transaction BO
     'Arguments		:	strBOCtrl As TTBusnOptions, strDenom As CyDenom
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-    Private Function FnFormDenomXML(ByVal strBOCtrl As TTBusnOptions, Optional ByVal strDenom As CyDenom = Nothing)
+    Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Dim cntRows As Integer
         Dim cntColsdsCyUnq As Integer
         Dim isFound As Boolean
@@ -493,10 +493,10 @@ Partial Class UL_Transfer_Add
             Dim dsCyUnq As DataSet = New DataSet
 
             'Form the Denomination XML being the same here so as to send it to the respective Denomination BO.
-            If strBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tYes And Not IsNothing(strDenom) Then     'Checks wheather a Denomination XML is required
+            If objBOCtrl.IsDenomReq = TTBusnOptions.TTYesNo.tYes And Not IsNothing(objDenom) Then     'Checks wheather a Denomination XML is required
                 ' An empty GetXML also skips the build. A non-empty one must parse to at least one
                 ' table holding CyID, TxnAmount and Option columns.
-                If strBOCtrl.GetXML <> "" Then        'Condition to check if a proper Datset is Formed
+                If objBOCtrl.GetXML <> "" Then        'Condition to check if a proper Datset is Formed
                     dsCyUnq = New DataSet
 
                     dsCyUnq.Tables.Add("Table")
@@ -512,7 +512,7 @@ Partial Class UL_Transfer_Add
                         .Add("TxnType", Type.GetType("System.String"))
                     End With
 
-                    dsCol = objTdll.FnXMLToDS(strBOCtrl.GetXML, "")   'Fill the Dataset with the Data from the Transaction BO Get.
+                    dsCol = objTdll.FnXMLToDS(objBOCtrl.GetXML, "")   'Fill the Dataset with the Data from the Transaction BO Get.
 
                     cntRows = dsCol.Tables(0).Rows.Count - 1
                     ' Totals TxnAmount per CyID, in order of first appearance. For example, rows
@@ -565,7 +565,7 @@ Partial Class UL_Transfer_Add
                             Next
                         End If
                     Next
-                    strDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsCyUnq)
+                    objDenom.DenomDet = objTdll.FnXMLInAttrFrmt(dsCyUnq)
                 End If
             End If
         Catch
