@@ -21,15 +21,15 @@ Partial Public Class UL_AcctEnq_Add
             ' time of day, for example "...  14:05:09.1234567".
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            Dim dsMsg() As String
-            ' dsMsg(0) is returned to the caller and dsMsg(1) carries the reply XML, so the back
+            Dim arrRtnMsg() As String
+            ' arrRtnMsg(0) is returned to the caller and arrRtnMsg(1) carries the reply XML, so the back
             ' end must return at least two elements.
-            dsMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            arrRtnMsg = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The reply is parsed back into ColnEntVar and dsFlds before FnExecuteTask, because
             ' FnExecuteTask reads evTaskName from that parsed reply. Reversing the order would run
             ' the tasks of the previous round trip.
-            objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnDeleteValues = dsMsg(0)
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = arrRtnMsg(0)
             FnExecuteTask()
 
         Catch
@@ -469,9 +469,9 @@ Partial Public Class UL_AcctEnq_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            Dim dsMsg() As String
-            objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnExecuteValues = dsMsg(0)
+            Dim arrRtnMsg() As String
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnExecuteValues = arrRtnMsg(0)
             FnExecuteTask()
 
         Catch
@@ -483,9 +483,9 @@ Partial Public Class UL_AcctEnq_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            Dim dsMsg() As String
-            objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnPrintValues = dsMsg(0)
+            Dim arrRtnMsg() As String
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPrintValues = arrRtnMsg(0)
             FnExecuteTask()
 
         Catch
@@ -497,11 +497,11 @@ Partial Public Class UL_AcctEnq_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            Dim dsMsg() As String
+            Dim arrRtnMsg() As String
             ' blnAllowOverride travels as text here, so the back end receives "True" or "False".
-            dsMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, CStr(blnAllowOverride), False)
-            objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnUIEventRtnFuncs = dsMsg(0)
+            arrRtnMsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, CStr(blnAllowOverride), False)
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnUIEventRtnFuncs = arrRtnMsg(0)
             FnExecuteTask()
 
         Catch
@@ -512,12 +512,12 @@ Partial Public Class UL_AcctEnq_Add
         Try
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
-            Dim dsMsg() As String
+            Dim arrRtnMsg() As String
             ' Page init does not call FnAssignToDataset, so dsFlds goes out as it already stands
             ' rather than as the controls show it.
-            dsMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(dsMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnPageInitFuncs = dsMsg(0)
+            arrRtnMsg = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPageInitFuncs = arrRtnMsg(0)
             FnExecuteTask()
 
         Catch

@@ -391,15 +391,15 @@ Partial Public Class UL_AcctEnq_Add
     Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
         Try
             If Trim(HdnCtlName) <> "" Then
-                Dim strCtl As New DataSet
+                Dim dsCtl As New DataSet
                 Dim QCol As DataColumn
-                strCtl = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsCtl = objTdll.FnXMLToDS(HdnCtlName, "")
                 ' Every column of the first table becomes an element. A blank input returns "",
                 ' and input with no table throws.
-                For Each QCol In strCtl.Tables(0).Columns
+                For Each QCol In dsCtl.Tables(0).Columns
                     QCol.ColumnMapping = Data.MappingType.Element
                 Next
-                HdnCtlName = strCtl.Tables(0).DataSet.GetXml
+                HdnCtlName = dsCtl.Tables(0).DataSet.GetXml
             Else
                 HdnCtlName = ""
             End If

@@ -123,15 +123,15 @@ Partial Public Class UL_Asset_Add
     Private Function FnGetIt()
         Try
             Dim StrCollectVar As String
-            Dim ArrColMdlNameTagName As Collection
+            Dim ColGetIt As Collection
             Dim StrPgeQryStr As String = Request.Form("txtGetIt").ToUpper()
 
-            ArrColMdlNameTagName = New Collection
-            ArrColMdlNameTagName = objUIFunctions.FnGetItCommon(StrPgeQryStr, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(StrPgeQryStr, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             ' When the quick code does not resolve, the focus returns to the text box and nothing
             ' else changes.
-            If IsNothing(ArrColMdlNameTagName) Then 'When User entered Get it String is not available it returns empty collection
+            If IsNothing(ColGetIt) Then 'When User entered Get it String is not available it returns empty collection
                 SetFocus("txtGetIt")
                 Exit Function
             End If
@@ -139,42 +139,42 @@ Partial Public Class UL_Asset_Add
             Session("BtnTriggered") = "btnGetIt"
 
             ' -1 is the Visual Basic value of True.
-            If ArrColMdlNameTagName.Item("HasValues") = -1 Then
+            If ColGetIt.Item("HasValues") = -1 Then
 
                 ' The hidden field is briefly given the target screen's menu id, screen id, menu
                 ' path and rights, in the order FnRetPageHdnVal reads. It is put back at the end
                 ' so this page keeps its own values.
                 StrCollectVar = HdnPageQryStrVal.Value
                 '***Set the ReceiverModule, Screen Name And ResourceTagName in HdnRcvrMdleScrNameAndRsrceTagName control
-                HdnPageQryStrVal.Value = ArrColMdlNameTagName.Item("MnuId") + "|"
-                HdnPageQryStrVal.Value += ArrColMdlNameTagName.Item("ScreenId") + "|"
-                HdnPageQryStrVal.Value += ArrColMdlNameTagName.Item("MenuPath") + "|"
-                HdnPageQryStrVal.Value += ArrColMdlNameTagName.Item("AccessRights")
+                HdnPageQryStrVal.Value = ColGetIt.Item("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt.Item("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt.Item("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt.Item("AccessRights")
 
                 ' The target screen reads acronym, screen type, mode and key fields from this
                 ' session entry, joined by StrSeperator.
-                Session.Item(ArrColMdlNameTagName.Item("ScreenId") & "CALLED") = ArrColMdlNameTagName.Item("ScrAcronym") + StrSeperator
-                Session.Item(ArrColMdlNameTagName.Item("ScreenId") & "CALLED") += ArrColMdlNameTagName.Item("ScrType") + StrSeperator
-                Session.Item(ArrColMdlNameTagName.Item("ScreenId") & "CALLED") += ArrColMdlNameTagName.Item("Mode") + StrSeperator
-                Session.Item(ArrColMdlNameTagName.Item("ScreenId") & "CALLED") += ArrColMdlNameTagName.Item("KeyFields")
+                Session.Item(ColGetIt.Item("ScreenId") & "CALLED") = ColGetIt.Item("ScrAcronym") + StrSeperator
+                Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("ScrType") + StrSeperator
+                Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("Mode") + StrSeperator
+                Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("KeyFields")
 
                 '***Build the Parameters for Printing ToolBar Action
-                Session.Item(ArrColMdlNameTagName.Item("ScreenId") & "PrntTlBarAXN") = ArrColMdlNameTagName.Item("Mode")
+                Session.Item(ColGetIt.Item("ScreenId") & "PrntTlBarAXN") = ColGetIt.Item("Mode")
                 ' For "EV" and "N" screen types, PageType is emitted as a startup script that
                 ' opens a new window. In all other cases it is used as a redirect URL.
-                If ArrColMdlNameTagName.Item("SplitLength") > 1 Then
+                If ColGetIt.Item("SplitLength") > 1 Then
 
-                    Select Case UCase(ArrColMdlNameTagName.Item("ScrType"))
+                    Select Case UCase(ColGetIt.Item("ScrType"))
                         Case "EV"
                             Session.Item("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", ArrColMdlNameTagName.Item("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", ArrColMdlNameTagName.Item("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                         Case Else
-                            Response.Redirect(ArrColMdlNameTagName.Item("PageType"), False)
+                            Response.Redirect(ColGetIt.Item("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(ArrColMdlNameTagName.Item("PageType"), False)
+                    Response.Redirect(ColGetIt.Item("PageType"), False)
                 End If
                 ' This runs even after a redirect because Redirect is called with False.
                 HdnPageQryStrVal.Value = StrCollectVar

@@ -206,7 +206,7 @@ Partial Public Class UL_AssetsLiablities_Add
 
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
-            Dim sngVal As Boolean = False
+            Dim blnVal As Boolean = False
             ' The caption in xmlDoc is overwritten only when ResValue is non-empty and a matching
             ' PageCtlName exists. Only the first PageCtlCaption under it changes.
             If ResValue <> vbNullString Then
@@ -216,12 +216,12 @@ Partial Public Class UL_AssetsLiablities_Add
                     Dim xmlNdList As XmlNodeList = xmlNode.ParentNode.SelectNodes("PageCtlCaption")
                     If xmlNdList.Count > 0 Then
                         xmlNdList.Item(0).InnerText = ResValue
-                        sngVal = True
+                        blnVal = True
                     End If
                 End If
             End If
             ' Without an override the caption passed in is returned unchanged.
-            If sngVal = True Then Return ResValue Else Return strCaptn
+            If blnVal = True Then Return ResValue Else Return strCaptn
         Catch
             Throw
         End Try

@@ -25,8 +25,8 @@ Partial Public Class UL_AssetsLiablities_View
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
             Dim strMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim intCallPgMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim intCallPgACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strCallPgMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strCallPgACR As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F" 'Draft
@@ -54,9 +54,9 @@ Partial Public Class UL_AssetsLiablities_View
                             ' opened as a child. The query-string values come from the hidden
                             ' field positions read above: 4 is ACR, 1 is MID, 2 is SCR and 3 is
                             ' MPT.
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
 
                     Else
@@ -82,9 +82,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -100,9 +100,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -118,9 +118,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -139,7 +139,7 @@ Partial Public Class UL_AssetsLiablities_View
                         ' mode still has its tag and state updated, then falls through to
                         ' ProcBtnUp below.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                             ' Exit here skips the save at the end of the function. The same two
                             ' save calls have already run just above.
                             Exit Function
@@ -167,9 +167,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -186,9 +186,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -204,9 +204,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -222,9 +222,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         ' Unlike the other commands, Clear does not set the operation tag before
@@ -252,9 +252,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -270,9 +270,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -288,9 +288,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -307,9 +307,9 @@ Partial Public Class UL_AssetsLiablities_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & intCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & intCallPgMPT, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strCallPgACR & "&MID=" & strMenuId & "&SCR=" & strScrId & "&MPT=" & strCallPgMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

@@ -14,7 +14,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Try
             Dim ArrPgAct As String()
             Dim strredirecturl, strScrId As String
-            Dim strHasDetPage As Boolean = False
+            Dim blnHasDetPage As Boolean = False
             ViewState("FLAG") = "1"
             If HdnErrMsgvalue.Value = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
@@ -49,7 +49,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If HdnErrMsgvalue.Value = "N" Then
-                            strHasDetPage = True
+                            blnHasDetPage = True
                         Else
                             If blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -58,7 +58,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         End If
                     End If
                     FnRetriveFromDs()
-                    If strHasDetPage = True Then
+                    If blnHasDetPage = True Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then

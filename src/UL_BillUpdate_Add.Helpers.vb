@@ -86,45 +86,45 @@ Partial Public Class UL_BillUpdate_Add
     Private Function FnGetIt()
         Try
             Dim strGTVal As String = Request.Form("txtGetIt").ToUpper
-            Dim strItmColln As New Collection
+            Dim ColGetIt As New Collection
 
-            strItmColln = objUIFunctions.FnGetItCommon(strGTVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = objUIFunctions.FnGetItCommon(strGTVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
-            If IsNothing(strItmColln) Then
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
             Else
                 Session("BtnTriggered") = "btnGetIt"
 
-                If strItmColln.Item("HasValues") = -1 Then
+                If ColGetIt.Item("HasValues") = -1 Then
                     Dim StrMnuPath As String = HdnPageQryStrVal.Value
 
-                    HdnPageQryStrVal.Value = strItmColln.Item("MnuId") + "|"
-                    HdnPageQryStrVal.Value += strItmColln.Item("ScreenId") + "|"
-                    HdnPageQryStrVal.Value += strItmColln.Item("MenuPath") + "|"
-                    HdnPageQryStrVal.Value += strItmColln.Item("AccessRights")
+                    HdnPageQryStrVal.Value = ColGetIt.Item("MnuId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt.Item("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt.Item("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt.Item("AccessRights")
 
-                    Session.Item(strItmColln.Item("ScreenId") & "CALLED") = strItmColln.Item("ScrAcronym") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") = ColGetIt.Item("ScrAcronym") + StrSeperator
 
-                    Session.Item(strItmColln.Item("ScreenId") & "CALLED") += strItmColln.Item("ScrType") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("ScrType") + StrSeperator
 
-                    Session.Item(strItmColln.Item("ScreenId") & "CALLED") += strItmColln.Item("Mode") + StrSeperator
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("Mode") + StrSeperator
 
-                    Session.Item(strItmColln.Item("ScreenId") & "CALLED") += strItmColln.Item("KeyFields")
+                    Session.Item(ColGetIt.Item("ScreenId") & "CALLED") += ColGetIt.Item("KeyFields")
 
-                    Session(((strItmColln.Item("ScreenId")) & "PrntTlBarAXN")) = strItmColln.Item("Mode")
-                    If strItmColln.Item("SplitLength") > 1 Then
+                    Session(((ColGetIt.Item("ScreenId")) & "PrntTlBarAXN")) = ColGetIt.Item("Mode")
+                    If ColGetIt.Item("SplitLength") > 1 Then
 
-                        Select Case UCase(strItmColln.Item("ScrType"))
+                        Select Case UCase(ColGetIt.Item("ScrType"))
                             Case "EV"
                                 Session("evScrType") = "EV"
-                                RegisterStartupScript("OpenNewWindow", strItmColln.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                             Case "N"
-                                RegisterStartupScript("OpenNewWindow", strItmColln.Item("PageType"))
+                                RegisterStartupScript("OpenNewWindow", ColGetIt.Item("PageType"))
                             Case Else
-                                Response.Redirect(strItmColln.Item("PageType"), False)
+                                Response.Redirect(ColGetIt.Item("PageType"), False)
                         End Select
                     Else
-                        Response.Redirect(strItmColln.Item("PageType"), False)
+                        Response.Redirect(ColGetIt.Item("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = StrMnuPath
                 End If

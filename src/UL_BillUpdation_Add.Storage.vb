@@ -34,9 +34,9 @@ Partial Class UL_BillUpdation_Add
 
         Try
             Dim blnDoNotproceed As Boolean = False
-            Dim blnReMsg As String = HdnErrMsgvalue.Value
+            Dim strErrMsgVal As String = HdnErrMsgvalue.Value
 
-            If blnReMsg = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            If strErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -68,7 +68,7 @@ Partial Class UL_BillUpdation_Add
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
 
-                            If blnReMsg = "N" Then
+                            If strErrMsgVal = "N" Then
                                 'Checkbox is unchecked - In RE - No
                                 blnDoNotproceed = True
                             ElseIf blnHasChildPage Then

@@ -66,11 +66,11 @@ Partial Public Class UL_BranchDetl_Add
     End Sub
 
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
-        Dim blnStatus As Object
+        Dim objStatus As Object
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-            blnStatus = FnUIEventRtnFuncs("btnHidden", "ServerClick")
-            If blnStatus <> "-1" Then
+            objStatus = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            If objStatus <> "-1" Then
                 ViewState("IsFromEvent") = "True" & "#" & "btnHidden"
                 FnShowMsgPage((ToolTxt.Value.Trim), False)
                 FnGetOMTaskGroup(dsFlds)

@@ -338,21 +338,21 @@ Partial Public Class UL_Claim_Excess : Inherits System.Web.UI.Page
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Try
             Dim intLoopCnt As Integer
-            Dim StrCaptn As System.Xml.XmlNodeList
-            Dim StrPgCtlNm As System.Xml.XmlNode
+            Dim xmlCaptnNodes As System.Xml.XmlNodeList
+            Dim xmlPgCtlNm As System.Xml.XmlNode
             Dim StrPgCtlNmVal As String
             For intLoopCnt = 0 To DView.Count - 1
                 ' Mid is 1-based, so starting at the page name length + 2 drops the page name and
                 ' one separator character; with page "ABC", the name "ABC_txtX" gives "txtX".
                 StrPgCtlNmVal = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intLoopCnt).Item("Name"), StrOpenPageName.Length + 2) & "']/PageCtlName"
-                StrPgCtlNm = xmlDoc.SelectSingleNode(StrPgCtlNmVal)
+                xmlPgCtlNm = xmlDoc.SelectSingleNode(StrPgCtlNmVal)
 
-                If Not IsNothing(StrPgCtlNm) Then
-                    StrCaptn = StrPgCtlNm.ParentNode.SelectNodes("PageCtlCaption")
+                If Not IsNothing(xmlPgCtlNm) Then
+                    xmlCaptnNodes = xmlPgCtlNm.ParentNode.SelectNodes("PageCtlCaption")
                     ' Only the first PageCtlCaption node is set; a control with no caption node,
                     ' or no matching node, is left unchanged.
-                    If StrCaptn.Count > 0 Then
-                        StrCaptn.Item(0).InnerText = DView.Item(intLoopCnt).Item("Value")
+                    If xmlCaptnNodes.Count > 0 Then
+                        xmlCaptnNodes.Item(0).InnerText = DView.Item(intLoopCnt).Item("Value")
                     End If
                 End If
             Next

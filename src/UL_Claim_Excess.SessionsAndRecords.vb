@@ -168,19 +168,19 @@ Partial Public Class UL_Claim_Excess
             ' An empty ResValue equals Nothing in VB, so it also leaves the caption unchanged.
             If ResValue <> Nothing Then
                 Dim xmlNode As XmlNode
-                Dim strCaptnNodeColl As XmlNodeList
+                Dim xmlCaptnNodeColl As XmlNodeList
                 Dim strLngsNodeColl As XmlNodeList
                 Dim StrXpath As String
                 StrXpath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(StrXpath)
 
                 If Not IsNothing(xmlNode) Then
-                    strCaptnNodeColl = xmlNode.ParentNode.SelectNodes("PageCtlCaption")
-                    If strCaptnNodeColl.Count > 0 Then
+                    xmlCaptnNodeColl = xmlNode.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlCaptnNodeColl.Count > 0 Then
                         ' Changes the caption inside xmlDoc itself. ResValue is returned only when
                         ' a matching PageCtlName row with a caption exists; otherwise strCaptn
                         ' comes back.
-                        strCaptnNodeColl.Item(0).InnerText = ResValue
+                        xmlCaptnNodeColl.Item(0).InnerText = ResValue
                         blnFound = True
                     End If
                 End If

@@ -165,7 +165,7 @@ Partial Public Class UL_Claim_Excess
 
     Private Sub ProcBtnUp()
         Dim dsUp As New DataSet
-        Dim dsRowUp As DataRow
+        Dim drUp As DataRow
         Dim strRtnUrl As String
         Dim strFinUrl As String
         Dim strMenuType As String
@@ -176,21 +176,21 @@ Partial Public Class UL_Claim_Excess
             dsUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, _
                                             FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsUp.Tables.Count > 0 Then
-                dsRowUp = dsUp.Tables(0).Rows(0)
+                drUp = dsUp.Tables(0).Rows(0)
                 strHdnPageQrystringVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dsRowUp("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("AccessRights").Trim(), "String")
-                strRtnUrl = FnChkDBNull(dsRowUp("link").Trim(), "String")
-                strMenuType = FnChkDBNull(dsRowUp("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drUp("MId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("ScrId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("MenuPath").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("AccessRights").Trim(), "String")
+                strRtnUrl = FnChkDBNull(drUp("link").Trim(), "String")
+                strMenuType = FnChkDBNull(drUp("MnuType").Trim(), "String")
                 If strMenuType = "M" Then
                     strFinUrl = strRtnUrl
                 Else
                     strFinUrl = strRtnUrl + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strHdnPageQrystringVal
-                dsRowUp = Nothing
+                drUp = Nothing
                 BtnUpScript = "<SCRIPT language='javascript'>FnLinkUp('" + strFinUrl + "')</SCRIPT>"
                 Page.RegisterStartupScript("UpMenu", BtnUpScript)
             End If
@@ -200,7 +200,7 @@ Partial Public Class UL_Claim_Excess
     End Sub
     Private Sub ProcBtnClose()
         Dim dsUp As New DataSet
-        Dim dsRowUp As DataRow
+        Dim drUp As DataRow
         Dim strRtnUrl As String
         Dim strFinUrl As String
         Dim strMenuType As String
@@ -211,21 +211,21 @@ Partial Public Class UL_Claim_Excess
             dsUp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, _
                                             FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsUp.Tables.Count > 0 Then
-                dsRowUp = dsUp.Tables(0).Rows(0)
+                drUp = dsUp.Tables(0).Rows(0)
                 strHdnPageQrystringVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dsRowUp("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dsRowUp("AccessRights").Trim(), "String")
-                strRtnUrl = FnChkDBNull(dsRowUp("link").Trim(), "String")
-                strMenuType = FnChkDBNull(dsRowUp("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drUp("MId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("ScrId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("MenuPath").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUp("AccessRights").Trim(), "String")
+                strRtnUrl = FnChkDBNull(drUp("link").Trim(), "String")
+                strMenuType = FnChkDBNull(drUp("MnuType").Trim(), "String")
                 If strMenuType = "M" Then
                     strFinUrl = strRtnUrl
                 Else
                     strFinUrl = strRtnUrl + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strHdnPageQrystringVal
-                dsRowUp = Nothing
+                drUp = Nothing
                 BtnUpScript = "<SCRIPT language='javascript'>FnLinkUp('" + strFinUrl + "')</SCRIPT>"
                 Page.RegisterStartupScript("CloseMenu", BtnUpScript)
             End If

@@ -141,14 +141,14 @@ Partial Class UL_Claim_Reject
         End Try
     End Sub
     Private Sub ProcBtnUp()
-        Dim strUpMenuDs As DataSet
+        Dim dsUpMenu As DataSet
         Dim StrPgUpLnk, StrUpUrl, StrMnuUpType, strScript, strScrHdnVal As String
         Dim dRowup As DataRow
         Try
-            strUpMenuDs = New DataSet
-            strUpMenuDs = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If strUpMenuDs.Tables.Count > 0 Then
-                dRowup = strUpMenuDs.Tables(0).Rows(0)
+            dsUpMenu = New DataSet
+            dsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsUpMenu.Tables.Count > 0 Then
+                dRowup = dsUpMenu.Tables(0).Rows(0)
                 strScrHdnVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = CType(FnChkDBNull(dRowup("MId").Trim(), "String") + "|", String)
                 HdnPageQryStrVal.Value += CType(FnChkDBNull(dRowup("ScrId").Trim(), "String") + "|", String)
@@ -171,14 +171,14 @@ Partial Class UL_Claim_Reject
         End Try
     End Sub
     Private Sub ProcBtnClose()
-        Dim strTopMenuDs As DataSet
+        Dim dsTopMenu As DataSet
         Dim StrPgUpLnk, StrUpUrl, StrMnuUpType, strScript, strScrHdnVal As String
         Dim dRowup As DataRow
         Try
-            strTopMenuDs = New DataSet
-            strTopMenuDs = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If strTopMenuDs.Tables.Count > 0 Then
-                dRowup = strTopMenuDs.Tables(0).Rows(0)
+            dsTopMenu = New DataSet
+            dsTopMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            If dsTopMenu.Tables.Count > 0 Then
+                dRowup = dsTopMenu.Tables(0).Rows(0)
                 strScrHdnVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = CType(FnChkDBNull(dRowup("MId").Trim(), "String") + "|", String)
                 HdnPageQryStrVal.Value += CType(FnChkDBNull(dRowup("ScrId").Trim(), "String") + "|", String)

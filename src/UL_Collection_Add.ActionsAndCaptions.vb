@@ -481,7 +481,7 @@ Partial Public Class UL_Collection_Add
         Dim relation As DataRelation
         Dim tab, i As Integer
         Dim StrMID, XmlStr As String
-        Dim StrXml As New XmlDocument
+        Dim xmlMenuDoc As New XmlDocument
         Dim Str As DateTime
         Dim ddtime As TimeSpan
         Dim Dt As DateTime
@@ -550,8 +550,8 @@ Partial Public Class UL_Collection_Add
             ' The XML is loaded only if the call returned at least one table. Otherwise Xml2 keeps
             ' its current visibility.
             If Ds.Tables.Count > 0 Then
-                StrXml.LoadXml(XmlStr)
-                Xml2.Document = StrXml
+                xmlMenuDoc.LoadXml(XmlStr)
+                Xml2.Document = xmlMenuDoc
                 Xml2.Visible = True
             End If
         Catch

@@ -210,18 +210,18 @@ Partial Public Class UL_Collection_Add
         Dim StrRowHide As String
         Dim StrClrCtl As String
         Dim StrFocus As String
-        Dim dsRow As DataRow
+        Dim dRow As DataRow
         Try
             For i = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
-                dsRow = dsFlds.Tables("TBLOMTASK").Rows(i)
+                dRow = dsFlds.Tables("TBLOMTASK").Rows(i)
                 StrCtlID = ""
-                StrCtlID = Trim(FnChkDBNull(dsRow("CTLID"), "String"))
-                StrEnableVal = LCase(Trim(FnChkDBNull(dsRow("ENABLE"), "String")))
-                StrVisibleVal = LCase(Trim(FnChkDBNull(dsRow("VISIBLE"), "String")))
-                StrReadonlyVal = LCase(Trim(FnChkDBNull(dsRow("READONLY"), "String")))
-                StrRowHide = LCase(Trim(FnChkDBNull(dsRow("ROWHIDE"), "String")))
-                StrClrCtl = LCase(Trim(FnChkDBNull(dsRow("CLEARCTL"), "String")))
-                StrFocus = Trim(FnChkDBNull(dsRow("FOCUSTOCTRL"), "String"))
+                StrCtlID = Trim(FnChkDBNull(dRow("CTLID"), "String"))
+                StrEnableVal = LCase(Trim(FnChkDBNull(dRow("ENABLE"), "String")))
+                StrVisibleVal = LCase(Trim(FnChkDBNull(dRow("VISIBLE"), "String")))
+                StrReadonlyVal = LCase(Trim(FnChkDBNull(dRow("READONLY"), "String")))
+                StrRowHide = LCase(Trim(FnChkDBNull(dRow("ROWHIDE"), "String")))
+                StrClrCtl = LCase(Trim(FnChkDBNull(dRow("CLEARCTL"), "String")))
+                StrFocus = Trim(FnChkDBNull(dRow("FOCUSTOCTRL"), "String"))
 
                 ' Rows without a control ID are skipped entirely, including their focus target.
                 If Not StrCtlID = "" Then
@@ -233,7 +233,7 @@ Partial Public Class UL_Collection_Add
                     End If
                 End If
 
-                dsRow = Nothing
+                dRow = Nothing
             Next
             Return StrRVal
 

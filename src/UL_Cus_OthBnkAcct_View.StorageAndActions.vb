@@ -618,7 +618,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
         Dim StrPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim i As Integer
-            Dim strPageCtrl As XmlNodeList
+            Dim xmlCaptnNodes As XmlNodeList
             Dim ChldnodeSlctd As Xml.XmlNode
             Dim xNodTag As String
             ' Each row's control is matched to an XML node by PageCtlName. Only the first
@@ -628,9 +628,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                 ChldnodeSlctd = xmlDoc.SelectSingleNode(xNodTag)
                 ' Rows with no matching control in the XML are skipped.
                 If Not IsNothing(ChldnodeSlctd) Then
-                    strPageCtrl = ChldnodeSlctd.ParentNode.SelectNodes("PageCtlCaption")
-                    If strPageCtrl.Count > 0 Then
-                        strPageCtrl.Item(0).InnerText = DView(i)("Value")
+                    xmlCaptnNodes = ChldnodeSlctd.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlCaptnNodes.Count > 0 Then
+                        xmlCaptnNodes.Item(0).InnerText = DView(i)("Value")
                     End If
                 End If
             Next
