@@ -120,7 +120,7 @@ Partial Public Class UL_15GH_mst_Add
         Try
             Dim StrGetItText As String
             Dim GetUI As Collection
-            Dim ForwardMenuId As String
+            Dim StrOldPageQryStrVal As String
             StrGetItText = Request.Form("txtGetIt").ToUpper()
             GetUI = New Collection
             GetUI = objUIFunctions.FnGetItCommon(StrGetItText, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
@@ -130,7 +130,7 @@ Partial Public Class UL_15GH_mst_Add
             End If
             Session("BtnTriggered") = "btnGetIt"
             If GetUI.Item("HasValues") = -1 Then
-                ForwardMenuId = HdnPageQryStrVal.Value
+                StrOldPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = GetUI.Item("MnuId") + "|"
                 HdnPageQryStrVal.Value += GetUI.Item("ScreenId") + "|"
                 HdnPageQryStrVal.Value += GetUI.Item("MenuPath") + "|"
@@ -153,7 +153,7 @@ Partial Public Class UL_15GH_mst_Add
                 Else
                     Response.Redirect(GetUI.Item("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = ForwardMenuId
+                HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If
         Catch
             Throw

@@ -266,7 +266,7 @@ Partial Class UL_15GH_mst_Add
                 Dim drTemp As DataRow = dsTemp.Tables(0).Rows(0)
 
                 'C190609 Mandatory Movement Change
-                Dim strT As String = HdnPageQryStrVal.Value
+                Dim strHdnPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp("MenuPath").Trim, "String") + "|"
@@ -279,7 +279,7 @@ Partial Class UL_15GH_mst_Add
                 Else
                     strDtTLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strT
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
 
                 drTemp = Nothing
                 Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strDtTLink + "')</SCRIPT>"
@@ -301,7 +301,7 @@ Partial Class UL_15GH_mst_Add
             If dsTemp.Tables.Count > 0 Then
                 Dim drTemp As DataRow = dsTemp.Tables(0).Rows(0)
                 'C190609 Mandatory Movement Change
-                Dim strT As String = HdnPageQryStrVal.Value
+                Dim strHdnPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId").Trim, "String") + "|"
 
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId").Trim, "String") + "|"
@@ -315,7 +315,7 @@ Partial Class UL_15GH_mst_Add
                 Else
                     strDtTLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strT
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drTemp = Nothing
                 Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strDtTLink + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", clientScript)

@@ -344,8 +344,8 @@ Partial Public Class UL_AdvacateCreation_Add
             If dsUL.Tables.Count > 0 Then
                 Dim drUL As DataRow
                 drUL = dsUL.Tables(0).Rows(0)
-                Dim strParentData As String
-                strParentData = HdnPageQryStrVal.Value
+                Dim strHdnPageQryStrVal As String
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drUL("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drUL("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drUL("MenuPath").Trim, "String") + "|"
@@ -362,7 +362,7 @@ Partial Public Class UL_AdvacateCreation_Add
                     StrLinkUrl = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
-                HdnPageQryStrVal.Value = strParentData
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drUL = Nothing
                 Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", StrScript)
@@ -385,8 +385,8 @@ Partial Public Class UL_AdvacateCreation_Add
             If dsUL.Tables.Count > 0 Then
                 Dim drUL As DataRow
                 drUL = dsUL.Tables(0).Rows(0)
-                Dim strParentData As String
-                strParentData = HdnPageQryStrVal.Value
+                Dim strHdnPageQryStrVal As String
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drUL("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drUL("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drUL("MenuPath").Trim, "String") + "|"
@@ -402,7 +402,7 @@ Partial Public Class UL_AdvacateCreation_Add
                     StrLinkUrl = strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
-                HdnPageQryStrVal.Value = strParentData
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drUL = Nothing
                 Dim StrScript As String = "<SCRIPT language='javascript'>FnLinkUp('" & StrLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", StrScript)

@@ -103,7 +103,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
             End If
             Session("BtnTriggered") = "btnGetIt"
             If ColGetItAttribs("HasValues") = -1 Then
-                Dim strMenuPath As String = HdnPageQryStrVal.Value
+                Dim strOldPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = ColGetItAttribs("MnuId") + "|"
                 HdnPageQryStrVal.Value += ColGetItAttribs("ScreenId") + "|"
                 HdnPageQryStrVal.Value += ColGetItAttribs("MenuPath") + "|"
@@ -126,7 +126,7 @@ Partial Class UL_AdvacateCreation_Add : Inherits System.Web.UI.Page
                 Else
                     Response.Redirect(ColGetItAttribs("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strMenuPath
+                HdnPageQryStrVal.Value = strOldPageQryStrVal
             End If
         Catch ex As Exception
             Throw

@@ -25,37 +25,37 @@ Partial Public Class UL_AdvacateCreation_Add
 
     Private Function FnInitScrSessions()
         'var declaration
-        Dim strPrevPgSrlNo As String
+        Dim strPrevQryStr As String
         'end of var declaration
         Try
             ' Read the old hidden value before it is overwritten below, because every missing
             ' query-string part falls back to FnRetPageHdnVal of this earlier value at the same
             ' position.
-            strPrevPgSrlNo = HdnPageQryStrVal.Value
+            strPrevQryStr = HdnPageQryStrVal.Value
             If Not Request.QueryString("MID") = "" Then
                 ' Builds the hidden value as "MID|SCR|MPT|ACR". The last part has no trailing "|",
                 ' so there are always exactly four parts.
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevPgSrlNo, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevQryStr, 1) & "|"
             End If
 
             If Not Request.QueryString("SCR") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevPgSrlNo, 2) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 2) & "|"
             End If
 
             If Not Request.QueryString("MPT") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevPgSrlNo, 3) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 3) & "|"
             End If
 
             If Not Request.QueryString("ACR") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevPgSrlNo, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 4)
             End If
             ' HdnStrTag is changed only when the fourth part is non-empty; otherwise it keeps its
             ' posted value.

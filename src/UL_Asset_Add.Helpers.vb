@@ -122,7 +122,7 @@ Partial Public Class UL_Asset_Add
 
     Private Function FnGetIt()
         Try
-            Dim StrCollectVar As String
+            Dim StrOldPageQryStrVal As String
             Dim ColGetIt As Collection
             Dim StrPgeQryStr As String = Request.Form("txtGetIt").ToUpper()
 
@@ -144,7 +144,7 @@ Partial Public Class UL_Asset_Add
                 ' The hidden field is briefly given the target screen's menu id, screen id, menu
                 ' path and rights, in the order FnRetPageHdnVal reads. It is put back at the end
                 ' so this page keeps its own values.
-                StrCollectVar = HdnPageQryStrVal.Value
+                StrOldPageQryStrVal = HdnPageQryStrVal.Value
                 '***Set the ReceiverModule, Screen Name And ResourceTagName in HdnRcvrMdleScrNameAndRsrceTagName control
                 HdnPageQryStrVal.Value = ColGetIt.Item("MnuId") + "|"
                 HdnPageQryStrVal.Value += ColGetIt.Item("ScreenId") + "|"
@@ -177,7 +177,7 @@ Partial Public Class UL_Asset_Add
                     Response.Redirect(ColGetIt.Item("PageType"), False)
                 End If
                 ' This runs even after a redirect because Redirect is called with False.
-                HdnPageQryStrVal.Value = StrCollectVar
+                HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If
 
         Catch

@@ -22,33 +22,33 @@ Partial Public Class UL_Asset_Add
 
     Private Function FnInitScrSessions()
         Try
-            Dim EntScrLst As String
+            Dim strPrevQryStr As String
             ' The value is read before it is rebuilt below, so any key missing from the address
             ' keeps its earlier position from this stored copy.
-            EntScrLst = HdnPageQryStrVal.Value 'Function not used for each save trip.Changes only when the page is changed thru the parent page 
+            strPrevQryStr = HdnPageQryStrVal.Value 'Function not used for each save trip.Changes only when the page is changed thru the parent page 
             ' The hidden value always holds four '|'-separated positions in the order MID, SCR,
             ' MPT, ACR, and a non-empty query key wins over the stored position. For example
             ' MID=M1, SCR=S2, MPT=P3, ACR=A4 gives "M1|S2|P3|A4".
             If Not Request.QueryString("MID") = "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(EntScrLst, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevQryStr, 1) & "|"
             End If
             If Not Request.QueryString("SCR") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(EntScrLst, 2) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 2) & "|"
             End If
             If Not Request.QueryString("MPT") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(EntScrLst, 3) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 3) & "|"
             End If
 
             If Not Request.QueryString("ACR") = "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(EntScrLst, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 4)
             End If
 
             ' HdnStrTag is only overwritten when the ACR position is non-empty, so an empty one

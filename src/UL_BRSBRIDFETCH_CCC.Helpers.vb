@@ -95,7 +95,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Session("BtnTriggered") = "btnGetIt"
 
             If objGIValueDet("HasValues") = -1 Then
-                Dim tmpMenuUrL As String = HdnPageQryStrVal.Value
+                Dim StrOldPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = objGIValueDet("MnuId") + "|"
                 HdnPageQryStrVal.Value += objGIValueDet("ScreenId") + "|"
                 HdnPageQryStrVal.Value += objGIValueDet("MenuPath") + "|"
@@ -120,7 +120,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 Else
                     Response.Redirect(objGIValueDet("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = tmpMenuUrL
+                HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If
         Catch
             Throw

@@ -232,12 +232,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim strScript, strLink As String
         Dim strLinkUrl As String
         Dim strMnuType As String
-        Dim strSesValtemp As String
+        Dim strHdnPageQryStrVal As String
         Try
             dsTemp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsTemp.Tables.Count > 0 Then
                 drTemp = dsTemp.Tables(0).Rows(0)
-                strSesValtemp = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
@@ -253,7 +253,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + _
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strSesValtemp
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drTemp = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strScript)
@@ -268,12 +268,12 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim strScript, strLink As String
         Dim strLinkUrl As String
         Dim strMnuType As String
-        Dim strSesValtemp As String
+        Dim strHdnPageQryStrVal As String
         Try
             dsTemp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsTemp.Tables.Count > 0 Then
                 drTemp = dsTemp.Tables(0).Rows(0)
-                strSesValtemp = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
@@ -290,7 +290,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                     FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
-                HdnPageQryStrVal.Value = strSesValtemp
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drTemp = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strScript)

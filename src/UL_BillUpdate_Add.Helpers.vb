@@ -96,7 +96,7 @@ Partial Public Class UL_BillUpdate_Add
                 Session("BtnTriggered") = "btnGetIt"
 
                 If ColGetIt.Item("HasValues") = -1 Then
-                    Dim StrMnuPath As String = HdnPageQryStrVal.Value
+                    Dim StrOldPageQryStrVal As String = HdnPageQryStrVal.Value
 
                     HdnPageQryStrVal.Value = ColGetIt.Item("MnuId") + "|"
                     HdnPageQryStrVal.Value += ColGetIt.Item("ScreenId") + "|"
@@ -126,7 +126,7 @@ Partial Public Class UL_BillUpdate_Add
                     Else
                         Response.Redirect(ColGetIt.Item("PageType"), False)
                     End If
-                    HdnPageQryStrVal.Value = StrMnuPath
+                    HdnPageQryStrVal.Value = StrOldPageQryStrVal
                 End If
 
 

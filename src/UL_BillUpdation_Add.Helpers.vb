@@ -120,7 +120,7 @@ Partial Public Class UL_BillUpdation_Add
         Try
             ' The form must post txtGetIt; without that field ToUpper fails.
             Dim FGTextValue As String = Request.Form("txtGetIt").ToUpper
-            Dim StrGtMnuId As String
+            Dim StrOldPageQryStrVal As String
             Dim GtItRtnval As Collection = New Collection
             GtItRtnval = objUIFunctions.FnGetItCommon(FGTextValue, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' Nothing from the lookup means there is no screen to open. Focus returns to the box
@@ -133,7 +133,7 @@ Partial Public Class UL_BillUpdation_Add
             Session("BtnTriggered") = "btnGetIt"
 
             If GtItRtnval("HasValues") = -1 Then
-                StrGtMnuId = HdnPageQryStrVal.Value
+                StrOldPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = GtItRtnval("MnuId") + "|"
                 HdnPageQryStrVal.Value += GtItRtnval("ScreenId") + "|"
                 HdnPageQryStrVal.Value += GtItRtnval("MenuPath") + "|"
@@ -161,7 +161,7 @@ Partial Public Class UL_BillUpdation_Add
                 Else
                     Response.Redirect(GtItRtnval("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = StrGtMnuId
+                HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If
 
 

@@ -393,7 +393,7 @@ Partial Public Class UL_BranchDetl_Add
 
     Private Sub ProcBtnUp()
 
-        Dim strStartTime As String
+        Dim strHdnPageQryStrVal As String
 
         Dim dsNode As DataSet
 
@@ -409,7 +409,7 @@ Partial Public Class UL_BranchDetl_Add
 
             If dsNode.Tables.Count > 0 Then
                 With dsNode.Tables(0).Rows(0)
-                    strStartTime = HdnPageQryStrVal.Value
+                    strHdnPageQryStrVal = HdnPageQryStrVal.Value
                     'Recreate the Page Header Values
                     HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
@@ -428,7 +428,7 @@ Partial Public Class UL_BranchDetl_Add
                         strFinalLink = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
                     'Restore the original Header Value
-                    HdnPageQryStrVal.Value = strStartTime
+                    HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 End With
 
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strFinalLink & "')</SCRIPT>"

@@ -20,7 +20,7 @@ Partial Public Class UL_BranchDetl_Add
         Dim streToBeExecute As String
         Dim MnuTyp As String
         Dim Getlnkurl As String
-        Dim strMCASid As String
+        Dim strHdnPageQryStrVal As String
         Try
             dsTopMenu = New DataSet
             'fetching the top menu page details i.e list of search menus/CONTROL PANEL which is open when a Search menu is clicked
@@ -32,7 +32,7 @@ Partial Public Class UL_BranchDetl_Add
                 ' row.
                 drTopMenu = dsTopMenu.Tables(0).Rows(0)
 
-                strMCASid = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 'build querstring value
                 'Moduleid - menuid
                 'Screenid - current screen id
@@ -56,7 +56,7 @@ Partial Public Class UL_BranchDetl_Add
                 ' link. Every session key and header field on this page reads position 2 of this
                 ' value, so skipping the restore would move this page onto the top menu's screen
                 ' id.
-                HdnPageQryStrVal.Value = strMCASid
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drTopMenu = Nothing
                 'fnlinkup takes care of closing tool tab in ctrl panel(master menu) i.e the child window is closed
                 streToBeExecute = "<SCRIPT language='javascript'>FnLinkUp('" & System.Web.HttpUtility.JavaScriptStringEncode(Getlnkurl) & "')</SCRIPT>"

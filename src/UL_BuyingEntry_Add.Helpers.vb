@@ -81,7 +81,7 @@ Partial Public Class UL_BuyingEntry_Add
     End Function
     Private Function FnGetIt()
         Try
-            Dim StrItemSes, StrGetIt As String
+            Dim StrOldPageQryStrVal, StrGetIt As String
             Dim ColItemDtl As New Collection
             StrGetIt = Request.Form("txtGetIt").ToUpper
             ColItemDtl = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
@@ -91,7 +91,7 @@ Partial Public Class UL_BuyingEntry_Add
             End If
             Session("BtnTriggered") = "btnGetIt"
             If ColItemDtl("HasValues") = -1 Then
-                StrItemSes = HdnPageQryStrVal.Value
+                StrOldPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = ColItemDtl("MnuId") + "|"
                 HdnPageQryStrVal.Value += ColItemDtl("ScreenId") + "|"
                 HdnPageQryStrVal.Value += ColItemDtl("MenuPath") + "|"
@@ -114,7 +114,7 @@ Partial Public Class UL_BuyingEntry_Add
                 Else
                     Response.Redirect(ColItemDtl("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = StrItemSes
+                HdnPageQryStrVal.Value = StrOldPageQryStrVal
             End If
         Catch
             Throw

@@ -136,13 +136,13 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
     Private Sub ProcBtnUp()
         Dim ds As New System.Data.DataSet
-        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrOldLink As String
+        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrHdnPageQryStrVal As String
         Try
             ds = ObjOmMgr.FnGetUpMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
                 Dim dr As DataRow
                 dr = ds.Tables(0).Rows(0)
-                StrOldLink = HdnPageQryStrVal.Value
+                StrHdnPageQryStrVal = HdnPageQryStrVal.Value
                 'Adding MenuId
                 HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
                 'Adding ScreenId
@@ -159,7 +159,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                     strLinkUrl = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
 
                 End If
-                HdnPageQryStrVal.Value = StrOldLink
+                HdnPageQryStrVal.Value = StrHdnPageQryStrVal
                 dr = Nothing
                 strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strTmp)
@@ -175,13 +175,13 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
     Private Sub ProcBtnClose()
         Dim ds As New System.Data.DataSet
-        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrOldLink As String
+        Dim strVrtDir, strLinkUrl, StrMnuType, strTmp, StrHdnPageQryStrVal As String
         Try
             ds = ObjOmMgr.FnGetTopMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
                 Dim dr As DataRow
                 dr = ds.Tables(0).Rows(0)
-                StrOldLink = HdnPageQryStrVal.Value
+                StrHdnPageQryStrVal = HdnPageQryStrVal.Value
                 'Adding MenuId
                 HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
                 'Adding ScreenId
@@ -197,7 +197,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                 Else
                     strLinkUrl = strVrtDir + "?ACR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = StrOldLink
+                HdnPageQryStrVal.Value = StrHdnPageQryStrVal
                 dr = Nothing
                 strTmp = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strTmp)

@@ -145,8 +145,8 @@ Partial Public Class UL_Claim_Replinish
             End If
             Session("BtnTriggered") = "btnGetIt"
             If colMenu("HasValues") = -1 Then
-                Dim strPath As String
-                strPath = HdnPageQryStrVal.Value
+                Dim strOldPageQryStrVal As String
+                strOldPageQryStrVal = HdnPageQryStrVal.Value
                 'Save Menu Id,ScreenId and MenuPath
                 HdnPageQryStrVal.Value = colMenu("MnuId") + "|"
                 HdnPageQryStrVal.Value += colMenu("ScreenId") + "|"
@@ -173,7 +173,7 @@ Partial Public Class UL_Claim_Replinish
                 Else
                     Response.Redirect(colMenu("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strPath
+                HdnPageQryStrVal.Value = strOldPageQryStrVal
             End If
         Catch
             Throw
@@ -410,29 +410,29 @@ Partial Public Class UL_Claim_Replinish
 
     Private Function FnInitScrSessions()
         Try
-            Dim strTmpPath As String
-            strTmpPath = HdnPageQryStrVal.Value
+            Dim strPrevQryStr As String
+            strPrevQryStr = HdnPageQryStrVal.Value
 
             'Save Menu Id,ScreenId and MenuPath
             If Not Request.QueryString("MID") = "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") + "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(strTmpPath, 1) + "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevQryStr, 1) + "|"
             End If
             If Not Request.QueryString("SCR") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("SCR") + "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strTmpPath, 2) + "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strPrevQryStr, 2) + "|"
             End If
             If Not Request.QueryString("MPT") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("MPT") + "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strTmpPath, 3) + "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strPrevQryStr, 3) + "|"
             End If
             If Not Request.QueryString("ACR") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strTmpPath, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value + FnRetPageHdnVal(strPrevQryStr, 4)
             End If
 
             If Not FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) = "" Then

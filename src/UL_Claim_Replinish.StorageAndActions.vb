@@ -125,13 +125,13 @@ Partial Public Class UL_Claim_Replinish
 
     Private Sub ProcBtnUp()
         Dim ds As New DataSet, dr As DataRow
-        Dim strURL, strURL1, mnuType, strHrefStr, strChildVal As String
+        Dim strURL, strURL1, mnuType, strHrefStr, strHdnPageQryStrVal As String
         Try
             ds = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
                 dr = ds.Tables(0).Rows(0)
                 'Below code to replace previous menu's det that are stored in URL
-                strChildVal = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") + "|"
@@ -144,7 +144,7 @@ Partial Public Class UL_Claim_Replinish
                 Else
                     strURL1 = strURL & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strChildVal
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 dr = Nothing
                 strHrefStr = "<SCRIPT language='javascript'>FnLinkUp('" & strURL1 & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strHrefStr)
@@ -155,13 +155,13 @@ Partial Public Class UL_Claim_Replinish
     End Sub
     Private Sub ProcBtnClose()
         Dim ds As New DataSet, dr As DataRow
-        Dim strURL, strURL1, mnuType, strHrefStr, strChildVal As String
+        Dim strURL, strURL1, mnuType, strHrefStr, strHdnPageQryStrVal As String
         Try
             ds = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 Then
                 dr = ds.Tables(0).Rows(0)
                 'Below code to replace previous menu's det that are stored in URL
-                strChildVal = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") + "|"
@@ -174,7 +174,7 @@ Partial Public Class UL_Claim_Replinish
                 Else
                     strURL1 = strURL & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strChildVal
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 dr = Nothing
                 strHrefStr = "<SCRIPT language='javascript'>FnLinkUp('" & strURL1 & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strHrefStr)

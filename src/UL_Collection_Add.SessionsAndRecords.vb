@@ -42,34 +42,34 @@ Partial Public Class UL_Collection_Add
     ''' without query parameters keeps the earlier parts.
     ''' </summary>
     Private Function FnInitScrSessions()
-        Dim ScreenName As String
+        Dim strPrevQryStr As String
         Try
             ' Read before the hidden field is overwritten below, because every fallback reads from
             ' this old copy.
-            ScreenName = HdnPageQryStrVal.Value
+            strPrevQryStr = HdnPageQryStrVal.Value
 
             If Not (Request.QueryString("MID") = "") Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(ScreenName, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevQryStr, 1) & "|"
             End If
 
             If Not (Request.QueryString("SCR") = "") Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(ScreenName, 2) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 2) & "|"
             End If
 
             If Not (Request.QueryString("MPT") = "") Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(ScreenName, 3) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 3) & "|"
             End If
 
             If Not (Request.QueryString("ACR") = "") Then
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(ScreenName, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevQryStr, 4)
             End If
 
             ' HdnStrTag keeps its previous value when the fourth part is empty.

@@ -116,7 +116,7 @@ Partial Public Class UL_CrDetail_Add
 
             Dim StrVal As String
             Dim Coll As Collection
-            Dim StrMnuIds As String
+            Dim StrOldPageQryStrVal As String
             StrVal = Request.Form("txtGetIt").ToUpper
             Coll = New Collection
             Coll = objUIFunctions.FnGetItCommon(StrVal, FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
@@ -130,7 +130,7 @@ Partial Public Class UL_CrDetail_Add
                 ' -1 is the value VB gives True when it is stored as a number.
                 If Coll.Item("HasValues") = -1 Then
 
-                    StrMnuIds = Me.HdnPageQryStrVal.Value
+                    StrOldPageQryStrVal = Me.HdnPageQryStrVal.Value
                     ' The target screen's values briefly replace this page's values, in the same
                     ' order FnRetPageHdnVal reads them.
                     Me.HdnPageQryStrVal.Value = Coll.Item("MnuId") + "|"
@@ -166,7 +166,7 @@ Partial Public Class UL_CrDetail_Add
                     ' Restores this page's own menu and screen values after the hand-off.
                     ' Redirect(..., False) does not end the request, so the page still renders and
                     ' posts back with this field.
-                    Me.HdnPageQryStrVal.Value = StrMnuIds
+                    Me.HdnPageQryStrVal.Value = StrOldPageQryStrVal
                 End If
             End If
 

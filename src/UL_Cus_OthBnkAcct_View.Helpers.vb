@@ -120,7 +120,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                 ' The hidden field is switched to the target screen's context while its session
                 ' entries are set, then restored below. Redirect with False lets this page keep
                 ' running, so the restore still happens.
-                Dim strOrgParentRefPath As String = HdnPageQryStrVal.Value
+                Dim strOldPageQryStrVal As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = MnuDet("MnuId") + "|"
                 HdnPageQryStrVal.Value += MnuDet("ScreenId") + "|"
                 HdnPageQryStrVal.Value += MnuDet("MenuPath") + "|"
@@ -147,7 +147,7 @@ Partial Public Class UL_Cus_OthBnkAcct_View
                 Else
                     Response.Redirect(MnuDet("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strOrgParentRefPath
+                HdnPageQryStrVal.Value = strOldPageQryStrVal
             End If
         Catch
             Throw

@@ -91,7 +91,7 @@ Partial Public Class UL_CustomerMaster_Add
         Try
             Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
             Dim objXmlVrbls As New Collection
-            Dim strPageHdnUrl As String
+            Dim strOldPageQryStrVal As String
 
             objXmlVrbls = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
 
@@ -100,7 +100,7 @@ Partial Public Class UL_CustomerMaster_Add
             Else
                 Session("BtnTriggered") = "btnGetIt"
                 If objXmlVrbls("HasValues") = -1 Then
-                    strPageHdnUrl = HdnPageQryStrVal.Value
+                    strOldPageQryStrVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = objXmlVrbls("MnuId") + "|"
                     HdnPageQryStrVal.Value += objXmlVrbls("ScreenId") + "|"
                     HdnPageQryStrVal.Value += objXmlVrbls("MenuPath") + "|"
@@ -123,7 +123,7 @@ Partial Public Class UL_CustomerMaster_Add
                     Else
                         Response.Redirect(objXmlVrbls("PageType"), False)
                     End If
-                    HdnPageQryStrVal.Value = strPageHdnUrl
+                    HdnPageQryStrVal.Value = strOldPageQryStrVal
                 End If
             End If
         Catch

@@ -18,7 +18,7 @@ Partial Public Class UL_CustomerMaster_Add
 
 
     Private Sub ProcBtnUp()
-        Dim strScript, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
+        Dim strScript, strChildMenuLink, strModule, strLinkUp, strHdnPageQryStrVal As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -34,7 +34,7 @@ Partial Public Class UL_CustomerMaster_Add
                 ' The current pipe-delimited value (menu id|screen id|menu path|access rights) is
                 ' kept here because the next lines overwrite the field with the parent menu's
                 ' values so FnRetPageHdnVal can read them for the link.
-                strPreMenuLink = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drMenu("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("MenuPath").Trim, "String") + "|"
@@ -51,7 +51,7 @@ Partial Public Class UL_CustomerMaster_Add
                 End If
                 ' Restores this page's own value, so later session keys and menu lookups still use
                 ' this screen's ids and not the parent's.
-                HdnPageQryStrVal.Value = strPreMenuLink
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drMenu = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
                 ' A startup script registered under the same key twice in one request keeps only
@@ -63,7 +63,7 @@ Partial Public Class UL_CustomerMaster_Add
         End Try
     End Sub
     Private Sub ProcBtnClose()
-        Dim strScript, strChildMenuLink, strModule, strLinkUp, strPreMenuLink As String
+        Dim strScript, strChildMenuLink, strModule, strLinkUp, strHdnPageQryStrVal As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -71,7 +71,7 @@ Partial Public Class UL_CustomerMaster_Add
             dsMenuDtL = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsMenuDtL.Tables.Count > 0 Then
                 drMenu = dsMenuDtL.Tables(0).Rows(0)
-                strPreMenuLink = HdnPageQryStrVal.Value
+                strHdnPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drMenu("MId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("ScrId").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("MenuPath").Trim, "String") + "|"
@@ -84,7 +84,7 @@ Partial Public Class UL_CustomerMaster_Add
                 Else
                     strLinkUp = strChildMenuLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strPreMenuLink
+                HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drMenu = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUp & "')</SCRIPT>"
                 ' Same as ProcBtnUp, but it asks for the top menu and registers under its own key.
