@@ -39,8 +39,8 @@ Partial Class UL_15GH_mst_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
             Dim blnAfterUsrMsg As Boolean = False
-            Dim strAfePost As String = HdnErrMsgvalue.Value
-            If strAfePost = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            Dim strErrMsgVal As String = HdnErrMsgvalue.Value
+            If strErrMsgVal = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -73,7 +73,7 @@ Partial Class UL_15GH_mst_Add
                 If Me.ViewState("IsFromEvent") <> "True" Then 'from event = true means after successfull junk
                     'c100713-Modifed below condition
                     If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then 'CheerAdd & Process Msg
-                        If strAfePost = "N" Then
+                        If strErrMsgVal = "N" Then
                             blnAfterUsrMsg = True
                         Else
                             If blnHasChildPage = True Then

@@ -411,11 +411,11 @@ Partial Public Class UL_BuyingEntry_View
             'Following variables support ReleaseNo based invoking.
 
             Dim blnRelBasedCallback As Boolean = False
-            Dim strPageStatus As String = HdnErrMsgvalue.Value
+            Dim strErrMsgVal As String = HdnErrMsgvalue.Value
 
             ' "Y" with a BRExceptions message allows an override. The earlier toolbar action is
             ' run again with blnAllowOverride set.
-            If strPageStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            If strErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
 
                 Me.blnAllowOverride = True
 
@@ -461,7 +461,7 @@ Partial Public Class UL_BuyingEntry_View
                     ' with child pages keeps its operation tag and goes back to "M".
                     If Me.ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
-                            If strPageStatus = "N" Then
+                            If strErrMsgVal = "N" Then
                                 blnRelBasedCallback = True
                             ElseIf blnHasChildPage Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")

@@ -461,17 +461,17 @@ Partial Public Class UL_CCRPritaLixIssue_Add
 
         Dim strTempPageId As String
         Dim blnCancelPBActn As Boolean
-        Dim StrPBTaskStatus As String
+        Dim StrErrMsgVal As String
         Dim strArgs() As String
 
         Try
             blnCancelPBActn = False
-            StrPBTaskStatus = HdnErrMsgvalue.Value 'error meesage value from the user
+            StrErrMsgVal = HdnErrMsgvalue.Value 'error meesage value from the user
 
             ' Overriding applies only when the user answered "Y" and the returned message is of
             ' the BRExceptions type. The previous operation tag is restored and the toolbar action
             ' is run again with blnAllowOverride set.
-            If StrPBTaskStatus = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False) 'Operation tag
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -527,7 +527,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add
                         ' With the cancel toolbar action and a Process-type message, "N" cancels
                         ' the action. Otherwise, on a page that has child pages, the operation tag
                         ' is kept and the previous action becomes "M".
-                        If StrPBTaskStatus = "N" Then
+                        If StrErrMsgVal = "N" Then
                             blnCancelPBActn = True
                         ElseIf blnHasChildPage Then
                             ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")

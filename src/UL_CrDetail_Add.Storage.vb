@@ -19,11 +19,11 @@ Partial Public Class UL_CrDetail_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
             Dim blnAsk As Boolean
-            Dim StrYes As String
+            Dim StrErrMsgVal As String
             Dim arrHdnScrSeq() As String
             blnAsk = False 'To Trigger the btn cmd click from Account No Event,only if User choose 'Yes'
-            StrYes = HdnErrMsgvalue.Value
-            If StrYes = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            StrErrMsgVal = HdnErrMsgvalue.Value
+            If StrErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -56,7 +56,7 @@ Partial Public Class UL_CrDetail_Add
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
-                            If StrYes = "N" Then
+                            If StrErrMsgVal = "N" Then
                                 blnAsk = True
                             Else
                                 If blnHasChildPage Then
