@@ -124,10 +124,10 @@ Partial Public Class UL_Asset_Add
         Try
             Dim StrOldPageQryStrVal As String
             Dim ColGetIt As Collection
-            Dim StrPgeQryStr As String = Request.Form("txtGetIt").ToUpper()
+            Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper()
 
             ColGetIt = New Collection
-            ColGetIt = objUIFunctions.FnGetItCommon(StrPgeQryStr, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             ' When the quick code does not resolve, the focus returns to the text box and nothing
             ' else changes.
