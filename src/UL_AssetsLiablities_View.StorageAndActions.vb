@@ -138,7 +138,7 @@ Partial Class UL_AssetsLiablities_View
             DSPrevMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DSPrevMenu.Tables.Count > 0 Then
                 Dim drDSPrevMenu As DataRow
-                Dim strLnk, strLnk1, strTemp, strTemp1, strFnCall As String
+                Dim strLnk, strLnk1, strTemp, strMnuType, strFnCall As String
                 drDSPrevMenu = DSPrevMenu.Tables(0).Rows(0)
                 strTemp = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drDSPrevMenu("MId").Trim(), "String") + "|"
@@ -146,8 +146,8 @@ Partial Class UL_AssetsLiablities_View
                 HdnPageQryStrVal.Value += FnChkDBNull(drDSPrevMenu("MenuPath").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDSPrevMenu("AccessRights").Trim(), "String")
                 strLnk = FnChkDBNull(drDSPrevMenu("link").Trim(), "String")
-                strTemp1 = FnChkDBNull(drDSPrevMenu("MnuType").Trim(), "String")
-                If strTemp1 = "M" Then
+                strMnuType = FnChkDBNull(drDSPrevMenu("MnuType").Trim(), "String")
+                If strMnuType = "M" Then
                     strLnk1 = strLnk
                 Else
                     strLnk1 = strLnk + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
@@ -169,7 +169,7 @@ Partial Class UL_AssetsLiablities_View
             DSPrevMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DSPrevMenu.Tables.Count > 0 Then
                 Dim drDSPrevMenu As DataRow
-                Dim strLnk, strLnk1, strTemp, strTemp1, strFnCall As String
+                Dim strLnk, strLnk1, strTemp, strMnuType, strFnCall As String
                 drDSPrevMenu = DSPrevMenu.Tables(0).Rows(0)
                 strTemp = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drDSPrevMenu("MId").Trim(), "String") + "|"
@@ -177,8 +177,8 @@ Partial Class UL_AssetsLiablities_View
                 HdnPageQryStrVal.Value += FnChkDBNull(drDSPrevMenu("MenuPath").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drDSPrevMenu("AccessRights").Trim(), "String")
                 strLnk = FnChkDBNull(drDSPrevMenu("link").Trim(), "String")
-                strTemp1 = FnChkDBNull(drDSPrevMenu("MnuType").Trim(), "String")
-                If strTemp1 = "M" Then
+                strMnuType = FnChkDBNull(drDSPrevMenu("MnuType").Trim(), "String")
+                If strMnuType = "M" Then
                     strLnk1 = strLnk
                 Else
                     strLnk1 = strLnk + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)

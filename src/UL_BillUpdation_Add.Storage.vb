@@ -289,7 +289,7 @@ Partial Class UL_BillUpdation_Add
         Dim dtrow As DataRow
         Dim strurlLink As String
         Dim StrhyprLink As String
-        Dim strvalue As String
+        Dim strMnuType As String
         Dim strScript As String
         Dim StrPrevPageQryStr As String
 
@@ -309,9 +309,9 @@ Partial Class UL_BillUpdation_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow.Item("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow.Item("AccessRights").Trim, "String")
                 strurlLink = FnChkDBNull(dtrow.Item("link").Trim, "String")
-                strvalue = FnChkDBNull(dtrow.Item("MnuType").Trim, "String")
+                strMnuType = FnChkDBNull(dtrow.Item("MnuType").Trim, "String")
 
-                If strvalue = "M" Then
+                If strMnuType = "M" Then
                     StrhyprLink = strurlLink
                 Else
                     StrhyprLink = strurlLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
@@ -334,7 +334,7 @@ Partial Class UL_BillUpdation_Add
         Dim dtrow As DataRow
         Dim strurlLink As String
         Dim StrhyprLink As String
-        Dim strvalue As String
+        Dim strMnuType As String
         Dim strScript As String
         Dim StrPrevPageQryStr As String
 
@@ -354,9 +354,9 @@ Partial Class UL_BillUpdation_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow.Item("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dtrow.Item("AccessRights").Trim, "String")
                 strurlLink = FnChkDBNull(dtrow.Item("link").Trim, "String")
-                strvalue = FnChkDBNull(dtrow.Item("MnuType").Trim, "String")
+                strMnuType = FnChkDBNull(dtrow.Item("MnuType").Trim, "String")
 
-                If strvalue = "M" Then
+                If strMnuType = "M" Then
                     StrhyprLink = strurlLink
                 Else
                     StrhyprLink = strurlLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)

@@ -443,7 +443,7 @@ Partial Public Class UL_CDSCRecon
         Dim DsUp As DataSet
         Dim StrLinkUp As String
         Dim StrRedir As String
-        Dim strscrid As String
+        Dim strMnuType As String
         Dim StrScript As String
         Dim StrTmpHdVal As String
 
@@ -466,9 +466,9 @@ Partial Public Class UL_CDSCRecon
                 HdnPageQryStrVal.Value += FnChkDBNull(dr.Item("MenuPath").Trim, "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(dr.Item("AccessRights").Trim, "String")
                 StrLinkUp = FnChkDBNull(dr.Item("link").Trim, "String")
-                strscrid = FnChkDBNull(dr.Item("MnuType").Trim, "String")
+                strMnuType = FnChkDBNull(dr.Item("MnuType").Trim, "String")
 
-                If strscrid = "M" Then
+                If strMnuType = "M" Then
                     StrRedir = StrLinkUp
                 Else
                     tmpstr = {StrLinkUp, "?ACR=", FnRetPageHdnVal(HdnPageQryStrVal.Value, 4), "&MID=", FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "&SCR=", FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), "&MPT=", FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)}

@@ -18,7 +18,7 @@ Partial Public Class UL_CustomerMaster_Add
 
 
     Private Sub ProcBtnUp()
-        Dim strScript, strChildMenuLink, strModule, strLinkUp, strHdnPageQryStrVal As String
+        Dim strScript, strChildMenuLink, strMnuType, strLinkUp, strHdnPageQryStrVal As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -41,8 +41,8 @@ Partial Public Class UL_CustomerMaster_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("AccessRights").Trim, "String")
 
                 strChildMenuLink = FnChkDBNull(drMenu("link").Trim, "String")
-                strModule = FnChkDBNull(drMenu("MnuType").Trim, "String")
-                If strModule = "M" Then
+                strMnuType = FnChkDBNull(drMenu("MnuType").Trim, "String")
+                If strMnuType = "M" Then
                     strLinkUp = strChildMenuLink
                 Else
                     ' Non-module links carry the parent's fields as query values. For example,
@@ -63,7 +63,7 @@ Partial Public Class UL_CustomerMaster_Add
         End Try
     End Sub
     Private Sub ProcBtnClose()
-        Dim strScript, strChildMenuLink, strModule, strLinkUp, strHdnPageQryStrVal As String
+        Dim strScript, strChildMenuLink, strMnuType, strLinkUp, strHdnPageQryStrVal As String
         Dim dsMenuDtL As DataSet
         Dim drMenu As DataRow
         Try
@@ -78,8 +78,8 @@ Partial Public Class UL_CustomerMaster_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drMenu("AccessRights").Trim, "String")
 
                 strChildMenuLink = FnChkDBNull(drMenu("link").Trim, "String")
-                strModule = FnChkDBNull(drMenu("MnuType").Trim, "String")
-                If strModule = "M" Then
+                strMnuType = FnChkDBNull(drMenu("MnuType").Trim, "String")
+                If strMnuType = "M" Then
                     strLinkUp = strChildMenuLink
                 Else
                     strLinkUp = strChildMenuLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
