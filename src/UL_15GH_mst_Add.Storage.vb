@@ -273,16 +273,16 @@ Partial Class UL_15GH_mst_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights").Trim, "String")
                 Dim strLink As String = FnChkDBNull(drTemp("link").Trim, "String")
                 Dim strMnuType As String = FnChkDBNull(drTemp("MnuType").Trim, "String")
-                Dim strDtTLink As String
+                Dim strLinkUrl As String
                 If strMnuType = "M" Then
-                    strDtTLink = strLink
+                    strLinkUrl = strLink
                 Else
-                    strDtTLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strHdnPageQryStrVal
 
                 drTemp = Nothing
-                Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strDtTLink + "')</SCRIPT>"
+                Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", clientScript)
             End If
         Catch
@@ -309,15 +309,15 @@ Partial Class UL_15GH_mst_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights").Trim, "String")
                 Dim strLink As String = FnChkDBNull(drTemp("link").Trim, "String")
                 Dim strMnuType As String = FnChkDBNull(drTemp("MnuType").Trim, "String")
-                Dim strDtTLink As String
+                Dim strLinkUrl As String
                 If strMnuType = "M" Then
-                    strDtTLink = strLink
+                    strLinkUrl = strLink
                 Else
-                    strDtTLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = strHdnPageQryStrVal
                 drTemp = Nothing
-                Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strDtTLink + "')</SCRIPT>"
+                Dim clientScript As String = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUrl + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", clientScript)
             End If
         Catch

@@ -132,7 +132,7 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub ProcBtnUp()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strScript As String
+        Dim strSUPath, strLinkUrl, strMnuType, strScript As String
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
             ds = New DataSet
@@ -149,14 +149,14 @@ Partial Public Class UL_AcctEnq_Add
                 strSUPath = FnChkDBNull(dr.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(dr.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strMenuPath = strSUPath
+                    strLinkUrl = strSUPath
                 Else
-                    strMenuPath = strSUPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strSUPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 Page.RegisterStartupScript("UpMenu", strScript)
             End If
 
@@ -168,7 +168,7 @@ Partial Public Class UL_AcctEnq_Add
 
     Private Sub ProcBtnClose()
         Dim ds As DataSet
-        Dim strSUPath, strMenuPath, strMnuType, strScript As String
+        Dim strSUPath, strLinkUrl, strMnuType, strScript As String
 
         Try
             'Create the dataset and get the menu detail, passing the row level of its parent menu item
@@ -186,14 +186,14 @@ Partial Public Class UL_AcctEnq_Add
                 strSUPath = FnChkDBNull(dr.Item("link").Trim, "String")
                 strMnuType = FnChkDBNull(dr.Item("MnuType").Trim, "String")
                 If strMnuType = "M" Then
-                    strMenuPath = strSUPath
+                    strLinkUrl = strSUPath
                 Else
-                    strMenuPath = strSUPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strLinkUrl = strSUPath & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = savepageqstring
 
                 dr = Nothing
-                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strMenuPath & "')</SCRIPT>"
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & strLinkUrl & "')</SCRIPT>"
                 Page.RegisterStartupScript("CloseMenu", strScript)
             End If
 

@@ -117,7 +117,7 @@ Partial Public Class UL_BillUpdate_Add
         Try
 
             Dim dsUpCnt As New Data.DataSet
-            Dim strMurl, strScr, strMType, lstrScript As String
+            Dim strMurl, strLink, strMType, lstrScript As String
             Dim strHoldHdnPageQryStrVal As String
             Dim drow As DataRow
             dsUpCnt = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + DateAndTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -128,13 +128,13 @@ Partial Public Class UL_BillUpdate_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("ScrId").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("MenuPath").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("AccessRights").Trim(), "String")
-                strScr = FnChkDBNull(drow("link").Trim(), "String")
+                strLink = FnChkDBNull(drow("link").Trim(), "String")
                 strMType = FnChkDBNull(drow("MnuType").Trim(), "String")
 
                 If strMType = "M" Then
-                    strMurl = strScr
+                    strMurl = strLink
                 Else
-                    strMurl = strScr & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strMurl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
                 HdnPageQryStrVal.Value = strHoldHdnPageQryStrVal
@@ -149,7 +149,7 @@ Partial Public Class UL_BillUpdate_Add
     Private Sub ProcBtnClose()
         Try
             Dim dsUpCnt As New Data.DataSet
-            Dim strMurl, strScr, strMType, lstrScript As String
+            Dim strMurl, strLink, strMType, lstrScript As String
             Dim strHoldHdnPageQryStrVal As String
             Dim drow As DataRow
             dsUpCnt = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + DateAndTime.Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
@@ -161,13 +161,13 @@ Partial Public Class UL_BillUpdate_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("ScrId").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("MenuPath").Trim(), "String") + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drow("AccessRights").Trim(), "String")
-                strScr = FnChkDBNull(drow("link").Trim(), "String")
+                strLink = FnChkDBNull(drow("link").Trim(), "String")
                 strMType = FnChkDBNull(drow("MnuType").Trim(), "String")
 
                 If strMType = "M" Then
-                    strMurl = strScr
+                    strMurl = strLink
                 Else
-                    strMurl = strScr & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    strMurl = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
 
                 HdnPageQryStrVal.Value = strHoldHdnPageQryStrVal

@@ -55,7 +55,7 @@ Partial Public Class UL_CDSCRecon
         Try
             Dim dsMnu As New DataSet
             Dim DrHelp As DataRow
-            Dim strKey As String
+            Dim strLinkUrl As String
             Dim strNavUrl As String
             Dim strType As String
 
@@ -80,17 +80,17 @@ Partial Public Class UL_CDSCRecon
                 ' A menu of type "M" opens its link as stored. Any other type gets the four values
                 ' appended as ACR, MID, SCR and MPT query parameters.
                 If strType = "M" Then
-                    strKey = strNavUrl
+                    strLinkUrl = strNavUrl
                 Else
-                    strKey = strNavUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
+                    strLinkUrl = strNavUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) _
                                 & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) _
                                 & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = SvPageQryStrVal
                 DrHelp = Nothing
                 Dim ScriptStr As String
-                'Build a Javascript to Call the JS Function and Pass the Key as Argument
-                ScriptStr = "<SCRIPT language='javascript'>FnLinkUp('" & HttpUtility.JavaScriptStringEncode(strKey) & "')</SCRIPT>"
+                'Build a Javascript to Call the JS Function and Pass the Link as Argument
+                ScriptStr = "<SCRIPT language='javascript'>FnLinkUp('" & HttpUtility.JavaScriptStringEncode(strLinkUrl) & "')</SCRIPT>"
                 ' Startup scripts are registered once per key, so a second "CloseMenu"
                 ' registration in the same response is ignored.
                 RegisterStartupScript("CloseMenu", ScriptStr)
