@@ -132,14 +132,14 @@ Partial Public Class UL_AssetsLiablities_Add
             Dim dsUpMenu As New Data.DataSet
             dsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsUpMenu.Tables.Count > 0 Then
-                Dim drCust As Data.DataRow = dsUpMenu.Tables(0).Rows(0)
+                Dim drUpMenu As Data.DataRow = dsUpMenu.Tables(0).Rows(0)
                 Dim tmpHdnPgQryStrVal As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drCust("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("AccessRights").Trim, "String")
-                Dim tmpStr As String = FnChkDBNull(drCust("link").Trim, "String")
-                Dim tmpMnuType As String = FnChkDBNull(drCust("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drUpMenu("MId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("ScrId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("MenuPath").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("AccessRights").Trim, "String")
+                Dim tmpStr As String = FnChkDBNull(drUpMenu("link").Trim, "String")
+                Dim tmpMnuType As String = FnChkDBNull(drUpMenu("MnuType").Trim, "String")
                 Dim RedUrl As String
                 If tmpMnuType = "M" Then
                     RedUrl = tmpStr
@@ -147,7 +147,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     RedUrl = tmpStr + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = tmpHdnPgQryStrVal
-                drCust = Nothing
+                drUpMenu = Nothing
                 Dim ScriptStr As String = "<SCRIPT language='javascript'>FnLinkUp('" + RedUrl + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", ScriptStr)
             End If
@@ -161,14 +161,14 @@ Partial Public Class UL_AssetsLiablities_Add
             Dim dsUpMenu As New Data.DataSet
             dsUpMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If dsUpMenu.Tables.Count > 0 Then
-                Dim drCust As Data.DataRow = dsUpMenu.Tables(0).Rows(0)
+                Dim drUpMenu As Data.DataRow = dsUpMenu.Tables(0).Rows(0)
                 Dim tmpHdnPgQryStrVal As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drCust("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drCust("AccessRights").Trim, "String")
-                Dim tmpStr As String = FnChkDBNull(drCust("link").Trim, "String")
-                Dim tmpMnuType As String = FnChkDBNull(drCust("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drUpMenu("MId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("ScrId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("MenuPath").Trim, "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpMenu("AccessRights").Trim, "String")
+                Dim tmpStr As String = FnChkDBNull(drUpMenu("link").Trim, "String")
+                Dim tmpMnuType As String = FnChkDBNull(drUpMenu("MnuType").Trim, "String")
                 Dim RedUrl As String
                 If tmpMnuType = "M" Then
                     RedUrl = tmpStr
@@ -176,7 +176,7 @@ Partial Public Class UL_AssetsLiablities_Add
                     RedUrl = tmpStr + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = tmpHdnPgQryStrVal
-                drCust = Nothing
+                drUpMenu = Nothing
                 Dim ScriptStr As String = "<SCRIPT language='javascript'>FnLinkUp('" + RedUrl + "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", ScriptStr)
             End If

@@ -54,7 +54,7 @@ Partial Public Class UL_CDSCRecon
     Private Sub ProcBtnClose()
         Try
             Dim dsMnu As New DataSet
-            Dim DrHelp As DataRow
+            Dim drMnu As DataRow
             Dim strLinkUrl As String
             Dim strNavUrl As String
             Dim strType As String
@@ -63,7 +63,7 @@ Partial Public Class UL_CDSCRecon
             If dsMnu.Tables.Count > 0 Then
                 ' Only the first row of the first table is used, and that table must hold at least
                 ' one row whenever any table is returned.
-                DrHelp = dsMnu.Tables(0).Rows(0)
+                drMnu = dsMnu.Tables(0).Rows(0)
                 ' HdnPageQryStrVal is borrowed to hold the target menu's values so FnRetPageHdnVal
                 ' can read them by position. It is put back before the script is built, so the
                 ' rest of this request still sees this page's own menu, screen and path.
@@ -71,12 +71,12 @@ Partial Public Class UL_CDSCRecon
                 ' Field order is fixed: 1 MId, 2 ScrId, 3 MenuPath, 4 AccessRights, joined by "|".
                 ' For example, "M10|S20|Recon|RW" gives MID=M10, SCR=S20, MPT=Recon and ACR=RW in
                 ' the URL built below.
-                HdnPageQryStrVal.Value = FnChkDBNull(DrHelp("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrHelp("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrHelp("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrHelp("AccessRights").Trim(), "String")
-                strNavUrl = FnChkDBNull(DrHelp("link").Trim(), "String")
-                strType = FnChkDBNull(DrHelp("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drMnu("MId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drMnu("ScrId").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drMnu("MenuPath").Trim(), "String") + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drMnu("AccessRights").Trim(), "String")
+                strNavUrl = FnChkDBNull(drMnu("link").Trim(), "String")
+                strType = FnChkDBNull(drMnu("MnuType").Trim(), "String")
                 ' A menu of type "M" opens its link as stored. Any other type gets the four values
                 ' appended as ACR, MID, SCR and MPT query parameters.
                 If strType = "M" Then
@@ -87,7 +87,7 @@ Partial Public Class UL_CDSCRecon
                                 & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = SvPageQryStrVal
-                DrHelp = Nothing
+                drMnu = Nothing
                 Dim ScriptStr As String
                 'Build a Javascript to Call the JS Function and Pass the Link as Argument
                 ScriptStr = "<SCRIPT language='javascript'>FnLinkUp('" & HttpUtility.JavaScriptStringEncode(strLinkUrl) & "')</SCRIPT>"
