@@ -207,15 +207,15 @@ Partial Public Class UL_15GH_mst_Add
         Dim blnVal As Boolean
         Dim nodeList As XmlNodeList
         Dim nodeSel As XmlNode
-        Dim StrXslPath As String
+        Dim StrXPath As String
         Dim StrTempDoc As String
         Try
             blnVal = False
             ' An empty or Nothing ResValue leaves the XML untouched and returns the original
             ' caption.
             If Not ResValue = Nothing Then
-                StrXslPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                nodeSel = xmlDoc.SelectSingleNode(StrXslPath)
+                StrXPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
+                nodeSel = xmlDoc.SelectSingleNode(StrXPath)
                 If Not IsNothing(nodeSel) Then
                     nodeList = nodeSel.ParentNode.SelectNodes("PageCtlCaption")
                     If nodeList.Count > 0 Then

@@ -279,15 +279,15 @@ Partial Class UL_AssetsLiablities_Add
         Try
             Dim intI As Integer
             Dim tmpFlNode As XmlNodeList, tmpSingleNode As XmlNode
-            Dim strCaptnNodeViewer As String
+            Dim strXPath As String
 
             For intI = 0 To DView.Count - 1
-                strCaptnNodeViewer = "DETAIL/Table[PageCtlName='" & _
+                strXPath = "DETAIL/Table[PageCtlName='" & _
                 Mid(DView(intI)("Name"), strPrefix.Length + 2) & _
                 "']/PageCtlName"
                 ' Matches the row whose PageCtlName equals the stripped name. Rows with no match
                 ' are skipped, and only the first PageCtlCaption under the match is overwritten.
-                tmpSingleNode = xmlDoc.SelectSingleNode(strCaptnNodeViewer)
+                tmpSingleNode = xmlDoc.SelectSingleNode(strXPath)
                 If IsNothing(tmpSingleNode) = False Then
                     tmpFlNode = tmpSingleNode.ParentNode.SelectNodes("PageCtlCaption")
                     If tmpFlNode.Count > 0 Then

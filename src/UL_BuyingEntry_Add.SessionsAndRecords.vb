@@ -192,10 +192,10 @@ Partial Public Class UL_BuyingEntry_Add
             Dim IsSucess As Boolean = False
             Dim nlstCaptn As XmlNodeList
             Dim nodeCaptn As XmlNode
-            Dim idxSearch As String
+            Dim strXPath As String
             If ResValue <> Nothing Then
-                idxSearch = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
-                nodeCaptn = xmlDoc.SelectSingleNode(idxSearch)
+                strXPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
+                nodeCaptn = xmlDoc.SelectSingleNode(strXPath)
                 If Not IsNothing(nodeCaptn) Then
                     nlstCaptn = nodeCaptn.ParentNode.SelectNodes("PageCtlCaption")
                     If nlstCaptn.Count > 0 Then

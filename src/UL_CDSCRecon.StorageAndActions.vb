@@ -709,12 +709,12 @@ Partial Public Class UL_CDSCRecon
         Try
             Dim nodlist As XmlNodeList
             Dim node As XmlNode
-            Dim xmlParseText As String
+            Dim strXPath As String
             Dim nLoopCount As Integer
             For nLoopCount = 0 To DView.Count - 1
                 'search node with the name
-                xmlParseText = "DETAIL/Table[PageCtlName='" & Mid(DView(nLoopCount)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
-                node = xmlDoc.SelectSingleNode(xmlParseText)
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(nLoopCount)("Name"), strPrefix.Length + 2) & "']/PageCtlName"
+                node = xmlDoc.SelectSingleNode(strXPath)
 
                 If Not IsNothing(node) Then
                     nodlist = node.ParentNode.SelectNodes("PageCtlCaption")

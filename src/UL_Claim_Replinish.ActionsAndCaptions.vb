@@ -388,15 +388,15 @@ Partial Public Class UL_Claim_Replinish
         'If the Parent page has some other control names, then modify the given below routine.
         Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim XMLNode As XmlNode
-        Dim part As String
+        Dim strXPath As String
         Dim Result As XmlNodeList
 
 
         Try
             'Loop thru the DataView of the Child Page and Assign the value in to Corresponding Control in Page.
             For i As Integer = 0 To DView.Count - 1
-                part = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
-                XMLNode = xmlDoc.SelectSingleNode(part)
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
+                XMLNode = xmlDoc.SelectSingleNode(strXPath)
                 If Not IsNothing(XMLNode) Then
                     Result = XMLNode.ParentNode.SelectNodes("PageCtlCaption")
                     ' Only the first PageCtlCaption under the matched Table receives the value,

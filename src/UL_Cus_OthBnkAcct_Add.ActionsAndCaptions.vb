@@ -253,11 +253,11 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ctr As Integer
             Dim Prefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim Postfix As String
+            Dim strXPath As String
             For ctr = 0 To DView.Count - 1
-                Postfix = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(ctr).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(ctr).Item("Name"), Prefix.Length + 2) & "']/PageCtlName"
                 Dim xmlNode As XmlNode
-                xmlNode = xmlDoc.SelectSingleNode(Postfix) 'Selecting the Particular TAble Node
+                xmlNode = xmlDoc.SelectSingleNode(strXPath) 'Selecting the Particular TAble Node
                 If Not IsNothing(xmlNode) = True Then 'If that particular Table Node exists then the child nodes (Caption Node is retrieved and its value is been Changed)
                     Dim xmlCaption As XmlNodeList
                     xmlCaption = xmlNode.ParentNode.SelectNodes("PageCtlCaption") 'Assign Caption value
