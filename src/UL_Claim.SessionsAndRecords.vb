@@ -472,16 +472,16 @@ Partial Public Class UL_Claim
     Public Function FuncGetXMLString(ByVal strXMLString As String)
         Try
 
-            Dim SUBMISSIONPATH As String
+            Dim strXMLStart As String
             ' "<datagrid_claim>" is 16 characters, so InStr + 15 is the position of its closing
             ' ">" and this prefix runs through the end of that tag.
-            SUBMISSIONPATH = Mid(strXMLString, 1, InStr(strXMLString, "<datagrid_claim>") + 15)
+            strXMLStart = Mid(strXMLString, 1, InStr(strXMLString, "<datagrid_claim>") + 15)
             Dim Subheader1 As String
             ' The length is measured from the end of the datagrid_claim tag, not from "<GRID>", so
             ' the cut relies on "<GRID>" following that tag closely. For example, with the tag at
             ' 101 the prefix is 116 characters, and "</GRID>" at 200 gives 200 - 116 - 2 = 82
             ' characters.
-            Subheader1 = Mid(strXMLString, InStr(strXMLString, "<GRID>"), InStr(strXMLString, "</GRID>") - Len(SUBMISSIONPATH) - 2)
+            Subheader1 = Mid(strXMLString, InStr(strXMLString, "<GRID>"), InStr(strXMLString, "</GRID>") - Len(strXMLStart) - 2)
             strXMLHeader1 = Subheader1
         Catch Ex As Exception
             Throw
