@@ -73,7 +73,7 @@ Partial Public Class UL_Claim
 
             #Region "Work with contents(Set and Get) of Hiddenfield"
             If Not btnHidden.Value = "" Then
-                dtgrid = objthedll.FnXMLToDS(btnHidden.Value, "")
+                dtgrid = objStrManip.FnXMLToDS(btnHidden.Value, "")
                 dtHeader = dtgrid
                 dtt_Grid_UP = dtgrid.Tables(0)
                 '//Setting values in grid according to stored  values in the hidden field
@@ -91,7 +91,7 @@ Partial Public Class UL_Claim
                 btnHidden.Value = dtgrid.GetXml
                 datagrid_claim.DataSource = dtgrid
                 datagrid_claim.DataBind()
-                dtgrid = objthedll.FnXMLToDS(btnHidden.Value, "")
+                dtgrid = objStrManip.FnXMLToDS(btnHidden.Value, "")
                 dtHeader = dtgrid
                 dtt_Grid_UP = dtgrid.Tables(0)
                 For iLoop = 0 To datagrid_claim.Items.Count - 1

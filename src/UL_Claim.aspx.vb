@@ -220,7 +220,7 @@ Partial Public Class UL_Claim
     ''' assigned on the current request throws a NullReferenceException.
     ''' </summary>
     Dim dsclaim As DataSet
-    Dim objthedll As New WELNONOFRW.FRW.TTDeveloper.StrManip
+    Dim objStrManip As New WELNONOFRW.FRW.TTDeveloper.StrManip
 
     ''' <summary>
     ''' ASP.NET builds the page through this public parameterless constructor. The field
