@@ -147,7 +147,7 @@ Partial Public Class UL_15GH_mst_Add
 
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
-            Dim StrOnclick As String
+            Dim StrOMTaskGroup As String
             Dim i As Integer
             For i = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
                 Dim dtrOmtask As DataRow
@@ -165,7 +165,7 @@ Partial Public Class UL_15GH_mst_Add
                     ' One script call per row with a non-empty CTLID, separated by line breaks,
                     ' with the flags lowercased. Example: CTLID "TXTAcct" with ENABLE "Y" gives
                     ' FnTaskGroupsProp('TXTAcct','y',...).
-                    StrOnclick = StrOnclick & "FnTaskGroupsProp('" & StrCtlID & "','" & StrCtlENABLE & "','" & StrCtlVisible & "','" & StrCtlReadonly & "','" & StrCtlRowHide & "','" & strClearCtl & "')" & vbCrLf
+                    StrOMTaskGroup = StrOMTaskGroup & "FnTaskGroupsProp('" & StrCtlID & "','" & StrCtlENABLE & "','" & StrCtlVisible & "','" & StrCtlReadonly & "','" & StrCtlRowHide & "','" & strClearCtl & "')" & vbCrLf
                     If StrFocusCtl <> "" Then
                         ' When several rows name a focus control, the last one wins. The value
                         ' stays in ViewState for later requests.
@@ -174,26 +174,26 @@ Partial Public Class UL_15GH_mst_Add
                 End If
                 dtrOmtask = Nothing
             Next
-            Return StrOnclick
+            Return StrOMTaskGroup
         Catch
             Throw
         End Try
     End Function
     Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
         Try
-            Dim StrOnclick As String
-            StrOnclick = FnOMTaskGroupsProp(dsFlds)
+            Dim StrOMTaskGroup As String
+            StrOMTaskGroup = FnOMTaskGroupsProp(dsFlds)
             ' With no rows the result is Nothing, which VB treats as equal to "", so no script is
             ' registered.
-            If StrOnclick <> "" Then
+            If StrOMTaskGroup <> "" Then
                 ' Both branches keep the script in ViewState. The flag tells ProcRegStartOMTask
                 ' whether "OMTask" is already registered.
                 If Not IsStartupScriptRegistered("OMTask") Then
-                    ViewState("OMTaskGroup") = StrOnclick
-                    ProcRegStartOMTask(StrOnclick, False)
+                    ViewState("OMTaskGroup") = StrOMTaskGroup
+                    ProcRegStartOMTask(StrOMTaskGroup, False)
                 Else
-                    ViewState("OMTaskGroup") = StrOnclick
-                    ProcRegStartOMTask(StrOnclick, True)
+                    ViewState("OMTaskGroup") = StrOMTaskGroup
+                    ProcRegStartOMTask(StrOMTaskGroup, True)
                 End If
                 If ViewState("FocusToCtrl") <> Nothing Then
                     SetFocus(CStr(ViewState("FocusToCtrl")))

@@ -232,18 +232,18 @@ Partial Public Class UL_AdvacateCreation_Add
     'Purpose : calls function to populate check tags
     'Enables setting of Enable\Disable \control of the property with OM Task groups
     Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
-        Dim StrAction As String
+        Dim StrOMTaskGroup As String
         Try
-            StrAction = FnOMTaskGroupsProp(dsFlds)
-            If StrAction <> "" Then
+            StrOMTaskGroup = FnOMTaskGroupsProp(dsFlds)
+            If StrOMTaskGroup <> "" Then
                 ' The script is stored in ViewState either way; only the flag passed to
                 ' ProcRegStartOMTask depends on whether "OMTask" is already registered.
                 If Not Me.IsStartupScriptRegistered("OMTask") Then
-                    Me.ViewState.Item("OMTaskGroup") = StrAction
-                    ProcRegStartOMTask(StrAction, False)
+                    Me.ViewState.Item("OMTaskGroup") = StrOMTaskGroup
+                    ProcRegStartOMTask(StrOMTaskGroup, False)
                 Else
-                    Me.ViewState.Item("OMTaskGroup") = StrAction
-                    ProcRegStartOMTask(StrAction, True)
+                    Me.ViewState.Item("OMTaskGroup") = StrOMTaskGroup
+                    ProcRegStartOMTask(StrOMTaskGroup, True)
                 End If
                 If Me.ViewState.Item("FocusToCtrl") <> Nothing Then
                     SetFocus(Me.ViewState.Item("FocusToCtrl"))

@@ -129,7 +129,7 @@ Partial Public Class UL_BuyingEntry_Add
             Dim m_intRowCount As Integer
             m_intRowCount = dsFlds.Tables("TBLOMTASK").Rows.Count - 1
             Dim m_intCount As Integer
-            Dim GrpMessage As String
+            Dim StrOMTaskGroup As String
             Dim strEnable As String
             Dim strVisible As String
             Dim strReadonly As String
@@ -139,10 +139,10 @@ Partial Public Class UL_BuyingEntry_Add
 
             For m_intCount = 0 To m_intRowCount
                 m_dtrowTask = dsFlds.Tables("TBLOMTASK").Rows(m_intCount)
-                Dim StrOMTaskGroup As String = ""
+                Dim strCtlId As String = ""
 
                 '-- retriving information from one row of the data from TBLOMTASK each time from the dataset
-                StrOMTaskGroup = Trim(FnChkDBNull(m_dtrowTask.Item("CTLID"), "String"))
+                strCtlId = Trim(FnChkDBNull(m_dtrowTask.Item("CTLID"), "String"))
                 strEnable = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("ENABLE"), "String")))
                 strVisible = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("VISIBLE"), "String")))
                 strReadonly = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("READONLY"), "String")))
@@ -151,8 +151,8 @@ Partial Public Class UL_BuyingEntry_Add
                 strFocusToCtrl = Trim(FnChkDBNull(m_dtrowTask.Item("FOCUSTOCTRL"), "String"))
 
                 '-- assigning the properties of each group into the string StrOMTaskGroup which later passed into javascript for execution
-                If StrOMTaskGroup <> "" Then
-                    GrpMessage &= "FnTaskGroupsProp('" & StrOMTaskGroup & "','" & strEnable & "','" & strVisible & "','" & strReadonly & "','" & strRowHide & "','" & strVRClear & "')" & vbCrLf
+                If strCtlId <> "" Then
+                    StrOMTaskGroup &= "FnTaskGroupsProp('" & strCtlId & "','" & strEnable & "','" & strVisible & "','" & strReadonly & "','" & strRowHide & "','" & strVRClear & "')" & vbCrLf
                     If strFocusToCtrl <> "" Then
                         ViewState("FocusToCtrl") = strFocusToCtrl
                     End If
@@ -160,7 +160,7 @@ Partial Public Class UL_BuyingEntry_Add
                 m_dtrowTask = Nothing
             Next
 
-            Return GrpMessage
+            Return StrOMTaskGroup
         Catch ex As Exception
             Throw
         End Try

@@ -125,7 +125,7 @@ Partial Public Class UL_Claim
         Try
             Dim drOMTask As DataRow
             Dim i As Integer
-            Dim strXmlStr, strCTLID, strROWHIDE, strVISIBLE, strREADONLY, strFOCUSTOCTRL, strEnable, strCLEARCTL As String
+            Dim strOMTaskGroup, strCTLID, strROWHIDE, strVISIBLE, strREADONLY, strFOCUSTOCTRL, strEnable, strCLEARCTL As String
             For i = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
                 drOMTask = dsFlds.Tables("TBLOMTASK").Rows(i)
                 strCTLID = ""
@@ -139,7 +139,7 @@ Partial Public Class UL_Claim
                 If strCTLID <> "" Then
                     ' One client call is emitted per row that has a CTLID. The flag values are
                     ' lowercased, but the control id keeps its case.
-                    strXmlStr = strXmlStr & "FnTaskGroupsProp('" & strCTLID & "','" & strEnable & "','" & strVISIBLE & "','" & strREADONLY & "','" & strROWHIDE & "','" & strCLEARCTL & "')" & vbCrLf
+                    strOMTaskGroup = strOMTaskGroup & "FnTaskGroupsProp('" & strCTLID & "','" & strEnable & "','" & strVISIBLE & "','" & strREADONLY & "','" & strROWHIDE & "','" & strCLEARCTL & "')" & vbCrLf
                     If strFOCUSTOCTRL <> "" Then
                         ' Each row with a focus target overwrites the one before, so the last such
                         ' row decides the focus.
@@ -151,7 +151,7 @@ Partial Public Class UL_Claim
             Next
             ' With no usable rows this returns Nothing, which compares equal to "" in the caller,
             ' so no script is registered.
-            Return strXmlStr
+            Return strOMTaskGroup
         Catch Err As Exception
             Throw
         End Try
@@ -160,17 +160,17 @@ Partial Public Class UL_Claim
     'To Register the OMTaskGroup Script
     Private Function FnGetOMTaskGroup(ByVal dsFlds As DataSet)
         Try
-            Dim strXMLStr As String
-            strXMLStr = FnOMTaskGroupsProp(dsFlds)
-            If strXMLStr <> "" Then
+            Dim strOMTaskGroup As String
+            strOMTaskGroup = FnOMTaskGroupsProp(dsFlds)
+            If strOMTaskGroup <> "" Then
                 If IsStartupScriptRegistered("OMTask") = False Then
                     ' The script is kept in ViewState on both paths. The second argument only
                     ' tells ProcRegStartOMTask whether "OMTask" is already registered.
-                    ViewState("OMTaskGroup") = strXMLStr
-                    ProcRegStartOMTask(strXMLStr, False)
+                    ViewState("OMTaskGroup") = strOMTaskGroup
+                    ProcRegStartOMTask(strOMTaskGroup, False)
                 Else
-                    ViewState("OMTaskGroup") = strXMLStr
-                    ProcRegStartOMTask(strXMLStr, True)
+                    ViewState("OMTaskGroup") = strOMTaskGroup
+                    ProcRegStartOMTask(strOMTaskGroup, True)
                 End If
             End If
         Catch Err As Exception
