@@ -162,7 +162,7 @@ Partial Public Class UL_AcctEnq_Add
             Dim strCtlID As String
             Dim strEnable As String
             Dim strVisible As String
-            Dim struReadonly As String
+            Dim strReadonly As String
             Dim strRowHide As String
             Dim strFocusToCtrl As String
             Dim strClearCtl As String
@@ -175,7 +175,7 @@ Partial Public Class UL_AcctEnq_Add
                     strCtlID = Trim(FnChkDBNull(dRow.Item("CTLID"), "String"))
                     strEnable = LCase(Trim(FnChkDBNull(dRow.Item("ENABLE"), "String")))
                     strVisible = LCase(Trim(FnChkDBNull(dRow.Item("VISIBLE"), "String")))
-                    struReadonly = LCase(Trim(FnChkDBNull(dRow.Item("READONLY"), "String")))
+                    strReadonly = LCase(Trim(FnChkDBNull(dRow.Item("READONLY"), "String")))
                     strRowHide = LCase(Trim(FnChkDBNull(dRow.Item("ROWHIDE"), "String")))
                     strClearCtl = LCase(Trim(FnChkDBNull(dRow.Item("CLEARCTL"), "String")))
                     strFocusToCtrl = Trim(FnChkDBNull(dRow.Item("FOCUSTOCTRL"), "String"))
@@ -184,7 +184,7 @@ Partial Public Class UL_AcctEnq_Add
                         ' One script call is added per row with a non-empty CTLID. Each value goes
                         ' inside single quotes. Every value except CTLID and FOCUSTOCTRL is
                         ' lower-cased.
-                        FnOMTaskGroupsProp &= "FnTaskGroupsProp('" & strCtlID & "','" & strEnable & "','" & strVisible & "','" & struReadonly & "','" & strRowHide & "','" & strClearCtl & "')" & vbCrLf
+                        FnOMTaskGroupsProp &= "FnTaskGroupsProp('" & strCtlID & "','" & strEnable & "','" & strVisible & "','" & strReadonly & "','" & strRowHide & "','" & strClearCtl & "')" & vbCrLf
                         If strFocusToCtrl <> "" Then
                             ' When several rows give a focus target, the last one wins. Because
                             ' the target is kept in view state, it stays in place across postbacks

@@ -133,7 +133,7 @@ Partial Public Class UL_BuyingEntry_Add
             Dim strEnable As String
             Dim strVisible As String
             Dim strReadonly As String
-            Dim strVRClear As String
+            Dim strClearCtl As String
             Dim strFocusToCtrl As String
             Dim m_dtrowTask As DataRow
 
@@ -147,12 +147,12 @@ Partial Public Class UL_BuyingEntry_Add
                 strVisible = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("VISIBLE"), "String")))
                 strReadonly = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("READONLY"), "String")))
                 Dim strRowHide As String = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("ROWHIDE"), "String")))
-                strVRClear = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("CLEARCTL"), "String")))
+                strClearCtl = LCase(Trim(FnChkDBNull(m_dtrowTask.Item("CLEARCTL"), "String")))
                 strFocusToCtrl = Trim(FnChkDBNull(m_dtrowTask.Item("FOCUSTOCTRL"), "String"))
 
                 '-- assigning the properties of each group into the string StrOMTaskGroup which later passed into javascript for execution
                 If strCtlId <> "" Then
-                    StrOMTaskGroup &= "FnTaskGroupsProp('" & strCtlId & "','" & strEnable & "','" & strVisible & "','" & strReadonly & "','" & strRowHide & "','" & strVRClear & "')" & vbCrLf
+                    StrOMTaskGroup &= "FnTaskGroupsProp('" & strCtlId & "','" & strEnable & "','" & strVisible & "','" & strReadonly & "','" & strRowHide & "','" & strClearCtl & "')" & vbCrLf
                     If strFocusToCtrl <> "" Then
                         ViewState("FocusToCtrl") = strFocusToCtrl
                     End If

@@ -105,28 +105,28 @@ Partial Public Class UL_Claim_Excess
 #Region "OM Task Groups Property"
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
-            Dim StrPrprtResult, StrFnRes As String
+            Dim StrPrprtResult, StrFocusToCtrl As String
             Dim CtlId, Enable, Visible, ReadOnly1, RowHide, ClearCtl As String
             Dim i As Integer
             For i = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count - 1
                 Dim dr As DataRow = dsFlds.Tables("TBLOMTASK").Rows(i)
-                StrFnRes = ""
+                StrFocusToCtrl = ""
                 CtlId = Trim(FnChkDBNull(dr.Item("CTLID"), "String"))
                 Enable = LCase(Trim(FnChkDBNull(dr.Item("ENABLE"), "String")))
                 Visible = LCase(Trim(FnChkDBNull(dr.Item("VISIBLE"), "String")))
                 ReadOnly1 = LCase(Trim(FnChkDBNull(dr.Item("READONLY"), "String")))
                 RowHide = LCase(Trim(FnChkDBNull(dr.Item("ROWHIDE"), "String")))
                 ClearCtl = LCase(Trim(FnChkDBNull(dr.Item("CLEARCTL"), "String")))
-                StrFnRes = Trim(FnChkDBNull(dr.Item("FOCUSTOCTRL"), "String"))
+                StrFocusToCtrl = Trim(FnChkDBNull(dr.Item("FOCUSTOCTRL"), "String"))
                 If CtlId <> "" Then
                     ' Adds one FnTaskGroupsProp script call per row that has a CTLID. The flag
                     ' values are lowercased first.
                     StrPrprtResult = StrPrprtResult & "FnTaskGroupsProp('" & CtlId & "','" & Enable & "','" & Visible & "','" & ReadOnly1 & "','" & RowHide & "','" & ClearCtl & "')" & vbCrLf
                     ' When several rows name a focus control, the last row's value is the one left
                     ' in ViewState.
-                    If StrFnRes <> "" Then
-                        ViewState("FocusToCtrl") = StrFnRes
-                        SetFocus(StrFnRes)
+                    If StrFocusToCtrl <> "" Then
+                        ViewState("FocusToCtrl") = StrFocusToCtrl
+                        SetFocus(StrFocusToCtrl)
                     End If
                 End If
             Next
