@@ -408,11 +408,11 @@ Partial Public Class UL_15GH_mst_Add
 #Region "- Get UnAuthorized Id -"
     Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
-            Dim StrUnAuthQuery(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrUnqId As String
             StrUnqId = Session("UNQID")
-            StrUnAuthQuery = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
-            Return StrUnAuthQuery
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, MenuId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

@@ -430,11 +430,11 @@ Partial Public Class UL_CCRPritaLixIssue_Add
     End Function
     Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
-            Dim UnAuthRecExists(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrEvUnqId As String
             StrEvUnqId = Session("UNQID")
-            UnAuthRecExists = objUIFunctions.FnGetUnAuthorizedId(StrEvUnqId, MenuId, KeyFields)
-            Return UnAuthRecExists
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrEvUnqId, MenuId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try

@@ -338,12 +338,12 @@ Partial Public Class UL_CustomerMaster_Add
 
     Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
-            Dim UnAuthorisedWhere(2) As String
+            Dim StrUnAuthId(2) As String
             Dim StrUnQId As String
 
             StrUnQId = CStr(Session("UNQID"))
-            UnAuthorisedWhere = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, MenuId, KeyFields)
-            Return UnAuthorisedWhere
+            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnQId, MenuId, KeyFields)
+            Return StrUnAuthId
         Catch
             Throw
         End Try
