@@ -445,9 +445,9 @@ Partial Class UL_Claim_Excess
         Try
             Dim StrResult(2) As String
 
-            Dim UserId As String
-            UserId = Session("UNQID")
-            StrResult = objUIFunctions.FnGetUnAuthorizedId(UserId, MenuId, KeyFields)
+            Dim UnqId As String
+            UnqId = Session("UNQID")
+            StrResult = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             'StrResult(Index of KeyFields,While Getting UnAuth Id,If UnAuth ID Exists the Corresponding Id
 
             Return StrResult

@@ -371,8 +371,8 @@ Partial Public Class UL_Collection_Add
     Private Function FnGetUnAuthorizedId(ByVal MenuId As String, ByVal KeyFields As String)
         Try
             Dim ValArray(2) As String
-            Dim UserId As String = Session("UNQID")
-            ValArray = objUIFunctions.FnGetUnAuthorizedId(UserId, MenuId, KeyFields)
+            Dim UnqId As String = Session("UNQID")
+            ValArray = objUIFunctions.FnGetUnAuthorizedId(UnqId, MenuId, KeyFields)
             Return ValArray
         Catch
             Throw
