@@ -427,7 +427,7 @@ Partial Public Class UL_AssetsLiablities_Add
     Public Function FnRetSessionVar()
         Try
             Dim StrEvent As String
-            Dim strCusName As String
+            Dim strKeyFields As String
             Dim strArrUnAuth() As String
             Dim strMenuId As String
             TXTBrID.Text = Session("BrID")
@@ -457,8 +457,8 @@ Partial Public Class UL_AssetsLiablities_Add
                     ReDim strArrUnAuth(2)
                     strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
                     ' The lookup key is "branch|customer".
-                    strCusName = TXTBrID.Text & "|" & TXTCusID.Text
-                    strArrUnAuth = FnGetUnAuthorizedId(strMenuId, strCusName)
+                    strKeyFields = TXTBrID.Text & "|" & TXTCusID.Text
+                    strArrUnAuth = FnGetUnAuthorizedId(strMenuId, strKeyFields)
                     If strArrUnAuth(0) = "-1" Then
                         HDN_HDU_PK_ID.Value = strArrUnAuth(1)
                     Else
