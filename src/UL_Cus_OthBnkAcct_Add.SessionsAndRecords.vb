@@ -407,11 +407,11 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                 Case "U"  'Update
                     Dim Arrstr(2) As String
                     Dim MenuId As String
-                    Dim StrValueToDB As String
+                    Dim StrKeyFields As String
                     ' The lookup key is page part 1 plus "branch|customer".
                     MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-                    StrValueToDB = TXTBrId.Text & "|" & TXTCusId.Text
-                    Arrstr = FnGetUnAuthorizedId(MenuId, StrValueToDB)
+                    StrKeyFields = TXTBrId.Text & "|" & TXTCusId.Text
+                    Arrstr = FnGetUnAuthorizedId(MenuId, StrKeyFields)
                     ' When the first element is "-1", the second element becomes the key.
                     ' Otherwise "-1" is stored and the page is flagged as coming from a postback.
                     If Arrstr(0) = "-1" Then
