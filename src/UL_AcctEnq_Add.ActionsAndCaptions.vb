@@ -225,19 +225,19 @@ Partial Public Class UL_AcctEnq_Add
 		'Description:Rebuilds the toolbar for the current screen type
 		Try
 			Dim strJs As String
-			Dim strActnType As String
+			Dim strScrTyp As String
 			' A screen type kept in ViewState wins. Otherwise "Y" means the page has child
 			' pages and "N" means it has none.
 			If ViewState("ScrType") <> Nothing Then
 
-				strActnType = ViewState("ScrType")
+				strScrTyp = ViewState("ScrType")
 			ElseIf blnHasChildPage = True Then
-				strActnType = "Y"
+				strScrTyp = "Y"
 			Else
-				strActnType = "N"
+				strScrTyp = "N"
 			End If
-			HdnScrType.Value = Trim(strActnType)
-			strJs = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strActnType) & "');" & "objTB.fnChangeTBBtn('" & Trim(strActnType) & "');" & "</SCRIPT>"
+			HdnScrType.Value = Trim(strScrTyp)
+			strJs = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrTyp) & "');" & "objTB.fnChangeTBBtn('" & Trim(strScrTyp) & "');" & "</SCRIPT>"
 			RegisterStartupScript("ChangeToPreTBAction", strJs)
 		Catch
 

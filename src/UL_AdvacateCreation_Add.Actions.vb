@@ -481,22 +481,22 @@ Partial Public Class UL_AdvacateCreation_Add
     Private Sub FnChangeToPreTBAction()
         Try
             Dim strBuild As String
-            Dim strFlow As String
+            Dim strScrTyp As String
             ' In VB a Nothing compared with a string acts as "", so an empty ScrType is
             ' treated as unset. The flow then comes from blnHasChildPage, giving Y or N.
             If ViewState("ScrType") <> Nothing Then
-                strFlow = ViewState("ScrType")
+                strScrTyp = ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    strFlow = "Y"
+                    strScrTyp = "Y"
                 Else
-                    strFlow = "N"
+                    strScrTyp = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(strFlow)
+            HdnScrType.Value = Trim(strScrTyp)
             ' The same flag is passed both to build the client toolbar and to switch its
             ' buttons. HdnScrType carries it to the client as well.
-            strBuild = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strFlow) & "');objTB.fnChangeTBBtn('" & Trim(strFlow) & "');</SCRIPT>"
+            strBuild = "<SCRIPT language='javascript'>objTB.Build('" & Trim(strScrTyp) & "');objTB.fnChangeTBBtn('" & Trim(strScrTyp) & "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", strBuild)
         Catch ex As Exception
             Throw
