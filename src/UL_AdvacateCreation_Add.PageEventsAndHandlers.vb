@@ -297,8 +297,8 @@ Partial Public Class UL_AdvacateCreation_Add
 
             'Trigger the script received from object manager.
             If FnRtnColValue("evOMSplValue") <> "" Then
-                Dim strOMSspscript As String = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", strOMSspscript)
+                Dim strOMSplScript As String = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strOMSplScript)
             End If
         Catch ex As Exception
             WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)

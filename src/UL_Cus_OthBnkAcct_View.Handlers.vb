@@ -106,9 +106,9 @@ Partial Public Class UL_Cus_OthBnkAcct_View
             FnAssgnSessValFrmOM()
 
             If FnRtnColValue("evOMSplValue") <> "" Then
-                Dim strWOMTaskGroup As String
-                strWOMTaskGroup = FnRtnColValue("evOMSplValue")
-                RegisterStartupScript("btnHidden", strWOMTaskGroup)
+                Dim strOMSplValue As String
+                strOMSplValue = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strOMSplValue)
             End If
         Catch ex As Exception
             ExceptionManager.Publish(ex)
