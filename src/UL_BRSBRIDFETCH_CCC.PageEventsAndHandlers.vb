@@ -31,7 +31,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim arrRetVal() As String
         Dim strLoginScript As String
         Dim xmlNew As System.Xml.XmlDocument
-        Dim lconobjTmpDAL As Object
+        Dim objRtnVal As Object
         Try
 
             'This line is added for session Expire when the user is idle for more than specified time in web.config file.
@@ -218,10 +218,10 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                         If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then ProcCancelAction()
                     End If
 
-                    lconobjTmpDAL = FnPageInitFuncs()
+                    objRtnVal = FnPageInitFuncs()
                     ' "-1" is the success value; anything else is treated as an error and stops
                     ' the load after the message page is shown.
-                    If lconobjTmpDAL <> "-1" Then
+                    If objRtnVal <> "-1" Then
                         ViewState("IsFromPostBack") = "True"
                         'Call the function to show the error page
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
@@ -332,16 +332,16 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     End Sub
 
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
-        Dim lconobjTmpDAL As Object
+        Dim objRtnVal As Object
         Dim StrMsg As String
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
 
             'Function: For Calling of Activity Related Validation Functions
-            lconobjTmpDAL = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            objRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
 
             'Checks If serverside function return any errormessage then show the error page
-            If lconobjTmpDAL <> "-1" Then
+            If objRtnVal <> "-1" Then
                 'IsFromEvent contains value eventname(btnHidden) if error occurs, other wise if error not occurs it will set to false
                 ViewState("IsFromEvent") = "True#btnHidden"
 

@@ -262,10 +262,10 @@ Partial Public Class UL_Cersai_Bulk
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
-            Dim MyPageInt = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            Dim RetVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' A result other than "-1" records which event raised the message, shows it, refreshes
             ' the task group and exits.
-            If MyPageInt <> "-1" Then
+            If RetVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#btnHidden"
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
                 FnGetOMTaskGroup(dsFlds)

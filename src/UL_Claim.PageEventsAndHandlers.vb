@@ -325,10 +325,10 @@ Partial Public Class UL_Claim
 
             btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
 
-            Dim ObjPgItr = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            Dim ObjRtnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
 
             'If any unconfirm messages from OM 
-            If ObjPgItr <> "-1" Then
+            If ObjRtnVal <> "-1" Then
                 Me.ViewState("IsFromEvent") = "True#btnHidden"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
