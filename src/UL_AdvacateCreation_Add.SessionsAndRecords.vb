@@ -439,35 +439,35 @@ Partial Public Class UL_AdvacateCreation_Add
     '###################################################################################################################################################
     'Purpose : Function to process key field values when it returns from child page.
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
-        Dim Splitter() As String
+        Dim arrKeyWords() As String
         Dim i As Integer
         Dim len As Integer
         Try
             ' Positions: 2 is the toolbar mode, 3 is the branch ID and 4 is the agent ID. The loop
             ' starts at 3, so trailing parts that are absent leave their controls unchanged.
-            Splitter = Split(KeyWords, StrSeperator)
-            len = Splitter.Length - 1
+            arrKeyWords = Split(KeyWords, StrSeperator)
+            len = arrKeyWords.Length - 1
             For i = 3 To len
                 Select Case i
                     Case 3
-                        CType(TXTBrID, TTText.FRW.TTText).Text = Splitter(3).ToString()
+                        CType(TXTBrID, TTText.FRW.TTText).Text = arrKeyWords(3).ToString()
                     Case 4
-                        CType(TXTAgentID, TTText.FRW.TTText).Text = Splitter(4).ToString()
-                        FnSetBlnValue(CHKPrimary, Splitter(4).ToString())
+                        CType(TXTAgentID, TTText.FRW.TTText).Text = arrKeyWords(4).ToString()
+                        FnSetBlnValue(CHKPrimary, arrKeyWords(4).ToString())
                 End Select
             Next
-            If Splitter.Length > 2 Then
-                Select Case Splitter(2)
+            If arrKeyWords.Length > 2 Then
+                Select Case arrKeyWords(2)
                     ' Mode "C" is kept in ToolTxt, but the toolbar is driven as "M". An empty mode
                     ' becomes "Z".
                     Case "C"
-                        ToolTxt.Value = Splitter(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions("M", True)
                     Case ""
                         ToolTxt.Value = "Z"
                         FnToolbarActions("Z", True)
                     Case Else
-                        ToolTxt.Value = Splitter(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else

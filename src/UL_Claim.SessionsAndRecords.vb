@@ -349,37 +349,37 @@ Partial Public Class UL_Claim
 #Region "Retrieve key value from Session"
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
-            Dim Strin() As String
+            Dim arrKeyWords() As String
             Dim ctrlCnt, ctr As Integer
 
             ' Fields are split on StrSeperator. Index 2 is the toolbar action, 4 is the refinance
             ' id and 5 is the refinance account. Index 3 and anything past 5 are ignored.
-            Strin = Split(KeyWords, StrSeperator)
-            ctrlCnt = Strin.Length - 1
+            arrKeyWords = Split(KeyWords, StrSeperator)
+            ctrlCnt = arrKeyWords.Length - 1
             For ctr = 3 To ctrlCnt
                 Select Case ctr
                     Case 3
 
                     Case 4
-                        CType(TXTRefiId, System.Web.UI.WebControls.TextBox).Text = Strin(4).ToString
+                        CType(TXTRefiId, System.Web.UI.WebControls.TextBox).Text = arrKeyWords(4).ToString
                     Case 5
-                        CType(TXTRefiAc, System.Web.UI.WebControls.TextBox).Text = Strin(5).ToString
+                        CType(TXTRefiAc, System.Web.UI.WebControls.TextBox).Text = arrKeyWords(5).ToString
                     Case Else
                 End Select
             Next
-            If Strin.Length > 2 Then
+            If arrKeyWords.Length > 2 Then
                 Dim strTmpStr As String
-                strTmpStr = Strin(2)
+                strTmpStr = arrKeyWords(2)
                 Select Case strTmpStr
                     ' "C" drives the toolbar as "M" while ToolTxt still keeps "C".
                     Case "C"
-                        ToolTxt.Value = Strin(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions("M", True)
                     Case "" 'Do not write else function to parent beacuse child page will open null value exit in query string then parent toolbar will open in add new mmode
                         ToolTxt.Value = "Z"
                         FnToolbarActions("Z", True)
                     Case Else
-                        ToolTxt.Value = Strin(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else

@@ -326,32 +326,32 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
         Try
             Dim ArrCount As Integer
             Dim i As Integer
-            Dim Array() As String
+            Dim arrKeyWords() As String
 
-            Array = Split(KeyWords, StrSeperator)
-            ArrCount = Array.Length - 1
+            arrKeyWords = Split(KeyWords, StrSeperator)
+            ArrCount = arrKeyWords.Length - 1
             ' Parts 0 to 2 are not copied to text boxes. Part 3 is the branch and part 4 the
             ' customer.
             For i = 3 To ArrCount
                 Select Case i
                     Case 3
-                        TXTBrId.Text = Array(3).ToString
+                        TXTBrId.Text = arrKeyWords(3).ToString
                     Case 4
-                        TXTCusId.Text = Array(4).ToString
+                        TXTCusId.Text = arrKeyWords(4).ToString
                 End Select
             Next i
-            If Array.Length > 2 Then
+            If arrKeyWords.Length > 2 Then
                 ' Part 2 is the toolbar action. "C" runs the "M" actions while ToolTxt keeps "C",
                 ' and an empty action becomes "Z".
-                Select Case Array(2)
+                Select Case arrKeyWords(2)
                     Case "C"
-                        ToolTxt.Value = Array(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions("M", True)
                     Case ""
                         ToolTxt.Value = "Z"
                         FnToolbarActions("Z", True)
                     Case Else
-                        ToolTxt.Value = Array(2)
+                        ToolTxt.Value = arrKeyWords(2)
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
