@@ -465,7 +465,7 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
     Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Dim StrTmp() As String
         Dim IntLoop, IntRowCnt As Integer
-        Dim strSesType As String
+        Dim strAction As String
         Try
             ' Part 2 of the split is the action and part 3 is the branch id. Parts 4 and 5 are
             ' currently ignored.
@@ -480,10 +480,10 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
                 End Select
             Next
             If StrTmp.Length > 2 Then
-                strSesType = StrTmp(2)
+                strAction = StrTmp(2)
                 ' "C" sets ToolTxt to "C" but runs the toolbar as "M". An empty action becomes
                 ' "Z", and any other action is passed through.
-                Select Case strSesType
+                Select Case strAction
                     Case "C"
                         Me.ToolTxt.Value = StrTmp(2)
                         Call FnToolbarActions("M", True)
