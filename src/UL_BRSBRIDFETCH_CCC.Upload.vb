@@ -19,24 +19,24 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             BTNBtnGen.Disabled = False
         Else
             Dim file As String
-            Dim servername, path As String
+            Dim strExcelPath, path As String
             Dim dt As DataTable
-            servername = DCBOPurpose.Text
-            If Not FnIsInExcelFolder(servername) Then
+            strExcelPath = DCBOPurpose.Text
+            If Not FnIsInExcelFolder(strExcelPath) Then
                 Dim strmessage As String
                 strmessage = "<SCRIPT language='javascript'>alert('Excel is not in Correct Format');</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strmessage)
                 Exit Sub
             End If
-            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", servername, "Excel 12.0")
+            connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", strExcelPath, "Excel 12.0")
             file = Session("filename")
             flag = Session("flag")
             CycleId = CBOPurpose.SelectedItem.Value.ToString()
             valuedt = TTDValuedt.Text
             If flag = "1" Then
-                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", servername, "Excel 8.0")
+                connectionString = FnExcelConnectionString("Microsoft.Jet.OLEDB.4.0", strExcelPath, "Excel 8.0")
             ElseIf flag = "-1" Then
-                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", servername, "Excel 12.0")
+                connectionString = FnExcelConnectionString("Microsoft.ACE.OLEDB.12.0", strExcelPath, "Excel 12.0")
                 flag1 = "-1"
             End If
 
@@ -58,7 +58,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 FnRetriveFromDs()
                 strXmlmsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", blnAllowOverride)
                 Dim str() As String
-                str = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), servername, flag, file)
+                str = objDal.FnInsertData(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), strExcelPath, flag, file)
                 If str(0) = -1 Then
                     StrRtnErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "P006", "Process", objTdll.FNReadResource("P006", strlang, "MSG"), "")
                     FnShowMsgPage("N", False)
