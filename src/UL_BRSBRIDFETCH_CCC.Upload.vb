@@ -44,16 +44,16 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             data = New OleDb.OleDbConnection(connectionString)
             cmd.CommandType = CommandType.Text
             cmd.Connection = data
-            Dim ht As OleDb.OleDbDataAdapter
-            ht = New OleDb.OleDbDataAdapter(cmd)
+            Dim da As OleDb.OleDbDataAdapter
+            da = New OleDb.OleDbDataAdapter(cmd)
             Try
                 data.Open()
                 dt = data.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
                 Dim sheetName As String = dt.Rows(0)("Table_Name").ToString()
                 cmd.CommandText = "Select  [Transaction Date],[Value Date],[Cheque No.],[Description],[Transaction Branch Code],[Debit],[Credit],[Balance] from [" & sheetName & "]  where  [Transaction Date]<>Null OR [Transaction Branch Code]<>Null OR[Balance]<>Null"
-                ht.SelectCommand = cmd
-                ht.Fill(dtExcelRecords)
-                ht.Fill(ds)
+                da.SelectCommand = cmd
+                da.Fill(dtExcelRecords)
+                da.Fill(ds)
                 FnAssignToDataset()
                 FnRetriveFromDs()
                 strXmlmsg = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), "BTNBtnGen", "ServerClick", blnAllowOverride)
