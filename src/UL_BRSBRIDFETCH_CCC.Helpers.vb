@@ -136,14 +136,14 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
 
             Dim CountCol As Integer
             Dim ColCount As Integer
-            Dim MessText As Object
+            Dim ObjOldValue As Object
             ColCount = UBound(ColnEntVar)
             For CountCol = 0 To ColCount
                 If ColnEntVar(CountCol).Item("NAME") = ItemName Then
-                    MessText = ColnEntVar(CountCol).Item("INNERTEXT")
+                    ObjOldValue = ColnEntVar(CountCol).Item("INNERTEXT")
                     ColnEntVar(CountCol).Remove("INNERTEXT")
                     If Append = True Then
-                        ColnEntVar(CountCol).Add(MessText + ItemValue, "INNERTEXT")
+                        ColnEntVar(CountCol).Add(ObjOldValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(CountCol).Add(ItemValue, "INNERTEXT")
                     End If

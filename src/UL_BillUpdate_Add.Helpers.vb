@@ -139,7 +139,7 @@ Partial Public Class UL_BillUpdate_Add
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Dim i As Integer
         Dim CollLength As Integer
-        Dim IntegerVal As Object
+        Dim ObjOldValue As Object
 
 
         Try
@@ -147,10 +147,10 @@ Partial Public Class UL_BillUpdate_Add
             For i = 0 To CollLength
                 If ColnEntVar(i)("NAME") = ItemName Then
 
-                    IntegerVal = ColnEntVar(i)("INNERTEXT")
+                    ObjOldValue = ColnEntVar(i)("INNERTEXT")
                     ColnEntVar(i).Remove("INNERTEXT")
                     If Append Then
-                        ColnEntVar(i).Add((IntegerVal + ItemValue), "INNERTEXT")
+                        ColnEntVar(i).Add((ObjOldValue + ItemValue), "INNERTEXT")
                     Else
                         ColnEntVar(i).Add(ItemValue, "INNERTEXT")
                     End If

@@ -173,18 +173,18 @@ Partial Public Class UL_BillUpdation_Add
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Try
             Dim intCntr, intUB As Integer
-            Dim CnclKey As Object
+            Dim ObjOldValue As Object
             intUB = UBound(ColnEntVar)
             ' Every entry whose NAME matches is updated, while FnRtnColValue reads only the first
             ' match. ColnEntVar must be assigned, because UBound throws on Nothing.
             For intCntr = 0 To intUB
                 If ColnEntVar(intCntr).Item("NAME") = ItemName Then
-                    CnclKey = ColnEntVar(intCntr).Item("INNERTEXT")
+                    ObjOldValue = ColnEntVar(intCntr).Item("INNERTEXT")
                     ' Collection items cannot be replaced by key, so INNERTEXT is removed and
                     ' added again; lookups are by key, so its new position does not matter.
                     ColnEntVar(intCntr).Remove("INNERTEXT")
                     If Append Then
-                        ColnEntVar(intCntr).Add(CnclKey + ItemValue, "INNERTEXT")
+                        ColnEntVar(intCntr).Add(ObjOldValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(intCntr).Add(ItemValue, "INNERTEXT")
                     End If

@@ -150,14 +150,14 @@ Partial Public Class UL_Claim
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Try
             Dim i, j As Integer
-            Dim mValueID As Object
+            Dim ObjOldValue As Object
             j = UBound(ColnEntVar)
             For i = 0 To j
                 If ColnEntVar(i).Item("NAME") = ItemName Then
-                    mValueID = ColnEntVar(i).Item("INNERTEXT")
+                    ObjOldValue = ColnEntVar(i).Item("INNERTEXT")
                     ColnEntVar(i).Remove("INNERTEXT")
                     If Append = True Then
-                        ColnEntVar(i).Add(mValueID + ItemValue, "INNERTEXT")
+                        ColnEntVar(i).Add(ObjOldValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(i).Add(ItemValue, "INNERTEXT")
 

@@ -164,15 +164,15 @@ Partial Public Class UL_Collection_Add
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False) 'Function to Modify Collection Values
         Try
             Dim Change_index, Change_last As Integer
-            Dim StrValNM As Object
+            Dim ObjOldValue As Object
 
             Change_last = UBound(ColnEntVar)
             For Change_index = 0 To Change_last
                 If ColnEntVar(Change_index)("NAME") = ItemName Then
-                    StrValNM = ColnEntVar(Change_index)("INNERTEXT")
+                    ObjOldValue = ColnEntVar(Change_index)("INNERTEXT")
                     ColnEntVar(Change_index).Remove("INNERTEXT")
                     If Append = True Then
-                        ColnEntVar(Change_index).Add(StrValNM + ItemValue, "INNERTEXT")
+                        ColnEntVar(Change_index).Add(ObjOldValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(Change_index).Add(ItemValue, "INNERTEXT")
                     End If
