@@ -254,7 +254,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
         Dim blnRtn As Boolean
         Dim xmlNode As System.Xml.XmlNode
         Dim XMLSel As String
-        Dim param As System.Xml.XmlNodeList
+        Dim xmlCaptnNodes As System.Xml.XmlNodeList
 
         Try
 
@@ -265,11 +265,11 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
                 XMLSel = "DETAIL/" & "Table[PageCtlName='" & StrName & "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(XMLSel)
                 If Not IsNothing(xmlNode) Then
-                    param = xmlNode.ParentNode.SelectNodes("PageCtlCaption")
-                    If param.Count > 0 Then
+                    xmlCaptnNodes = xmlNode.ParentNode.SelectNodes("PageCtlCaption")
+                    If xmlCaptnNodes.Count > 0 Then
                         ' Only the first PageCtlCaption under the matching control is replaced.
                         ' The document is changed in place.
-                        param.Item(0).InnerText = ResValue
+                        xmlCaptnNodes.Item(0).InnerText = ResValue
                         blnRtn = True
                     End If
                 End If
