@@ -359,14 +359,14 @@ Partial Public Class UL_BillUpdation_Add
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
             Dim Doc As New XmlDocument
-            Dim ERRCode As XmlElement
+            Dim XEle As XmlElement
             Doc.XmlResolver = Nothing
             Doc.LoadXml(XMLStr)
-            ERRCode = Doc.GetElementsByTagName(TagName).Item(0)
+            XEle = Doc.GetElementsByTagName(TagName).Item(0)
             ' The element gets the current MSGVALUE text followed by value, whatever TagName is,
             ' and value is parsed as markup. Example: MSGVALUE "Duplicate record. " plus resource
             ' text "Continue?" gives "Duplicate record. Continue?".
-            ERRCode.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
+            XEle.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
             Return Doc.InnerXml
         Catch
             Throw
