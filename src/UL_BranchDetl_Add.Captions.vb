@@ -22,7 +22,7 @@ Partial Public Class UL_BranchDetl_Add
             Dim DrrelLst As DataRelation
             Dim i As Integer
             Dim strMenuId As String
-            Dim strUsrProcStrngLst As String
+            Dim strMenuXml As String
             Dim xmlChildMnu As New XmlDocument
 
             ' A MID query-string value takes precedence over the first part of the hidden field.
@@ -76,19 +76,19 @@ Partial Public Class UL_BranchDetl_Add
                 End If
             Next
 
-            strUsrProcStrngLst = DsChildMnu.GetXml()
+            strMenuXml = DsChildMnu.GetXml()
 
             If DsChildMnu.Tables.Count > 1 Then
                 For i = 1 To DsChildMnu.Tables.Count - 1 Step 1
                     ' This folds the numbered tags back into one "items" element name, so every
                     ' nested level reads alike in the XML.
-                    strUsrProcStrngLst = Replace(strUsrProcStrngLst, "<items" + CStr(i) + ">", "<items>")
-                    strUsrProcStrngLst = Replace(strUsrProcStrngLst, "</items" + CStr(i) + ">", "</items>")
+                    strMenuXml = Replace(strMenuXml, "<items" + CStr(i) + ">", "<items>")
+                    strMenuXml = Replace(strMenuXml, "</items" + CStr(i) + ">", "</items>")
                 Next
             End If
 
             If DsChildMnu.Tables.Count > 0 Then
-                xmlChildMnu.LoadXml(strUsrProcStrngLst)
+                xmlChildMnu.LoadXml(strMenuXml)
                 Xml2.Document = xmlChildMnu
                 Xml2.Visible = True
             End If
