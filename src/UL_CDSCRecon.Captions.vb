@@ -19,7 +19,7 @@ Partial Public Class UL_CDSCRecon
             Dim drelation As DataRelation
             Dim mainMenuStr As String
             Dim i, ctr As Integer
-            Dim rstrBarArray As String
+            Dim strMenuXml As String
             Dim xmlDoc As XmlDocument = New XmlDocument()
             Dim MenuId, parentpgId As String
 
@@ -71,18 +71,18 @@ Partial Public Class UL_CDSCRecon
                     drelation.Nested = True
                 End If
             Next
-            rstrBarArray = dsXML.GetXml
+            strMenuXml = dsXML.GetXml
             If dsXML.Tables.Count > 1 Then
                 ctr = dsXML.Tables.Count - 1
                 For i = 1 To ctr
                     ' All levels are renamed back to one "items" tag so the XML has the same
                     ' element name at every depth. The match is case-sensitive.
-                    rstrBarArray = Replace(rstrBarArray, "<items" & i & ">", "<items>", , , vbBinaryCompare)
-                    rstrBarArray = Replace(rstrBarArray, "</items" & i & ">", "</items>", , , vbBinaryCompare)
+                    strMenuXml = Replace(strMenuXml, "<items" & i & ">", "<items>", , , vbBinaryCompare)
+                    strMenuXml = Replace(strMenuXml, "</items" & i & ">", "</items>", , , vbBinaryCompare)
                 Next
             End If
             If dsXML.Tables.Count > 0 Then
-                xmlDoc.LoadXml(rstrBarArray)
+                xmlDoc.LoadXml(strMenuXml)
                 Xml2.Document = xmlDoc
                 Xml2.Visible = True
 
