@@ -290,7 +290,7 @@ Partial Public Class UL_CDSCRecon
     Private Sub btnChildMnu_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChildMnu.ServerClick
         Dim StrOpenpage As String
         Dim intCnt As Integer
-        Dim StrComp As String
+        Dim StrOpenWindow As String
         Dim strTemp() As String
         Try
             Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN") = ToolTxt.Value.Trim
@@ -301,16 +301,16 @@ Partial Public Class UL_CDSCRecon
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
             strTemp = FnSplit(HDNCommon.Value, "|")
-            StrComp = "FnOpenWindow("
+            StrOpenWindow = "FnOpenWindow("
             For intCnt = 0 To strTemp.Length - 1
                 If intCnt = strTemp.Length - 1 Then
-                    StrComp = StrComp & "'" & HttpUtility.JavaScriptStringEncode(strTemp(intCnt)) & "')"
+                    StrOpenWindow = StrOpenWindow & "'" & HttpUtility.JavaScriptStringEncode(strTemp(intCnt)) & "')"
                 Else
-                    StrComp = StrComp & "'" & HttpUtility.JavaScriptStringEncode(strTemp(intCnt)) & "',"
+                    StrOpenWindow = StrOpenWindow & "'" & HttpUtility.JavaScriptStringEncode(strTemp(intCnt)) & "',"
                 End If
             Next
             HDNCommon.Value = ""
-            StrOpenpage = "<SCRIPT language='javascript'>" & StrComp & "</SCRIPT>"
+            StrOpenpage = "<SCRIPT language='javascript'>" & StrOpenWindow & "</SCRIPT>"
             RegisterStartupScript("OpenChildPage", StrOpenpage)
         Catch exp As Exception
             'Storing the Exception details into Central Exception XMl
