@@ -96,46 +96,46 @@ Partial Public Class UL_Claim
     Private Function FnGetIt()
         Try
             Dim strGetIt As String
-            Dim AL As Collection
+            Dim ColGetIt As Collection
 
             strGetIt = Request.Form("txtGetIt").ToUpper
 
-            AL = New Collection
-            AL = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), _
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), _
                                               CType(Session("evUsrId"), String), CType(Session("evJobRole"), String))
-            If IsNothing(AL) Then
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
 
             Session("BtnTriggered") = "btnGetIt"
             'Check whether the collection contains any values
-            If AL("HasValues") = -1 Then
+            If ColGetIt("HasValues") = -1 Then
                 Dim StrTmp As String
                 StrTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = AL("MnuId") + "|"
-                HdnPageQryStrVal.Value += (AL("ScreenId") + "|")
-                HdnPageQryStrVal.Value += (AL("MenuPath") + "|")
-                HdnPageQryStrVal.Value += (AL("AccessRights"))
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += (ColGetIt("ScreenId") + "|")
+                HdnPageQryStrVal.Value += (ColGetIt("MenuPath") + "|")
+                HdnPageQryStrVal.Value += (ColGetIt("AccessRights"))
 
-                Session.Item(AL("ScreenId") & "CALLED") = AL("ScrAcronym") + StrSeperator
-                Session.Item(AL("ScreenId") & "CALLED") += AL("ScrType") + StrSeperator
-                Session.Item(AL("ScreenId") & "CALLED") += AL("Mode") + StrSeperator
-                Session.Item(AL("ScreenId") & "CALLED") += AL("KeyFields")
-                Session.Item(AL("ScreenId") & "PrntTlBarAXN") = AL("Mode")
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
 
-                If AL("SplitLength") > 1 Then
-                    Select Case UCase(AL("ScrType"))
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV"
                             Session.Item("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", AL("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", AL("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case Else
-                            Response.Redirect(AL("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(AL("PageType"), False)
+                    Response.Redirect(ColGetIt("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = StrTmp
 
