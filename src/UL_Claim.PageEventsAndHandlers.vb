@@ -200,15 +200,15 @@ Partial Public Class UL_Claim
                         End If
                     End If
 
-                    Dim ObjAgr
+                    Dim ObjRtnVal
 
                     'Implement the OnPageLoad Javascript function to get the registar script
-                    ObjAgr = FnPageInitFuncs()
+                    ObjRtnVal = FnPageInitFuncs()
 
                     ' Any result other than "-1" means there are messages to show first, so the
                     ' message page opens for the current operation and the rest of the load is
                     ' skipped.
-                    If ObjAgr <> "-1" Then
+                    If ObjRtnVal <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
                         FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
