@@ -152,15 +152,15 @@ Partial Public Class UL_Claim
 
                     ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
 
-                        Dim StrLoadStatus As String
+                        Dim StrPrntAction As String
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
                         ' The parent's toolbar action is stored under this page's key. When it is
                         ' empty the load stops here, which also skips writing the entity
                         ' collection and dataset back at the end of Page_Load.
-                        StrLoadStatus = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
-                        If StrLoadStatus = "" Then Exit Sub
-                        Call FnChangeColValues("evOprtnTag", StrLoadStatus, False)
+                        StrPrntAction = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If StrPrntAction = "" Then Exit Sub
+                        Call FnChangeColValues("evOprtnTag", StrPrntAction, False)
                         'Settings Values 
                         Call GetEntColFrmStorage()
                         Call GetDsfldsFrmSession()
