@@ -81,40 +81,40 @@ Partial Public Class UL_AssetsLiablities_Add
     End Function
 
     Private Function FnGetIt()
-        Dim htReturnPage As Collection
+        Dim ColGetIt As Collection
         Dim GetItVal As String = Request.Form("txtGetIt").ToUpper()
         Dim strHdnPageQryStrValPrev As String
         Try
-            htReturnPage = New Collection
-            htReturnPage = objUIFunctions.FnGetItCommon(GetItVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
-            If IsNothing(htReturnPage) = True Then
+            ColGetIt = New Collection
+            ColGetIt = objUIFunctions.FnGetItCommon(GetItVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            If IsNothing(ColGetIt) = True Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
             Session("BtnTriggered") = "btnGetIt"
-            If htReturnPage("HasValues") = -1 Then
+            If ColGetIt("HasValues") = -1 Then
                 strHdnPageQryStrValPrev = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = htReturnPage("MnuId") + "|"
-                HdnPageQryStrVal.Value += htReturnPage("ScreenId") + "|"
-                HdnPageQryStrVal.Value += htReturnPage("MenuPath") + "|"
-                HdnPageQryStrVal.Value += htReturnPage("AccessRights")
-                Session(htReturnPage("ScreenId") & "CALLED") = htReturnPage("ScrAcronym") + StrSeperator
-                Session(htReturnPage("ScreenId") & "CALLED") += htReturnPage("ScrType") + StrSeperator
-                Session(htReturnPage("ScreenId") & "CALLED") += htReturnPage("Mode") + StrSeperator
-                Session(htReturnPage("ScreenId") & "CALLED") += htReturnPage("KeyFields")
-                Session(htReturnPage("ScreenId") & "PrntTlBarAXN") = htReturnPage("Mode")
-                If htReturnPage("SplitLength") > 1 Then
-                    Select Case UCase(htReturnPage("ScrType"))
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
+                Session(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
+                Session(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                Session(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", htReturnPage("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", htReturnPage("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case Else
-                            Response.Redirect(htReturnPage("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(htReturnPage("PageType"), False)
+                    Response.Redirect(ColGetIt("PageType"), False)
                 End If
                 HdnPageQryStrVal.Value = strHdnPageQryStrValPrev
             End If

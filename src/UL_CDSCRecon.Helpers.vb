@@ -127,13 +127,13 @@ Partial Public Class UL_CDSCRecon
             ' The code is upper-cased before lookup, so the screen code is matched without regard
             ' to case.
             strId = (Request.Form("txtGetIt")).ToUpper
-            Dim arrColl As New Collection()
+            Dim ColGetIt As New Collection()
 
-            arrColl = objUIFunctions.FnGetItCommon(strId, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColGetIt = objUIFunctions.FnGetItCommon(strId, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
 
             ' Nothing means the lookup found no screen. Focus goes back to the input and no
             ' session or hidden value is changed.
-            If IsNothing(arrColl) = True Then
+            If IsNothing(ColGetIt) = True Then
                 SetFocus("txtGetIt")
                 Exit Function
             End If
@@ -141,43 +141,43 @@ Partial Public Class UL_CDSCRecon
             Session("BtnTriggered") = "btnGetIt"
 
             ' A value of -1 is VB True, meaning a target screen was found.
-            If arrColl("HasValues") = -1 Then
+            If ColGetIt("HasValues") = -1 Then
                 Dim StrQry As String
                 ' Saved here and restored after the jump, so this page renders with its own menu
                 ' and screen context.
                 StrQry = HdnPageQryStrVal.Value
 
                 ' Built in the same order FnRetPageHdnVal reads: menu, screen, path, rights.
-                HdnPageQryStrVal.Value = arrColl("MnuId") + "|"
-                HdnPageQryStrVal.Value += arrColl("ScreenId") + "|"
-                HdnPageQryStrVal.Value += arrColl("MenuPath") + "|"
-                HdnPageQryStrVal.Value += arrColl("AccessRights")
+                HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                HdnPageQryStrVal.Value += ColGetIt("AccessRights")
 
 
                 ' The session entry is acronym, type, mode and key fields joined by StrSeperator.
                 ' Key fields come last with no trailing separator.
-                Session.Item(arrColl("ScreenId") & "CALLED") = arrColl("ScrAcronym") + StrSeperator
-                Session.Item(arrColl("ScreenId") & "CALLED") += arrColl("ScrType") + StrSeperator
-                Session.Item(arrColl("ScreenId") & "CALLED") += arrColl("Mode") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("ScrType") + StrSeperator
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("Mode") + StrSeperator
 
-                Session.Item(arrColl("ScreenId") & "CALLED") += arrColl("KeyFields")
+                Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
 
-                Session.Item(arrColl("ScreenId") & "PrntTlBarAXN") = arrColl("Mode")
+                Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
 
                 ' When SplitLength is above 1, EV and N screens open in a new window through a
                 ' startup script. Every other case redirects.
-                If arrColl("SplitLength") > 1 Then
-                    Select Case UCase(arrColl("ScrType"))
+                If ColGetIt("SplitLength") > 1 Then
+                    Select Case UCase(ColGetIt("ScrType"))
                         Case "EV"
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", arrColl("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case "N"
-                            RegisterStartupScript("OpenNewWindow", arrColl("PageType"))
+                            RegisterStartupScript("OpenNewWindow", ColGetIt("PageType"))
                         Case Else
-                            Response.Redirect(arrColl("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                     End Select
                 Else
-                    Response.Redirect(arrColl("PageType"), False)
+                    Response.Redirect(ColGetIt("PageType"), False)
                 End If
 
                 HdnPageQryStrVal.Value = StrQry

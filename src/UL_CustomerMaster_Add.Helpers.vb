@@ -90,38 +90,38 @@ Partial Public Class UL_CustomerMaster_Add
     Private Function FnGetIt()
         Try
             Dim StrGetIt As String = Request.Form("txtGetIt").ToUpper
-            Dim objXmlVrbls As New Collection
+            Dim ColGetIt As New Collection
             Dim strOldPageQryStrVal As String
 
-            objXmlVrbls = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
+            ColGetIt = objUIFunctions.FnGetItCommon(StrGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
 
-            If IsNothing(objXmlVrbls) Then
+            If IsNothing(ColGetIt) Then
                 SetFocus("txtGetIt")
             Else
                 Session("BtnTriggered") = "btnGetIt"
-                If objXmlVrbls("HasValues") = -1 Then
+                If ColGetIt("HasValues") = -1 Then
                     strOldPageQryStrVal = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = objXmlVrbls("MnuId") + "|"
-                    HdnPageQryStrVal.Value += objXmlVrbls("ScreenId") + "|"
-                    HdnPageQryStrVal.Value += objXmlVrbls("MenuPath") + "|"
-                    HdnPageQryStrVal.Value += objXmlVrbls("AccessRights")
-                    Session.Item(objXmlVrbls("ScreenId") & "CALLED") = objXmlVrbls("ScrAcronym") + StrSeperator
-                    Session.Item(objXmlVrbls("ScreenId") & "CALLED") += (objXmlVrbls("ScrType") + StrSeperator)
-                    Session.Item(objXmlVrbls("ScreenId") & "CALLED") += (objXmlVrbls("Mode") + StrSeperator)
-                    Session.Item(objXmlVrbls("ScreenId") & "CALLED") += objXmlVrbls("KeyFields")
-                    Session.Item(objXmlVrbls("ScreenId") & "PrntTlBarAXN") = objXmlVrbls("Mode")
-                    If objXmlVrbls("SplitLength") > 1 Then
-                        Dim StrScrTyp As Object = UCase(objXmlVrbls("ScrType"))
+                    HdnPageQryStrVal.Value = ColGetIt("MnuId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("ScreenId") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("MenuPath") + "|"
+                    HdnPageQryStrVal.Value += ColGetIt("AccessRights")
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") = ColGetIt("ScrAcronym") + StrSeperator
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += (ColGetIt("ScrType") + StrSeperator)
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += (ColGetIt("Mode") + StrSeperator)
+                    Session.Item(ColGetIt("ScreenId") & "CALLED") += ColGetIt("KeyFields")
+                    Session.Item(ColGetIt("ScreenId") & "PrntTlBarAXN") = ColGetIt("Mode")
+                    If ColGetIt("SplitLength") > 1 Then
+                        Dim StrScrTyp As Object = UCase(ColGetIt("ScrType"))
                         If StrScrTyp = "EV" Then
                             Session("evScrType") = "EV"
-                            RegisterStartupScript("OpenNewWindow", CStr(objXmlVrbls("PageType")))
+                            RegisterStartupScript("OpenNewWindow", CStr(ColGetIt("PageType")))
                         ElseIf StrScrTyp = "N" Then
-                            RegisterStartupScript("OpenNewWindow", CStr(objXmlVrbls("PageType")))
+                            RegisterStartupScript("OpenNewWindow", CStr(ColGetIt("PageType")))
                         Else
-                            Response.Redirect(objXmlVrbls("PageType"), False)
+                            Response.Redirect(ColGetIt("PageType"), False)
                         End If
                     Else
-                        Response.Redirect(objXmlVrbls("PageType"), False)
+                        Response.Redirect(ColGetIt("PageType"), False)
                     End If
                     HdnPageQryStrVal.Value = strOldPageQryStrVal
                 End If
