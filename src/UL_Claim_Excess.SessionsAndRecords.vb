@@ -289,7 +289,7 @@ Partial Public Class UL_Claim_Excess
             Dim Result As String
             Dim i As Integer
             Dim Select1 As String = "<Select>"
-            Dim Catid As String = ""
+            Dim strSelVal As String = ""
             Dim j As Integer
 
             ' Stamps evDateTime before the list request is built: the date in
@@ -302,7 +302,7 @@ Partial Public Class UL_Claim_Excess
             ' The current selection must be read before Items.Clear below, or it is lost.
             If Not IsNothing(ctrlName.SelectedItem) Then
                 Select1 = ctrlName.SelectedItem.Text
-                Catid = ctrlName.SelectedItem.Value
+                strSelVal = ctrlName.SelectedItem.Value
             End If
 
             ctrlName.Items.Clear()
@@ -322,9 +322,9 @@ Partial Public Class UL_Claim_Excess
                     End If
                 End With
             End If
-            ' Reselects the value chosen before the rebuild. With no earlier selection Catid is ""
+            ' Reselects the value chosen before the rebuild. With no earlier selection strSelVal is ""
             ' and the "<Select>" placeholder is chosen.
-            If ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")) IsNot Nothing Then ctrlName.Items.FindByValue(FnChkDBNull(Catid, "String")).Selected = True
+            If ctrlName.Items.FindByValue(FnChkDBNull(strSelVal, "String")) IsNot Nothing Then ctrlName.Items.FindByValue(FnChkDBNull(strSelVal, "String")).Selected = True
         Catch
             Throw
         End Try
