@@ -528,14 +528,14 @@ Partial Public Class UL_Claim_Replinish
             ''StrErrMsg: This is for PB in the assembly; to set the xml if any errors occurred in Weblayer
             '' First Parameter is for Query String Message
             '' In Second Parameters should be the Dataset in which we receive from lower layer
-            Dim objStr As String() = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            Dim arrRtnMsg As String() = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             'Trying to get the XML String from the DataBase by assigning some values to the dataset
             'eStr(0): This will recives True or False after assigning values to dataset
             'eStr(1): This will recives dataset XML which we passed for saving
-            objXmlMsg.FuncGetXMLString(objStr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            ' objStr(0) is the business layer's result flag. objStr(1) is the XML that was just
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            ' arrRtnMsg(0) is the business layer's result flag. arrRtnMsg(1) is the XML that was just
             ' read back into dsFlds and ColnEntVar.
-            FnExecuteValues = objStr(0)
+            FnExecuteValues = arrRtnMsg(0)
             ' FnExecuteTask has to stay after FuncGetXMLString, so the task name it reads comes
             ' from this reply.
             FnExecuteTask()
@@ -555,12 +555,12 @@ Partial Public Class UL_Claim_Replinish
             ''StrErrMsg: This is for PB in the assembly; to set the xml if any errors occurred in Weblayer
             '' First Parameter is for Query String Message
             '' In Second Parameters should be the Dataset in which we receive from lower layer
-            Dim objStr As String() = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            Dim arrRtnMsg As String() = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             'Trying to get the XML String from the DataBase by assigning some values to the dataset
             'eStr(0): This will recives True or False after assigning values to dataset
             'eStr(1): This will recives dataset XML which we passed for saving
-            objXmlMsg.FuncGetXMLString(objStr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnPrintValues = objStr(0)
+            objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnPrintValues = arrRtnMsg(0)
             FnExecuteTask()
         Catch
             Throw
