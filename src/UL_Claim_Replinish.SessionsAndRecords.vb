@@ -545,13 +545,13 @@ Partial Public Class UL_Claim_Replinish
                 gridclaimDet.DataSource = clmGrid.Tables("Table1")
 
                 gridclaimDet.DataBind()
-                Dim cm As New WELNONOFRW.FRW.TTDeveloper.StrManip
+                Dim objStrManip As New WELNONOFRW.FRW.TTDeveloper.StrManip
                 clmListDS = New DataSet
                 tbl = New DataTable
                 tbl1 = New DataTable
                 Dim total As Double = 0.0
 
-                Dim hiddenDS As DataSet = cm.FnXMLToDS(btnHidden.Value, "")
+                Dim hiddenDS As DataSet = objStrManip.FnXMLToDS(btnHidden.Value, "")
 
                 clmListDS = hiddenDS
                 tbl1 = hiddenDS.Tables("Table1")
