@@ -321,13 +321,13 @@ Partial Public Class UL_15GH_mst_Add
             Dim intLen As Integer
             Dim strName As String = "<Select>"
             Dim strCodeVal As String = ""
-            Dim DsSearch As DataSet
+            Dim DsList As DataSet
             Dim dtmTab As DataTable
             ' evDateTime is written into the entity values before they are serialized for the list
             ' request. Example: the date in Global_asax.DateFormat, two spaces, then a time such
             ' as "14:05:09.1234567".
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            DsSearch = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
+            DsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), False), "")
             ' The selection is read before Items.Clear so it can be restored after the refill.
             If Not IsNothing(ctrlName.SelectedItem) Then
                 strName = ctrlName.SelectedItem.Text
@@ -336,8 +336,8 @@ Partial Public Class UL_15GH_mst_Add
 
             ctrlName.Items.Clear()
             ctrlName.Items.Add(New ListItem("<Select>", ""))
-            If DsSearch.Tables.Count > 0 Then
-                dtmTab = DsSearch.Tables(0)
+            If DsList.Tables.Count > 0 Then
+                dtmTab = DsList.Tables(0)
 
                 If dtmTab.Rows.Count > 0 Then
                     For intLen = 0 To dtmTab.Rows.Count - 1

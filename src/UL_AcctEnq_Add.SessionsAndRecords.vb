@@ -338,7 +338,7 @@ Partial Public Class UL_AcctEnq_Add
     End Function
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
-            Dim dsmsg As DataSet
+            Dim dsList As DataSet
             Dim dtmsg As DataTable
             Dim intRows As Integer
             Dim intCount As Integer
@@ -347,7 +347,7 @@ Partial Public Class UL_AcctEnq_Add
             ' The value is the date in Global_asax.DateFormat, two spaces, then the time of day,
             ' for example "<date>  14:05:09.1234567".
             FnChangeColValues(("evDateTime"), FnDateTimeStamp(Global_asax.DateFormat), False)
-            dsmsg = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
+            dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
             ' The current selection is read before Items.Clear, which would otherwise discard it,
             ' so it can be selected again after the reload.
             If Not IsNothing(ctrlName.SelectedItem) Then
@@ -358,8 +358,8 @@ Partial Public Class UL_AcctEnq_Add
             ' The blank "<Select>" entry always comes first. Rows with two or more columns use
             ' column 0 as text and column 1 as value. Single-column rows use column 0 for both.
             ctrlName.Items.Add(New ListItem("<Select>", ""))
-            If dsmsg.Tables.Count > 0 Then
-                With dsmsg.Tables(0)
+            If dsList.Tables.Count > 0 Then
+                With dsList.Tables(0)
                     If .Rows.Count > 0 Then
                         intRows = .Rows.Count - 1
                         For intCount = 0 To intRows

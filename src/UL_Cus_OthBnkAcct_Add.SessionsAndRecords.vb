@@ -283,13 +283,13 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     End Function
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
-            Dim dsCreditCard As DataSet, rowcnt As Integer, IntOld As Integer
+            Dim dsList As DataSet, rowcnt As Integer, IntOld As Integer
             Dim StrSelectedText As String = "<Select>", StrSelectedValue As String = ""
 
             ' The list request is stamped with the current date and time like every other server
             ' call.
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
-            dsCreditCard = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
+            dsList = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
 
             If Not IsNothing(ctrlName.SelectedItem) Then
                 StrSelectedText = ctrlName.SelectedItem.Text
@@ -298,22 +298,22 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
             ctrlName.Items.Clear()
             ' The "<Select>" item has value "", so on first fill the reselect below finds it.
             ctrlName.Items.Add(New ListItem("<Select>", ""))
-            If dsCreditCard.Tables.Count > 0 Then
-                Dim DtCreditCard As DataTable
-                DtCreditCard = dsCreditCard.Tables(0)
-                If DtCreditCard.Rows.Count > 0 Then
-                    IntOld = DtCreditCard.Rows.Count - 1
+            If dsList.Tables.Count > 0 Then
+                Dim dtList As DataTable
+                dtList = dsList.Tables(0)
+                If dtList.Rows.Count > 0 Then
+                    IntOld = dtList.Rows.Count - 1
                     For rowcnt = 0 To IntOld
                         ' With two or more columns, column 0 is the text and column 1 the value.
                         ' With one column it serves as both.
-                        If DtCreditCard.Columns.Count > 1 Then
-                            ctrlName.Items.Add(New ListItem(DtCreditCard.Rows(rowcnt).Item(0), DtCreditCard.Rows(rowcnt).Item(1)))
+                        If dtList.Columns.Count > 1 Then
+                            ctrlName.Items.Add(New ListItem(dtList.Rows(rowcnt).Item(0), dtList.Rows(rowcnt).Item(1)))
                         Else
-                            ctrlName.Items.Add(New ListItem(DtCreditCard.Rows(rowcnt).Item(0), DtCreditCard.Rows(rowcnt).Item(0)))
+                            ctrlName.Items.Add(New ListItem(dtList.Rows(rowcnt).Item(0), dtList.Rows(rowcnt).Item(0)))
                         End If
                     Next
                 End If
-                DtCreditCard = Nothing
+                dtList = Nothing
             End If
             ' Reselects the value chosen before the list was cleared.
             Dim ItmPrevSel As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectedValue, "String"))
