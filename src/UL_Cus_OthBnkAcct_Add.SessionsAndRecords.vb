@@ -283,7 +283,7 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
     End Function
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
-            Dim dsList As DataSet, rowcnt As Integer, IntOld As Integer
+            Dim dsList As DataSet, rowcnt As Integer, intMaxRow As Integer
             Dim StrSelectedText As String = "<Select>", StrSelectedValue As String = ""
 
             ' The list request is stamped with the current date and time like every other server
@@ -302,8 +302,8 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                 Dim dtList As DataTable
                 dtList = dsList.Tables(0)
                 If dtList.Rows.Count > 0 Then
-                    IntOld = dtList.Rows.Count - 1
-                    For rowcnt = 0 To IntOld
+                    intMaxRow = dtList.Rows.Count - 1
+                    For rowcnt = 0 To intMaxRow
                         ' With two or more columns, column 0 is the text and column 1 the value.
                         ' With one column it serves as both.
                         If dtList.Columns.Count > 1 Then
