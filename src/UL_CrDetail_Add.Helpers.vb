@@ -280,7 +280,7 @@ Partial Public Class UL_CrDetail_Add
             Xdoc = New XmlDocument
             Xdoc.LoadXml(StrRtnErrMsg)
             xMLErrNode = Xdoc.SelectSingleNode("ERRMSG")
-            Dim StrDirectMod As String
+            Dim StrChildMsg As String
             ' A MSGBOXSET block in the result overrides the defaults chosen by action below.
             ' Actions not listed here leave the button settings unassigned.
             If xMLErrNode.SelectNodes("MSGBOXSET").Count > 0 Then
@@ -310,7 +310,7 @@ Partial Public Class UL_CrDetail_Add
                     ' The P039 text is passed only as the last FnDispMsg argument, not added to
                     ' the XML.
                     If blnHasChildPage = True Then
-                        StrDirectMod = objTdll.FNReadResource("P039", strlang, "MSG")
+                        StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                         StrBtnType = "yesno"
                         StrDeffocuts = "yes"
                         strDefEvent = "yes"
@@ -330,7 +330,7 @@ Partial Public Class UL_CrDetail_Add
                 ' Each value is JavaScript-encoded because it sits inside a single-quoted script
                 ' literal. This stops a quote or line break in the message from ending the
                 ' literal.
-                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDeffocuts) & "','" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrDirectMod) & "');"
+                StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDeffocuts) & "','" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
 
 
