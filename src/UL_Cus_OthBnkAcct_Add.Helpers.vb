@@ -237,9 +237,9 @@ Partial Public Class UL_Cus_OthBnkAcct_Add
                         BtnYes = "ok"
                     Case "C", "A", "E"
 
-                        Dim True_False As Boolean
-                        True_False = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
-                        If True_False = True Then
+                        Dim blnIsMsgTypeExist As Boolean
+                        blnIsMsgTypeExist = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
+                        If blnIsMsgTypeExist = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnOk = "yesno"
                             BtnNo = "yes"
