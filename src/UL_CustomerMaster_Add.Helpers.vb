@@ -208,7 +208,7 @@ Partial Public Class UL_CustomerMaster_Add
     End Function
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim strTbBuildClName As String
+            Dim strScrTyp As String
             Dim xDoc As New XmlDocument
             Dim xnode As XmlNode
             Dim StrStartupScr As String
@@ -263,25 +263,25 @@ Partial Public Class UL_CustomerMaster_Add
                 StrStartupScr = StrStartupScr & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(strMsg) & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
-                        strTbBuildClName = Me.ViewState("ScrType")
+                        strScrTyp = Me.ViewState("ScrType")
                     ElseIf blnHasChildPage Then
-                        strTbBuildClName = "Y"
+                        strScrTyp = "Y"
                     Else
-                        strTbBuildClName = "N"
+                        strScrTyp = "N"
                     End If
-                    HdnScrType.Value = Trim(strTbBuildClName)
-                    StrStartupScr = StrStartupScr + "FnAfterTBaction('" + Trim(strTbBuildClName) + "');"
+                    HdnScrType.Value = Trim(strScrTyp)
+                    StrStartupScr = StrStartupScr + "FnAfterTBaction('" + Trim(strScrTyp) + "');"
                 ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
-                        strTbBuildClName = Me.ViewState("ScrType")
+                        strScrTyp = Me.ViewState("ScrType")
                     ElseIf blnHasChildPage Then
-                        strTbBuildClName = "Y"
+                        strScrTyp = "Y"
                     Else
-                        strTbBuildClName = "N"
+                        strScrTyp = "N"
                     End If
-                    HdnScrType.Value = Trim(strTbBuildClName)
-                    StrStartupScr = StrStartupScr + "objTB.Build('" + Trim(strTbBuildClName) + "');" + "objTB.fnChangeTBBtn('" + Trim(strTbBuildClName) + "');"
+                    HdnScrType.Value = Trim(strScrTyp)
+                    StrStartupScr = StrStartupScr + "objTB.Build('" + Trim(strScrTyp) + "');" + "objTB.fnChangeTBBtn('" + Trim(strScrTyp) + "');"
                 End If
                 StrStartupScr = StrStartupScr + "</SCRIPT>"
                 RegisterStartupScript("ErrorMsg", StrStartupScr)
