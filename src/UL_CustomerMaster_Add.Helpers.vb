@@ -176,14 +176,14 @@ Partial Public Class UL_CustomerMaster_Add
         Try
             Dim xDoc As New XmlDocument
             Dim xMsgNode As XmlNode
-            Dim iNode As Integer
+            Dim MsgCount As Integer
 
 
             xDoc.LoadXml(StrXML)
             xMsgNode = xDoc.SelectSingleNode("ERRMSG")
-            iNode = xMsgNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
+            MsgCount = xMsgNode.SelectNodes("*[translate(name(), 'abcdefghijklmnopqrstuvwxyz', 'ABCDEFGHIJKLMNOPQRSTUVWXYZ') = '" & UCase(MsgType) & "']").Count
 
-            If iNode > 0 Then
+            If MsgCount > 0 Then
                 Return True
             End If
         Catch
