@@ -641,19 +641,19 @@ Partial Public Class UL_Cus_OthBnkAcct_View
     ''' only when the list is not empty.
     ''' </summary>
     Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
-        Dim strFunTeleScript As String
+        Dim strExecTaskScript As String
         Try
             ' Kept in ViewState so the task list survives until the next postback.
             Me.ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
 
             If Me.ViewState("ScrTaskName") <> "" Then
-                strFunTeleScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(Me.ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                strExecTaskScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(Me.ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 ' RegisterStartupScript ignores a second script with a key already used, so the
                 ' two keys let both calls emit a script in one response.
                 If Not IsFromPB Then
-                    RegisterStartupScript("ExecuteTask", strFunTeleScript)
+                    RegisterStartupScript("ExecuteTask", strExecTaskScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", strFunTeleScript)
+                    RegisterStartupScript("DefaultExecuteTask", strExecTaskScript)
                 End If
 
                 'To Execute Server Tasks
