@@ -388,22 +388,22 @@ Partial Public Class UL_AcctEnq_Add
     ''' <param name="HdnCtlName">Control Name as Hidden variable</param>
     ''' <returns>Returns Dataset as a XML String</returns>
     ''' <remarks></remarks>
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim dsCtl As New DataSet
                 Dim QCol As DataColumn
-                dsCtl = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsCtl = objTdll.FnXMLToDS(HdnCtlXml, "")
                 ' Every column of the first table becomes an element. A blank input returns "",
                 ' and input with no table throws.
                 For Each QCol In dsCtl.Tables(0).Columns
                     QCol.ColumnMapping = Data.MappingType.Element
                 Next
-                HdnCtlName = dsCtl.Tables(0).DataSet.GetXml
+                HdnCtlXml = dsCtl.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

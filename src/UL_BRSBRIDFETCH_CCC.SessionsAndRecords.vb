@@ -432,21 +432,21 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
     ''' Turns attribute-mapped columns of the first table into elements. For example, &lt;Table
     ''' A="1"/&gt; becomes &lt;Table&gt;&lt;A&gt;1&lt;/A&gt;&lt;/Table&gt;. Blank input returns "".
     ''' </summary>
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Dim ds As DataSet
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 ds = New DataSet()
-                ds = objTdll.FnXMLToDS(HdnCtlName, "")
+                ds = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each tmpCol As DataColumn In ds.Tables(0).Columns
                     tmpCol.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = ds.Tables(0).DataSet.GetXml
+                HdnCtlXml = ds.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
 
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch Exp As Exception
             Throw
         End Try

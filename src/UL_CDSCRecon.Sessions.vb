@@ -416,21 +416,21 @@ Partial Public Class UL_CDSCRecon : Inherits System.Web.UI.Page
 
     'Prog Name		:   FnChangeAttrib
     'Purpose		:   Use to change the name of the passed xml string to Table.
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
             ' Blank input returns "" without parsing.
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim DtsGetValues As New DataSet
-                DtsGetValues = objTdll.FnXMLToDS(HdnCtlName, "")
+                DtsGetValues = objTdll.FnXMLToDS(HdnCtlXml, "")
                 ' Columns are mapped as elements so GetXml writes values as child elements instead
                 ' of attributes. Only the first table is converted.
                 For Each DtCol As DataColumn In DtsGetValues.Tables(0).Columns
                     DtCol.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = DtsGetValues.Tables(0).DataSet.GetXml
-            Else : HdnCtlName = ""
+                HdnCtlXml = DtsGetValues.Tables(0).DataSet.GetXml
+            Else : HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

@@ -388,24 +388,24 @@ Partial Public Class UL_Cersai_Bulk
 
     End Function
 
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
             Dim ChngAttr As DataSet
             Dim elem As System.Data.DataColumn
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 ChngAttr = New DataSet
                 ' Every column of the first table is switched to element mapping, so the
                 ' re-serialised XML carries the values as elements rather than attributes. Blank
                 ' input returns "".
-                ChngAttr = objTdll.FnXMLToDS(HdnCtlName, "")
+                ChngAttr = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each elem In ChngAttr.Tables(0).Columns
                     elem.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = ChngAttr.Tables(0).DataSet.GetXml()
+                HdnCtlXml = ChngAttr.Tables(0).DataSet.GetXml()
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

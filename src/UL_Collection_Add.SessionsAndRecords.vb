@@ -480,21 +480,21 @@ Partial Public Class UL_Collection_Add
     ''' not attributes. GetXml serialises the whole DataSet, but only the first table is remapped.
     ''' Blank input returns "".
     ''' </summary>
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Dim OBJCOL As DataColumn
         Dim OBJDS As DataSet
         Try
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 OBJDS = New DataSet
-                OBJDS = objTdll.FnXMLToDS(HdnCtlName, "")
+                OBJDS = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each OBJCOL In OBJDS.Tables(0).Columns
                     OBJCOL.ColumnMapping = Data.MappingType.Element
                 Next
-                HdnCtlName = OBJDS.Tables(0).DataSet.GetXml()
+                HdnCtlXml = OBJDS.Tables(0).DataSet.GetXml()
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

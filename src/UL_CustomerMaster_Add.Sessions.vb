@@ -436,21 +436,21 @@ Partial Public Class UL_CustomerMaster_Add
         End Try
     End Function
 
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim objDs As New DataSet()
-                objDs = objTdll.FnXMLToDS(HdnCtlName, "")
+                objDs = objTdll.FnXMLToDS(HdnCtlXml, "")
                 ' Columns are switched to element mapping so GetXml writes child elements instead
                 ' of attributes. Only the first table is converted.
                 For Each Col As DataColumn In objDs.Tables(0).Columns
                     Col.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDs.Tables(0).DataSet.GetXml
+                HdnCtlXml = objDs.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

@@ -358,21 +358,21 @@ Partial Public Class UL_CustomerMaster_View
             Throw
         End Try
     End Function
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim dsCC As New DataSet
-                dsCC = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsCC = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each c As DataColumn In dsCC.Tables(0).Columns
                     ' Attribute-mapped columns become elements, but only those of the first table
                     ' are remapped while GetXml returns the whole DataSet.
                     c.ColumnMapping = MappingType.Element
                 Next c
-                HdnCtlName = dsCC.Tables(0).DataSet.GetXml
+                HdnCtlXml = dsCC.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

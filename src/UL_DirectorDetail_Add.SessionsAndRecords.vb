@@ -182,21 +182,21 @@ Partial Public Class UL_DirectorDetail_Add
     ''' Remaps every column of the first table to element form, so GetXml writes child elements
     ''' rather than attributes. Input that is blank or only whitespace returns "".
     ''' </summary>
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
             Dim MyDataSet As DataSet
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 MyDataSet = New DataSet
-                MyDataSet = objTdll.FnXMLToDS(HdnCtlName, "")
+                MyDataSet = objTdll.FnXMLToDS(HdnCtlXml, "")
                 Dim Col As DataColumn
                 For Each Col In MyDataSet.Tables(0).Columns
                     Col.ColumnMapping = System.Data.MappingType.Element
                 Next
-                HdnCtlName = MyDataSet.Tables(0).DataSet.GetXml
+                HdnCtlXml = MyDataSet.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

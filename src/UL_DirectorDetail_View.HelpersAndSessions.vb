@@ -547,20 +547,20 @@ Partial Public Class UL_DirectorDetail_View
     ''' Re-maps every column to an element, so GetXml writes values as child elements. Blank input
     ''' returns "".
     ''' </summary>
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 Dim dsAttr As New DataSet()
-                dsAttr = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsAttr = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each DC As DataColumn In dsAttr.Tables(0).Columns
                     DC.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = dsAttr.Tables(0).DataSet.GetXml()
+                HdnCtlXml = dsAttr.Tables(0).DataSet.GetXml()
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
 
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch ex As Exception
             Throw
         End Try

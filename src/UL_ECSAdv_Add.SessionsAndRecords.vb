@@ -366,19 +366,19 @@ Partial Public Class UL_ECSAdv_Add
     ''' Turns the first table's columns into elements, so attribute values come out as child
     ''' elements in GetXml. Blank input returns "".
     ''' </summary>
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim dsFlds As New System.Data.DataSet
-                dsFlds = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsFlds = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each dc As DataColumn In dsFlds.Tables(0).Columns
                     dc.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = dsFlds.Tables(0).DataSet.GetXml
+                HdnCtlXml = dsFlds.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

@@ -598,20 +598,20 @@ Partial Public Class UL_EmpMst_Add
         End Try
     End Function
 
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 Dim objDS As New DataSet
                 Dim objCustCol As DataColumn
-                objDS = objTdll.FnXMLToDS(HdnCtlName, "")
+                objDS = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each objCustCol In objDS.Tables(0).Columns
                     objCustCol.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDS.Tables(0).DataSet.GetXml
+                HdnCtlXml = objDS.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

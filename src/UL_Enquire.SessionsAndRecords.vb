@@ -370,23 +370,23 @@ Partial Public Class UL_Enquire
         End Try
     End Function
 
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
             Dim dsAttr As Data.DataSet
             Dim dcAttr As DataColumn
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 dsAttr = New Data.DataSet
-                dsAttr = objTdll.FnXMLToDS(HdnCtlName, "")
+                dsAttr = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each dcAttr In dsAttr.Tables(0).Columns
                     ' Every column is switched to element mapping, so values that arrived as XML
                     ' attributes are written back as child elements.
                     dcAttr.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = dsAttr.Tables(0).DataSet.GetXml()
+                HdnCtlXml = dsAttr.Tables(0).DataSet.GetXml()
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch ex As Exception
             Throw
         End Try

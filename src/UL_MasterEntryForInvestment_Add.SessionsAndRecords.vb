@@ -296,47 +296,47 @@ Partial Public Class UL_MasterEntryForInvestment_Add
             Throw
         End Try
     End Function
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim objDsRes As DataSet
                 objDsRes = New DataSet()
-                objDsRes = objTdll.FnXMLToDS(HdnCtlName)
+                objDsRes = objTdll.FnXMLToDS(HdnCtlXml)
                 Dim aDataColumn As DataColumn
                 ' Element mapping makes GetXml write each column as a child element instead of an
                 ' attribute; only the first table's columns are remapped. Blank input returns "".
                 For Each aDataColumn In objDsRes.Tables(0).Columns
                     aDataColumn.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDsRes.Tables(0).DataSet.GetXml()
+                HdnCtlXml = objDsRes.Tables(0).DataSet.GetXml()
             Else
 
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try
     End Function
 
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim objDsRes As DataSet
                 objDsRes = New DataSet()
-                objDsRes = objTdll.FnXMLToDS(HdnCtlName)
+                objDsRes = objTdll.FnXMLToDS(HdnCtlXml)
                 Dim aDataColumn As DataColumn
                 ' Element mapping makes GetXml write each column as a child element instead of an
                 ' attribute; only the first table's columns are remapped. Blank input returns "".
                 For Each aDataColumn In objDsRes.Tables(0).Columns
                     aDataColumn.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDsRes.Tables(0).DataSet.GetXml()
+                HdnCtlXml = objDsRes.Tables(0).DataSet.GetXml()
             Else
 
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

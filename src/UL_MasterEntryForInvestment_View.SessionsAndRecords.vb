@@ -377,44 +377,44 @@ Partial Public Class UL_MasterEntryForInvestment_View
 
 #Region "User Defined Functions - XML Atrributes Change"
 
-    Private Function FnChangeAttrib(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttrib(ByVal HdnCtlXml As String) As String
         Try
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 Dim objDS As New DataSet
                 Dim objCustCol As DataColumn
-                objDS = objTdll.FnXMLToDS(HdnCtlName, "")
+                objDS = objTdll.FnXMLToDS(HdnCtlXml, "")
                 ' Mapping every column of the first table to Element makes GetXml write child
                 ' elements instead of attributes. GetXml still serialises the whole DataSet. Blank
                 ' input returns "".
                 For Each objCustCol In objDS.Tables(0).Columns
                     objCustCol.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDS.Tables(0).DataSet.GetXml
+                HdnCtlXml = objDS.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
 
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try
     End Function
 
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
-            If Not Trim(HdnCtlName) = "" Then
+            If Not Trim(HdnCtlXml) = "" Then
                 Dim objDS As New DataSet
                 Dim objCustCol As DataColumn
-                objDS = objTdll.FnXMLToDS(HdnCtlName, "")
+                objDS = objTdll.FnXMLToDS(HdnCtlXml, "")
                 For Each objCustCol In objDS.Tables(0).Columns
                     objCustCol.ColumnMapping = MappingType.Element
                 Next
-                HdnCtlName = objDS.Tables(0).DataSet.GetXml
+                HdnCtlXml = objDS.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
 
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try

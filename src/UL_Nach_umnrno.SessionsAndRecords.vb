@@ -364,11 +364,11 @@ Partial Public Class UL_Nach_umnrno
             Throw
         End Try
     End Function
-    Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
+    Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String
         Try
-            If Trim(HdnCtlName) <> "" Then
+            If Trim(HdnCtlXml) <> "" Then
                 Dim ds1 As New System.Data.DataSet
-                ds1 = objTdll.FnXMLToDS(HdnCtlName, "")
+                ds1 = objTdll.FnXMLToDS(HdnCtlXml, "")
                 Dim dc1 As System.Data.DataColumn
                 ' Mapping every column of the first table to Element makes GetXml write child
                 ' elements. For example, <Table A="1"/> becomes <Table><A>1</A></Table>. Blank
@@ -376,11 +376,11 @@ Partial Public Class UL_Nach_umnrno
                 For Each dc1 In ds1.Tables(0).Columns
                     dc1.ColumnMapping = System.Data.MappingType.Element
                 Next
-                HdnCtlName = ds1.Tables(0).DataSet.GetXml
+                HdnCtlXml = ds1.Tables(0).DataSet.GetXml
             Else
-                HdnCtlName = ""
+                HdnCtlXml = ""
             End If
-            Return HdnCtlName
+            Return HdnCtlXml
         Catch
             Throw
         End Try
