@@ -385,7 +385,7 @@ Partial Public Class UL_AcctEnq_Add
     ''' Applied the Mapping Type as Element, returns the Dataset as a XML string.
     ''' It is applied to pass the Control Information as Element form to the Server
     ''' </summary>
-    ''' <param name="HdnCtlName">Control Name as Hidden variable</param>
+    ''' <param name="HdnCtlXml">XML value of the hidden control</param>
     ''' <returns>Returns Dataset as a XML String</returns>
     ''' <remarks></remarks>
     Private Function FnChangeAttribute(ByVal HdnCtlXml As String) As String

@@ -368,7 +368,7 @@ Partial Public Class UL_CCRPritaLixIssue_Add : Inherits System.Web.UI.Page
 
     ''' <summary>
     ''' Groups the transaction grid's rows by currency into one ITEMDET row per CyID, summing
-    ''' TxnAmount, and hands the XML to strDenom.DenomDet. Example: USD 100, EUR 50, USD 25 gives
+    ''' TxnAmount, and hands the XML to objDenom.DenomDet. Example: USD 100, EUR 50, USD 25 gives
     ''' USD 125 and EUR 50, each with DenAmt "0".
     ''' </summary>
     Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing) As Object

@@ -354,7 +354,7 @@ Partial Public Class UL_MutualFundOpening_Add
 
     ''' <summary>
     ''' Builds the per-currency ITEMDET table only when denominations are required, a CyDenom is
-    ''' passed and the options XML is not empty; otherwise strDenom is left as it was. Grid rows
+    ''' passed and the options XML is not empty; otherwise objDenom is left as it was. Grid rows
     ''' with the same CyID merge into one row whose Amount is their sum. For example, USD 100, EUR
     ''' 50, USD 30 give USD 130 and EUR 50. DenAmt is always "0".
     ''' </summary>

@@ -387,7 +387,7 @@ Partial Public Class UL_Sales_Add
 
     ''' <summary>
     ''' Sums TxnAmount per CyID into one ITEMDET row per currency and stores it on
-    ''' strDenom.DenomDet. Nothing is built unless denominations are required, a CyDenom is passed
+    ''' objDenom.DenomDet. Nothing is built unless denominations are required, a CyDenom is passed
     ''' and GetXML is non-empty. Example: rows (USD 100), (EUR 50), (USD 25) give USD 125 and EUR
     ''' 50.
     ''' </summary>

@@ -413,7 +413,7 @@ Partial Public Class UL_Selling_Add
     ''' <summary>
     ''' Sums TxnAmount per CyID from the business options XML into one ITEMDET row per currency, and
     ''' stores it as the denomination detail with DenAmt "0". This only happens when denominations
-    ''' are required, strDenom is given and GetXML is not empty; otherwise DenomDet is left as it
+    ''' are required, objDenom is given and GetXML is not empty; otherwise DenomDet is left as it
     ''' was. For example, rows (USD 100), (EUR 50), (USD 25) give USD 125 and EUR 50.
     ''' </summary>
     Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)

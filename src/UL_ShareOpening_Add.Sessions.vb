@@ -362,7 +362,7 @@ Partial Public Class UL_ShareOpening_Add
     ''' Builds the denomination summary. It writes one ITEMDET row per currency found in the
     ''' business-options XML. Amount is the sum of TxnAmount for that CyID, and TxnType comes from
     ''' the first row of that currency. For example, rows (INR,100), (USD,50), (INR,25) give INR 125
-    ''' and USD 50. This runs only when denominations are required and strDenom is given.
+    ''' and USD 50. This runs only when denominations are required and objDenom is given.
     ''' </summary>
     Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Try

@@ -218,8 +218,8 @@ Partial Public Class UL_SuplBillUpdation_Add
 #End Region
 #Region "Msgbox Yes No button set start"
     ''' <summary>
-    ''' The caller passes (btnvalue, StrNoOnclick, StrYesOnclick), so DEFFOCUS fills StrNoOnclick
-    ''' and DEFEVENT fills StrYesOnclick. If any of these elements is absent, Item returns Nothing
+    ''' Fills the button type, default focus and default event from BTNTYPE, DEFFOCUS and DEFEVENT.
+    ''' If any of these elements is absent, Item returns Nothing
     ''' and InnerText throws.
     ''' </summary>
     Private Function FnMsgBoxSettings(ByVal XDoc As System.Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)

@@ -478,7 +478,7 @@ Partial Class UL_Transfer_Add
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     'Function name	:	FnFormDenomXML
     'Functionality 	: 	Form the Denomination XML to be Passed to the SetMethod of the Transaction BO
-    'Arguments		:	strBOCtrl As TTBusnOptions, strDenom As CyDenom
+    'Arguments		:	objBOCtrl As TTBusnOptions, objDenom As CyDenom
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Function FnFormDenomXML(ByVal objBOCtrl As TTBusnOptions, Optional ByVal objDenom As CyDenom = Nothing)
         Dim cntRows As Integer
