@@ -470,6 +470,7 @@ Partial Public Class UL_AcctEnq_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim arrRtnMsg() As String
+            arrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = arrRtnMsg(0)
             FnExecuteTask()
@@ -484,6 +485,7 @@ Partial Public Class UL_AcctEnq_Add
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             Dim arrRtnMsg() As String
+            arrRtnMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(arrRtnMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = arrRtnMsg(0)
             FnExecuteTask()

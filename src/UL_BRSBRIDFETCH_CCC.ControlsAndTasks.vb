@@ -562,6 +562,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Dim aryScrVal() As String
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
+            aryScrVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(aryScrVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             '***Returning the revert value to the UI through aspx page***
             FnExecuteValues = aryScrVal(0)
@@ -576,6 +577,7 @@ Partial Public Class UL_BRSBRIDFETCH_CCC
             Dim aryScrVal() As String
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)   'Added string for DB synchronization
+            aryScrVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(aryScrVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             '***Returning the revert value to the UI through aspx page***
             FnPrintValues = aryScrVal(0)

@@ -482,6 +482,7 @@ Partial Public Class UL_Cersai_Bulk
             FnAssignToDataset()
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
             'Call Execute Procedure
+            ReturnValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ReturnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             ReturnAsCustom = ReturnValue(0)
             'END of Call Execute Procedure
@@ -503,6 +504,7 @@ Partial Public Class UL_Cersai_Bulk
             'Call Print Procedure
             
             'End Procedure
+            ReturnValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ReturnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             ReturnAsCustom = ReturnValue(0)
             'END of Call Print Procedure

@@ -461,6 +461,7 @@ Partial Public Class UL_Collection_Add
             Dim arrMessage(1) As String
             FnAssignToDataset()
             Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+            arrMessage = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = arrMessage(0)
             FnExecuteTask()
@@ -474,6 +475,7 @@ Partial Public Class UL_Collection_Add
             Dim arrMessage(1) As String
             FnAssignToDataset()
             Me.FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+            arrMessage = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString((arrMessage(1)), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = arrMessage(0)
             FnExecuteTask()

@@ -480,6 +480,7 @@ Partial Public Class UL_ECSAdv_Add
       '***Check Messages
 
 
+      arrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
       objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
       Return arrMsg(0)
@@ -499,6 +500,7 @@ Partial Public Class UL_ECSAdv_Add
       '***Check Messages
 
 
+      arrMsg = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
       objXmlMsg.FuncGetXMLString(arrMsg(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
       Return arrMsg(0)

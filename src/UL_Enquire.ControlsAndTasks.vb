@@ -482,6 +482,7 @@ Partial Public Class UL_Enquire
             FnAssignToDataset()
 
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+            strArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strArr(0)
             FnExecuteTask()
@@ -498,6 +499,7 @@ Partial Public Class UL_Enquire
             FnAssignToDataset()
 
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
+            strArr = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strArr(0)
             FnExecuteTask()

@@ -568,6 +568,7 @@ Partial Public Class UL_Nach_umnrno
             '-------------------------
             FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
+            strRetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = strRetVal(0)
             FnExecuteTask()
@@ -583,6 +584,7 @@ Partial Public Class UL_Nach_umnrno
             '-------------------------
             FnChangeColValues("evDateTime", FnDateTimeStamp(DateFormat), False)
             '--------------------------
+            strRetVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strRetVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = strRetVal(0)
             FnExecuteTask()

@@ -26,6 +26,10 @@ Public Class UploadScreenTests
         objChecker.Toolbar("A", "btnToolHidden")
         Assert.Contains("Change approved", objChecker.Html)
         Assert.Equal("L", Stored("OM_AcctEnq", "BAL")("State"))
+
+        ' Print goes through the middle tier and opens the report window.
+        objChecker.Toolbar("P", "btnToolHidden")
+        Assert.Contains("window.open('','OpenReport'", objChecker.Html)
     End Sub
 
     <Fact>
