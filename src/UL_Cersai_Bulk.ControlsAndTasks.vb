@@ -502,9 +502,9 @@ Partial Public Class UL_Cersai_Bulk
             FnChangeColValues("evDateTime", FnDateTimeStamp(Global_asax.DateFormat), False)
 
             'Call Print Procedure
+            ReturnValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             
             'End Procedure
-            ReturnValue = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(ReturnValue(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             ReturnAsCustom = ReturnValue(0)
             'END of Call Print Procedure
